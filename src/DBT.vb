@@ -3,6 +3,17 @@
 ''' matches the column with the same name after the Dbt prefix.
 ''' </summary>
 Public Class DBT
+    ''' <summary>DbtTipo: 1 client invoice (TB_FTR), 2 the driver's slip (TB_FTM).</summary>
+    Public Enum ETipo
+        Fatura = 1
+        Cliente = 2
+    End Enum
+    ''' <summary>DbtSituacao: 1 open, 2 paid, 7 loss.</summary>
+    Public Enum ESituacao
+        Aberto = 1
+        Pago = 2
+        Perda = 7
+    End Enum
     Public Property Empresa As Integer
     Public Property Tipo As Integer
     Public Property Conta As Integer

@@ -168,6 +168,8 @@ Public Class FRMCRFI2
     Dim aAeroportos() As String
     Dim aAeroportosDe() As String
     Dim aAeroportosPara() As String
+    Dim aRetirarDoMeioDoEndereco() As String
+    Dim aRetirarDoFinalDoEndereco() As String
     Dim wStatus As String
     Dim wStyleContratos As String = "T|I|V|T|T"
     Dim ViewPossuiColunaDtUltimaAlteracao As Boolean

@@ -175,7 +175,7 @@ Public Class FRMCRFI5
     Private Sub TaxistasBtn_Click(sender As Object, e As EventArgs) Handles TaxistasBtn.Click
         Dim Taxista As TaxiMachine.Taxista
         Dim wMsg As String
-        Dim wMsgs As New Text.StringBuilder
+        Dim wMsgs As New System.Text.StringBuilder
         Try
             DvwDiversos.Visible = False
             XmlTxt.Visible = False
@@ -241,7 +241,7 @@ Public Class FRMCRFI5
     Private Sub EmpresasBtn_Click(sender As Object, e As EventArgs) Handles EmpresasBtn.Click
         Dim Empresa As TaxiMachine.Empresa
         Dim wMsg As String
-        Dim wMsgs As New Text.StringBuilder
+        Dim wMsgs As New System.Text.StringBuilder
         Try
             DvwDiversos.Visible = False
             XmlTxt.Visible = False
@@ -298,7 +298,7 @@ Public Class FRMCRFI5
     Private Sub QrusBtn_Click(sender As Object, e As EventArgs) Handles QrusBtn.Click
         Dim Corrida As TaxiMachine.Corrida
         Dim wMessage As String
-        Dim wMessages As New Text.StringBuilder
+        Dim wMessages As New System.Text.StringBuilder
         Dim wCont As Integer
         Try
             wPrimeiraAtualizacao = Funções.FOcrSelect("DIVERSOS", "Taxi Machine importado até", Publico.JalviRenSql.Connection, False, "")

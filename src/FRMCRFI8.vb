@@ -352,9 +352,9 @@ Public Class FRMCRFI8
                   End If
 
                   ' An unknown QR code is only an alert and does not block processing.
-                  wAlertas &= If(cMTR.StatusLeitura <> StatusLeitura.Localizado, If(wAlertas <> "", " | ", "") & "QR code inexistente", "")
+                  wAlertas &= If(cMTR.StatusLeitura <> EStatusLeitura.Lido, If(wAlertas <> "", " | ", "") & "QR code inexistente", "")
 
-                  If cMTR.StatusLeitura = StatusLeitura.IdInvalido Then
+                  If cMTR.StatusLeitura = EStatusLeitura.NaoEncontrado Then
                      ' The heading is added only once, then one QR code per line. The list is
                      ' shown after both passes.
                      wParametro &= If(wParametro <> "", "", String.Format("QR CODEs inexistentes{0}{1}", vbCrLf, vbCrLf)) & String.Format("{0}{1}", wQrCode, vbCrLf)
@@ -376,7 +376,7 @@ Public Class FRMCRFI8
                   DvwCorridas("matr dep", iDvwCorridas).Value = cMTR.Matricula
                   DvwCorridas("valor dep", iDvwCorridas).Value = cCRF.VrCorrida
                   DvwCorridas("RD", iDvwCorridas).Value = cCRF.Deposito             'corrida já deposita?
-                  If cCRF.StatusLeitura = StatusLeitura.Localizado Then
+                  If cCRF.StatusLeitura = EStatusLeitura.Lido Then
                      ' Payment form 8 is the "a cobrar" form this screen writes. An existing ride
                      ' with another contract or payment form is marked not to be processed.
                      If cCRF.Contrato = wContrato And cCRF.FormaPagto = 8 Then
@@ -490,7 +490,7 @@ Proxima:
                   wQru = wID
                   cCRF = New CRF(wPrestador, wTipoQru, wQru)
                   cMTR = New MTR(String.Format("MtrIdRappiPay={0} order by MtrSituacao, MtrPrefixo, MtrMatricula", wQrCode), True)
-                  wAlertas &= If(cMTR.StatusLeitura <> StatusLeitura.Localizado, If(wAlertas <> "", " | ", "") & "QR code inexistente", "")
+                  wAlertas &= If(cMTR.StatusLeitura <> EStatusLeitura.Lido, If(wAlertas <> "", " | ", "") & "QR code inexistente", "")
                   wErros &= If(wDataHora.Date < wImportarCorridasAPartirDe, If(wErros <> "", " | ", "") & "data não permitida", "")
 
                   iDvwCorridas = DvwCorridas.Rows.Count : DvwCorridas.Rows.Add(1)
@@ -506,7 +506,7 @@ Proxima:
                   DvwCorridas("matr dep", iDvwCorridas).Value = cMTR.Matricula
                   DvwCorridas("valor dep", iDvwCorridas).Value = cCRF.VrCorrida
                   DvwCorridas("RD", iDvwCorridas).Value = cCRF.Deposito             'corrida já deposita?
-                  If cCRF.StatusLeitura = StatusLeitura.Localizado Then
+                  If cCRF.StatusLeitura = EStatusLeitura.Lido Then
                      If cCRF.Contrato = wContrato And cCRF.FormaPagto = 8 Then
                         If wValor <> cCRF.VrCorrida Then wErros &= If(wErros <> "", " | ", "") & "dep.c/outro valor"
                         DvwCorridas("ação", iDvwCorridas).Value = "2-atualizar"

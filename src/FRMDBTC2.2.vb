@@ -38,7 +38,7 @@ Partial Public Class FRMDBTC2
             TipoCbx.DataSource = aTipo
             SituacaoCbx.DataSource = aDbtSituacao
             AtivosCbx.DataSource = aAtivos
-            lConta = LCtaLoad("select TB_CTA.*, EprPessoa, EprCpfCnpj, EprNome from TB_CTA left join TB_EPR on EprEmpresa=CtaEmpresa order by CtaConta")
+            lConta = CTA.LCtaLoad("select TB_CTA.*, EprPessoa, EprCpfCnpj, EprNome from TB_CTA left join TB_EPR on EprEmpresa=CtaEmpresa order by CtaConta")
             For Each c In lConta
                 wContas &= "," & c.Conta
             Next

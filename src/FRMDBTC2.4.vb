@@ -1,5 +1,5 @@
 Imports System.Data.SqlClient
-Imports Funções
+Imports SolnoLor.Funções
 
 Partial Public Class FRMDBTC2
     Inherits System.Windows.Forms.Form
@@ -780,7 +780,7 @@ Partial Public Class FRMDBTC2
                     TaxaAdmSpTxt.Text = FdecimalMask(wTotalTaxaAdmSp, True, False, 0)
                     TaxaForaSpTxt.Text = FdecimalMask(wTotalTaxaForaSp, True, False, 0)
                     InvestidorLiquidoTxt.Text = FdecimalMask(wTotalInvestidor, True, False, 0)
-                    TaxaAdmSemBrilanixTxt.Text = FdecimalMask(wTaxaAdmSemBrilanix, True, False, 0)
+                    TaxaAdmSemFujiTxt.Text = FdecimalMask(wTaxaAdmSemBrilanix, True, False, 0)
                     MultaJurosTxt.Text = FdecimalMask(wMultaJuros, True, False, 0)
                     ConveniadasTxt.Text = FdecimalMask(wConveniadas, True, False, 0)
                     TotalTxt.Text = FdecimalMask(wTotal, True, False, 0)

@@ -136,6 +136,8 @@ Partial Public Class FRMDBTI1
 
     Dim wHistoricos As String = "Selecione"
     Dim lHistoricos As New List(Of Integer)
+    Dim aMtrTabelaMensalidade() As String
+    Dim aPeriodoMensalidadeValido() As String
 
     Public Sub New()
         InitializeComponent()

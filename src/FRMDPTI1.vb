@@ -24,20 +24,20 @@ Partial Public Class FRMDPTI1
     ''' </summary>
     Dim wDepositante As ULong, wMatricula As UInteger, wTipoUnidade As UShort, wPessoa As UShort, wCpfCnpj As ULong, wNome As String,
         wTipoConta As UShort, wSituacao As UShort, wQtBoletosInf As UInteger, wVrBoletosInf As Decimal, wQtWappaInf As UInteger, wVrWappaInf As Decimal, wVrDepositoInf As Decimal,
-        wVrCreditoEmConta As Decimal, wInicioUnico As DateTime, wAlerta As String, wErro As String, wInsert As String, wUpdate As String, wDelete As String, wSelect As String, wWhere As String,
-        wWhereQrus As String, wOrderBy As String, wInsertUpdate As String, wUpdateCrf As String, wStatus As String
+        wAlerta As String, wErro As String,
+        wWhereQrus As String, wInsertUpdate As String, wUpdateCrf As String
     ''' <summary>
     ''' Shared fields exist once per process, not once per form. A second open FRMDPTI1 reads and
     ''' overwrites the values the first one set, Gestor and GestorMaster included.
     ''' </summary>
     Public Shared Gestor As Boolean, GestorMaster As Boolean,
-        cMtrDepositante As MTR, cCldDepositante As CLD, cCldCorrida As CLD, cDPT As DPT, cIblTotais As IblTotais, cMtrCorrida As MTR, cPFI As PFI
+        cCldCorrida As CLD
     ''' <summary>
     ''' Arrays declared with () and no bounds are Nothing until filled. Calling UBound on them or
     ''' indexing them before that throws.
     ''' </summary>
-    Dim aTpDepositante() As String, aTpDepositanteLocation() As Point, aCpfCnpj() As String, aSituacao() As String, aConveniada() As String,
-        wEmitenteAnt As Integer, wDiaDeCorte As String, aDiaDeCorte() As String, aPastas() As String, wPastaOrigem As String
+    Dim aTpDepositante() As String, aTpDepositanteLocation() As Point,
+        wEmitenteAnt As Integer, aPastas() As String
     ''' <summary>
     ''' The list is declared without New, so it is Nothing until assigned. Calling Add or Count on
     ''' it before then throws NullReferenceException.
@@ -54,8 +54,7 @@ Partial Public Class FRMDPTI1
         wCrfUsuarioDep As String, wCrfFatura As String, wCrfRepasse As String, wCrfSituacao As String, wCrfVrTaxa As String, wCrfPcTaxa As String, wCrfId As String, wCrfFormaPagto As String
 
     Dim wCrfPrefixoAnt As String, wCrfVoucherAnt As String, wCrfDataAnt As String, wCrfInicioAnt As String, wCrfTerminoAnt As String, wCrfKmTotalAnt As String, wCrfMatriculaAnt As String,
-        wCrfCcAnt As String, wCrfUsuarioAnt As String, wCrfOrigemAnt As String, wCrfDestinoAnt As String, wCrfExtra1Ant As String, wCrfExtra2Ant As String, wCrfIdAnt As String, aCrfSelect() As String,
-        aCrfSelectResumo() As String
+        wCrfCcAnt As String, wCrfUsuarioAnt As String, wCrfOrigemAnt As String, wCrfDestinoAnt As String, wCrfExtra1Ant As String, wCrfExtra2Ant As String, wCrfIdAnt As String
     ''' <summary>
     ''' CRFboleto, CRFcorrida and the payment objects are Nothing until created. wUltimoCodTransacao
     ''' starts at 0.
@@ -63,9 +62,9 @@ Partial Public Class FRMDPTI1
     Dim CRFboleto As CRF, CRFcorrida As CRF, cWappaPagamentoSolicitacao As PagamentoSolicitacao, cWappaPagamento As Pagamento, wUltimoCodTransacao As Long
 
     '----------QRUs
-    Dim wQruSelect As String, wQruPrestadorAnt As Integer, wQruTipoQruAnt As Integer, wQruQruAnt As Integer, wQruQru As Integer, wQruQruId As Integer, wQruIdSolicitacao As Integer, wQruIdOperacao As Integer, wQruEmitente As Integer,
-        wQruTipoBol As Int16, wQruBoleto As Int64, wQruEmpresa As Int16, wQruUnidade As Integer, wQruPrefixo As Integer, wQruVeiculo As Int16, wQruContrato As Integer, wQruVrCorrida As Decimal,
-        wQruVrQruOrigem As Decimal, wQruTpOutros As Int16, wQruVrOutros As Decimal, wQruVrDepositado As Decimal, wQruVoucher As Int64, wQruData As String, wQruInicio As String, wQruTermino As String,
+    Dim wQruPrestadorAnt As Integer, wQruTipoQruAnt As Integer, wQruQruAnt As Integer, wQruQru As Integer, wQruQruId As Integer, wQruIdSolicitacao As Integer, wQruIdOperacao As Integer, wQruEmitente As Integer,
+        wQruTipoBol As Int16, wQruBoleto As Int64, wQruEmpresa As Int16, wQruUnidade As Integer, wQruPrefixo As Integer, wQruVeiculo As Int16, wQruContrato As Integer,
+        wQruTpOutros As Int16, wQruVrOutros As Decimal, wQruVrDepositado As Decimal, wQruVoucher As Int64, wQruData As String, wQruInicio As String, wQruTermino As String,
         wQruMatricula As String, wQruCc As String, wQruUsuario As String, wQruOrigem As String, wQruDestino As String, wQruExtra1 As String, wQruExtra2 As String, wQruKmTotal As Integer,
         wQruDeposito As Integer, wQruDtHrDeposito As String, wQruUsuarioDep As String, wQruFatura As Integer, wQruRepasse As Integer, wQruSituacao As ECrfSituacao, wQruVrTaxa As Decimal, wQruPcTaxa As Decimal,
         wQruFormaPagto As Integer, wQruRtDestino As Integer, wQruQruDestino As Integer, wQruId As Long
@@ -79,9 +78,7 @@ Partial Public Class FRMDPTI1
     ''' Every Boolean permission declared here starts as False. An option that is never loaded
     ''' therefore stays denied.
     ''' </summary>
-    Dim wEditarDeposito As Integer, wEditarPrestador As Integer, wEditarTipoQru As Int16, wEditarQru As Int64, wFaturarContrato As String, wFaturarTxCorridaCli As Decimal,
-        wFaturarDe As Date, wFaturarAte As Date, wWhereEmpresa As String, wWherePeriodo As String, wWhereGrupo As String, wWhereFaturar As String, wWhereFechamentoDiaDeCorteGrupo As String,
-        wPermitirUploadDeVouchers As String, PermitirUploadDeVouchers As Boolean, PodeAlterarNumeroDeBoleto As Boolean, PodePagarReceberMotoristas As Boolean, PodeLiberarPagamentoRd As Boolean,
+    Dim wPermitirUploadDeVouchers As String, PermitirUploadDeVouchers As Boolean, PodeAlterarNumeroDeBoleto As Boolean, PodePagarReceberMotoristas As Boolean, PodeLiberarPagamentoRd As Boolean,
         PodeLiberarRdComRappiWappa As Boolean, PodeLancarBoletosMesmoComSaldoNoRd As Boolean
     ''' <summary>
     ''' Unlike the other permissions, this one is Public Shared. Other code can read or set it
@@ -99,17 +96,17 @@ Partial Public Class FRMDPTI1
     ''' loaded.
     ''' </summary>
     Dim PodeDepositarQruDeTerceiros As Boolean, QruDeTerceirosParaTodos As Boolean, PodeDepositarValorDivergente As Boolean, AceitarSolicitacaoWappaSemPagamento As Boolean,
-        PodeExcluirImagensDeVouchers As Boolean, SoNumeroDeQruNoRd As Boolean, AssumirContratoDaQru As Boolean, NoDepositoSoAceitarOutrosContratosDoMesmoGrupo As Boolean,
+        PodeExcluirImagensDeVouchers As Boolean, AssumirContratoDaQru As Boolean, NoDepositoSoAceitarOutrosContratosDoMesmoGrupo As Boolean,
         AlturaDaImagemDoVoucherNoRd As Integer, NaoAceitarNovosRds As Boolean
-    Dim FaturarPorQualPeriodo As String, cDataDeposito As String, cDataCorrida As String, cMisto As String, PodeGerarFatura As Boolean,
-        SituacaoBoleto As ECrfSituacao, SituacaoQru As ECrfSituacao, StatusSql As String, ExibirBoletos_Chk As Boolean
+    Dim FaturarPorQualPeriodo As String,
+        SituacaoBoleto As ECrfSituacao, SituacaoQru As ECrfSituacao, StatusSql As String
     ''' <summary>
     ''' The money fields start at 0 and the prazo Integers at 0 days until loaded. The Booleans
     ''' start as False and the arrays as Nothing.
     ''' </summary>
-    Dim wVrAlerta As Decimal, wVrLimite As Decimal, wVrSaldoRd As Decimal, wRdPrefixo As String, wCreditarDebitar As String, aIdTransbordoDesconsiderar() As String, wPrazoGestor As Integer,
+    Dim wVrAlerta As Decimal, wVrSaldoRd As Decimal, wRdPrefixo As String, aIdTransbordoDesconsiderar() As String, wPrazoGestor As Integer,
         wPrazoUnidades As Integer, wPrazoConveniadas As Integer, PodeDepositarCorridasAposPrazo As Boolean, PodeIndicarVencimentoDosRDs As Boolean, PodeCreditarDebitarNoDeposito As Boolean,
-        PodeInformarContratoDiferenteDaQru As Boolean, GerarCreditoEmContaSempre As Boolean, SolicitarPlacaNoDeposito As Boolean, AvisarFaltaDeFotoNoDeposito As Boolean, wRdComPerfilDiferenciado As String,
+        PodeInformarContratoDiferenteDaQru As Boolean, SolicitarPlacaNoDeposito As Boolean, AvisarFaltaDeFotoNoDeposito As Boolean, wRdComPerfilDiferenciado As String,
         wNomePerfilDiferenciado As String, wPerfilDiferenciado As Integer, aContratosDiferenciados() As String, aFormaPagtoDiferenciados() As String, PodeInformarValorDiferenciado As Boolean,
         SoAceitarContratosDaMesmaEmpresa As Boolean, EnviarEmailParaUnidade As Boolean, wModeloReciboMatricial As Integer
     ''' <summary>
@@ -118,11 +115,10 @@ Partial Public Class FRMDPTI1
     ''' starts as False, and its arrays start as Nothing.
     ''' </summary>
     Dim sw As StreamWriter, wQtRecibos As Integer, ArquivoTxt As String, aEspacamentoLinhasMargem() As String, wEspacamento As Integer, wLinhas As Integer, wMargem As Integer,
-        wPrazoConsultaRd As Integer, SemFotoTexto As String, SemFotoCor As Color, wTributos As Integer, wDbtVencimento As Date, aEletronicoPagar() As String, EletronicoImportacaoRecente As Boolean,
-        PodePagarBoletos As Boolean, PodePagarAvulsos As Boolean, PodePagarEletronicos As Boolean, BloquearDepositoVoucher As Boolean, PodeFazerDepositoEletronicoDeMotoristas As Boolean,
-        PodeBloquearEletronicos As Boolean, PodeDesbloquearEletronicos As Boolean, EletronicoUltimaImportacao As Date, wEletronicoPrazoMaximoParaPagamento As Integer, MotoristasDeTerceiros As Boolean,
-        EmailComHorarioNasCorridas As Boolean, OmitirNumeroDeContrato As Boolean, SolicitarDestinatario As Boolean, NaoSolicitarDestinatario As Boolean,
-        Conveniadas1DepositoPorContrato As Boolean, AplicarDescCliDescCoop As Boolean, lEletronicoDepositoObs As List(Of String), wEletronicoPrefixoConveniada As Integer,
+        wPrazoConsultaRd As Integer, SemFotoTexto As String, SemFotoCor As Color, wTributos As Integer, aEletronicoPagar() As String, EletronicoImportacaoRecente As Boolean,
+        PodePagarBoletos As Boolean, PodePagarAvulsos As Boolean, PodePagarEletronicos As Boolean, PodeFazerDepositoEletronicoDeMotoristas As Boolean,
+        PodeBloquearEletronicos As Boolean, PodeDesbloquearEletronicos As Boolean, EletronicoUltimaImportacao As Date, wEletronicoPrazoMaximoParaPagamento As Integer,
+        Conveniadas1DepositoPorContrato As Boolean, wEletronicoPrefixoConveniada As Integer,
         wEletronicoDesconsiderarTransbordoParaTerceiros As String
 
     ''' <summary>
@@ -130,21 +126,19 @@ Partial Public Class FRMDPTI1
     ''' is filled.
     ''' </summary>
     Dim BloquearGeracaoDeFaturasParaContratosSemPrestador As Boolean, PodeEnviarMultiplosRecibosPorEmail As Boolean,
-        aInformarVencimentoRdPrazo() As String, PodeInformarVencimentoRd As Boolean, PrazoVencimentoRd As Integer,
-        ValorBrutoNoRecibo As Boolean, OcultarTaxa As Boolean, AssumirAcumuladoAoLiberarRd As Boolean, PodeIndicarNumeroDaFaturaASerGerada As Boolean, BloquearDepositos As Boolean,
-        PodeAlterarVencimentoDeDepositos As Boolean, aEletronicoNaoVerificarDebitosTipoUnidade() As String, EletronicoNaoPagarSeHouverDebito As Boolean,
-        AtualizarDescCliDescMotParaFaturar As Boolean
+        aInformarVencimentoRdPrazo() As String, PrazoVencimentoRd As Integer,
+        OcultarTaxa As Boolean, AssumirAcumuladoAoLiberarRd As Boolean, PodeIndicarNumeroDaFaturaASerGerada As Boolean,
+        PodeAlterarVencimentoDeDepositos As Boolean, EletronicoNaoPagarSeHouverDebito As Boolean
     Dim wExcluirCorridasDeTerceirosAtendidasPorTerceiros As String
 
     ''' <summary>
     ''' lPerfilNome and lPerfil are Nothing until assigned, and so is any list or array here
     ''' declared without New.
     ''' </summary>
-    Dim wSelectResumoBoletos As String, wPermitirAlterarRdSeSelectRetornarTrue As String, lPerfilNome As List(Of String), lPerfil As List(Of String),
+    Dim wPermitirAlterarRdSeSelectRetornarTrue As String, lPerfilNome As List(Of String), lPerfil As List(Of String),
         EletronicoIndicarEmpresaPagadora As Boolean, wNaoAlterarPerfilContratos As String
 
     '-----------Eletrônico----
     Dim wEletronicoWhere As String, wEletronicoWhereFormaPagto As String, wEletronicoWhereContratos, wEletronicoWherePrefixos, wEletronicoWherePerfil, wEletronicoWhereEmpresa As String,
-        wEletronicoEmpresa As Integer, wEletronicoRowIndexPesquisado As Integer, aCorridas() As Decimal, wEletronicoUpdateCrf As String, wEletronicoUpdateCrfWhere As String, aEletronicoResumo() As String,
-        aEletronicoCorridas() As String
+        wEletronicoRowIndexPesquisado As Integer, aCorridas() As Decimal, wEletronicoUpdateCrf As String, wEletronicoUpdateCrfWhere As String
 End Class

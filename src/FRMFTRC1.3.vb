@@ -222,9 +222,6 @@ Partial Public Class FRMFTRC1
     End Sub
 
 
-    Private Sub GerarPdfChk_CheckedChanged(sender As Object, e As EventArgs) Handles GerarPdfChk.CheckedChanged
-    End Sub
-
     Private Sub DvwPrevias_CellDoubleClick(ByVal sender As Object, ByVal e As System.Windows.Forms.DataGridViewCellEventArgs) Handles DvwPrevias.CellDoubleClick
 
         Try

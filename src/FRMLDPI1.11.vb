@@ -4,8 +4,8 @@ Imports System.Windows.Forms.VisualStyles.VisualStyleElement
 Imports System.Math
 Imports QRCoder
 Imports System.ComponentModel.DataAnnotations
-Imports Pagamentos
-Imports Pagamentos.OrdemDePagamentoEstruturado
+Imports SolnoLor.Pagamentos
+Imports SolnoLor.Pagamentos.OrdemDePagamentoEstruturado
 
 Partial Public Class FRMLDPI1
     Inherits System.Windows.Forms.Form

@@ -1,5 +1,5 @@
 Imports System.Linq
-Imports Pagamentos.Febraban
+Imports SolnoLor.Pagamentos.Febraban
 
 Partial Public Class FRMLDPI1
    Inherits System.Windows.Forms.Form

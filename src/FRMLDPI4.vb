@@ -149,6 +149,7 @@ Partial Public Class FRMLDPI4
     Dim AlertarInexistenciaDeLancamentos As Boolean
     Dim wArquivoComOsErros As String
     Dim ImpressaoPersonalizada As Boolean
+    Dim UsarFontCourier As Boolean
     Dim wArquivoImp As String
     Dim wArquivoBat As String
     Dim wConteudoBat As String

@@ -1,8 +1,8 @@
 Imports System.Data.SqlClient
 Imports System.Drawing.Printing
-Imports JalviRenFunctions
-Imports JalviRenFunctions.EMtrTipoUnidade
-Imports Publico.wPub
+Imports SolnoLor.JalviRenFunctions
+Imports SolnoLor.JalviRenFunctions.EMtrTipoUnidade
+Imports SolnoLor.Publico.wPub
 
 Partial Public Class FRMMTRI3
     Inherits Form

@@ -12,22 +12,17 @@ Partial Public Class FRMMTRI3
     ''' text in w1oPrefixo and w2oPrefixo, so conversions between them need care.
     ''' </summary>
     Private lPFI As List(Of PFI),
-            wPrefixo As Integer,
             wPrefixoBase As Integer,
             w1oPrefixo As String,
             w2oPrefixo As String,
             wCpfCnpj As Long,
             wNome As String,
             wPesquisa As EPesquisa,
-            MtrSelect As String,
-            wSelect As String,
             wWhere As String,
             wOrderBy As String,
             wUpdate As String,
-            wInsertUpdate As String,
             wStatus As String,
             wMsgErro As String,
-            wOperacao As Integer,
             iRowIndex As Integer
 
     ''' <summary>
@@ -36,8 +31,6 @@ Partial Public Class FRMMTRI3
     ''' throws.
     ''' </summary>
     Private aDadosDoMotorista() As Object,
-            DadosDoMotoristaCorretos As Boolean,
-            aDadosDaConta() As Object,
             DadosDaContaCorretos As Boolean
 
     ''' <summary>
@@ -45,76 +38,34 @@ Partial Public Class FRMMTRI3
     ''' appended text.
     ''' </summary>
     Private aDadosDiversos() As Object,
-            DadosDiversosCorretos As Boolean,
-            wAlertas As String,
-            wErros As String
+            DadosDiversosCorretos As Boolean
 
     ''' <summary>
     ''' wMtrDesligamento is a Date, a structure that is never Nothing; until assigned it reads as
     ''' Date.MinValue (1 January of year 1, midnight), so an empty dismissal date has to be tested
     ''' against that value, not against Nothing.
     ''' </summary>
-    Private lCamposDoMotorista As List(Of String),
-            lCamposDaConta As List(Of String),
-            lCamposDiversos As List(Of String),
-            lCamposOutros As List(Of String),
-            lConteudos As List(Of String),
-            wMtrDesligamento As Date,
-            wQtPrefixosDoCpf As Integer,
-            wQuantidadeMaximaDeAuxiliaresPorPrefixo As Integer,
-            aMtrVencimentosMensalidades() As String,
-            aTipoComMensalidade() As String,
-            aTipoComCondutax() As String,
-            aTipoComAlvara() As String,
-            aTipoComCondutor() As String,
-            aTipoComVeiculo() As String
+    Private wQtPrefixosDoCpf As Integer
 
     ' Variáveis globais para definição das permissões do usuário
-    Dim GestorAdm As Boolean,
-        PodeUploadMotoristas As Boolean,
-        PodeDesligarMotoristas As Boolean,
-        PodeReativarMotoristas As Boolean,
-        PodeVerListaDeMotoristas As Boolean,
-        PodeExcluirDebitoMotorista As Boolean,
-        PodeConcederDescontoMensalidade As Boolean,
-        PodeAlterarVencimentoMensalidade As Boolean,
-        PodeMarcarMotoristaComoBoleteiro As Boolean,
-        SolicitarInformacoesMensalidade As Boolean,
-        PodeAtualizarIdWappaIdRappiPay As Boolean,
-        PodeAlterarHistorico As Boolean,
-        PodeCobrarPeloPagarMe As Boolean,
-        Condutax As String,
-        CondutaxSigla As String,
-        CondutaxRegra As String,
-        CondutaxValidade As Integer,
-        Alvara As String,
-        AlvaraSigla As String,
-        AlvaraRegra As String,
-        AlvaraValidade As Integer
+    Dim GestorAdm As Boolean
 
     ''' <summary>
     ''' Class-typed fields start as Nothing, so any member access before assignment throws
     ''' NullReferenceException.
     ''' </summary>
     Private cMtrBase As MTR,
-            lMTR As List(Of MTR),
             Dados1oMotorista As MTR,
             cLDP As LDP,
             cFTM As FTM,
             cDBT As DBT,
             lFtmDbtDdbDfj As List(Of FtmDbtDdbDfj),
-            aBltDdb() As String,
-            cLancamentosDoRd As String,
-            cLancamentosDoMotorista As String,
-            cCorrecoesNoRd As String,
             wCorrecoesNoRd As Integer
 
     ''' <summary>
     ''' wTamanhoInicial is a Size structure, so before assignment it is 0 by 0, not Nothing.
     ''' </summary>
-    Private wPastaFotos As String,
-            wTamanhoInicial As Size,
-            ExibindoFoto As Boolean
+    Private wPastaFotos As String
 
 
     ''' <summary>
@@ -122,40 +73,10 @@ Partial Public Class FRMMTRI3
     ''' loaded acts as denied or zero.
     ''' </summary>
     Private PodeVariarOpcaoDeRegistro As Boolean,
-              wNumeroMaximoDeMesesParaProrrogarDebitos As Integer,
-              aPrefixosValidosParaCadaTabelaDeMensalidade() As String,
-              PodePagarDebitosComSaldoDeRds As Boolean,
-              PodeRedirecionarCreditos As Boolean,
-              PodeQuitarDebitoMesmoComSaldoInsuficiente As Boolean,
-              wPrazoEmDiasParaAlteracaoDeHistoricos As Integer,
-              aTiposUnidadeUsoLivre() As String,
-              DbtBoletosMotoristas As String,
-              wSelectMatriculaAutomatica As String,
-              MatriculaAutomatica As Boolean,
-              wSelectMatriculaManual As String,
-              MatriculaManual As Boolean,
-              wHistoricosDeDebitosCreditos As String,
-              lCTA As List(Of CTA),
-              lCtaConta As List(Of String),
-              lCtaBcoCodigo As List(Of String),
-              lCtaNome As List(Of String),
               wQtLdpMatricula As Integer ' Variável para guardar a quantidade de ldps encontrados ao SELECIONAR o motorista; Usada para exibição paginada dos ldps;
 
     ' VARIÁVEIS PARA OS PREFIXOS COM LETRAS
-    Private PrazoLancamentos As Integer,
-            PrefixosComLetra As Boolean,
-            aPrefixosComLetra() As String,
-            wPrefixosComLetraDe As Integer,
-            wPrefixosComLetraAte As Integer
-
-    ''' <summary>
-    ''' These arrays start as Nothing; reading them before they are filled throws.
-    ''' </summary>
-    Private aRegistrarPagamento() As String,
-            aLdpLancamentosDoMotorista() As String,
-            aLdpLancamentosDoRD() As String,
-            aRedirecionarCreditos() As String,
-            aAlterarHistorico() As String
+    Private PrazoLancamentos As Integer
 
     ''' <summary>
     ''' A WebRequest serves one request only; each call needs a newly created instance, and this

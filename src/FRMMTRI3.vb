@@ -245,7 +245,7 @@ Partial Public Class FRMMTRI3
 		Next
 		Return True
 	End Function
-	Private Sub CobrarPeloPagarMeBtn_Click(sender As Object, e As EventArgs)
+	Private Sub CobrarPeloPagarMeBtn_Click(sender As Object, e As EventArgs) Handles CobrarPeloPagarMeBtn.Click
 		Try
 			If DvwBoletos.Rows.Count = 0 Then Exit Sub
 			If DvwBoletos.SelectedRows.Count = 0 Then Exit Sub

@@ -24,6 +24,7 @@ Public Class FRMPFJI2
     Dim PesquisarTodos As Boolean
     Dim PesquisandoCpfCnpj As Boolean
     Dim aAgencia(), aConta() As String
+    Dim aPessoa() As String = {"Selecione", "1-Física", "2-Jurídica"}
     Dim wBanco, wAgencia As Integer
     Dim wConta As Long
     Dim wErros As String

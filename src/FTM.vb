@@ -1,4 +1,8 @@
 Public Class FTM
+    ''' <summary>FtmSituacao.</summary>
+    Public Enum ESituacao
+        Gerado = 1
+    End Enum
 
     Public Property Numero As Integer
     Public Property Matricula As Integer

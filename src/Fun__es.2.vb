@@ -387,7 +387,7 @@ Partial Module Funções
         ' task.
         Return FPermitido(JalviRenSql.Connection, aTarefas(wTarefa).Split(New Char() {"|"c})(1), wpLogin, aTarefas(wTarefa).Split(New Char() {"|"c})(2))
     End Function
-    Public Sub FObjVisibleEnabled(Frm As String, ByRef aObj As Object())
+    Public Sub FObjVisibleEnabled(Frm As String, ParamArray aObj As Object())
         Dim txt As String
         Dim aPar As String()
         For Each Obj In aObj

@@ -167,7 +167,7 @@ Partial Module Funções
         If Dvw.SortedColumn Is Nothing Then Return False
         Return Dvw.SortedColumn.Name = wColuna
     End Function
-    Function FDvwSortedBy(ByRef Dvw As DataGridView, aColuna As String()) As Boolean
+    Function FDvwSortedBy(ByRef Dvw As DataGridView, ParamArray aColuna As String()) As Boolean
         If Dvw Is Nothing Then Return False
         If Dvw.SortedColumn Is Nothing Then Return False
         Return aColuna.Contains(Dvw.SortedColumn.Name)

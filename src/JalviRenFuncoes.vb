@@ -143,8 +143,8 @@ Module JalviRenFuncoes
     End Function
     Function FStringIntegerList(wString As String) As List(Of Long)
         FStringIntegerList = New List(Of Long)
-        For Each Str In wString.Replace(vbNewLine, ",").Split(",")
-            FStringIntegerList.Add(Val(Str))
+        For Each wStr In wString.Replace(vbNewLine, ",").Split(",")
+            FStringIntegerList.Add(Val(wStr))
         Next
     End Function
     Function FUTF8ToBase64(wString As String) As String
@@ -803,6 +803,11 @@ Module JalviRenFuncoes
         End If
         Return FSemErrosAlertas(wErros)
     End Function
+    Function FObjCorretos(ByRef aObj() As Object, Optional ByVal ExibirErros As Boolean = True) As Boolean
+        ' Text boxes and combo boxes are checked by their own rules; other controls pass.
+        Dim wTxtCorretos As Boolean = FTxtCorretos(aObj.OfType(Of TextBox).ToArray, ExibirErros)
+        Return FCbxCorretos(aObj.OfType(Of ComboBox).ToArray, ExibirErros) And wTxtCorretos
+    End Function
     Function FCbxCorretos(ByRef aComboBox() As ComboBox, Optional ByVal ExibirErrosAlertas As Boolean = True) As Boolean
         Dim wErros As String = ""
         Dim wAlertas As String = ""
@@ -932,7 +937,8 @@ Module JalviRenFuncoes
             DvwFocused.SelectAll()
         End If
     End Sub
-    Sub FSalvarComo_FileOk(sender As System.Object, e As System.ComponentModel.CancelEventArgs)
+    Public WithEvents SalvarComo As New SaveFileDialog
+    Sub FSalvarComo_FileOk(sender As System.Object, e As System.ComponentModel.CancelEventArgs) Handles SalvarComo.FileOk
         Try
             File.WriteAllText(SalvarComo.FileName, Clipboard.GetText, New UnicodeEncoding)
             Shell($"cmd.exe /c start excel.exe ""{SalvarComo.FileName}""", AppWinStyle.MaximizedFocus)
@@ -943,6 +949,9 @@ Module JalviRenFuncoes
 #End Region
 
 #Region "TEXTO NA COR BACKCOLOR"
+    Sub FTxtTextoCor(ByRef TextBox As TextBox, Texto As String)
+        FTxtTextoCor(TextBox, Texto, SystemColors.Window)
+    End Sub
     Sub FTxtTextoCor(ByRef TextBox As TextBox, Texto As String, BackColor As Color, Optional Visible As Boolean = True)
         TextBox.Text = Texto
         TextBox.Visible = Visible

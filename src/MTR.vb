@@ -1,4 +1,16 @@
 Public Class MTR
+    ''' <summary>MtrSituacao (as Publico.EMtrSituacao).</summary>
+    Public Enum ESituacao
+        NaoVerificado = EMtrSituacao.NaoVerificado
+        Ativo = EMtrSituacao.Ativo
+        QRT = EMtrSituacao.QRT
+        Desligado = EMtrSituacao.Desligado
+    End Enum
+    ''' <summary>StatusLeitura: 0 no row for the key, 1 row read.</summary>
+    Public Enum EStatusLeitura
+        ErroLinhaNaoExiste = 0
+        Lido = 1
+    End Enum
     Property Empresa As Integer
     Property Matricula As Integer
     Property Prefixo As Integer

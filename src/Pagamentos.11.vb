@@ -296,6 +296,13 @@ Partial Public Class Pagamentos
             Retorno = 2
         End Enum
 
+        ''' <summary>Header code of the files the bank returns (HeaderArquivo.TipoArquivo).</summary>
+        Public Enum EArquivoTipo As Integer
+            RemessaDePagamentos = 1
+            RetornoDePagamentos = 2
+            TxtComInfoDeTitulos = 3
+        End Enum
+
         Public Enum ETipoPagamento As Integer
             Cobranca = 1
             BloquetoEletronico = 3

@@ -5,9 +5,9 @@ Partial Public Class Publico
     ''' These three lists are parallel: MontaBoleto finds the bank's position in lBancoNumero and
     ''' reads its check digit and name at that same position.
     ''' </summary>
-    Public Shared lBancoNumero As List(Of String)                               ' Segue padrão FEBRABAN
-    Public Shared lBancoNumeroDv As List(Of String)                             ' Digito número do Banco
-    Public Shared lBancoNome As List(Of String)                                 ' Nome do banco
+    Public Shared lBancoNumero As New List(Of String)                               ' Segue padrão FEBRABAN
+    Public Shared lBancoNumeroDv As New List(Of String)                             ' Digito número do Banco
+    Public Shared lBancoNome As New List(Of String)                                 ' Nome do banco
 
     Public Shared lMoedaCodigo As List(Of String)
     Public Shared lMoedaNome As List(Of String)

@@ -1,0 +1,72 @@
+''' <summary>
+''' The rides already invoiced for one client contract (the menu names SENAC's), by invoice date,
+''' with their count and total. Read-only; the grid's right-click menu copies or saves it.
+''' </summary>
+Public Class FRMCRFC3
+    Dim wSelect As String = "select CrfFatura[fatura], FtrFaturamento[faturamento], FtrVencimento[vencimento], CrfData[data], CrfVoucher[voucher], CrfMatricula[matrícula], CrfCc[cc],{0}" &
+                            "       CrfOrigem[origem], CrfDestino[destino], CrfExtra1[extra 1], CrfExtra2[extra 2], CrfVrCorrida[valor] from TB_CRF{0}" &
+                            "       inner join TB_FTR on FtrEmpresa=CrfEmpresaFtr and FtrFatura=CrfFatura{0}" &
+                            "       where CrfContrato=@Contrato and CrfFatura>0 and convert(date, FtrFaturamento) between @De and @Ate{0}" &
+                            "       order by CrfFatura, CrfData, CrfVoucher"
+
+    Private Sub FRMCRFC3_Load(sender As Object, e As EventArgs) Handles MyBase.Load
+        Try
+            FDvwBotaoDireitoMouse(Dvw)
+            DePkr.Value = FPkrDataDe(Today)
+            AtePkr.Value = Today
+            MdiParent = MDIPrincipal
+            AcceptButton = PesquisarBtn
+            CancelButton = SairBtn
+            FFrmLoadWLS(Me, True, True)
+        Catch ex As Exception
+            FErro(ex, Me, "")
+        End Try
+    End Sub
+
+    Private Sub PesquisarBtn_Click(sender As Object, e As EventArgs) Handles PesquisarBtn.Click
+        Try
+            TotalTxt.Text = ""
+            Dim wContrato As Integer = CInt(FInteiro(ContratoTxt.Text))
+            If AtePkr.Value.Date < DePkr.Value.Date Then
+                FSemErrosAlertas("Data final anterior à data inicial", "")
+            ElseIf wContrato = 0 OrElse New CLD(wContrato).StatusLeitura <> 1 Then
+                FSemErrosAlertas("Contrato inexistente", "")
+            ElseIf FDvwFillParametros(Dvw, String.Format(wSelect, vbCrLf), "Nenhuma corrida faturada no período", "@Contrato", wContrato, "@De", DePkr.Value.Date, "@Ate", AtePkr.Value.Date) Then
+                Dim wValor As Decimal = 0
+                For Each wRow As DataGridViewRow In Dvw.Rows
+                    wValor += Fdecimal(wRow.Cells("valor").Value)
+                Next
+                TotalTxt.Text = $"{Dvw.RowCount} corridas - {FdecimalMask(wValor, False, True, 0)}"
+            End If
+        Catch ex As Exception
+            FErro(ex, Me, "")
+        End Try
+    End Sub
+
+    ''' <summary>
+    ''' Fills the grid from a select whose values go as parameters, given as name and value pairs.
+    ''' Returns False, after the message when there is one, if nothing is found.
+    ''' </summary>
+    Private Function FDvwFillParametros(ByRef Dvw As DataGridView, wSelect As String, wMensagem As String, ParamArray aParametros() As Object) As Boolean
+        Dim wDta As New DataTable
+        Using wCmd As New SqlClient.SqlCommand(wSelect, JalviRenSql.Connection)
+            For i As Integer = 0 To aParametros.Length - 2 Step 2
+                wCmd.Parameters.AddWithValue(CStr(aParametros(i)), aParametros(i + 1))
+            Next
+            Using wAdp As New SqlClient.SqlDataAdapter(wCmd) : wAdp.Fill(wDta) : End Using
+        End Using
+        Dvw.DataSource = wDta
+        Dvw.Visible = True
+        Dvw.AutoResizeColumns(DataGridViewAutoSizeColumnsMode.AllCells)
+        If wDta.Rows.Count = 0 And wMensagem <> "" Then FMsg(wMensagem, MessageBoxIcon.Exclamation)
+        Return wDta.Rows.Count > 0
+    End Function
+
+    Private Sub FRMCRFC3_FormClosing(sender As Object, e As FormClosingEventArgs) Handles MyBase.FormClosing
+        FFrmSaveWLS(Me, "")
+    End Sub
+
+    Private Sub SairBtn_Click(sender As Object, e As EventArgs) Handles SairBtn.Click
+        Close()
+    End Sub
+End Class
