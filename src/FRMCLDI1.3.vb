@@ -213,7 +213,7 @@ Partial Public Class FRMCLDI1
     ApagarDadosNfBtn.Enabled = False
   End Sub
 
-  Private Sub DvwContratos_CellDoubleClick(sender As Object, e As DataGridViewCellEventArgs)
+  Private Sub DvwContratos_CellDoubleClick(sender As Object, e As DataGridViewCellEventArgs) Handles DvwContratos.CellDoubleClick
     Try
       ' RowIndex is -1 when the header is double-clicked.
       If e.RowIndex >= 0 Then
@@ -227,11 +227,11 @@ Partial Public Class FRMCLDI1
     End Try
   End Sub
 
-  Private Sub ExibirCbx_SelectedIndexChanged(sender As Object, e As EventArgs)
+  Private Sub ExibirCbx_SelectedIndexChanged(sender As Object, e As EventArgs) Handles ExibirCbx.SelectedIndexChanged
     If ExibirCbx.SelectedIndex <> 0 Then ContratoTxt.Text = ""
   End Sub
 
-  Private Sub EmailBtn_Click(sender As Object, e As EventArgs)
+  Private Sub EmailBtn_Click(sender As Object, e As EventArgs) Handles EmailBtn.Click
     Dim txtbat As String
     Dim txt As String = ""
     Dim arquivo As StreamWriter
@@ -287,7 +287,7 @@ Partial Public Class FRMCLDI1
     End Try
   End Sub
 
-  Private Sub PesquisarBtn_Click(sender As Object, e As EventArgs)
+  Private Sub PesquisarBtn_Click(sender As Object, e As EventArgs) Handles PesquisarBtn.Click
     Pesquisar()
   End Sub
 

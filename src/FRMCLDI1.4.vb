@@ -223,7 +223,7 @@ Partial Public Class FRMCLDI1
     ''' confirmed. A non-numeric value or the client's own number asks again without a message, and
     ''' 0 means the client bills itself.
     ''' </summary>
-    Private Sub CobCobrancaLbl_Click(sender As Object, e As EventArgs)
+    Private Sub CobCobrancaLbl_Click(sender As Object, e As EventArgs) Handles CobCobrancaLbl.Click
         Try
 RepetirPergunta:
             sCobrancaPara = InputBox($"Número do contrato de cobrança ou{L}0 para utilizar o próprio contrato", wpProjeto, Format(wCobrancaDe, "######"))
@@ -313,7 +313,7 @@ Confirmado:
 #End Region
 
 #Region "EVT - Eventos"
-    Private Sub TipoDePrazoCbx_SelectedIndexChanged(sender As Object, e As EventArgs)
+    Private Sub TipoDePrazoCbx_SelectedIndexChanged(sender As Object, e As EventArgs) Handles TipoDePrazoCbx.SelectedIndexChanged
         ' Index 2 means a fixed due day instead of a number of days.
         If TipoDePrazoCbx.SelectedIndex = 2 Then
             DiasDePrazoLbl.Text = "Dia de vencto:"
@@ -321,7 +321,7 @@ Confirmado:
             DiasDePrazoLbl.Text = "Dias de prazo:"
         End If
     End Sub
-    Private Sub PesquisarCepBtn_Click(sender As Object, e As EventArgs)
+    Private Sub PesquisarCepBtn_Click(sender As Object, e As EventArgs) Handles PesquisarCepBtn.Click
         Try
             Call FRMMTRI3.SVerificarDoCep(EnderecoTxt, NumeroTxt, ComplTxt, BairroTxt, CidadeTxt, EstadoTxt, CepTxt, wComplementoParaVerificarCep)
         Catch ex As Exception

@@ -47,6 +47,11 @@ Partial Public Class FRMCLDI1
     Private wSelect, wWhere, wOrderBy, wErro As String
 
     Private wOperacao As EOPeracao
+    Private Enum EOPeracao
+        Consulta
+        Inclusao
+        Alteracao
+    End Enum
 
     ''' <summary>
     ''' One As clause types every name in the list, so all five are Boolean. Each starts False and

@@ -90,7 +90,7 @@ Public Class FRMCRFI1
                 Exit Sub
             End Try
             wSelect = String.Format(AutoCabSelect, wUltimoId)
-            If FDvwFill(DvwQrus, Nothing, wSelect, "", "", True) Then
+            If FDvwFill(DvwQrus, AutoCabDb, wSelect, "", True) Then
                 Cursor = Cursors.WaitCursor
                 Enabled = False
                 Pgb.Visible = True

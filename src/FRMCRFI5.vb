@@ -94,7 +94,7 @@ Public Class FRMCRFI5
     ''' Clicking the label turns the lower date bound of PesquisarQrus on or off.
     ''' </summary>
     Private Sub DataDeLbl_Click(sender As Object, e As EventArgs) Handles DataDeLbl.Click
-        DataDeLbl.Visible = Not DataDeLbl.Visible
+        DataDePkr.Visible = Not DataDePkr.Visible
     End Sub
 
     Private Sub DataDePkr_ValueChanged(sender As Object, e As EventArgs) Handles DataDePkr.ValueChanged
@@ -105,7 +105,7 @@ Public Class FRMCRFI5
     End Sub
 
     Private Sub DataAteLbl_Click(sender As Object, e As EventArgs) Handles DataAteLbl.Click
-        DataAteLbl.Visible = Not DataAteLbl.Visible
+        DataAtePkr.Visible = Not DataAtePkr.Visible
     End Sub
 
     Private Sub PesquisarQrusBtn_Click(sender As Object, e As EventArgs) Handles PesquisarQrusBtn.Click
@@ -118,13 +118,13 @@ Public Class FRMCRFI5
         Try
             DvwDiversos.Visible = False
             XmlTxt.Visible = False
-            ' A date label's visibility decides whether its bound takes part in the filter. With
+            ' A date picker's visibility decides whether its bound takes part in the filter. With
             ' both hidden, every row in TB_CRF is counted.
-            If DataDeLbl.Visible And DataAteLbl.Visible Then
+            If DataDePkr.Visible And DataAtePkr.Visible Then
                 wWhere = String.Format("where CrfData between {0} and {1}", Funções.FSqlData(DataDePkr.Value, ""), Funções.FSqlData(DataAtePkr.Value, ""))
-            ElseIf DataDeLbl.Visible Then
+            ElseIf DataDePkr.Visible Then
                 wWhere = String.Format("where CrfData>={0}", Funções.FSqlData(DataDePkr.Value, ""))
-            ElseIf DataAteLbl.Visible Then
+            ElseIf DataAtePkr.Visible Then
                 wWhere = String.Format("where CrfData<={0}", Funções.FSqlData(DataAtePkr.Value, ""))
             Else
                 wWhere = ""

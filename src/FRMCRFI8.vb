@@ -559,7 +559,7 @@ Proxima:
       Try
          ProcessarBtn.Enabled = False
          FFrmWait(Me)
-         wSituacao = Situação.Pago
+         wSituacao = ECrfSituacao.Finalizada
          wFormaPagto = 8            'a cobrar
          For i As Integer = 0 To DvwCorridas.RowCount - 1
             Try

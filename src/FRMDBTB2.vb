@@ -222,6 +222,7 @@ Public Class FRMDBTB2
                 VrPagamentoTxt.Text = "" : Me.Refresh()
             End If
             If FTxtCorretos(If(wSelectedRows = 1, {DocumentoTxt, PagamentoTxt, VrPagamentoTxt}, {DocumentoTxt, PagamentoTxt}), True) Then
+                wPagamento = PagamentoTxt.Text
                 If Not FDiaUtil(wPagamento, aFeriadosFixos) Then
                     FSemErrosAlertas(wPagamento.ToShortDateString & "Recebimento em dia não útil", "") : Exit Sub
                 End If

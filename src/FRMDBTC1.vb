@@ -58,8 +58,6 @@ Public Class FRMDBTC1
                 Exit Sub
             End If
 
-            wMultaMotoristas = Fdecimal(FOcrSelect("Motoristas: multa"))
-            wMoraMesMotoristas = Fdecimal(FOcrSelect("Motoristas: mora/mês"))
 
 
             Inicializar()
@@ -118,6 +116,8 @@ Public Class FRMDBTC1
     ''' FMontaBoleto and is skipped with an alert.
     ''' </summary>
     Private Sub Inicializar()
+        wMultaMotoristas = Fdecimal(FOcrSelect("Motoristas: multa"))
+        wMoraMesMotoristas = Fdecimal(FOcrSelect("Motoristas: mora/mês"))
         EmpresaCbx.DataSource = aEmpresa
         lConta = CTA.LCtaLoad("select TB_CTA.*, EprPessoa, EprCpfCnpj, EprNome from TB_CTA left join TB_EPR on EprEmpresa=CtaEmpresa where CtaConta>=10 order by CtaConta")
         Inicializado = True

@@ -372,7 +372,7 @@ Partial Public Class FRMDBTC2
             Dim wFormaPgto = FInteiro(DvwTitulos.Item("forma pgto", e.RowIndex).Value)
             ' Only contracts and prefixos can be changed, and only when they were settled
             ' manually.
-            If Not {EDbtTipo.Contratos, EDbtTipo.Prefixos}.Contains(wTipo) Then
+            If Not {ETipo.Contratos, ETipo.Prefixos}.Contains(wTipo) Then
                 FMsg("Este tipo de título não permite alterações", MessageBoxIcon.Exclamation)
             ElseIf wFormaPgto <> EFtrFormaPagamento.CadastroManual Then
                 FMsg("Só são permitidas alterações em{0}títulos baixados manualmente", MessageBoxIcon.Exclamation)
@@ -398,7 +398,7 @@ Partial Public Class FRMDBTC2
                     If FYesNo(wPergunta, MessageBoxDefaultButton.Button2) = Windows.Forms.DialogResult.Yes Then
                         ' Contracts reverse through TB_FTR. Prefixos, the only other type allowed
                         ' here, reverse through TB_FTM.
-                        If wTipo = EDbtTipo.Contratos Then
+                        If wTipo = ETipo.Contratos Then
                             wUpdate = String.Format(cUpdateFatura, vbCrLf, FSqlNumeric(wEmpresa), FSqlNumeric(wTipo), FSqlNumeric(wNumero), FSqlDataHora(wBaixadaEm), FSqlStr(wpLogin))
                         Else
                             wUpdate = String.Format(cUpdateOutrosTitulos, vbCrLf, FSqlNumeric(wEmpresa), FSqlNumeric(wTipo), FSqlNumeric(wNumero), FSqlDataHora(wBaixadaEm), FSqlStr(wpLogin))

@@ -188,6 +188,10 @@ Partial Public Class FRMDBTC2
         Prefixos
         Ocorrencias
     End Enum
+    ''' <summary>DbtFormaPagamento of a settled title (3: settled by hand, credit in account, as FRMDBTB2 writes it).</summary>
+    Public Enum EFtrFormaPagamento
+        CadastroManual = 3
+    End Enum
     Public Enum ECobrar
         Todos
         Cobrar

@@ -6,6 +6,8 @@ Imports SolnoLor.JalviRenFuncoes
 Imports SolnoLor.WapPay
 Partial Public Class FRMDPTI1
     Inherits System.Windows.Forms.Form
+    ''' <summary>Escape character of the ESC/P commands of the matrix receipt.</summary>
+    Dim wEsc As String = Chr(27)
 
     ''' <summary>
     ''' Checks the contract in CrfContratoTxt, resolving a name search first, and colors the fields

@@ -57,28 +57,28 @@ Partial Public Class FRMDPTI3
 
             If Not NovoContratoValido() Then wErros &= $"Alteração de contrato não permitida{vbNewLine}"
 
-            If cCRF.StatusLeitura = Leitura.Validado And cMTR.StatusLeitura = Leitura.Inexistente And cCRF.RtDestino = Tarifas.RT.Inexistente And Not cCRF.TpDepositante = 2 Then
+            If cCRF.StatusLeitura = EStatusLeitura.Lido And cMTR.StatusLeitura = EStatusLeitura.NaoEncontrado And cCRF.RtDestino = 0 And Not cCRF.TpDepositante = 2 Then
                 wErros &= $"Prefixo inexistente{vbNewLine}"
             End If
 
-            If cCRF.StatusLeitura = Leitura.Validado And ((cCRF.RtDestino > Tarifas.RT.Inexistente And Not cCRF.RtDestino = cCldDepositante.IdTransbordo) Or Not cCRF.Depositante = cCldDepositante.Contrato) Then
+            If cCRF.StatusLeitura = EStatusLeitura.Lido And ((cCRF.RtDestino > 0 And Not cCRF.RtDestino = cCldDepositante.IdTransbordo) Or Not cCRF.Depositante = cCldDepositante.Contrato) Then
                 wErros &= $"Corrida de outra conveniada{vbNewLine}"
             End If
 
             If cCldNovo.StatusLeitura = 0 Then wErros &= $"Contrato inexistente{vbNewLine}"
-            If cCldNovo.Situacao = Situação.Suspenso Then wErros &= $"Contrato suspenso{vbNewLine}"
-            If cCldNovo.Situacao = Situação.Rescindido Then wErros &= $"Contrato rescindido{vbNewLine}"
+            If cCldNovo.Situacao = ECldSituacao.Suspenso Then wErros &= $"Contrato suspenso{vbNewLine}"
+            If cCldNovo.Situacao = ECldSituacao.Rescindido Then wErros &= $"Contrato rescindido{vbNewLine}"
 
             If TpDepositanteCbx.SelectedIndex > 0 Then
                 If Not DepositanteValido() Then wErros &= $"Indique um depositante válido{vbNewLine}"
             End If
 
-            If cCRF.StatusLeitura = Leitura.Validado And CDec(CrfVrCorridaTxt.Text) <> cCRF.VrCorrida Then
+            If cCRF.StatusLeitura = EStatusLeitura.Lido And CDec(CrfVrCorridaTxt.Text) <> cCRF.VrCorrida Then
                 wErros &= $"Consta outro valor na corrida: {FdecimalMask(cCRF.VrCorrida, True, True, 0)}{vbNewLine}"
             End If
 
-            If cCRF.StatusLeitura = Leitura.Validado Then
-                If cCRF.Situacao = RelóginsEmCorridas.Faturado And Not cCRF.Contrato = FInteiro(cCldNovo.Contrato) Then
+            If cCRF.StatusLeitura = EStatusLeitura.Lido Then
+                If cCRF.Situacao = ECrfSituacao.Faturada And Not cCRF.Contrato = FInteiro(cCldNovo.Contrato) Then
                     wErros &= $"Não é permitido alterar contrato de corrida faturada{vbNewLine}"
                 End If
             End If
@@ -161,7 +161,7 @@ Partial Public Class FRMDPTI3
                                             FSqlNumeric(cCRF.KmTotal, ",", True),
                                             FSqlStr(cCRF.Extra1, True, ","),
                                             FSqlStr(cCRF.Extra2, True, ","),
-                                            FSqlStr(If(cCRF.StatusLeitura = Leitura.Inexistente And PodeGerarCorridasProprias, "S", "N"), True, ","),
+                                            FSqlStr(If(cCRF.StatusLeitura = EStatusLeitura.NaoEncontrado And PodeGerarCorridasProprias, "S", "N"), True, ","),
                                             FSqlNumeric(cMtrDepositante.Matricula, ",", True)
                                             )
             ' The reply is expected as "Qru|message". A reply without "|" is a failure. A
@@ -189,7 +189,7 @@ Partial Public Class FRMDPTI3
 
             ' From here on the ride counts as read and validated. A second save on the same ride
             ' goes through the value, contract and depositor checks against what was just stored.
-            cCRF.StatusLeitura = Leitura.Validado
+            cCRF.StatusLeitura = EStatusLeitura.Lido
             cCRF.TpDepositante = TpDepositanteCbx.SelectedIndex
             ' Index 1 stores cMtrDepositante.Matricula, index 2 stores cCldDepositante.Contrato,
             ' and anything else stores 0. Perfil is overwritten only when there is a depositor and

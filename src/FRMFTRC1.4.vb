@@ -213,4 +213,47 @@ Partial Public Class FRMFTRC1
         AddHandler EmpresaCbx.SelectedIndexChanged, AddressOf EmpresaCbx_SelectedIndexChanged
     End Sub
 
+    ''' <summary>Lists the rides of the invoice on row RowIndex of DvwFaturas in DvwBoletos (wCrfSelect).</summary>
+    Private Sub ExibirBoletosFatura(RowIndex As Integer)
+        Try
+            If RowIndex < 0 Or RowIndex >= DvwFaturas.RowCount Then Exit Sub
+            iFatura = RowIndex
+            wFtrEmpresa = FInteiro(DvwFaturas("empresa", RowIndex).Value)
+            wFtrFatura = FInteiro(DvwFaturas("fatura", RowIndex).Value)
+            RemoveHandler DvwBoletos.CurrentCellChanged, AddressOf DvwBoletos_CurrentCellChanged
+            DvwAfaturar.Visible = False : DvwEmail.Visible = False
+            wSelect = String.Format(wCrfSelect, vbCrLf, $"CrfEmpresaFtr={wFtrEmpresa} and CrfFatura={wFtrFatura}", "CrfCc, CrfData, CrfInicio")
+            BoletoPnl.Visible = FDvwFill(DvwBoletos, wSelect, "", "Nenhum boleto encontrado", "", True)
+            If BoletoPnl.Visible Then
+                AddHandler DvwBoletos.CurrentCellChanged, AddressOf DvwBoletos_CurrentCellChanged
+                DvwBoletos_CurrentCellChanged(DvwBoletos, EventArgs.Empty)
+            End If
+        Catch ex As Exception
+            FErro(ex, Me, "")
+        End Try
+    End Sub
+
+    ''' <summary>Shows the current ride of DvwBoletos in BoletoPnl and keeps its values for GravarBtn (the ...Ant fields).</summary>
+    Private Sub DvwBoletos_CurrentCellChanged(sender As Object, e As EventArgs)
+        If DvwBoletos.CurrentCell Is Nothing Then Exit Sub
+        wCrfRowIndex = DvwBoletos.CurrentCell.RowIndex
+        wCrfVoucherAnt = FTexto(DvwBoletos("voucher/boleto", wCrfRowIndex).Value)
+        wCrfDataAnt = If(IsDBNull(DvwBoletos("data", wCrfRowIndex).Value), "", CDate(DvwBoletos("data", wCrfRowIndex).Value).ToShortDateString)
+        wCrfInicioAnt = FTexto(DvwBoletos("início", wCrfRowIndex).Value)
+        wCrfTerminoAnt = FTexto(DvwBoletos("término", wCrfRowIndex).Value)
+        wCrfKmTotalAnt = FTexto(DvwBoletos("km", wCrfRowIndex).Value)
+        wCrfMatriculaAnt = FTexto(DvwBoletos("matrícula", wCrfRowIndex).Value)
+        wCrfCcAnt = FTexto(DvwBoletos("cc", wCrfRowIndex).Value)
+        wCrfUsuarioAnt = FTexto(DvwBoletos("usuário", wCrfRowIndex).Value)
+        wCrfOrigemAnt = FTexto(DvwBoletos("origem", wCrfRowIndex).Value)
+        wCrfDestinoAnt = FTexto(DvwBoletos("destino", wCrfRowIndex).Value)
+        wCrfExtra1Ant = FTexto(DvwBoletos("extra1", wCrfRowIndex).Value)
+        wCrfExtra2Ant = FTexto(DvwBoletos("extra2", wCrfRowIndex).Value)
+        CrfVoucherTxt.Text = wCrfVoucherAnt : CrfDataTxt.Text = wCrfDataAnt
+        CrfInicioTxt.Text = wCrfInicioAnt : CrfTerminoTxt.Text = wCrfTerminoAnt : CrfKmTotalTxt.Text = wCrfKmTotalAnt
+        CrfMatriculaTxt.Text = wCrfMatriculaAnt : CrfCcTxt.Text = wCrfCcAnt : CrfUsuarioTxt.Text = wCrfUsuarioAnt
+        CrfOrigemTxt.Text = wCrfOrigemAnt : CrfDestinoTxt.Text = wCrfDestinoAnt
+        CrfExtra1Txt.Text = wCrfExtra1Ant : CrfExtra2Txt.Text = wCrfExtra2Ant
+    End Sub
+
 End Class

@@ -181,7 +181,7 @@ Partial Public Class FRMFTRC1
             ' Taxes are rechecked once, for the last ride's company and invoice, and only if that
             ' invoice still exists.
             If wRetirado > 0 And wFtrEmpresa > 0 Then
-                FFtrVerificarTributos(wFtrEmpresa, wFatura, wpLogin)
+                FTR.FFtrVerificarTributos(wFtrEmpresa, wFatura, wpLogin)
             End If
 
             FFrmDefault(Me)

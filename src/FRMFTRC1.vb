@@ -222,4 +222,20 @@ Partial Public Class FRMFTRC1
     Private wObStatus As EvraVexFatura.ObStatus
     Private PrimeiraQuebraDePagina As Boolean
     Private wLinkNfFatura As String
+
+    ''' <summary>
+    ''' Bank slip templates, one slip per page: the same central HTML rows that FRMDBTC1 reads
+    ''' ('Boleto 1 por página v001/header' and '/body' in JalviRen.dbo.TB_OCR).
+    ''' </summary>
+    Private ReadOnly Property BoletoClienteHeadHtml As String
+        Get
+            Return FTexto(FSqlExecuteScalar("select OcrOcorrencia from JalviRen.dbo.TB_OCR where OcrTabela='HTML' and OcrChave='Boleto 1 por página v001/header'", JalviRenSql.Connection)).Replace("{0}", vbCrLf)
+        End Get
+    End Property
+    Private ReadOnly Property BoletoClienteBodyHtml As String
+        Get
+            Return FTexto(FSqlExecuteScalar("select OcrOcorrencia from JalviRen.dbo.TB_OCR where OcrTabela='HTML' and OcrChave='Boleto 1 por página v001/body'", JalviRenSql.Connection)).Replace("{0}", vbCrLf)
+        End Get
+    End Property
+
 End Class

@@ -4,7 +4,7 @@ Imports System.Data.SqlClient
 Partial Public Class FRMLDPI1
     Inherits System.Windows.Forms.Form
 
-    Private Sub RejeitadoBtn_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub RejeitadoBtn_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles RejeitadoBtn.Click
         Dim wCell As DataGridViewCell = DvwPagamentos.CurrentCell
         Try
             ' A rejection needs exactly one selected row, with the current cell on it.
@@ -33,7 +33,7 @@ Partial Public Class FRMLDPI1
             FErro(ex, Me, "")
         End Try
     End Sub
-    Private Sub ConfirmadoBtn_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub ConfirmadoBtn_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ConfirmadoBtn.Click
         Try
             If Not DvwPagamentos.Visible Or DvwPagamentos.RowCount = 0 Then Exit Sub
             ' With several rows and no single selection, confirmation is asked first. If nothing
@@ -134,7 +134,7 @@ Partial Public Class FRMLDPI1
             Return cINTERROMPER
         End Try
     End Function
-    Private Sub DebitarCreditarBtn_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub DebitarCreditarBtn_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles DebitarCreditarBtn.Click
         Try
             If DvwPagamentos.SelectedRows.Count = 0 Then FMsg("Selecione ao menos um pagamento", MessageBoxIcon.Exclamation) : Exit Sub
             ' The loop writes saldo, valor and obs while walking the selection. It also writes
@@ -218,7 +218,7 @@ Partial Public Class FRMLDPI1
             FErro(ex, Me, "")
         End Try
     End Sub
-    Private Sub EnviarEmailBtn_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub EnviarEmailBtn_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles EnviarEmailBtn.Click
         Try
             Dim wQte As Integer = DvwPagamentos.SelectedRows.Count
             If wQte = 0 Then FMsg("Indique ao menos um pagamento para envio de e-mail", MessageBoxIcon.Exclamation) : Exit Sub

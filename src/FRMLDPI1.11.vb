@@ -119,7 +119,7 @@ Partial Public Class FRMLDPI1
             Dim wSituacoesNoSistema As Integer = FInteiro(FOcrSelect($"FRMLDPI1-Situação dos pagamentos da conta {CFJ1.ContaId} na inclusão (0-liberados 9-bloqueados)"))
             ' A saved folder is used only when it looks like a path.
             If PastaRemessas.Contains("\") Then Sfd.InitialDirectory = PastaRemessas
-            Sfd.Title = $"{wpPasta} - Nome do arquivo de remessa"
+            Sfd.Title = $"{wpPastaDocumentos} - Nome do arquivo de remessa"
             ' The name must stay pagamentos.rem, because the final name is built by replacing that
             ' exact suffix.
             Do
@@ -288,7 +288,7 @@ select @Remessa[remessa]"
                     wSegmentoA.Ocorrencias = ""
                     If wTipoPix = 3 And wTipoConta = 1 Then wSegmentoA.FinalidadeCompl = "CC"
                     If wTipoPix = 3 And wTipoConta = 2 Then wSegmentoA.FinalidadeCompl = "PP"
-                    wLista.Add(FSegmentoA(wSegmentoA, True))
+                    wLista.Add(Febraban.FSegmentoA(wSegmentoA, True))
                     wSequencia += 1
                     wSegmentoB = New Pagamentos.Febraban.SegmentoB
                     wSegmentoB.Conta = wContaId
@@ -319,7 +319,7 @@ select @Remessa[remessa]"
                     wSegmentoB.F_EmissaoAviso = 0
                     wSegmentoB.F_UgSiape = 0
                     wSegmentoB.F_ISPB = 0
-                    wLista.Add(FSegmentoB(wSegmentoB, True))
+                    wLista.Add(Febraban.FSegmentoB(wSegmentoB, True))
                     wSequencia += 1
                 ElseIf {ETipoPixFormaPagamento.C06DARF, ETipoPixFormaPagamento.C08GPS}.Contains(CType(wTipoPix, ETipoPixFormaPagamento)) Then
                     wTipoPagamento = 22
@@ -374,7 +374,7 @@ select @Remessa[remessa]"
                         wSegmentoN2_DARF.VrJuros = wVrJuros
                         wSegmentoN2_DARF.Vencimento = wVencimento
                         wSegmentoN2_DARF.P213a230 = ""
-                        wSegmentoN.Informacoes = FSegmentoN2_DARF(wSegmentoN2_DARF)
+                        wSegmentoN.Informacoes = Febraban.FSegmentoN2_DARF(wSegmentoN2_DARF)
                     End If
                     If wTipoPix = ETipoPixFormaPagamento.C08GPS Then 'INSS (GPS)
                         wSegmentoN1_GPS.CodigoReceita = wCodigoReceita
@@ -387,9 +387,9 @@ select @Remessa[remessa]"
                         ' GPS has one field for interest and fine together.
                         wSegmentoN1_GPS.VrJurosMulta = wVrJuros + wVrMulta
                         wSegmentoN1_GPS.P186a230 = ""
-                        wSegmentoN.Informacoes = FSegmentoN1_GPS(wSegmentoN1_GPS)
+                        wSegmentoN.Informacoes = Febraban.FSegmentoN1_GPS(wSegmentoN1_GPS)
                     End If
-                    wLista.Add(FSegmentoN(wSegmentoN))
+                    wLista.Add(Febraban.FSegmentoN(wSegmentoN))
                     wSequencia += 1
                 ElseIf {ETipoPixFormaPagamento.C20PixConta, ETipoPixFormaPagamento.C21PixCelular, ETipoPixFormaPagamento.C22PixEmail, ETipoPixFormaPagamento.C23PixCpfCnpj, ETipoPixFormaPagamento.C24PixAleatoria, ETipoPixFormaPagamento.C25PixQrCode}.Contains(CType(wTipoPix, ETipoPixFormaPagamento)) And CFJ1.Banco = 341 Then
                     wTipoPagamento = 20
@@ -476,7 +476,7 @@ select @Remessa[remessa]"
                     End If
                     ' Segment J and its J52 complement each take one sequence number.
                     wSequencia += 1
-                    wLista.Add(FSegmentoJ(wSegmentoJ))
+                    wLista.Add(Febraban.FSegmentoJ(wSegmentoJ))
                     wSegmentoJ52 = New Pagamentos.Febraban.SegmentoJ52
                     wSegmentoJ52.Conta = wContaId
                     wSegmentoJ52.TipoPagamento = 20
@@ -493,7 +493,7 @@ select @Remessa[remessa]"
                     wSegmentoJ52.CedenteCpfCnpj = wCpfCnpjTitular
                     wSegmentoJ52.CedenteNome = wNomeTitular
                     wSequencia += 1
-                    wLista.Add(FSegmentoJ52(wSegmentoJ52))
+                    wLista.Add(Febraban.FSegmentoJ52(wSegmentoJ52))
                 ElseIf wTipoPix = ETipoPixFormaPagamento.C05ContaTributo Then
                     wTipoPagamento = 22
                     wFormaPagamento = 11
@@ -516,7 +516,7 @@ select @Remessa[remessa]"
                     wSegmentoO.NossoNumero = ""
                     wSegmentoO.P163a230 = ""
                     wSegmentoO.Ocorrencias = ""
-                    wLista.Add(FSegmentoO(wSegmentoO))
+                    wLista.Add(Febraban.FSegmentoO(wSegmentoO))
                     wSequencia += 1
                 Else
                     ' Entries with an unhandled type are reported as "type.entry". They were
@@ -540,7 +540,7 @@ select @Remessa[remessa]"
             wHeaderArquivo = New Pagamentos.Febraban.HeaderArquivo(CFJ1)
             ' The Itaú file header carries 0 instead of the remittance number.
             wHeaderArquivo.RemessaRetorno = If(CFJ1.Banco = 341, 0, wRemessa)
-            wItem = FRemessaHeaderArquivo(wHeaderArquivo)
+            wItem = Febraban.FRemessaHeaderArquivo(wHeaderArquivo)
             RemessaSw.WriteLine(FSemAcentos(wItem, 0, False))
             Dim wLinha As Integer = 1
             Dim wLote As Integer = 1
@@ -585,7 +585,7 @@ select @Remessa[remessa]"
                     If wLinha > 1 Then
                         wQuantTotalLote += 2
                         wTrailerLote = New Pagamentos.Febraban.TrailerLote(cfj2.Banco, wHeaderLote.Lote, wQuantTotalLote, wValorTotalLote)
-                        wItem = FTrailerLote(wTrailerLote)
+                        wItem = Febraban.FTrailerLote(wTrailerLote)
                         RemessaSw.WriteLine(FSemAcentos(wItem, 0, False))
                         wLinha += 1
                         wLote += 1
@@ -642,7 +642,7 @@ select @Remessa[remessa]"
                     If cfj2.Banco = 341 Then wHeaderLote.VersaoLayOut = 40 'Pix
                     If cfj2.Banco = 341 Then wHeaderLote.ContaDv = ""
                     If cfj2.Banco = 341 Then wHeaderLote.AgenciaContaDv = cfj2.ContaDv
-                    wItem = FRemessaHeaderLote(wHeaderLote)
+                    wItem = Febraban.FRemessaHeaderLote(wHeaderLote)
                     RemessaSw.WriteLine(FSemAcentos(wItem, 0, False))
                     wLinha += 1
                 End If
@@ -664,14 +664,14 @@ select @Remessa[remessa]"
                 ' The lot count includes its own header and trailer: 3 detail lines give 5.
                 wQuantTotalLote += 2
                 wTrailerLote = New Pagamentos.Febraban.TrailerLote(cfj2.Banco, wHeaderLote.Lote, wQuantTotalLote, wValorTotalLote)
-                wItem = FTrailerLote(wTrailerLote)
+                wItem = Febraban.FTrailerLote(wTrailerLote)
                 RemessaSw.WriteLine(FSemAcentos(wItem, 0, False))
                 ' This adds the last lot trailer and the file trailer. For example, one lot with 2
                 ' details gives 1 file header, 1 lot header, 2 details, 1 lot trailer and 1 file
                 ' trailer, so wLinha is 6.
                 wLinha += 2
                 wTrailerArquivo = New Pagamentos.Febraban.TrailerArquivo(CFJ1.Banco, wLote, wLinha)
-                wItem = FTrailerArquivo(wTrailerArquivo, "")
+                wItem = Febraban.FTrailerArquivo(wTrailerArquivo, "")
                 RemessaSw.WriteLine(wItem)
                 RemessaSw.Close()
                 ' The folder is remembered for the next save dialog.

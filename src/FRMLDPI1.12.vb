@@ -35,7 +35,7 @@ Partial Public Class FRMLDPI1
         Vencimento
         VrPrincipal
     End Enum
-    Private Sub LiberarBtn_Click(sender As Object, e As EventArgs)
+    Private Sub LiberarBtn_Click(sender As Object, e As EventArgs) Handles LiberarBtn.Click
         Try
             If Not DvwPagamentos.Visible Then Exit Sub
 
@@ -246,7 +246,7 @@ Partial Public Class FRMLDPI1
         FFrmSaveWLS(Me, $"{PastaRemessas}|{PastaDarfGps}|{PastaNfPrestadores}")
     End Sub
 
-    Private Sub SairBtn_Click(sender As Object, e As EventArgs)
+    Private Sub SairBtn_Click(sender As Object, e As EventArgs) Handles SairBtn.Click
         SituacaoCbx.Enabled = True : PesquisarBtn.Enabled = True
         ' Each press closes only the innermost open view, in this order. The form closes only when
         ' nothing else is left open.

@@ -228,7 +228,7 @@ Partial Public Class FRMLDPI1
         End Try
     End Sub
 
-    Private Sub DvwResumo_CellDoubleClick(sender As Object, e As DataGridViewCellEventArgs)
+    Private Sub DvwResumo_CellDoubleClick(sender As Object, e As DataGridViewCellEventArgs) Handles DvwResumo.CellDoubleClick
         ' Double-clicking a summary row narrows the listing to that single day.
         If e.RowIndex >= 0 Then ExibirPagamentos(FData(DvwResumo("data", e.RowIndex).Value, False))
     End Sub
@@ -259,7 +259,7 @@ Partial Public Class FRMLDPI1
         End Try
 
     End Sub
-    Private Sub DvwPagamentos_CurrentCellChanged(sender As Object, e As EventArgs)
+    Private Sub DvwPagamentos_CurrentCellChanged(sender As Object, e As EventArgs) Handles DvwPagamentos.CurrentCellChanged
         ' Cell changes during remittance generation do not reload entry details.
         If DvwPagamentos.Tag = cTagGerandoRemessa Then Exit Sub
         Dim wCur = DvwPagamentos.CurrentCell
@@ -348,12 +348,12 @@ Partial Public Class FRMLDPI1
         End If
 
     End Sub
-    Private Sub BaixarSemRemessaChk_CheckedChanged(sender As Object, e As EventArgs)
+    Private Sub BaixarSemRemessaChk_CheckedChanged(sender As Object, e As EventArgs) Handles BaixarSemRemessaChk.CheckedChanged
         BaixarSemRemessaChk.BackColor = If(BaixarSemRemessaChk.Checked, Color.Yellow, SystemColors.Control)
         PagoEmLbl.Visible = BaixarSemRemessaChk.Checked
         PagoEmTxt.Visible = BaixarSemRemessaChk.Checked
     End Sub
-    Private Sub PagarGerarRemessaBtn_Click(sender As Object, e As EventArgs)
+    Private Sub PagarGerarRemessaBtn_Click(sender As Object, e As EventArgs) Handles PagarGerarRemessaBtn.Click
         ' Both checks run independently, so a caption containing both words triggers both actions.
         If PagarGerarRemessaBtn.Text.ToLower.Contains("pagar") Then Pagar()
         If PagarGerarRemessaBtn.Text.ToLower.Contains("remessa") Then GerarRemessa()

@@ -158,7 +158,7 @@ Partial Public Class FRMLDPP1
         End Try
     End Sub
 
-    Private Sub EmpresaCbx_SelectedIndexChanged(sender As Object, e As EventArgs)
+    Private Sub EmpresaCbx_SelectedIndexChanged(sender As Object, e As EventArgs) Handles EmpresaCbx.SelectedIndexChanged
         Try
             If EletronicoIndicarEmpresaPagadora = True Then
                 lCtaConta.Clear() : lCtaBcoCodigo.Clear() : lCtaNome.Clear()
@@ -184,17 +184,17 @@ Partial Public Class FRMLDPP1
         End Try
     End Sub
 
-    Private Sub EnviarTedComoDocChk_CheckedChanged(sender As Object, e As EventArgs)
+    Private Sub EnviarTedComoDocChk_CheckedChanged(sender As Object, e As EventArgs) Handles EnviarTedComoDocChk.CheckedChanged
         EnviarTedComoDocChk.BackColor = If(EnviarTedComoDocChk.Checked, Color.Yellow, SystemColors.Control)
     End Sub
 
-    Private Sub SomentePixChk_CheckedChanged(sender As Object, e As EventArgs)
+    Private Sub SomentePixChk_CheckedChanged(sender As Object, e As EventArgs) Handles SomentePixChk.CheckedChanged
         SomentePixChk.BackColor = If(SomentePixChk.Checked, Color.Yellow, SystemColors.Control)
         EnviarTedComoDocChk.Checked = False
         EnviarTedComoDocChk.Visible = False
     End Sub
 
-    Private Sub ContaCbx_SelectedIndexChanged(sender As Object, e As EventArgs)
+    Private Sub ContaCbx_SelectedIndexChanged(sender As Object, e As EventArgs) Handles ContaCbx.SelectedIndexChanged
         Dim wBco As String
         SomenteBancoChk.Visible = False : SomenteBancoChk.Checked = False : SomentePixChk.Visible = False : SomentePixChk.Checked = False
         If ContaCbx.SelectedIndex >= 0 Then 'não é o último pois fiz como datasource, e, no datasource, se dá uma mudança, o evento é disparado duas vezes
@@ -209,7 +209,7 @@ Partial Public Class FRMLDPP1
         End If
     End Sub
 
-    Private Sub SituacaoCbx_SelectedIndexChanged(sender As Object, e As EventArgs)
+    Private Sub SituacaoCbx_SelectedIndexChanged(sender As Object, e As EventArgs) Handles SituacaoCbx.SelectedIndexChanged
         FInicializarControle(DvwResumo) : FInicializarControle(DvwPagamentos) : PagarGerarRemessaBtn.Enabled = False : LiberarBtn.Enabled = False : FavorecidoGbx.Visible = False : FTxtMskChkClear(TotalTxt, False)
         ' Remittance generation ignores the date range, always charges the TED tariff and cannot
         ' skip the remittance, so those controls are locked.
@@ -237,15 +237,15 @@ Partial Public Class FRMLDPP1
         EmailChk.Checked = False
     End Sub
 
-    Private Sub DeLbl_Click(sender As Object, e As EventArgs)
+    Private Sub DeLbl_Click(sender As Object, e As EventArgs) Handles DeLbl.Click
         DePkr.Visible = Not DePkr.Visible
     End Sub
 
-    Private Sub AteLbl_Click(sender As Object, e As EventArgs)
+    Private Sub AteLbl_Click(sender As Object, e As EventArgs) Handles AteLbl.Click
         AtePkr.Visible = Not AtePkr.Visible
     End Sub
 
-    Private Sub PesquisarBtn_Click(sender As Object, e As EventArgs)
+    Private Sub PesquisarBtn_Click(sender As Object, e As EventArgs) Handles PesquisarBtn.Click
         ' A non-empty message reports an empty result, unlike the search run at load, which passes
         ' "".
         Pesquisar("Nenhum lançamento encontrado")

@@ -188,7 +188,7 @@ Partial Public Class FRMLDPP1
         End Try
     End Sub
 
-    Private Sub DvwResumo_CellDoubleClick(sender As Object, e As DataGridViewCellEventArgs)
+    Private Sub DvwResumo_CellDoubleClick(sender As Object, e As DataGridViewCellEventArgs) Handles DvwResumo.CellDoubleClick
         If e.RowIndex >= 0 Then
             ' Drills down to the payments of the clicked day.
             ExibirPagamentos(FData(DvwResumo.Item("data", e.RowIndex).Value, False), 0)
@@ -309,7 +309,7 @@ Partial Public Class FRMLDPP1
         Cursor = Cursors.Default
     End Sub
 
-    Private Sub DvwPagamentos_CurrentCellChanged(sender As Object, e As EventArgs)
+    Private Sub DvwPagamentos_CurrentCellChanged(sender As Object, e As EventArgs) Handles DvwPagamentos.CurrentCellChanged
         ' Ignores selection changes while a remittance is being generated.
         If DvwPagamentos.Tag = cTagGerandoRemessa Then Exit Sub
 
@@ -318,7 +318,7 @@ Partial Public Class FRMLDPP1
         If Celula.RowIndex >= 0 Then DadosDoLancamento(Celula.RowIndex)
     End Sub
 
-    Private Sub DvwPagamentos_CellDoubleClick(sender As Object, e As DataGridViewCellEventArgs)
+    Private Sub DvwPagamentos_CellDoubleClick(sender As Object, e As DataGridViewCellEventArgs) Handles DvwPagamentos.CellDoubleClick
         Try
             FMsg("ALTERAÇÃO NÃO CONCLUÍDA (linha 639)", MessageBoxIcon.Exclamation)
             If e.ColumnIndex >= 0 And e.RowIndex >= 0 Then

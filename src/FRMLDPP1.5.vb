@@ -87,20 +87,20 @@ Partial Public Class FRMLDPP1
 #End Region
 
 #Region "Click"
-  Private Sub BaixarSemRemessaChk_CheckedChanged(sender As Object, e As EventArgs)
+  Private Sub BaixarSemRemessaChk_CheckedChanged(sender As Object, e As EventArgs) Handles BaixarSemRemessaChk.CheckedChanged
     BaixarSemRemessaChk.BackColor = If(BaixarSemRemessaChk.Checked, Color.Yellow, SystemColors.Control)
     PagamentoLbl.Visible = BaixarSemRemessaChk.Checked
     PagamentoTxt.Visible = BaixarSemRemessaChk.Checked
   End Sub
-  Private Sub CobrarTarifaTedChk_CheckedChanged(sender As Object, e As EventArgs)
+  Private Sub CobrarTarifaTedChk_CheckedChanged(sender As Object, e As EventArgs) Handles CobrarTarifaTedChk.CheckedChanged
     NaoCobrarTarifaTedLbl.Visible = Not CobrarTarifaTedChk.Checked
   End Sub
-  Private Sub PagarGerarRemessaBtn_Click(sender As Object, e As EventArgs)
+  Private Sub PagarGerarRemessaBtn_Click(sender As Object, e As EventArgs) Handles PagarGerarRemessaBtn.Click
     ' The button's caption decides the action, so renaming it changes the behaviour.
     If PagarGerarRemessaBtn.Text.ToLower.Contains("pagar") Then Pagar()
     If PagarGerarRemessaBtn.Text.ToLower.Contains("gerar remessa") Then GerarRemessa()
   End Sub
-  Private Sub RejeitadoBtn_Click(sender As Object, e As EventArgs)
+  Private Sub RejeitadoBtn_Click(sender As Object, e As EventArgs) Handles RejeitadoBtn.Click
     Dim wDvwCell As DataGridViewCell = DvwPagamentos.CurrentCell
     Try
       If DvwPagamentos.Visible = False Or wDvwCell Is Nothing Then Exit Sub
@@ -130,7 +130,7 @@ Partial Public Class FRMLDPP1
       FErro(ex, Me, "")
     End Try
   End Sub
-  Private Sub ConfirmadoBtn_Click(sender As Object, e As EventArgs)
+  Private Sub ConfirmadoBtn_Click(sender As Object, e As EventArgs) Handles ConfirmadoBtn.Click
     Dim wObs As String
     Dim wSituacao As Integer
 
@@ -237,7 +237,7 @@ Partial Public Class FRMLDPP1
       Return cINTERROMPER
     End Try
   End Function
-  Private Sub DebitarCreditarBtn_Click(sender As Object, e As EventArgs)
+  Private Sub DebitarCreditarBtn_Click(sender As Object, e As EventArgs) Handles DebitarCreditarBtn.Click
     Dim wLancamento As Integer
     Dim wDeposito As Integer
     Dim wPrefixo As Integer
@@ -358,7 +358,7 @@ Partial Public Class FRMLDPP1
       FErro(ex, Me, "")
     End Try
   End Sub
-  Private Sub EnviarEmailBtn_Click(sender As Object, e As EventArgs)
+  Private Sub EnviarEmailBtn_Click(sender As Object, e As EventArgs) Handles EnviarEmailBtn.Click
     Dim wQtdSel As Integer
     Dim wRD As Integer
     Dim wSituacao As Integer

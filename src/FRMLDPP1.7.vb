@@ -11,7 +11,7 @@ Partial Public Class FRMLDPP1
     ''' Each selected row is handled by the situation shown in the grid. Rows get "ok", a status
     ''' text or "situação" in the obs column, and counts are totalled for the final message.
     ''' </summary>
-    Private Sub LiberarBtn_Click(sender As Object, e As EventArgs)
+    Private Sub LiberarBtn_Click(sender As Object, e As EventArgs) Handles LiberarBtn.Click
         Dim wSituacao As Integer
         Dim wSql As String
         Dim wLiberadosOk As Integer = 0, wSituacaoIncorreta As Integer = 0, wEmErro As Integer = 0
@@ -162,7 +162,7 @@ Partial Public Class FRMLDPP1
     ''' it resets the search screen if results are showing or search is locked. Only after that does
     ''' it close the window.
     ''' </summary>
-    Private Sub SairBtn_Click(sender As Object, e As EventArgs)
+    Private Sub SairBtn_Click(sender As Object, e As EventArgs) Handles SairBtn.Click
         If RemessaTxt.Visible Then
             RemessaTxt.Visible = False
             DvwPagamentos.Visible = True

@@ -273,7 +273,7 @@ Partial Public Class FRMMTRI3
             TipoUnidadeCbx.Tag = TipoUnidadeCbx.Tag.ToString & "|ERRO"
         End If
 
-        DadosDoMotoristaCorretos = JalviRen.FObjCorretos(aDadosDoMotorista, True)
+        DadosDoMotoristaCorretos = JalviRenFuncoes.FObjCorretos(aDadosDoMotorista, True)
         ' Company index 0 always fails without a message of its own.
         If wEmpresa = 0 Then Return False
         If DadosDoMotoristaCorretos Then

@@ -148,7 +148,7 @@ Public Class FRMSQLI1
                         wComando &= wLinhaStr & vbCrLf
                     End If
 
-                    If sr.EndOfStream Then Exit Do
+                    If sr.EndOfStream Then Exit For
                 Next i
 
                 Try
@@ -165,6 +165,7 @@ Public Class FRMSQLI1
                     FMsg("ERRO: " & Err.Description, MessageBoxIcon.Warning)
                     Exit Do
                 End Try
+                If sr.EndOfStream Then Exit Do
 
             Loop
 

@@ -7,7 +7,10 @@ Imports System.Drawing.Drawing2D
 Partial Module Funções
 
     Public Sub Main()
-
+        FSetDateTimeFormatPtBr()
+        Application.EnableVisualStyles()
+        Application.SetCompatibleTextRenderingDefault(False)
+        Application.Run(My.Forms.MDIPrincipal)
     End Sub
 
     ''' <summary>

@@ -28,6 +28,9 @@ Partial Public Class MDIPrincipal
             TSMGRPI1, TSMHTRI1, TSMLDPC1, TSMLDPI1, TSMLDPI4, TSMLDPP1, TSMLDPP2, TSMLDPP3, TSMMTRI2, TSMMTRI3, TSMNFEC1, TSMNFEG1, TSMNFEG2,
             TSMPFJI1, TSMPFJI2, TSMPGPI1, TSMPGPI2, TSMPGPI3, TSMUSRI1, TSMWEML1, TSMWENC1, TSMCRFL1_A, TSMDBTC2_B, TSMDMRM1_09, TSMDMRM1_11,
             TSMDBTC3_B, TSMLDPI1_2, TSMPFJI1_4, TSMPFJI1_5}
+            For Each wTsm In aTSM
+                AddHandler wTsm.Click, AddressOf TSM_Click
+            Next
             aVersaoInfo = wVersao.Split("|")
             If aVersaoInfo.Count >= 4 Then
                 iVersaoInfo = If(aVersaoInfo.Count = 4, 3, 4)
@@ -191,7 +194,7 @@ Partial Public Class MDIPrincipal
             wpUrlExecutavelAtualizado = aUrlExecutavelAtualizado(0)
             wpNomeExecutavelAtualizado = aUrlExecutavelAtualizado(1)
 
-            wSelect = $"select OcrOcorrencia from JalviRen.dbo.TB_OCR where OcrTabela='DIVERSOS' and OcrChave={FSqlStr(wVersao)}"
+            wSelect = $"select OcrOcorrencia from JalviRen.dbo.TB_OCR where OcrTabela='DIVERSOS' and OcrChave={FSqlStr(wVersao, True, "")}"
             wVersaoInfo = FTexto(FSqlExecuteScalar(wSelect), 0)
             wVersaoChave = wVersao
             wVersao &= If(wVersao.EndsWith("|"), "", "|") & wVersaoInfo + "|||||"
@@ -199,7 +202,7 @@ Partial Public Class MDIPrincipal
             aVersaoInfo = wVersao.Split("|")
             wDataBaseEspecifico = aVersaoInfo(If({"TRUE", "FALSE"}.Contains(aVersaoInfo(2).ToUpper), 3, 2)).ToLower
             aDataBaseEspecifico = wDataBaseEspecifico.Split(",")
-            wAtualizacaoMinima = FDataHora(FOcrSelect("FRMLOGIN-Atualização mínima"))
+            wAtualizacaoMinima = FDataHora(FOcrSelect("FRMLOGIN-Atualização mínima"), True)
 
             FVerificarDataHoraVersao()
 
@@ -362,6 +365,8 @@ Partial Public Class MDIPrincipal
             End
         End Try
 
+    End Sub
+    Private Sub ExemplosDiversos()
     End Sub
 
 End Class
