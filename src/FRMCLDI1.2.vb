@@ -15,6 +15,15 @@ Partial Public Class FRMCLDI1
   Private lObjCampos As New List(Of Object)
   Private lConteudoAnt As New List(Of String)
   Private aPessoa() As String = {"Selecione", "1-Física", "2-Jurídica"}
+  ' Index 1 (Sim): the client is the account holder, so no other holder's name is kept.
+  Private aSimNao() As String = {"Selecione", "Sim", "Não"}
+  ' The stored value is the index (PreencherCampos): ECldModeloFat 0 to 4.
+  Private aCldModeloFat() As String = {"0-Sem CC", "1-CC sem totais", "2-CC com totais", "3-Um CC por página", "4-Um CC por fatura"}
+  ' The letters the invoice grids show for CldTipoEnvio 0 to 3 (substring(' EMC', CldTipoEnvio+1, 1)).
+  Private aCldTipoEnvio() As String = {" ", "E", "M", "C"}
+  ' ECldVoucher and ECldCampos (FRMDPTI3): 3 hides the field.
+  Private aCldVoucher() As String = {"Selecione", "1-Obrigatório", "2-Opcional", "3-Não exigir"}
+  Private aCldMatricula() As String = {"Selecione", "1-Obrigatório", "2-Opcional", "3-Não exibir"}
   Private lCamposDoCnpj As New List(Of String)
   Private lContas As New List(Of String())
   Private cCldCobrancaPara As New CLD

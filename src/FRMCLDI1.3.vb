@@ -291,4 +291,17 @@ Partial Public Class FRMCLDI1
     Pesquisar()
   End Sub
 
+  Private Sub SairBtn_Click(sender As Object, e As EventArgs) Handles SairBtn.Click
+    ' Closes only from search mode; otherwise returns to it.
+    If PesquisarBtn.Enabled Then
+      Close()
+    Else
+      Inicializar()
+    End If
+  End Sub
+
+  Private Sub FRMCLDI1_FormClosing(sender As Object, e As FormClosingEventArgs) Handles Me.FormClosing
+    FFrmSaveWLS(Me, "")
+  End Sub
+
 End Class

@@ -27,6 +27,18 @@ Partial Public Class FRMCRFC1
     Dim aSelectQrus As String() = New String() {
         "select {1}CrfQru[qru], CrfQruId[qru id], CrfQruOrigem[qru origem], CrfQruDestino[qru destino], CrfVoucher[voucher], CrfDeposito[depósito], CrfContrato[contrato], CrfFatura[fatura],{0}       DbtVencimento[vencimento], case when DbtSItuacao=2 then DbtPagamento else null end[pagamento], CrfPrefixo[prefixo], CrfUnidade[unidade], CrfPrefixoQru[pref qru], CrfVrCorrida[valor],{0}       isnull(CrfVrQruOrigem, CrfVrCorrida)[vr.qru], isnull(CrfVrMotorista, CrfVrCorrida)[valor MOT], CrfVrDesconto[desc.MOT], CrfVrDescontoCli[desc.CLI], CrfSituacao[situação], CrfData[data],{0}       CrfInicio[início], CrfTermino[término], CrfKmTotal[km], CrfMatricula[matrícula], CrfCc[cc], CrfUsuario[usuário], CrfOrigem[origem], CrfDestino[destino],{0}       CrfPrestador[prestador], CrfTipoQru[tipo QRU], CrfEmitente[emitente], CrfTipoBol[tipo bol], CrfFormaPagto[forma pagto], CrfRtOrigem[RT origem], CrfRtDestino[RT destino],{0}       CrfBoleto[boleto], CrfExtra1[extra1], CrfExtra2[extra2], CrfPerfil[perfil dep], CrfTpDepositante[tipo dep], CrfDepositante[matr dep], CrfObs[obs], isnull(EprImgSrc+IblUrl,'')[url] from TB_CRF{0}       left join TB_EPR on EprEmpresa=1{0}       left join TB_IBL on IblId=CrfId{0}       left join TB_DBT on DbtEmpresa=CrfEmpresaFtr and DbtTipo=1 and DbtDocumento=CrfFatura{0}{2}       order by {3}",
         "select {1}CrfData[data], CrfVoucher[voucher], CrfQru[qru], CrfPrefixo[prefixo], CrfVrCorrida[valor], CrfFatura[fatura], CrfSituacao[situação], CrfExtra1[solicitante], CrfUsuario[usuário],{0}       CrfOrigem[origem], CrfDestino[destino], CrfQruId[qru id], CrfQruOrigem[qru origem], CrfQruDestino[qru destino], CrfDeposito[depósito], CrfContrato[contrato], DbtVencimento[vencimento],{0}       case when DbtSItuacao=2 then DbtPagamento else null end[pagamento], CrfUnidade[unidade], isnull(CrfVrQruOrigem, CrfVrCorrida)[vr.qru], isnull(CrfVrMotorista, CrfVrCorrida)[valor mot],{0}       CrfVrDesconto[desc.MOT], CrfVrDescontoCli[desc.CLI], CrfInicio[início], CrfTermino[término], CrfKmTotal[km], CrfMatricula[matrícula], CrfCc[cc], CrfPrestador[prestador],{0}       CrfTipoQru[tipo QRU], CrfEmitente[emitente], CrfTipoBol[tipo bol], CrfFormaPagto[forma pagto], CrfRtOrigem[RT origem], CrfRtDestino[RT destino], CrfBoleto[boleto],{0}       CrfExtra1[extra1], CrfExtra2[extra2], CrfPerfil[perfil dep], CrfTpDepositante[tipo dep], CrfDepositante[matr dep], CrfObs[obs], isnull(EprImgSrc+IblUrl,'')[url] from TB_CRF{0}       left join TB_EPR on EprEmpresa=1{0}       left join TB_IBL on IblId=CrfId{0}       left join TB_DBT on DbtEmpresa=CrfEmpresaFtr and DbtTipo=1 and DbtDocumento=CrfFatura{0}{2}       order by {3}"}
+    ''' <summary>Index of CampoCbx, parallel to aCampo.</summary>
+    Enum EPesquisar
+        Contrato
+        Data
+        Prefixo
+        Corrida
+        Boleto
+        RtDestino
+        RtOrigem
+        QruId
+        Prestador
+    End Enum
     ''' <summary>
     ''' The arrays from here through aStyle are matched by index and must all keep the same nine
     ''' entries in the same order.

@@ -2,7 +2,7 @@ Partial Public Class FRMCRFC1
     Inherits System.Windows.Forms.Form
 
 
-    Private Sub PesquisarBtn_Click(sender As Object, e As EventArgs)
+    Private Sub PesquisarBtn_Click(sender As Object, e As EventArgs) Handles PesquisarBtn.Click
 
         Dim wQrusStr As String = "0"
         Dim wCarStr As String = "0"
@@ -167,7 +167,7 @@ Partial Public Class FRMCRFC1
         End Try
     End Sub
 
-    Private Sub DvwResumo_CellDoubleClick(sender As Object, e As DataGridViewCellEventArgs)
+    Private Sub DvwResumo_CellDoubleClick(sender As Object, e As DataGridViewCellEventArgs) Handles DvwResumo.CellDoubleClick
         Try
             ValoresQruBtn.Visible = False
             ValoresMotBtn.Visible = False
@@ -216,7 +216,7 @@ Partial Public Class FRMCRFC1
 
 #Region " TRATA A IMAGEM DO VOUCHER DE UMA UMA QRU NO CELL DOUBLE CLICK "
 
-    Private Sub VisualizarVoucherChk_CheckedChanged(sender As Object, e As EventArgs)
+    Private Sub VisualizarVoucherChk_CheckedChanged(sender As Object, e As EventArgs) Handles VisualizarVoucherChk.CheckedChanged
         If VisualizarVoucherChk.Checked Then
             DvwQrusCurrentCellChanged()
         Else
@@ -230,7 +230,7 @@ Partial Public Class FRMCRFC1
         End If
     End Sub
 
-    Private Sub DvwQrus_CurrentCellChanged(sender As Object, e As EventArgs)
+    Private Sub DvwQrus_CurrentCellChanged(sender As Object, e As EventArgs) Handles DvwQrus.CurrentCellChanged
         DvwQrusCurrentCellChanged()
     End Sub
 
@@ -247,7 +247,7 @@ Partial Public Class FRMCRFC1
         End Try
     End Sub
 
-    Private Sub DvwQrus_CellClick(sender As Object, e As DataGridViewCellEventArgs)
+    Private Sub DvwQrus_CellClick(sender As Object, e As DataGridViewCellEventArgs) Handles DvwQrus.CellClick
         ExibirImagemVoucher(e.ColumnIndex, e.RowIndex)
     End Sub
 
@@ -276,7 +276,7 @@ Partial Public Class FRMCRFC1
 
 #Region " EXIBE OS DETALHES DA QRU "
 
-    Private Sub DvwQrus_CellDoubleClick(sender As Object, e As DataGridViewCellEventArgs)
+    Private Sub DvwQrus_CellDoubleClick(sender As Object, e As DataGridViewCellEventArgs) Handles DvwQrus.CellDoubleClick
         If e.RowIndex < 0 Then Exit Sub
 
         ' The clicked cell is stored before branching, so it is recorded on both the prefix and

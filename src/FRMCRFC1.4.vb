@@ -414,7 +414,7 @@ Partial Public Class FRMCRFC1
     ''' <summary>
     ''' Reloads the client for a valid contract code, so dependent fields can be shown or hidden.
     ''' </summary>
-    Private Sub NovoContratoTxt_LostFocus(sender As Object, e As EventArgs)
+    Private Sub NovoContratoTxt_LostFocus(sender As Object, e As EventArgs) Handles NovoContratoTxt.LostFocus
         Try
             If FTxtCorretos({NovoContratoTxt}, True) Then
                 cCLD = New CLD(CInt(NovoContratoTxt.Text))

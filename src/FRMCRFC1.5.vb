@@ -66,7 +66,7 @@ Partial Public Class FRMCRFC1
         AtualizarMatriculaChk.Checked = cCRF.Deposito <= 0
     End Sub
 
-    Private Sub LiberarDepositoTxt_DoubleClick(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub LiberarDepositoTxt_DoubleClick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles LiberarDepositoTxt.DoubleClick
         Try
             ' The grid reloads only when LiberarDeposito returns True. An already released deposit
             ' is left alone.
@@ -78,7 +78,7 @@ Partial Public Class FRMCRFC1
         End Try
     End Sub
 
-    Private Sub GravarBtn_Click(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub GravarBtn_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles GravarBtn.Click
         ' The UPDATE only applies if situation, deposit, invoice, prefix, unit, contract, voucher
         ' and payment method still hold the values read into cCRF. Otherwise no row is touched,
         ' nothing is logged, and @Status returns the "changed on another computer" message. Text

@@ -1,7 +1,7 @@
 Partial Public Class FRMCRFC1
     Inherits System.Windows.Forms.Form
 
-    Private Sub ReativarCorridaBtn_Click(sender As Object, e As EventArgs)
+    Private Sub ReativarCorridaBtn_Click(sender As Object, e As EventArgs) Handles ReativarCorridaBtn.Click
 
         ' Script for one trip, filled by String.Format. {0} is the line break, {1} to {4} are
         ' provider, trip type, trip number and login. The declare list has no comma after {1} to
@@ -178,7 +178,7 @@ Partial Public Class FRMCRFC1
     ''' <summary>
     ''' Puts the selected trips back into situation 1 under the PodeCancelarCorridas permission.
     ''' </summary>
-    Private Sub QtaBtn_Click(sender As Object, e As EventArgs)
+    Private Sub QtaBtn_Click(sender As Object, e As EventArgs) Handles QtaBtn.Click
 
         ' Allowed starting situations are 0 or 2, or 3 or 4 with no deposit (CrfDeposito null or
         ' 0). The deposit date and user are cleared. The log keeps the old situation, for example
@@ -330,11 +330,11 @@ Partial Public Class FRMCRFC1
     ''' <summary>
     ''' Both value buttons share one routine, told apart only by the mode string "QRU" or "MOT".
     ''' </summary>
-    Private Sub ValoresQruBtn_Click(sender As Object, e As EventArgs)
+    Private Sub ValoresQruBtn_Click(sender As Object, e As EventArgs) Handles ValoresQruBtn.Click
         AlterarValoresQru_e_ValoresMot("QRU")
     End Sub
 
-    Private Sub ValoresMotBtn_Click(sender As Object, e As EventArgs)
+    Private Sub ValoresMotBtn_Click(sender As Object, e As EventArgs) Handles ValoresMotBtn.Click
         AlterarValoresQru_e_ValoresMot("MOT")
     End Sub
 

@@ -246,6 +246,11 @@ Partial Public Class FRMLDPI1
         FFrmSaveWLS(Me, $"{PastaRemessas}|{PastaDarfGps}|{PastaNfPrestadores}")
     End Sub
 
+    Private Sub OcultarImagem()
+        ImagemPbx.Visible = False
+        Brw.Visible = False
+    End Sub
+
     Private Sub SairBtn_Click(sender As Object, e As EventArgs) Handles SairBtn.Click
         SituacaoCbx.Enabled = True : PesquisarBtn.Enabled = True
         ' Each press closes only the innermost open view, in this order. The form closes only when

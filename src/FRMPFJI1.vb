@@ -164,6 +164,7 @@ Public Class FRMPFJI1
         Dim cRFJ As New RFJ With {.Cadastro = wCadastro, .Tipo = wTipo, .Codigo = FTrim(CodigoTxt.Text), .Situacao = CByte(SituacaoCbx.SelectedIndex), .AlteradoPor = wpLogin}
         If cRFJ.Situacao = 0 Then cRFJ.Situacao = RFJ.ESituacao.Ativo
         If cRfjLido.StatusLeitura = 1 Then
+            If cRFJ.Codigo = "" Then cRFJ.Codigo = cRfjLido.Codigo
             cRFJ.Relacionamento = cRfjLido.Relacionamento
             cRFJ.Inicio = cRfjLido.Inicio
             cRFJ.Termino = cRfjLido.Termino
@@ -173,8 +174,12 @@ Public Class FRMPFJI1
             cRFJ.Obs = cRfjLido.Obs
             Return RFJ.FUpdate(cRFJ, cRfjLido)
         End If
-        ' An automatic code is the type's next number.
-        If cRFJ.Codigo = "" Then cRFJ.Codigo = FProximo("select isnull(max(convert(int, RfjCodigo)),0)+1 from TB_RFJ where RfjTipo=@Grupo", wTipo).ToString
+        ' Without a code there is no relationship, unless the type's code is automatic: then it is
+        ' the type's next number.
+        If cRFJ.Codigo = "" Then
+            If cTFJ.TipoCodigo <> TFJ.ETipoCodigo.Automatico Then Return ""
+            cRFJ.Codigo = FProximo("select isnull(max(convert(int, RfjCodigo)),0)+1 from TB_RFJ where RfjTipo=@Grupo", wTipo).ToString
+        End If
         cRFJ.Inicio = Today
         Return RFJ.FInsert(cRFJ)
     End Function
