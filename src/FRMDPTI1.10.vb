@@ -306,7 +306,7 @@ Partial Public Class FRMDPTI1
     ''' Each click steps back one level: it ends an edit, returns to the main tab or unlocks the
     ''' search. The form closes once nothing is left to step back from.
     ''' </summary>
-    Private Sub SairBtn_Click(sender As Object, e As System.EventArgs)
+    Private Sub SairBtn_Click(sender As Object, e As System.EventArgs) Handles SairBtn.Click
         Try
             ' Closes at once when the time or version check fails, skipping the empty-RD check.
             If HorarioEVersaoCorretos(JalviRenSql.Connection) = False Then

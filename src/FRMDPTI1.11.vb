@@ -223,4 +223,32 @@ Partial Public Class FRMDPTI1
         End Try
     End Sub
 
+    Private Sub DepositoPesquisarBtn_Click(sender As Object, e As EventArgs) Handles DepositoPesquisarBtn.Click
+        PesquisarDpt(False)
+    End Sub
+
+    ''' <summary>The depositor caption and its place follow the type: unidade (prefix) or conveniada (contract).</summary>
+    Private Sub TpDepositanteCbx_SelectedIndexChanged(sender As Object, e As EventArgs) Handles TpDepositanteCbx.SelectedIndexChanged
+        If aTpDepositante Is Nothing Or TpDepositanteCbx.SelectedIndex < 0 Then Exit Sub
+        TpDepositanteLbl.Text = aTpDepositante(TpDepositanteCbx.SelectedIndex)
+        TpDepositanteLbl.Location = aTpDepositanteLocation(TpDepositanteCbx.SelectedIndex)
+    End Sub
+
+    ''' <summary>A new ride in the RD shown: the ride fields are cleared and opened, starting at the QRU.</summary>
+    Private Sub NovoBoletoBtn_Click(sender As Object, e As EventArgs) Handles NovoBoletoBtn.Click
+        If cDPT Is Nothing OrElse cDPT.Deposito <= 0 Then FSemErrosAlertas("Pesquise o RD", "") : Exit Sub
+        wOperacao = EOperacao.BoletoInclusao
+        FTxtReadOnly({CrfQruTxt, CrfBoletoTxt, CrfContratoTxt, CrfVrCorridaTxt, CrfPrefixoTxt, CrfVoucherTxt, CrfDataTxt, CrfInicioTxt, CrfTerminoTxt, CrfKmTotalTxt,
+                      CrfMatriculaTxt, CrfCcTxt, CrfUsuarioTxt, CrfOrigemTxt, CrfDestinoTxt, CrfExtra1Txt, CrfExtra2Txt}, False, True, True, True, True)
+        CrfTipoQruTxt.Text = "1" : ValorImagemTxt.Text = "" : IdImagemTxt.Text = ""
+        EmitenteCbx.SelectedIndex = If(cDPT.TpDepositante = 2, ECrfEmitente.Conveniada, ECrfEmitente.Propria)
+        AcceptButton = GravarBtn
+        CrfQruTxt.Focus()
+    End Sub
+
+    ''' <summary>A new ride is read as soon as its QRU is typed (FCrfQruValida).</summary>
+    Private Sub CrfQruTxt_LostFocus(sender As Object, e As EventArgs) Handles CrfQruTxt.LostFocus
+        If wOperacao = EOperacao.BoletoInclusao And CrfQruTxt.Text <> "" Then FCrfQruValida(wOperacao)
+    End Sub
+
 End Class

@@ -297,16 +297,16 @@ Partial Public Class FRMDPTI1
     ''' Selecting all text lets a typed value replace the current one. The lookup grid is hidden
     ''' while editing.
     ''' </summary>
-    Private Sub DepositanteTxt_GotFocus(sender As Object, e As EventArgs)
+    Private Sub DepositanteTxt_GotFocus(sender As Object, e As EventArgs) Handles DepositanteTxt.GotFocus
         CType(sender, TextBox).SelectAll()
         DvwDepositantes.Visible = False
     End Sub
 
-    Private Sub DepositanteTxt_LostFocus(sender As Object, e As EventArgs)
+    Private Sub DepositanteTxt_LostFocus(sender As Object, e As EventArgs) Handles DepositanteTxt.LostFocus
         FDepositanteValido()
     End Sub
 
-    Private Sub DvwDepositantes_CellClick(sender As Object, e As DataGridViewCellEventArgs)
+    Private Sub DvwDepositantes_CellClick(sender As Object, e As DataGridViewCellEventArgs) Handles DvwDepositantes.CellClick
         Try
             ' A click on the column header row has index -1 and is ignored.
             If e.RowIndex < 0 Then Exit Sub

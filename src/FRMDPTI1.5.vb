@@ -286,7 +286,7 @@ Partial Public Class FRMDPTI1
             FErro(ex, Me, "")
         End Try
     End Function
-    Private Sub DvwBoletos_CurrentCellChanged(sender As Object, e As EventArgs)       'Exibir na tela a linha que está posicionado o current
+    Private Sub DvwBoletos_CurrentCellChanged(sender As Object, e As EventArgs) Handles DvwBoletos.CurrentCellChanged       'Exibir na tela a linha que está posicionado o current
         If sender IsNot Nothing Or Not Me.DvwBoletos.Visible Then
             If TypeOf (sender) Is DataGridView Then
                 If CType(sender, DataGridView).CurrentCell IsNot Nothing Then ExibirDadosCrf(CType(sender, DataGridView).CurrentCell.RowIndex)
@@ -295,7 +295,7 @@ Partial Public Class FRMDPTI1
     End Sub
 
 
-    Private Sub DvwBoletos_CellDoubleClick(sender As Object, e As DataGridViewCellEventArgs)
+    Private Sub DvwBoletos_CellDoubleClick(sender As Object, e As DataGridViewCellEventArgs) Handles DvwBoletos.CellDoubleClick
         ' Only stored in wUpdateCrf here; this handler does not run it. The update goes ahead only
         ' if the ride still has the value shown in the grid. Otherwise it returns 'Corrida
         ' inexistente ou alterada', and an empty string means success. Example with PcBoletos 10:

@@ -155,7 +155,7 @@ Partial Public Class FRMDPTI1
         End While
     End Function
 
-    Private Sub GravarBtn_Click(sender As Object, e As EventArgs)
+    Private Sub GravarBtn_Click(sender As Object, e As EventArgs) Handles GravarBtn.Click
         If Not HorarioEVersaoCorretos(JalviRenSql.Connection) Then Return
         ' Pressing save on the second tab only returns to the first tab; nothing is saved.
         If DepositoTbc.SelectedIndex = 1 Then

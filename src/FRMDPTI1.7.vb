@@ -127,7 +127,7 @@ NaoPassou:
         FTxtTextoCor(CldNomeTxt, CldNomeTxt.Text, If(wValido, SystemColors.Window, Color.Yellow), True)
         Return wValido
     End Function
-    Private Sub ContratoCbx_SelectedIndexChanged(sender As Object, e As EventArgs)
+    Private Sub ContratoCbx_SelectedIndexChanged(sender As Object, e As EventArgs) Handles ContratoCbx.SelectedIndexChanged
         ' Clearing DataSource below can raise this event again, and this check makes that call
         ' return at once. Index 0 is the prompt entry and is ignored.
         If ContratoCbx.DataSource Is Nothing Then Exit Sub
@@ -145,7 +145,7 @@ NaoPassou:
     ''' Prints receipts on the selected printer, then either e-mails the current deposit to its unit
     ''' or renders it as HTML.
     ''' </summary>
-    Private Sub ReciboBtn_Click(sender As Object, e As EventArgs)
+    Private Sub ReciboBtn_Click(sender As Object, e As EventArgs) Handles ReciboBtn.Click
         Dim wImpressora, wArquivoBat As String
         Dim wSwBat As StreamWriter
         Dim wImpsIndex As Integer

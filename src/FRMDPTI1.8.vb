@@ -60,7 +60,7 @@ Partial Public Class FRMDPTI1
         AlterarCcTxt.Visible = False
     End Sub
 
-    Private Sub MarcarCCsBtn_Click(sender As Object, e As EventArgs)
+    Private Sub MarcarCCsBtn_Click(sender As Object, e As EventArgs) Handles MarcarCCsBtn.Click
         Try
             ' Column 0 of the cost-centre grid is the check box that marks a cost centre for
             ' billing.
@@ -72,7 +72,7 @@ Partial Public Class FRMDPTI1
         End Try
     End Sub
 
-    Private Sub DesmarcarCCsBtn_Click(sender As Object, e As EventArgs)
+    Private Sub DesmarcarCCsBtn_Click(sender As Object, e As EventArgs) Handles DesmarcarCCsBtn.Click
         Try
             For x As Integer = 0 To DvwResumoCc.RowCount - 1
                 DvwResumoCc.Item(0, x).Value = False
@@ -82,10 +82,10 @@ Partial Public Class FRMDPTI1
         End Try
     End Sub
 
-    Private Sub TotalizarPorLbl_Click(sender As Object, e As EventArgs)
+    Private Sub TotalizarPorLbl_Click(sender As Object, e As EventArgs) Handles TotalizarPorLbl.Click
     End Sub
 
-    Private Sub TotalizarPorBtn_Click(sender As Object, e As EventArgs)
+    Private Sub TotalizarPorBtn_Click(sender As Object, e As EventArgs) Handles TotalizarPorBtn.Click
         If Not HorarioEVersaoCorretos(JalviRenSql.Connection) Then Exit Sub
         TotalizarPor()
     End Sub
@@ -207,7 +207,7 @@ Partial Public Class FRMDPTI1
         End Try
     End Sub
 
-    Private Sub DvwResumo_CellClick(sender As Object, e As DataGridViewCellEventArgs)
+    Private Sub DvwResumo_CellClick(sender As Object, e As DataGridViewCellEventArgs) Handles DvwResumo.CellClick
         ' Header clicks (row -1) are ignored.
         If e.RowIndex >= 0 Then ExibirResumoDoContrato(e.RowIndex, True)
     End Sub
@@ -256,7 +256,7 @@ Partial Public Class FRMDPTI1
         End Try
     End Sub
 
-    Private Sub DvwResumoCc_CellClick(sender As Object, e As DataGridViewCellEventArgs)
+    Private Sub DvwResumoCc_CellClick(sender As Object, e As DataGridViewCellEventArgs) Handles DvwResumoCc.CellClick
         ' A click on the top-left header cell sets every row to the opposite of the first row, so
         ' a mixed selection becomes uniform.
         If e.ColumnIndex = -1 And e.RowIndex = -1 Then

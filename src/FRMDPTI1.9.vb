@@ -3,7 +3,7 @@ Imports System.Data.SqlClient
 Partial Public Class FRMDPTI1
     Inherits System.Windows.Forms.Form
 
-    Private Sub DvwResumoBoletos_CellDoubleClick(sender As Object, e As DataGridViewCellEventArgs)
+    Private Sub DvwResumoBoletos_CellDoubleClick(sender As Object, e As DataGridViewCellEventArgs) Handles DvwResumoBoletos.CellDoubleClick
         ' These are reset first so a row that cannot be edited keeps no key from an earlier one.
         wEditarDeposito = -1
         wEditarPrestador = -1
@@ -78,7 +78,7 @@ Partial Public Class FRMDPTI1
         End Try
     End Sub
 
-    Private Sub ConferenciaBtn_Click(sender As Object, e As EventArgs)
+    Private Sub ConferenciaBtn_Click(sender As Object, e As EventArgs) Handles ConferenciaBtn.Click
         Dim wValor As String
         Dim wPrestador As Integer
         Dim wVoucherReal As Long
@@ -113,7 +113,7 @@ Partial Public Class FRMDPTI1
         End If
     End Sub
 
-    Private Sub FaturarBoletoBtn_Click(sender As Object, e As EventArgs)
+    Private Sub FaturarBoletoBtn_Click(sender As Object, e As EventArgs) Handles FaturarBoletoBtn.Click
         If HorarioEVersaoCorretos(JalviRenSql.Connection) Then
             If DepositoTbc.SelectedIndex = 1 Then
                 ' Moves selected vouchers from situation 4 to 3.
@@ -124,7 +124,7 @@ Partial Public Class FRMDPTI1
         End If
     End Sub
 
-    Private Sub NaoFaturarBoletoBtn_Click(sender As Object, e As EventArgs)
+    Private Sub NaoFaturarBoletoBtn_Click(sender As Object, e As EventArgs) Handles NaoFaturarBoletoBtn.Click
         If HorarioEVersaoCorretos(JalviRenSql.Connection) Then
             If DepositoTbc.SelectedIndex = 1 Then
                 ' Moves selected vouchers from situation 3 to 4.
@@ -169,7 +169,7 @@ Partial Public Class FRMDPTI1
         End Try
     End Sub
 
-    Private Sub GerarFaturaBtn_Click(sender As Object, e As EventArgs)
+    Private Sub GerarFaturaBtn_Click(sender As Object, e As EventArgs) Handles GerarFaturaBtn.Click
         ' The {10} filter is used twice, for the count and for the update, so the stamped vouchers
         ' are the same set that was counted. With no match the batch writes nothing and returns
         ' -1. Any error rolls back the whole transaction and also returns -1. When @Fatura is not
@@ -393,18 +393,18 @@ Partial Public Class FRMDPTI1
     End Sub
 
 
-    Private Sub DtDepositoTxt_LostFocus(sender As Object, e As EventArgs)
+    Private Sub DtDepositoTxt_LostFocus(sender As Object, e As EventArgs) Handles DtDepositoTxt.LostFocus
         With DtDepositoTxt : FTxtCompletarData(DtDepositoTxt) : End With
     End Sub
 
-    Private Sub DtVencimentoTxt_LostFocus(sender As Object, e As EventArgs)
+    Private Sub DtVencimentoTxt_LostFocus(sender As Object, e As EventArgs) Handles DtVencimentoTxt.LostFocus
         With DtVencimentoTxt : FTxtCompletarData(DtVencimentoTxt) : End With
     End Sub
-    Private Sub BoletoTxt_LostFocus(sender As Object, e As EventArgs)
+    Private Sub BoletoTxt_LostFocus(sender As Object, e As EventArgs) Handles CrfBoletoTxt.LostFocus
         FCrfBoletoValido(wOperacao)
     End Sub
 
-    Private Sub ContratoTxt_LostFocus(sender As Object, e As EventArgs)
+    Private Sub ContratoTxt_LostFocus(sender As Object, e As EventArgs) Handles CrfContratoTxt.LostFocus
         FCrfContratoValido()
     End Sub
 End Class

@@ -270,7 +270,7 @@ Partial Public Class FRMFTRC1
 
     End Sub
 
-    Private Sub DbtSituacaoCbx_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub DbtSituacaoCbx_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles DbtSituacaoCbx.SelectedIndexChanged
         ' SelectedIndex is cast to EDbtSituacao, so the combo order must match the enum order.
         ' Dates are shown only for the Todas and Pago situations.
         Me.DeLbl.Visible = {Publico.EDbtSituacao.Todas, Publico.EDbtSituacao.Pago}.Contains(CType(Me.DbtSituacaoCbx.SelectedIndex, Publico.EDbtSituacao))
@@ -279,7 +279,7 @@ Partial Public Class FRMFTRC1
         Me.AtePkr.Visible = {Publico.EDbtSituacao.Todas, Publico.EDbtSituacao.Pago}.Contains(CType(Me.DbtSituacaoCbx.SelectedIndex, Publico.EDbtSituacao))
     End Sub
 
-    Private Sub PesquisarPorCbx_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub PesquisarPorCbx_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles PesquisarPorCbx.SelectedIndexChanged
         ' This array is indexed by SelectedIndex in the same order as the list set at load (0
         ' Contrato, 1 Fatura). An index of -1 would throw.
         JalviRenFuncoes.FTxtGotFocus(ContratoFaturaTxt, New String() {"Contrato,N,6,0,,TRUE|OK", "Fatura,N,6,0,,FALSE|OK"}(Me.PesquisarPorCbx.SelectedIndex))
@@ -298,7 +298,7 @@ Partial Public Class FRMFTRC1
         Me.ImprimirGerarPdfBtn.Enabled = False
     End Sub
 
-    Private Sub DeLbl_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub DeLbl_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles DeLbl.Click
         Me.DePkr.Visible = Not Me.DePkr.Visible
     End Sub
 
@@ -307,11 +307,11 @@ Partial Public Class FRMFTRC1
         Me.DeLbl.Text = If(Me.DeLbl.Text = aDeLbl(0), aDeLbl(1), aDeLbl(0))
     End Sub
 
-    Private Sub AteLbl_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub AteLbl_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles AteLbl.Click
         Me.AtePkr.Visible = Not Me.AtePkr.Visible
     End Sub
 
-    Private Sub PesquisarBtn_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub PesquisarBtn_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles PesquisarBtn.Click
         Pesquisar()
     End Sub
 

@@ -117,13 +117,13 @@ Partial Public Class FRMFTRC1
         ImprimirGerarPdfBtn.Text = If(GerarPdfChk.Checked, "&3-Gerar PDF", "&3-Imprimir")
     End Sub
 
-    Private Sub SomentePreviasChk_CheckedChanged(sender As Object, e As EventArgs)
+    Private Sub SomentePreviasChk_CheckedChanged(sender As Object, e As EventArgs) Handles SomentePreviasChk.CheckedChanged
         ' Drafts cannot be combined with bank slips.
         BoletosBancariosChk.Enabled = Not SomentePreviasChk.Checked
         If Not BoletosBancariosChk.Enabled Then BoletosBancariosChk.Checked = False
     End Sub
 
-    Private Sub MarcarLiberarPreviaBtn_Click(sender As Object, e As EventArgs)
+    Private Sub MarcarLiberarPreviaBtn_Click(sender As Object, e As EventArgs) Handles MarcarLiberarPreviaBtn.Click
         ' Exactly one row must be selected, because both actions read the first selected row only.
         If DvwFaturas.SelectedRows.Count <> 1 Then FMsg("Selecione apenas uma fatura/prévia para alteração", MessageBoxIcon.Warning) : Exit Sub
         If FBoolean(DvwFaturas("prévia", DvwFaturas.SelectedRows(0).Index).Value) Then
@@ -254,6 +254,13 @@ Partial Public Class FRMFTRC1
         CrfMatriculaTxt.Text = wCrfMatriculaAnt : CrfCcTxt.Text = wCrfCcAnt : CrfUsuarioTxt.Text = wCrfUsuarioAnt
         CrfOrigemTxt.Text = wCrfOrigemAnt : CrfDestinoTxt.Text = wCrfDestinoAnt
         CrfExtra1Txt.Text = wCrfExtra1Ant : CrfExtra2Txt.Text = wCrfExtra2Ant
+    End Sub
+
+    ''' <summary>Clicking an invoice lists its rides and enables the preview button for it.</summary>
+    Private Sub DvwFaturas_CellClick(sender As Object, e As DataGridViewCellEventArgs) Handles DvwFaturas.CellClick
+        If e.RowIndex < 0 Then Exit Sub
+        ExibirBoletosFatura(e.RowIndex)
+        MarcarLiberarPreviaBtn.Enabled = If(SomentePreviasChk.Checked, PodeLiberarPrevia, PodeMarcarFaturaComoPrevia)
     End Sub
 
 End Class

@@ -3,7 +3,7 @@ Partial Public Class FRMFTRC1
 
 
 
-    Private Sub RetirarDaFaturaBtn_Click(sender As Object, e As EventArgs)
+    Private Sub RetirarDaFaturaBtn_Click(sender As Object, e As EventArgs) Handles RetirarDaFaturaBtn.Click
         Dim wFaturas As New List(Of Integer)
         Dim wFat As Integer
         Dim wW As Integer
@@ -241,7 +241,7 @@ Partial Public Class FRMFTRC1
     End Function
 
 
-    Private Sub GravarBtn_Click_1(sender As Object, e As EventArgs)
+    Private Sub GravarBtn_Click_1(sender As Object, e As EventArgs) Handles GravarBtn.Click
         Try
             Dim wSQL As String = ""
             Dim wPrestador As Integer

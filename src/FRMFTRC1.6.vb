@@ -13,7 +13,7 @@ Partial Public Class FRMFTRC1
     ''' them, stores their URLs in TB_FTR, emails summaries, then reports send errors and
     ''' unregistered slips.
     ''' </summary>
-    Private Sub ImprimirGerarPdfBtn_Click(sender As Object, e As EventArgs)
+    Private Sub ImprimirGerarPdfBtn_Click(sender As Object, e As EventArgs) Handles ImprimirGerarPdfBtn.Click
         '
         Dim wQtBoletosNaoRegistrados = 0, wBoletosNaoRegistrados$ = ""
         Dim lDestinatariosEmails As New List(Of String)

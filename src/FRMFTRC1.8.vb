@@ -255,7 +255,7 @@ Partial Public Class FRMFTRC1
         FFrmSaveWLS(Me, String.Format("{0}|{1}", EmpresaCbx.SelectedIndex, wPastaFaturas))
     End Sub
 
-    Private Sub SairBtn_Click(sender As Object, e As EventArgs)
+    Private Sub SairBtn_Click(sender As Object, e As EventArgs) Handles SairBtn.Click
         ' With the invoice grid showing, the button resets the screen. Otherwise it closes the
         ' form.
         If DvwFaturas.Visible Then _

@@ -450,7 +450,7 @@ Partial Public Class FRMMTRI3
         End Try
     End Sub
 
-    Private Sub PesquisarCepBtn_Click(sender As Object, e As EventArgs)
+    Private Sub PesquisarCepBtn_Click(sender As Object, e As EventArgs) Handles PesquisarCepBtn.Click
         Try
 
             ' The postal-code lookup only runs while adding or editing, matching how the button is

@@ -37,7 +37,7 @@ Partial Public Class FRMMTRI3
         FFrmSaveWLS(Me, wPastaFotos)
     End Sub
 
-    Private Sub SairBtn_Click(sender As Object, e As EventArgs)
+    Private Sub SairBtn_Click(sender As Object, e As EventArgs) Handles SairBtn.Click
         Sair()
     End Sub
 

@@ -155,7 +155,7 @@ Public Class Engine
             For Each r In Query($"SELECT name, body FROM {Translator.Q(name)}.__routines")
                 LoadRoutine(name, CStr(r(1)))
             Next
-        Catch ex As SqliteException
+        Catch ex As SqlError
         End Try
         Return name
     End Function
@@ -641,7 +641,7 @@ Public Class Engine
         Else
             lCols = cols.Where(Function(c) Not c.Identity AndAlso c.Computed Is Nothing).Select(Function(c) c.Name).ToList()
         End If
-        Dim colType = Function(n As String) cols.FirstOrDefault(Function(c) CI.Equals(c.Name, n)).Type
+        Dim colType = Function(cn As String) cols.FirstOrDefault(Function(c) CI.Equals(c.Name, cn)).Type
         Dim sql As String
         Dim wTarget = Translator.Q(wDb) & "." & Translator.Q(wTable)
         If TypeOf s.InsertSource Is ValuesInsertSource Then
