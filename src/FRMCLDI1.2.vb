@@ -19,6 +19,8 @@ Partial Public Class FRMCLDI1
   Private aSimNao() As String = {"Selecione", "Sim", "Não"}
   ' The stored value is the index (PreencherCampos): ECldModeloFat 0 to 4.
   Private aCldModeloFat() As String = {"0-Sem CC", "1-CC sem totais", "2-CC com totais", "3-Um CC por página", "4-Um CC por fatura"}
+  ' The stored value is the index: FRMFTRC1 orders an invoice's rides by entries 1 to 4 of its OrderBy list.
+  Private aCldOrdenacao() As String = {"Selecione", "1-Prestador/QRU", "2-Voucher", "3-Data/início", "4-Valor"}
   ' The letters the invoice grids show for CldTipoEnvio 0 to 3 (substring(' EMC', CldTipoEnvio+1, 1)).
   Private aCldTipoEnvio() As String = {" ", "E", "M", "C"}
   ' ECldVoucher and ECldCampos (FRMDPTI3): 3 hides the field.

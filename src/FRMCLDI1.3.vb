@@ -199,6 +199,13 @@ Partial Public Class FRMCLDI1
     End Try
   End Sub
 
+  ''' <summary>
+  ''' Shows the client's CPF/CNPJ digits beside "CNPJ:", ready to be copied into a CNPJ query.
+  ''' </summary>
+  Private Sub FConsultaCnpjTxtSetText()
+    ConsultaCnpjTxt.Text = FSoAlgarismos(CpfCnpjTxt.Text)
+  End Sub
+
   Sub FBloquearDescontos()
     PcDescLbl.Visible = False
     PcDescTxt.Visible = False

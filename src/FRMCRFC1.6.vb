@@ -338,4 +338,34 @@ Partial Public Class FRMCRFC1
         AlterarValoresQru_e_ValoresMot("MOT")
     End Sub
 
+    ''' <summary>
+    ''' Asks one new value and writes it to the selected rides of the list (all of them when none is
+    ''' selected): "QRU" sets the ride's QRU value (CrfVrQruOrigem), "MOT" the driver's value
+    ''' (CrfVrMotorista).
+    ''' </summary>
+    Private Sub AlterarValoresQru_e_ValoresMot(ByVal wModo As String)
+        Dim wColuna As String = If(wModo = "QRU", "vr.qru", "valor MOT")
+        Dim wCampo As String = If(wModo = "QRU", "CrfVrQruOrigem", "CrfVrMotorista")
+        Try
+            If DvwQrus.SelectedRows.Count = 0 Then DvwQrus.SelectAll()
+            Dim wNovoValor As String = InputBox($"Novo valor {wModo} para {DvwQrus.SelectedRows.Count} corrida(s):", wpProjeto)
+            If wNovoValor = "" Then Exit Sub
+            If Not FValorValido(wNovoValor, 9, 2, False, False) Then
+                FMsg("Valor incorreto ou não informado", MessageBoxIcon.Exclamation)
+                Exit Sub
+            End If
+            For Each Row As DataGridViewRow In DvwQrus.SelectedRows
+                Using wCommand As New SqlClient.SqlCommand($"update TB_CRF set {wCampo}=@Valor where CrfPrestador=@Prestador and CrfTipoQru=@TipoQru and CrfQru=@Qru", JalviRenSql.Connection)
+                    wCommand.Parameters.AddWithValue("@Valor", CDec(wNovoValor))
+                    wCommand.Parameters.AddWithValue("@Prestador", FInteiro(Row.Cells("prestador").Value))
+                    wCommand.Parameters.AddWithValue("@TipoQru", FInteiro(Row.Cells("tipo QRU").Value))
+                    wCommand.Parameters.AddWithValue("@Qru", FInteiro(Row.Cells("qru").Value))
+                    If wCommand.ExecuteNonQuery > 0 Then Row.Cells(wColuna).Value = CDec(wNovoValor)
+                End Using
+            Next
+        Catch ex As Exception
+            FErro(ex, Me, "")
+        End Try
+    End Sub
+
 End Class

@@ -5,7 +5,7 @@ Partial Public Class FRMDPTI3
 
 #Region "IEVRAVEX"
 
-    Private Sub ImagensEvraVexBtn_Click(sender As Object, e As EventArgs)
+    Private Sub ImagensEvraVexBtn_Click(sender As Object, e As EventArgs) Handles ImagensEvraVexBtn.Click
         Dim wCliente As String
         Dim wQru As String
         Dim wContrato As String
@@ -153,11 +153,11 @@ Partial Public Class FRMDPTI3
 
 #Region "IMAGENS LOCAIS"
 
-    Private Sub SemImagemBtn_Click(sender As Object, e As EventArgs)
+    Private Sub SemImagemBtn_Click(sender As Object, e As EventArgs) Handles SemImagemBtn.Click
         IndicarCorridas(False)
     End Sub
 
-    Private Sub ImagensPastaLocalBtn_Click(sender As Object, e As EventArgs)
+    Private Sub ImagensPastaLocalBtn_Click(sender As Object, e As EventArgs) Handles ImagensPastaLocalBtn.Click
         IndicarCorridas(True)
     End Sub
 
@@ -305,7 +305,7 @@ Partial Public Class FRMDPTI3
         End If
     End Sub
 
-    Private Sub DvwCorridas_CellClick(sender As Object, e As DataGridViewCellEventArgs)
+    Private Sub DvwCorridas_CellClick(sender As Object, e As DataGridViewCellEventArgs) Handles DvwCorridas.CellClick
         If e.ColumnIndex >= 0 And e.RowIndex >= 0 Then
             ExibirImagem(DvwCorridas.Columns(e.ColumnIndex).Name, e.RowIndex)
         End If

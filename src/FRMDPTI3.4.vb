@@ -103,11 +103,11 @@ Partial Public Class FRMDPTI3
     Private Sub AjustarCamposConformeContrato(ByRef cCldAtual As CLD)
     End Sub
 
-    Private Sub GirarBtn_Click(sender As System.Object, e As System.EventArgs)
+    Private Sub GirarBtn_Click(sender As System.Object, e As System.EventArgs) Handles GirarBtn.Click
         SalvarImagem(EOperacao.GirarSalvar)
     End Sub
 
-    Private Sub SalvarBtn_Click(sender As System.Object, e As System.EventArgs)
+    Private Sub SalvarBtn_Click(sender As System.Object, e As System.EventArgs) Handles SalvarBtn.Click
         SalvarImagem(EOperacao.ApenasSalvar)
     End Sub
 
@@ -177,7 +177,7 @@ Partial Public Class FRMDPTI3
         End Try
     End Sub
 
-    Private Sub PesquisarBtn_Click(sender As Object, e As EventArgs)
+    Private Sub PesquisarBtn_Click(sender As Object, e As EventArgs) Handles PesquisarBtn.Click
         Pesquisar()
     End Sub
 
@@ -302,7 +302,7 @@ Partial Public Class FRMDPTI3
         End Try
     End Sub
 
-    Private Sub GerarCorridaConveniadaChk_CheckedChanged(sender As Object, e As EventArgs)
+    Private Sub GerarCorridaConveniadaChk_CheckedChanged(sender As Object, e As EventArgs) Handles GerarCorridaConveniadaChk.CheckedChanged
         'Indicou que é corrida de conveniada sem solicitação
         Try
             If GerarCorridaConveniadaChk.Checked Then
@@ -354,7 +354,7 @@ Partial Public Class FRMDPTI3
         End Try
     End Sub
 
-    Private Sub CrfContratoTxt_LostFocus(sender As Object, e As EventArgs)
+    Private Sub CrfContratoTxt_LostFocus(sender As Object, e As EventArgs) Handles CrfContratoTxt.LostFocus
         NovoContratoValido()
     End Sub
 

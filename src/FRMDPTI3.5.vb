@@ -8,7 +8,7 @@ Partial Public Class FRMDPTI3
     ''' payment, then upload the image. Each later step needs the Qru or Id returned by the step
     ''' before it.
     ''' </summary>
-    Private Sub GravarBtn_Click(ByVal sender As Object, ByVal e As EventArgs)
+    Private Sub GravarBtn_Click(ByVal sender As Object, ByVal e As EventArgs) Handles GravarBtn.Click
         Dim aTxtNaoObrigatorios() As TextBox
         Dim wImagemNecessaria As Boolean = True, wExt As String = ""
         ' Field checks add their messages to wErros instead of stopping. All the messages are
@@ -252,7 +252,7 @@ Partial Public Class FRMDPTI3
         End Try
     End Sub
 
-    Private Sub DesconsiderarImagemBtn_Click(sender As Object, e As EventArgs)
+    Private Sub DesconsiderarImagemBtn_Click(sender As Object, e As EventArgs) Handles DesconsiderarImagemBtn.Click
         ExcluirLinhaEDesconsiderarImagem()
     End Sub
 
@@ -313,7 +313,7 @@ Partial Public Class FRMDPTI3
         Return True
     End Function
 
-    Private Sub PagamentoLbl_Click(sender As Object, e As EventArgs)
+    Private Sub PagamentoLbl_Click(sender As Object, e As EventArgs) Handles PagamentoLbl.Click
         ' The picker is reset to today only when it is being shown. Hiding it keeps the chosen
         ' date.
         If PagamentoPkr.Visible = False Then PagamentoPkr.Value = Now.Date

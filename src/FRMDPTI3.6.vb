@@ -1,7 +1,7 @@
 Partial Public Class FRMDPTI3
     Inherits System.Windows.Forms.Form
 
-    Private Sub PagamentoBtn_Click(sender As Object, e As EventArgs)
+    Private Sub PagamentoBtn_Click(sender As Object, e As EventArgs) Handles PagamentoBtn.Click
         ' The batch runs in one transaction. Placeholder {0} is the line break, {1} to {18} are
         ' the values formatted at the call, and {19} is the ride filter, inserted twice so the
         ' check and the update cover the same rows.
@@ -209,15 +209,15 @@ Partial Public Class FRMDPTI3
         End Try
     End Sub
 
-    Private Sub DtDepositoDeLbl_Click(sender As Object, e As EventArgs)
+    Private Sub DtDepositoDeLbl_Click(sender As Object, e As EventArgs) Handles DtDepositoDeLbl.Click
         DtDepositoDePkr.Visible = Not DtDepositoDePkr.Visible
     End Sub
 
-    Private Sub DtDepositoAteLbl_Click(sender As Object, e As EventArgs)
+    Private Sub DtDepositoAteLbl_Click(sender As Object, e As EventArgs) Handles DtDepositoAteLbl.Click
         DtDepositoAtePkr.Visible = Not DtDepositoAtePkr.Visible
     End Sub
 
-    Private Sub RecibosBtn_Click(sender As Object, e As EventArgs)
+    Private Sub RecibosBtn_Click(sender As Object, e As EventArgs) Handles RecibosBtn.Click
         Dim wRDs As String = ""
         Dim wQtDepositos As Integer
         Try
@@ -267,7 +267,7 @@ Partial Public Class FRMDPTI3
         End Try
     End Sub
 
-    Private Sub DvwRecibos_KeyDown(sender As Object, e As KeyEventArgs)
+    Private Sub DvwRecibos_KeyDown(sender As Object, e As KeyEventArgs) Handles DvwRecibos.KeyDown
         Dim wCell As DataGridViewCell
         Dim wRD As Integer
 
@@ -293,7 +293,7 @@ Partial Public Class FRMDPTI3
     ''' The plus key marks the current receipt for printing and moves down a row, and the minus key
     ''' clears the mark and moves up. At the first or last row the selection stays where it is.
     ''' </summary>
-    Private Sub DvwRecibos_KeyPress(sender As Object, e As KeyPressEventArgs)
+    Private Sub DvwRecibos_KeyPress(sender As Object, e As KeyPressEventArgs) Handles DvwRecibos.KeyPress
         Dim wCell As DataGridViewCell
         Dim wRow As Integer
         Dim wTecla As String

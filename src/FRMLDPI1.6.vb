@@ -9,6 +9,15 @@ Partial Public Class FRMLDPI1
     ''' one HTML page. A "pagadora:" line or the column header of a totals report hands the open
     ''' reader to GerarCreditos, and the slip import stops there.
     ''' </summary>
+    ''' <summary>
+    ''' Past the "pagadora:" line (or the header of the totals report) the file lists the credits
+    ''' of the payer wCpfCnpjPagadora. Nothing in the program describes that list's layout, so it is
+    ''' not imported: the user is told which payer's list was left out.
+    ''' </summary>
+    Private Sub GerarCreditos(ByVal wCpfCnpjPagadora As Long, ByVal wSr As StreamReader)
+        JalviRenFuncoes.FMsg($"Lista de créditos da pagadora {wCpfCnpjPagadora} não importada (layout não disponível)", MessageBoxIcon.Exclamation)
+    End Sub
+
     Private Sub ProcessarArquivosDarfGps(ByVal wFilter As String,
                                          ByVal wFileName As String)
         Dim wHtmlFile As String = $"{Publico.wpPastaDocumentos}\Darf.html"

@@ -356,4 +356,50 @@ Partial Public Class FRMLDPI1
     Private Sub ExtratoBtn_Click(sender As Object, e As EventArgs) Handles ExtratoBtn.Click
         Extrato(True)
     End Sub
+    ''' <summary>
+    ''' Lists in DvwPesquisa the statement of the account in ContaIdTxt for the period of the date
+    ''' pickers (and the company of EmpresaCbx when one is chosen), with the running balance. The
+    ''' grid's Tag starts with "Extrato", which DvwPesquisa_CellClick reads. With wComMensagem an
+    ''' empty statement is reported.
+    ''' </summary>
+    Private Sub Extrato(ByVal wComMensagem As Boolean)
+        Dim wSaldo, wDebitos, wCreditos As Decimal
+        Try
+            If Not FTxtCorretos({ContaIdTxt}, True) Then Exit Sub
+            cCfjDebito = New CFJ(FInteiro(ContaIdTxt.Text), True)
+            If cCfjDebito.StatusLeitura = 0 Then FTxtTextoCor(ContaIdTxt, ContaIdTxt.Text, Color.Yellow, True) : Exit Sub
+            ContaIdNomeTxt.Text = String.Format("{0}·{1}", cCfjDebito.Nome, cCfjDebito.ContaId)
+            PeriodoSaldoExtrato()
+            wExtratoDe = DePkr.Value.Date
+            wExtratoAte = AtePkr.Value.Date
+            wEmpresaPesquisada = If(EmpresaCbx.SelectedIndex > 0, CUInt(Val(EmpresaCbx.SelectedItem)), 0UI)
+            aExtrato(1) = String.Format(aExtrato(0), vbCrLf, FSqlNumeric(cCfjDebito.ContaId, ",", True), FSqlNumeric(wEmpresaPesquisada, ",", True),
+                                        FSqlNumeric(FInteiro(HistoricoTxt.Text), ",", True), FSqlData(wExtratoDe, ","), FSqlData(wExtratoAte, ","),
+                                        FSqlNumeric(wHistoricoCld, ",", True), FSqlNumeric(wHistoricoMtr, ",", True), FSqlNumeric(wHistoricoPfj, ",", True),
+                                        FSqlNumeric(wGrupoIdCld, ",", True), FSqlNumeric(wGrupoIdMtr, ",", True), FSqlNumeric(wGrupoIdPfj, ",", True))
+            aExtrato(3) = If(wComMensagem, "Nenhum lançamento encontrado", "")
+            aExtrato(4) = $"Extrato {cCfjDebito.Nome} de {wExtratoDe.ToShortDateString} a {wExtratoAte.ToShortDateString}"
+            aImpressaoDvw = aExtrato
+            If Not FDvwFill(Me, DvwPesquisa, aExtrato) Then Exit Sub
+            DvwOutros.Visible = False
+            ' The opening row ("B") carries the balance before the period; each entry adds its
+            ' debit and takes its credit; the "Total" row closes with the sums and the final balance.
+            For Each Row As DataGridViewRow In DvwPesquisa.Rows
+                If FTexto(Row.Cells("alt").Value, 0) = "B" Then
+                    wSaldo = Fdecimal(Row.Cells("saldo").Value)
+                ElseIf FTexto(Row.Cells("descrição").Value, 0) = "Total" Then
+                    Row.Cells("débito").Value = wDebitos
+                    Row.Cells("crédito").Value = wCreditos
+                    Row.Cells("saldo").Value = wSaldo
+                ElseIf Not IsDBNull(Row.Cells("data").Value) Then
+                    wDebitos += Fdecimal(Row.Cells("débito").Value)
+                    wCreditos += Fdecimal(Row.Cells("crédito").Value)
+                    wSaldo += Fdecimal(Row.Cells("débito").Value) - Fdecimal(Row.Cells("crédito").Value)
+                    Row.Cells("saldo").Value = wSaldo
+                End If
+            Next
+        Catch ex As Exception
+            FErro(ex, Me, "")
+        End Try
+    End Sub
 End Class

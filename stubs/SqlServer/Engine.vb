@@ -50,7 +50,7 @@ Public Class Engine
     ''' <summary>Opens a session on database db; with file set, builds that file (creation from a script).</summary>
     Sub New(db As String, Optional file As String = Nothing)
         FilePath = file
-        Conn = New SqliteConnection("Data Source=:memory:")
+        Conn = New SqliteConnection("Data Source=:memory:;Pooling=False")
         Conn.Open()
         Funcs.Register(Me)
         Conn.CreateFunction(Of Object, String)("tlastpart", Function(s As Object) If(s Is Nothing, Nothing, CStr(s).Split("."c).Last().Trim("["c, "]"c)))
@@ -370,10 +370,11 @@ Public Class Engine
             Case TypeOf s Is CommitTransactionStatement
                 If TranCount = 0 Then Throw New SqlError("The COMMIT TRANSACTION request has no corresponding BEGIN TRANSACTION.", 3902)
                 TranCount -= 1
-                If TranCount = 0 Then Run("COMMIT")
+                If TranCount = 0 AndAlso SQLitePCL.raw.sqlite3_get_autocommit(Conn.Handle) = 0 Then Run("COMMIT")
             Case TypeOf s Is RollbackTransactionStatement
                 If TranCount = 0 Then Throw New SqlError("The ROLLBACK TRANSACTION request has no corresponding BEGIN TRANSACTION.", 3903)
-                Run("ROLLBACK") : TranCount = 0
+                If SQLitePCL.raw.sqlite3_get_autocommit(Conn.Handle) = 0 Then Run("ROLLBACK")
+                TranCount = 0
             Case TypeOf s Is ReturnStatement
                 Dim r = DirectCast(s, ReturnStatement)
                 Throw New ReturnSignal(If(r.Expression Is Nothing, Nothing, Eval(r.Expression)))
@@ -424,6 +425,7 @@ Public Class Engine
             Wrap(Function()
                      Using r = c.ExecuteReader()
                          Dim lDecl As New List(Of String)
+                         If wCols.Names IsNot Nothing AndAlso wCols.Names.Count <> r.FieldCount Then wCols = (Nothing, Nothing)
                          For i = 0 To r.FieldCount - 1
                              rs.Names.Add(If(wCols.Names Is Nothing, r.GetName(i), wCols.Names(i)))
                              Dim d As String = Nothing

@@ -13,6 +13,15 @@ Public Module Funcs
     Private ReadOnly ReDmy As New Regex("^(\d{1,2})[-/.](\d{1,2})[-/.](\d{2,4})(?: +(\d{1,2}):(\d{1,2})(?::(\d{1,2})(?:\.(\d{1,7}))?)?)?$")
     Private ReadOnly ReTime As New Regex("^(\d{1,2}):(\d{1,2})(?::(\d{1,2})(?:\.(\d{1,7}))?)?$")
 
+    ''' <summary>Rounds half away from zero on the decimal value (as SQL Server's numeric does).</summary>
+    Public Function RoundAway(d As Double, n As Integer) As Double
+        Try
+            Return CDbl(Math.Round(CDec(d), Math.Max(0, Math.Min(n, 28)), MidpointRounding.AwayFromZero))
+        Catch ex As OverflowException
+            Return Math.Round(d, Math.Max(0, Math.Min(n, 15)), MidpointRounding.AwayFromZero)
+        End Try
+    End Function
+
     Public Function IsNull(v As Object) As Boolean
         Return v Is Nothing OrElse TypeOf v Is DBNull
     End Function
@@ -122,7 +131,7 @@ Public Module Funcs
                 Return If(ToDouble(v) <> 0, 1L, 0L)
             Case "decimal", "numeric", "money", "smallmoney"
                 Dim a = TypeArgs(t), sc = If(a.Length > 1, CInt(a(1)), If(b.Contains("money"), 4, 0))
-                Return Math.Round(ToDouble(v), sc, MidpointRounding.AwayFromZero)
+                Return RoundAway(ToDouble(v), sc)
             Case "float", "real" : Return ToDouble(v)
             Case "date" : Return ToDate(v, fmt).ToString(FmtDate, Inv)
             Case "datetime", "datetime2", "smalldatetime", "datetimeoffset" : Return ToDate(v, fmt).ToString(FmtDateTime, Inv)
@@ -413,10 +422,10 @@ Public Module Funcs
         F("tstr", Function(x)
                       If A(x, 0) Is Nothing Then Return Nothing
                       Dim n = If(A(x, 1) Is Nothing, 10, CInt(x(1))), dec = If(A(x, 2) Is Nothing, 0, CInt(x(2)))
-                      Dim r = Math.Round(ToDouble(x(0)), Math.Min(dec, 16), MidpointRounding.AwayFromZero).ToString("F" & dec, Inv)
+                      Dim r = RoundAway(ToDouble(x(0)), Math.Min(dec, 16)).ToString("F" & dec, Inv)
                       If r.Length > n AndAlso dec > 0 Then
                           Dim intLen = r.IndexOf("."c)
-                          If intLen <= n Then r = Math.Round(ToDouble(x(0)), Math.Max(0, n - intLen - 1), MidpointRounding.AwayFromZero).ToString("F" & Math.Max(0, n - intLen - 1), Inv).TrimEnd("."c)
+                          If intLen <= n Then r = RoundAway(ToDouble(x(0)), Math.Max(0, n - intLen - 1)).ToString("F" & Math.Max(0, n - intLen - 1), Inv).TrimEnd("."c)
                       End If
                       If r.Length > n Then Return New String("*"c, n)
                       Return r.PadLeft(n)
@@ -424,7 +433,7 @@ Public Module Funcs
         F("tround", Function(x)
                         If A(x, 0) Is Nothing Then Return Nothing
                         Dim n = If(A(x, 1) Is Nothing, 0, CInt(x(1))), d = ToDouble(x(0)), p = Math.Pow(10, n)
-                        If A(x, 2) IsNot Nothing AndAlso CLng(x(2)) <> 0 Then d = Math.Truncate(d * p) / p Else d = Math.Round(d * p, MidpointRounding.AwayFromZero) / p
+                        If A(x, 2) IsNot Nothing AndAlso CLng(x(2)) <> 0 Then d = Math.Truncate(d * p) / p Else d = RoundAway(d, n)
                         If TypeOf x(0) Is Long Then Return CLng(d)
                         Return d
                     End Function)

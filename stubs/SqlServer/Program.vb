@@ -218,8 +218,8 @@ Public Class TdsSession
             End If
         Next
         If wErr IsNot Nothing Then
-            Dim wMsg = If(TypeOf wErr Is SqlError, wErr.Message, wErr.Message)
-            If Not TypeOf wErr Is SqlError Then Console.Error.WriteLine("error: " & wErr.ToString() & vbLf & "  in: " & cEngine.LastSql)
+            Dim wMsg = wErr.Message
+            Console.Error.WriteLine("error: " & If(TypeOf wErr Is SqlError, wErr.Message, wErr.ToString()) & vbLf & "  sqlite: " & Left(cEngine.LastSql, 300))
             ErrorToken(wOut, If(TypeOf wErr Is SqlError, DirectCast(wErr, SqlError).Number, 50000), wMsg)
         End If
         If wRpc Then
@@ -323,9 +323,7 @@ Public Class TdsSession
             Case "decimal"
                 If wNull Then o.WriteByte(0) : Return
                 Dim d = Math.Round(CDec(v), scale, MidpointRounding.AwayFromZero)
-                Dim wBits = Decimal.GetBits(Decimal.Multiply(Math.Abs(d), CDec(Math.Pow(10, scale))) + 0D)
-                Dim wScaled = Math.Truncate(Math.Abs(d) * CDec(Math.Pow(10, scale)))
-                wBits = Decimal.GetBits(wScaled)
+                Dim wBits = Decimal.GetBits(Math.Truncate(Math.Abs(d) * CDec(Math.Pow(10, scale))))
                 o.WriteByte(13) : o.WriteByte(If(d < 0, 0, 1))
                 For k = 0 To 2 : o.Write(BitConverter.GetBytes(wBits(k)), 0, 4) : Next
             Case "date"

@@ -68,7 +68,63 @@ Public Class Translator
         Return Expr(o.Expression) & If(o.SortOrder = SortOrder.Descending, " DESC", "")
     End Function
 
+    Private Scopes As New List(Of Dictionary(Of String, String))
+
+    ''' <summary>Column types of the derived tables in a query's FROM, seen while its expressions are typed.</summary>
+    Private Sub PushScope(qs As QuerySpecification)
+        Dim d As New Dictionary(Of String, String)(StringComparer.OrdinalIgnoreCase)
+        If qs?.FromClause IsNot Nothing Then
+            For Each t In qs.FromClause.TableReferences
+                For Each c In If(SourceColumns(t, Nothing, True), New List(Of (Name As String, Type As String)))
+                    If c.Type IsNot Nothing AndAlso Not d.ContainsKey(c.Name) Then d(c.Name) = c.Type
+                Next
+            Next
+        End If
+        Scopes.Add(d)
+    End Sub
+
+    Private Sub PopScope()
+        Scopes.RemoveAt(Scopes.Count - 1)
+    End Sub
+
+    ''' <summary>Columns (name, type) that a FROM source gives, or Nothing when they can't be told.</summary>
+    Private Function SourceColumns(t As TableReference, qualifier As String, derivedOnly As Boolean) As List(Of (Name As String, Type As String))
+        Dim wNone As New List(Of (Name As String, Type As String))
+        Select Case True
+            Case TypeOf t Is NamedTableReference
+                Dim n = DirectCast(t, NamedTableReference)
+                If qualifier IsNot Nothing AndAlso Not String.Equals(If(n.Alias?.Value, n.SchemaObject.BaseIdentifier.Value), qualifier, StringComparison.OrdinalIgnoreCase) Then Return wNone
+                If derivedOnly Then Return wNone
+                If String.Equals(n.SchemaObject.SchemaIdentifier?.Value, "sys", StringComparison.OrdinalIgnoreCase) Then Return Nothing
+                Return E.TableColumns(E.Attach(If(n.SchemaObject.DatabaseIdentifier?.Value, E.CtxDb)), n.SchemaObject.BaseIdentifier.Value).Select(Function(c) (c.Name, c.Type)).ToList()
+            Case TypeOf t Is QueryDerivedTable
+                Dim d = DirectCast(t, QueryDerivedTable)
+                If qualifier IsNot Nothing AndAlso Not String.Equals(d.Alias?.Value, qualifier, StringComparison.OrdinalIgnoreCase) Then Return wNone
+                Dim r = ResultColumns(d.QueryExpression)
+                If r.Names Is Nothing Then Return Nothing
+                Return r.Names.Select(Function(x, i) (x, r.Types(i))).ToList()
+            Case TypeOf t Is QualifiedJoin, TypeOf t Is UnqualifiedJoin
+                Dim a = If(TypeOf t Is QualifiedJoin, DirectCast(t, QualifiedJoin).FirstTableReference, DirectCast(t, UnqualifiedJoin).FirstTableReference)
+                Dim b = If(TypeOf t Is QualifiedJoin, DirectCast(t, QualifiedJoin).SecondTableReference, DirectCast(t, UnqualifiedJoin).SecondTableReference)
+                Dim la = SourceColumns(a, qualifier, derivedOnly), lb = SourceColumns(b, qualifier, derivedOnly)
+                If la Is Nothing OrElse lb Is Nothing Then Return Nothing
+                Return la.Concat(lb).ToList()
+            Case TypeOf t Is JoinParenthesisTableReference
+                Return SourceColumns(DirectCast(t, JoinParenthesisTableReference).Join, qualifier, derivedOnly)
+        End Select
+        Return Nothing
+    End Function
+
     Public Function Spec(qs As QuerySpecification) As String
+        PushScope(qs)
+        Try
+            Return Spec1(qs)
+        Finally
+            PopScope()
+        End Try
+    End Function
+
+    Private Function Spec1(qs As QuerySpecification) As String
         Dim sb As New Text.StringBuilder("SELECT ")
         If qs.UniqueRowFilter = UniqueRowFilter.Distinct Then sb.Append("DISTINCT ")
         sb.Append(String.Join(", ", qs.SelectElements.Select(Function(el) Element(el))))
@@ -338,6 +394,15 @@ Public Class Translator
                 lOthers.Add(Expr(o))
             End If
         Next
+        ' a date compared with a datetime is compared as a datetime at midnight
+        Dim lTypes = others.Select(Function(o) TypeOfExpr(o)).ToList()
+        Dim IsDt = Function(t As String) IsDateType(t) AndAlso TypeBase(t) <> "date" AndAlso TypeBase(t) <> "time"
+        If lTypes.Any(Function(t) IsDt(t)) AndAlso TypeBase(ta) = "date" Then l = "tconv('datetime', " & l & ")"
+        If IsDt(ta) Then
+            For i = 0 To lOthers.Count - 1
+                If TypeBase(lTypes(i)) = "date" Then lOthers(i) = "tconv('datetime', " & lOthers(i) & ")"
+            Next
+        End If
         If Not IsNumType(wTyped) AndAlso Not IsDateType(wTyped) Then l = "(" & l & ") COLLATE TSQL"
         Return "(" & build(l, lOthers.ToArray()) & ")"
     End Function
@@ -369,7 +434,11 @@ Public Class Translator
             Case TypeOf x Is ColumnReferenceExpression
                 Dim c = DirectCast(x, ColumnReferenceExpression)
                 If c.ColumnType = ColumnType.Wildcard Then Return Nothing
-                Return E.ColumnType(c.MultiPartIdentifier.Identifiers.Last().Value)
+                Dim wCol = c.MultiPartIdentifier.Identifiers.Last().Value, t As String = Nothing
+                For i = Scopes.Count - 1 To 0 Step -1
+                    If Scopes(i).TryGetValue(wCol, t) Then Return t
+                Next
+                Return E.ColumnType(wCol)
             Case TypeOf x Is StringLiteral : Return "varchar"
             Case TypeOf x Is IntegerLiteral : Return If(DirectCast(x, Literal).Value.Length > 9, "bigint", "int")
             Case TypeOf x Is NumericLiteral
@@ -490,9 +559,21 @@ Public Class Translator
         Dim l As New List(Of QuerySpecification)
         AllSpecs(qe, l)
         Dim first = l(0)
-        If first.SelectElements.Any(Function(el) TypeOf el Is SelectStarExpression) Then Return (Nothing, Nothing)
         Dim wNames As New List(Of String), wTypes As New List(Of String)
+        PushScope(first)
+        Try
         For i = 0 To first.SelectElements.Count - 1
+            If TypeOf first.SelectElements(i) Is SelectStarExpression Then
+                If first.FromClause Is Nothing OrElse l.Count > 1 Then Return (Nothing, Nothing)
+                Dim q = DirectCast(first.SelectElements(i), SelectStarExpression).Qualifier?.Identifiers.Last().Value
+                For Each src In first.FromClause.TableReferences
+                    Dim cols = SourceColumns(src, q, False)
+                    If cols Is Nothing Then Return (Nothing, Nothing)
+                    For Each c In cols : wNames.Add(c.Name) : wTypes.Add(c.Type) : Next
+                Next
+                Continue For
+            End If
+            If Not TypeOf first.SelectElements(i) Is SelectScalarExpression Then Return (Nothing, Nothing)
             Dim sc = DirectCast(first.SelectElements(i), SelectScalarExpression)
             wNames.Add(If(sc.ColumnName?.Value, If(TypeOf sc.Expression Is ColumnReferenceExpression, DirectCast(sc.Expression, ColumnReferenceExpression).MultiPartIdentifier?.Identifiers.Last().Value, "")))
             Dim t As String = Nothing
@@ -503,6 +584,9 @@ Public Class Translator
             Next
             wTypes.Add(t)
         Next
+        Finally
+            PopScope()
+        End Try
         Return (wNames, wTypes)
     End Function
 End Class
