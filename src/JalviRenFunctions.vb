@@ -279,20 +279,20 @@ Module JalviRenFunctions
 
 	Public Function FSantanderDv(wAgencia As Integer, wConta As Integer) As String
 		Dim wNumero As String = wAgencia.ToString.PadLeft(4, "0") + "00" + wConta.ToString.PadLeft(8, "0")
-		Dim wDv As Integer = Val(wNumero(0)) Mod 10 * 9 _
-												+ Val(wNumero(1)) Mod 10 * 7 _
-												+ Val(wNumero(2)) Mod 10 * 3 _
-												+ Val(wNumero(3)) Mod 10 * 1 _
-												+ Val(wNumero(4)) Mod 10 * 0 _
-												+ Val(wNumero(5)) Mod 10 * 0 _
-												+ Val(wNumero(6)) Mod 10 * 9 _
-												+ Val(wNumero(7)) Mod 10 * 7 _
-												+ Val(wNumero(8)) Mod 10 * 1 _
-												+ Val(wNumero(9)) Mod 10 * 3 _
-												+ Val(wNumero(10)) Mod 10 * 1 _
-												+ Val(wNumero(11)) Mod 10 * 9 _
-												+ Val(wNumero(12)) Mod 10 * 7 _
-												+ Val(wNumero(13)) Mod 10 * 3
+		Dim wDv As Integer = Val(wNumero(0)) * 9 Mod 10 _
+												+ Val(wNumero(1)) * 7 Mod 10 _
+												+ Val(wNumero(2)) * 3 Mod 10 _
+												+ Val(wNumero(3)) * 1 Mod 10 _
+												+ Val(wNumero(4)) * 0 Mod 10 _
+												+ Val(wNumero(5)) * 0 Mod 10 _
+												+ Val(wNumero(6)) * 9 Mod 10 _
+												+ Val(wNumero(7)) * 7 Mod 10 _
+												+ Val(wNumero(8)) * 1 Mod 10 _
+												+ Val(wNumero(9)) * 3 Mod 10 _
+												+ Val(wNumero(10)) * 1 Mod 10 _
+												+ Val(wNumero(11)) * 9 Mod 10 _
+												+ Val(wNumero(12)) * 7 Mod 10 _
+												+ Val(wNumero(13)) * 3 Mod 10
 		' 0 when the sum is a multiple of 10, otherwise its complement to 10.
 		Return If(wDv Mod 10 = 0, 0, 10 - wDv Mod 10)
 	End Function

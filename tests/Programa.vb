@@ -1,0 +1,105 @@
+Imports System.IO
+Imports System.Data.SqlClient
+
+''' <summary>
+''' Começa depois da verificação de licença do início (README): abre JalviRenSql no substituto do
+''' SQL Server e define o que MdiPrincipal_Load define depois dela, para que as telas abram como o
+''' menu as abre, para um usuário que já as abriu antes (o .ini de cada tela em wpPastaDocumentos).
+''' </summary>
+Public Class ProgramaFixture
+    Public Shared ReadOnly Banco As String = "JalviRenDemo"
+
+    Public Sub New()
+        FSetDateTimeFormatPtBr()
+        JalviRenSql = New SqlServerDb($"127.0.0.1,1433·{Banco}·sa·demo···")
+        If Not JalviRenSql.Open(False) Then Throw New Exception("SQL Server stand-in not running on 127.0.0.1:1433")
+        wpPastaDocumentos = Path.Combine(Path.GetTempPath(), "solnolor-testes", Banco)
+        Directory.CreateDirectory(wpPastaDocumentos)
+        For Each wTipo In GetType(MDIPrincipal).Assembly.GetTypes().Where(Function(t) GetType(Form).IsAssignableFrom(t))
+            File.WriteAllText(Path.Combine(wpPastaDocumentos, wTipo.Name & ".ini"), "0,0,0,1000,700,")
+        Next
+        ' O que MdiPrincipal_Load lê depois de HorarioEVersaoCorretos
+        Dim wBancoIniLista = FSqlStringList("select OcrOcorrencia from JalviRen.dbo.TB_OCR where OcrTabela='DIVERSOS' and OcrChave like 'BANCOS|%'", "")
+        For Each wLista In {lBancoIndex, lBancoNumero, lBancoNumeroDv, lBancoAceitaTedPoupanca, lBancoNome, lBanco, lBancoNomeNumero}
+            wLista.Clear() : wLista.Add("Selecione")
+        Next
+        For iAux = 1 To wBancoIniLista.Count - 1
+            Dim wBancoIni = wBancoIniLista(iAux).Split("|")
+            lBancoIndex.Add(iAux.ToString)
+            lBancoNumero.Add(Val(wBancoIni(0)))
+            lBancoNumeroDv.Add($"{wBancoIni(0)}-{wBancoIni(1)}")
+            lBancoAceitaTedPoupanca.Add(wBancoIni(3))
+            lBancoNome.Add(wBancoIni(2))
+            lBanco.Add($"{Format(iAux, "00")}-({wBancoIni(0)}) {wBancoIni(2)}")
+            lBancoNomeNumero.Add($"{wBancoIni(0)}-{wBancoIni(2)}")
+        Next
+        aFeriadosFixos = FOcrSelect("FERIADOS").Split(",")
+        wpFtpPort = FInteiroDefault(FInteiro(FOcrSelect("FTP port")), 21)
+        lEmpresaDados = EPR.FEmpresaTodas()
+        Dim wEmpresas = "Selecione"
+        For iAux = 1 To lEmpresaDados.Count - 1
+            wEmpresas &= $"|{lEmpresaDados(iAux).Empresa}-{lEmpresaDados(iAux).NomeFantasia.Replace(" ", "")}"
+        Next
+        aEmpresa = wEmpresas.Split("|")
+        wpEmpresaDefault = Math.Max(1, FInteiro(FOcrSelect("Empresa Default")))
+        wpCidade = lEmpresaDados(1).Cidade
+        wpEstado = lEmpresaDados(1).Estado
+        wpDdd = FSoAlgarismos(lEmpresaDados(1).Telefone).Substring(0, 2)
+        aFormaPagto = FOcrSelect("aFormaPagto").Split(",")
+        aCldTributos = FOcrSelect("aCldTributos").Split(",")
+        aMtrTipoUnidade = FOcrSelect("aMtrTipoUnidade").Split(",")
+        aMtrCombustivel = FOcrSelect("aMtrCombustivel").Split(",")
+        aTipoConta = FOcrSelect("aTipoConta").Split(",")
+        aTipoContaTxt = FOcrSelect("aTipoContaTxt").Split(",")
+        aTipoPix = FOcrSelect("aTipoPix").Split(",")
+        taEmpresa = aEmpresa
+        taEmpresa(0) = "Todas"
+        ' O que FRMLOGIN define para o usuário Demo (GERENCIAR em '*')
+        wpLogin = "Demo" : Master = True : Gestor = True
+    End Sub
+
+    ''' <summary>Abre a tela como o item de menu wTsm a abre (MDIPrincipal.AbrirForm).</summary>
+    Public Shared Function FAbrir(wTsm As String) As Form
+        Dim wAntes = Application.OpenForms.Cast(Of Form).ToList
+        MDIPrincipal.AbrirForm(MDIPrincipal, wTsm)
+        Application.DoEvents()
+        Return Application.OpenForms.Cast(Of Form).Except(wAntes).First(Function(f) f.Name.StartsWith("FRM"))
+    End Function
+
+    ''' <summary>Executa wAcao respondendo com wBotao a cada MessageBox/InputBox que ela abrir; devolve os textos exibidos.</summary>
+    Public Shared Function FResponder(wAcao As Action, Optional wResposta As String = "") As List(Of String)
+        Dim lTextos As New List(Of String)
+        Dim wTimer As New Timer With {.Interval = 200}
+        AddHandler wTimer.Tick, Sub()
+                                    For Each wForm In Application.OpenForms.Cast(Of Form).ToList
+                                        If wForm.Modal Then
+                                            lTextos.Add(String.Join(" ", wForm.Controls.Cast(Of Control).Select(Function(c) c.Text)))
+                                            Dim wTxt = wForm.Controls.OfType(Of TextBox).FirstOrDefault
+                                            If wTxt IsNot Nothing Then wTxt.Text = wResposta
+                                            If wForm.AcceptButton IsNot Nothing Then wForm.AcceptButton.PerformClick() Else wForm.Close()
+                                        End If
+                                    Next
+                                End Sub
+        wTimer.Start()
+        Try
+            wAcao()
+        Finally
+            wTimer.Stop()
+        End Try
+        Return lTextos
+    End Function
+
+    Public Shared Function FEscalar(wSql As String, ParamArray aParametros As Object()) As Object
+        Using wCmd As New SqlCommand(wSql, JalviRenSql.Connection)
+            For iPar = 0 To aParametros.Length - 1
+                wCmd.Parameters.AddWithValue($"@p{iPar}", aParametros(iPar))
+            Next
+            Return wCmd.ExecuteScalar()
+        End Using
+    End Function
+End Class
+
+<CollectionDefinition("Programa")>
+Public Class ProgramaCollection
+    Implements ICollectionFixture(Of ProgramaFixture)
+End Class
