@@ -184,12 +184,13 @@ Partial Public Class FRMDPTI1
                 "           CrfVrCorrida=@VrCorrida, CrfVrDepositado=@VrCorrida, CrfPcTaxa=@PcTaxa, CrfVrTaxa=round(@VrCorrida*@PcTaxa/100.00, 2), CrfPrefixo=@Prefixo," & vbCrLf &
                 "           CrfData=@Data, CrfInicio=@Inicio, CrfTermino=@Termino, CrfKmTotal=@KmTotal, CrfMatricula=@Matricula, CrfCc=@Cc, CrfUsuario=@Usuario," & vbCrLf &
                 "           CrfOrigem=@Origem, CrfDestino=@Destino, CrfExtra1=@Extra1, CrfExtra2=@Extra2, CrfTpDepositante=@TpDepositante, CrfDepositante=@Depositante," & vbCrLf &
-                "           CrfDtHrDeposito=SysDateTime(), CrfUsuarioDep=@Usuario_" & vbCrLf &
+                "           CrfDtHrDeposito=SysDateTime(), CrfUsuarioDep=@Usuario_, CrfId=isnull(@Id, CrfId)" & vbCrLf &
                 "           where CrfPrestador=@Prestador and CrfTipoQru=@TipoQru and CrfQru=@Qru and isnull(CrfDeposito,0) in (0, -1, -2, 999999999, @Deposito)" & vbCrLf &
                 "    if @@RowCount=0 select 'Corrida depositada em outro RD' else" & vbCrLf &
                 "    begin" & vbCrLf &
                 "      update TB_DPT set DptQtBoletos=T.Qt, DptVrBoletos=T.Vr, DptTxBoletos=T.Tx, DptVrDeposito=T.Vr-T.Tx+isnull(DptVrWappa,0)-isnull(DptTxWappa,0), DptDtHrAlt=SysDateTime(), DptUsuarioAlt=@Usuario_" & vbCrLf &
                 "             from (select count(1)[Qt], isnull(sum(CrfVrCorrida),0)[Vr], isnull(sum(CrfVrTaxa),0)[Tx] from TB_CRF where CrfDeposito=@Deposito and CrfEmitente not in (3, 4))[T] where DptDeposito=@Deposito" & vbCrLf &
+                "      update TB_IBL set IblPrestador=@Prestador, IblTipoQru=@TipoQru, IblQru=@Qru where IblId=@Id and IblDeposito=@Deposito" & vbCrLf &
                 "      select ''" & vbCrLf &
                 "    end" & vbCrLf &
                 "  commit tran" & vbCrLf &
@@ -211,7 +212,7 @@ Partial Public Class FRMDPTI1
                     .AddWithValue("@Matricula", CrfMatriculaTxt.Text) : .AddWithValue("@Cc", CrfCcTxt.Text) : .AddWithValue("@Usuario", CrfUsuarioTxt.Text)
                     .AddWithValue("@Origem", CrfOrigemTxt.Text) : .AddWithValue("@Destino", CrfDestinoTxt.Text)
                     .AddWithValue("@Extra1", CrfExtra1Txt.Text) : .AddWithValue("@Extra2", CrfExtra2Txt.Text)
-                    .AddWithValue("@TpDepositante", cDPT.TpDepositante) : .AddWithValue("@Depositante", cDPT.Matricula) : .AddWithValue("@Usuario_", wpLogin)
+                    .AddWithValue("@Id", If(FInteiro(IdImagemTxt.Text) = 0, DBNull.Value, CObj(CLng(FInteiro(IdImagemTxt.Text))))) : .AddWithValue("@TpDepositante", cDPT.TpDepositante) : .AddWithValue("@Depositante", cDPT.Matricula) : .AddWithValue("@Usuario_", wpLogin)
                 End With
                 wStatus = FTexto(wCmd.ExecuteScalar)
             End Using
@@ -223,8 +224,9 @@ Partial Public Class FRMDPTI1
         End Try
     End Sub
 
+    ''' <summary>An RD number opens it (0 starts a new one); an empty number lists the RDs of the filter.</summary>
     Private Sub DepositoPesquisarBtn_Click(sender As Object, e As EventArgs) Handles DepositoPesquisarBtn.Click
-        PesquisarDpt(False)
+        If DepositoTxt.Text.Trim = "" Then ListarDepositos() Else PesquisarDpt(False)
     End Sub
 
     ''' <summary>The depositor caption and its place follow the type: unidade (prefix) or conveniada (contract).</summary>

@@ -282,6 +282,8 @@ Partial Public Class FRMDPTI1
                     End If
                 End Using
             End Using
+            ' The contract read is the RD's conveniada (its own QRUs when it has a transbordo id).
+            If FDptContratoValido Then cCldDepositante = New CLD(CInt(wMatricula)) : QruDaConveniadaChk.Visible = cCldDepositante.IdTransbordo > 0
         Catch ex As Exception
             FErro(ex, Me, "")
         End Try

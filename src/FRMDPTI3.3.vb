@@ -91,7 +91,7 @@ Partial Public Class FRMDPTI3
                             wContrato = wCliente
                             wDsContratante = ""
                             If wDsTransbordoPrefixo <> wTransbordoPrefixoProprio Then
-                                cCldAtual = New CLD(wDsTransbordoPrefixo)
+                                cCldAtual = New CLD(wDsTransbordoPrefixo, 0)
                                 Select Case cCldAtual.StatusLeitura
                                     Case 0
                                         FMsg($"Sigla de transbordo inexistente: {wDsTransbordoPrefixo} / QRU {wCliente}", MessageBoxIcon.Warning)

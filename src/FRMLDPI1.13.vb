@@ -58,4 +58,115 @@ Partial Public Class FRMLDPI1
         End Try
     End Sub
 
+    Private Sub PesquisarBtn_Click(sender As Object, e As EventArgs) Handles PesquisarBtn.Click
+        Pesquisar("Nenhum lançamento encontrado")
+    End Sub
+
+    Private Sub DeLbl_Click(sender As Object, e As EventArgs) Handles DeLbl.Click
+        DePkr.Visible = Not DePkr.Visible
+    End Sub
+
+    Private Sub AteLbl_Click(sender As Object, e As EventArgs) Handles AteLbl.Click
+        AtePkr.Visible = Not AtePkr.Visible
+    End Sub
+
+    ''' <summary>
+    ''' A new period or company no longer matches the payments listed, so they can no longer be
+    ''' paid or released until the next search.
+    ''' </summary>
+    Private Sub PeriodoEmpresa_Changed(sender As Object, e As EventArgs) Handles DePkr.ValueChanged, AtePkr.ValueChanged, EmpresaCbx.SelectedIndexChanged
+        PagarGerarRemessaBtn.Enabled = False
+        LiberarBtn.Enabled = False
+    End Sub
+
+    ''' <summary>
+    ''' The payment date picked becomes the "pago em" date used when paying without a remittance.
+    ''' </summary>
+    Private Sub PagarEmPkr_ValueChanged(sender As Object, e As EventArgs) Handles PagarEmPkr.ValueChanged
+        PagoEmTxt.Text = PagarEmPkr.Value.ToShortDateString
+    End Sub
+
+    ''' <summary>
+    ''' Follows FRMLDPP1: the pay button turns into the remittance button for situação 3, the
+    ''' results are cleared and the account list is loaded for the situação chosen.
+    ''' </summary>
+    Private Sub SituacaoCbx_SelectedIndexChanged(sender As Object, e As EventArgs) Handles SituacaoCbx.SelectedIndexChanged
+        PagarGerarRemessaBtn.Text = If(SituacaoCbx.SelectedIndex = LDP.ELdpSituacao.GerandoRemessa, "&2-Remessa", "&2-Pagar")
+        PagarGerarRemessaBtn.Enabled = False
+        LiberarBtn.Enabled = False
+        DvwResumo.Visible = False
+        DvwPagamentos.Visible = False
+        FavorecidoGbx.Visible = False
+        CarregarContas()
+    End Sub
+
+    ''' <summary>
+    ''' Fills ContaCbx: for situação 3 the master accounts with entries waiting for a remittance
+    ''' (only PIX ones when SomentePix), otherwise the active accounts of the group of setting
+    ''' "FRMLDPI1-PfjGrupo x Contas".
+    ''' </summary>
+    Private Sub CarregarContas()
+        Dim lContas As New List(Of String) From {"Conta"}
+        Try
+            If SituacaoCbx.SelectedIndex = LDP.ELdpSituacao.GerandoRemessa Then
+                wSelect = String.Format(wCfjSelectGerarRemessa, vbCrLf, If(SomentePix, "", "not "))
+            Else
+                wSelect = String.Format(wCfjSelectOutrasSituacoes, vbCrLf, FSqlNumeric(Val(wPfjGrupoContas), ",", False))
+            End If
+            lContas.AddRange(FSqlSelectListInteger(wSelect).Select(Function(x) x.ToString))
+            ContaCbx.DataSource = lContas
+            ContaCbx.SelectedIndex = If(lContas.Count = 2, 1, 0)
+        Catch ex As Exception
+            FErro(ex, Me, "")
+        End Try
+    End Sub
+
+    Private Sub ContaCbx_SelectedIndexChanged(sender As Object, e As EventArgs) Handles ContaCbx.SelectedIndexChanged
+        CtaNomeTxt.Text = If(ContaCbx.SelectedIndex > 0, New CFJ(CInt(Val(ContaCbx.SelectedItem)), True).Nome, "")
+    End Sub
+
+    Private Sub DarfBtn_Click(sender As Object, e As EventArgs) Handles DarfBtn.Click
+        Call New FRMLDPI3().Show()
+    End Sub
+
+    Private Sub GpsBtn_Click(sender As Object, e As EventArgs) Handles GpsBtn.Click
+        Call New FRMLDPI2().Show()
+    End Sub
+
+    ''' <summary>
+    ''' Prints what the screen lists: the entries report (RelatConfImpressao) or the grid of the
+    ''' last statement, balance or search (aImpressaoDvw).
+    ''' </summary>
+    Private Sub ImpressaoBtn_Click(sender As Object, e As EventArgs) Handles ImpressaoBtn.Click
+        Try
+            If DvwLancamentos.Visible And aImpressaoDvw Is aRelatConf Then
+                RelatConfImpressao()
+            ElseIf aImpressaoDvw IsNot Nothing And DvwPesquisa.Visible Then
+                FDvwImpressao(Me, DvwPesquisa, aImpressaoDvw, New String() {}, 1024, 0, "R", False)
+            Else
+                FMsg("Nada a imprimir", MessageBoxIcon.Exclamation)
+            End If
+        Catch ex As Exception
+            FErro(ex, Me, "")
+        End Try
+    End Sub
+
+    ''' <summary>
+    ''' Starts a new entry: the entry fields are opened for typing.
+    ''' </summary>
+    Private Sub NovoBtn_Click(sender As Object, e As EventArgs) Handles NovoBtn.Click
+        IniciarLancamento(False)
+    End Sub
+
+    ''' <summary>
+    ''' Saves the DARF/GPS slips read into DvwPesquisa (GravarDarfGps).
+    ''' </summary>
+    Private Sub GravarBtn_Click(sender As Object, e As EventArgs) Handles GravarBtn.Click
+        GravarDarfGps()
+    End Sub
+
+    Private Sub ImagemPbx_MouseClick(sender As Object, e As MouseEventArgs) Handles ImagemPbx.MouseClick
+        OcultarImagem()
+    End Sub
+
 End Class

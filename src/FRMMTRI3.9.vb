@@ -18,7 +18,21 @@ Partial Public Class FRMMTRI3
                 BancoCbx.DataSource = lBanco
                 TipoContaCbx.DataSource = aTipoConta
                 PerfilCbx.DataSource = PFI.FPfiArray(lPFI)
+                ' Sexo 1 M, 2 F (the SEXO rule of STxtLostFocus); the unit holds the account: 1 yes,
+                ' 2 no; periods 1 monthly, 2 fortnightly, 3 weekly (FRMDBTI1); the other lists are
+                ' the comma settings indexed by the TB_MTR column, as aMtrCombustivel is.
+                SexoCbx.DataSource = New String() {"Selecione", "1-Masculino", "2-Feminino"}
+                TitularCbx.DataSource = New String() {"Selecione", "Sim", "Não"}
+                PeriodoMensalidadeCbx.DataSource = New String() {"Selecione", "1-Mensal", "2-Quinzenal", "3-Semanal"}
+                TabelaMensalidadeCbx.DataSource = FOcrSelect("aMtrTabelaMensalidade").Split(","c)
+                EscolaridadeCbx.DataSource = FOcrSelect("aMtrEscolaridade").Split(","c)
+                CnhCategoriaCbx.DataSource = FOcrSelect("aMtrCnhCategoria").Split(","c)
+                CombustivelCbx.DataSource = aMtrCombustivel
+                TipoPixCbx.DataSource = aTipoPix
+                TipoUnidadeCbx.Tag = "Tipo de unidade,O"
             End If
+            PesquisarBtn.Enabled = True
+            Me.AcceptButton = PesquisarBtn
             FLimparDados(aDadosDoMotorista) : FLimparDados(aDadosDaConta) : FLimparDados(aDadosDiversos)
             PrefixoTxt.Text = "" : PrefixoQruTxt.Text = "" : MatriculaTxt.Text = "" : BarraMatriculaTxt.Text = "" : BarraPrefixo1o2oTxt.Text = ""
             FTxtTextoCor(SituacaoTxt, "", SystemColors.Window, True)

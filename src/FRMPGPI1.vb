@@ -201,10 +201,12 @@ Public Class FRMPGPI1
             'limpar os dados que caracterizem que o repasse já foi feito
             ReDim aDadosRepasse(-1)
             '
-            uRepasse = Date.MinValue
-            wRecebimentoDeAnterior = Date.MinValue
-            wRecebimentoAteAnterior = Date.MinValue
-            uRecebimentoAte = Date.MinValue
+            ' With no repasse yet, the last one is taken as the end of the previous month, so a new
+            ' one defaults to day 10 of this month for the receipts of the previous month.
+            uRepasse = Today.AddDays(-Today.Day)
+            uRecebimentoAte = uRepasse.AddDays(-uRepasse.Day)
+            wRecebimentoDeAnterior = uRecebimentoAte
+            wRecebimentoAteAnterior = uRecebimentoAte
             uReciboAteAnterior = 1
             '
         Else

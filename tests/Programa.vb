@@ -61,7 +61,7 @@ Public Class ProgramaFixture
     ''' <summary>Abre a tela como o item de menu wTsm a abre (MDIPrincipal.AbrirForm).</summary>
     Public Shared Function FAbrir(wTsm As String) As Form
         Dim wAntes = Application.OpenForms.Cast(Of Form).ToList
-        MDIPrincipal.AbrirForm(MDIPrincipal, wTsm)
+        MDIPrincipal.AbrirForm(SolnoLor.My.MyProject.Forms.MDIPrincipal, wTsm)
         Application.DoEvents()
         Return Application.OpenForms.Cast(Of Form).Except(wAntes).First(Function(f) f.Name.StartsWith("FRM"))
     End Function

@@ -1,0 +1,52 @@
+''' <summary>O início do programa: conexão, configurações, login e menus (README).</summary>
+<Collection("Programa")>
+Public Class InicioTests
+
+    <Fact>
+    Public Sub SqlServerDbAbreOBancoDoUltimoCampoDasConfiguracoes()
+        ' MdiPrincipal_Load acrescenta "···" & wOutroDataBase: o último campo troca o banco.
+        Dim cSql As New SqlServerDb($"127.0.0.1,1433·Outro·sa·demo···{ProgramaFixture.Banco}")
+        Assert.True(cSql.Open(False))
+        Assert.Equal(ProgramaFixture.Banco, cSql.Connection.Database)
+        cSql.Connection.Close()
+        Assert.False(New SqlServerDb("127.0.0.1,1·X·sa·demo···").Open(False))
+    End Sub
+
+    <Fact>
+    Public Sub FOcrSelectLeAOcorrenciaMaisRecente()
+        ProgramaFixture.FEscalar("insert TB_OCR (OcrTabela, OcrChave, OcrDataHora, OcrOcorrencia) values ('DIVERSOS', 'TesteInicio', '2020-01-01', 'antiga'), ('DIVERSOS', 'TesteInicio', '2021-01-01', 'nova')")
+        Assert.Equal("nova", FOcrSelect("TesteInicio"))
+        Assert.Equal("", FOcrSelect("TesteInicio-inexistente"))
+        Assert.NotEqual("", FOcrSelect("DIVERSOS", "BANCOS|001", "JalviRen"))
+    End Sub
+
+    <Fact>
+    Public Sub AbrirFormAbreATelaDoItemDeMenuComOTag()
+        Dim wTela = ProgramaFixture.FAbrir("TSMPFJI1_4")
+        Assert.IsType(Of FRMPFJI1)(wTela)
+        Assert.Equal("4", wTela.Tag)
+        wTela.Close()
+        wTela = ProgramaFixture.FAbrir("TSMHTRI1")
+        Assert.IsType(Of FRMHTRI1)(wTela)
+        Assert.Equal("", wTela.Tag)
+        wTela.Close()
+    End Sub
+
+    <Fact>
+    Public Sub LoginExibeSoOsMenusDoUsuario()
+        Dim cMdi = SolnoLor.My.MyProject.Forms.MDIPrincipal
+        MDIPrincipal.ATsmMenu = {cMdi.CadastrosTsm, cMdi.RdsTsm, cMdi.ClientesTsm, cMdi.FaturamentoTsm, cMdi.SuporteTsm}
+        ProgramaFixture.FEscalar("insert TB_PMS (PmsLogin, PmsTarefa, PmsDepto) values ('Caixa', 'ClientesTsm', 'FIN')")
+        Try
+            Dim cLogin As New FRMLOGIN
+            cLogin.Show()
+            cLogin.LoginTxt.Text = "Caixa"
+            cLogin.EntrarBtn.PerformClick()
+            Assert.Equal("Caixa", wpLogin)
+            Assert.False(Master)
+            Assert.Equal({False, False, True, False, True}, MDIPrincipal.ATsmMenu.Select(Function(m) m.Available).ToArray)
+        Finally
+            wpLogin = "Demo" : Master = True : Gestor = True
+        End Try
+    End Sub
+End Class
