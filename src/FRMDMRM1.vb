@@ -106,24 +106,6 @@ Public Class FRMDMRM1
         End Try
     End Sub
 
-    ''' <summary>
-    ''' Fills the grid from a select whose values go as parameters, given as name and value pairs.
-    ''' Returns False, after the message when there is one, if nothing is found.
-    ''' </summary>
-    Private Function FDvwFillParametros(ByRef Dvw As DataGridView, wSelect As String, wMensagem As String, ParamArray aParametros() As Object) As Boolean
-        Dim wDta As New DataTable
-        Using wCmd As New SqlClient.SqlCommand(wSelect, JalviRenSql.Connection)
-            For i As Integer = 0 To aParametros.Length - 2 Step 2
-                wCmd.Parameters.AddWithValue(CStr(aParametros(i)), aParametros(i + 1))
-            Next
-            Using wAdp As New SqlClient.SqlDataAdapter(wCmd) : wAdp.Fill(wDta) : End Using
-        End Using
-        Dvw.DataSource = wDta
-        Dvw.Visible = True
-        Dvw.AutoResizeColumns(DataGridViewAutoSizeColumnsMode.AllCells)
-        If wDta.Rows.Count = 0 And wMensagem <> "" Then FMsg(wMensagem, MessageBoxIcon.Exclamation)
-        Return wDta.Rows.Count > 0
-    End Function
 
     Private Sub FRMDMRM1_FormClosing(sender As Object, e As FormClosingEventArgs) Handles MyBase.FormClosing
         FFrmSaveWLS(Me, "")

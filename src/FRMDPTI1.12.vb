@@ -4,23 +4,6 @@ Imports System.IO
 Partial Public Class FRMDPTI1
     Inherits System.Windows.Forms.Form
 
-    ''' <summary>Fills a grid from a select whose values go as parameters (name, value pairs).</summary>
-    Private Function FDvwFillParametros(ByRef Dvw As DataGridView, wSelect As String, wMensagem As String, ParamArray aParametros() As Object) As Boolean
-        Dim wDta As New DataTable
-        Using wCmd As New SqlCommand(wSelect, JalviRenSql.Connection)
-            For i As Integer = 0 To aParametros.Length - 2 Step 2
-                wCmd.Parameters.AddWithValue(CStr(aParametros(i)), aParametros(i + 1))
-            Next
-            Using wAdp As New SqlDataAdapter(wCmd) : wAdp.Fill(wDta) : End Using
-        End Using
-        Dvw.DataSource = wDta
-        Dvw.Visible = True
-        Dvw.BringToFront()
-        Dvw.AutoResizeColumns(DataGridViewAutoSizeColumnsMode.AllCells)
-        If wDta.Rows.Count = 0 And wMensagem <> "" Then FMsg(wMensagem, MessageBoxIcon.Exclamation)
-        Return wDta.Rows.Count > 0
-    End Function
-
     ''' <summary>Runs a statement whose values go as parameters and returns its first value as text.</summary>
     Private Function FSqlParametros(wSql As String, ParamArray aParametros() As Object) As String
         Using wCmd As New SqlCommand(wSql, JalviRenSql.Connection)

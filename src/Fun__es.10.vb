@@ -1,6 +1,6 @@
 Imports System.IO
 
-''' <summary>
+    ''' <summary>
 ''' Início do programa: configurações lidas por MdiPrincipal_Load e as funções que ele chama.
 ''' </summary>
 Partial Module Funções
@@ -73,5 +73,25 @@ Partial Module Funções
     End Sub
     Public Sub FAtualizarAtendimentoNaHospedagem()
     End Sub
+
+    ''' <summary>
+    ''' FDvwFill com parâmetros (aParametros: nome, valor, nome, valor...): preenche Dvw com o resultado
+    ''' de wSelect e exibe wMensagem quando não há linhas. Retorna se há linhas.
+    ''' </summary>
+    Public Function FDvwFillParametros(ByRef Dvw As DataGridView, wSelect As String, wMensagem As String, ParamArray aParametros() As Object) As Boolean
+        Dim wDta As New DataTable
+        Using wCmd As New SqlClient.SqlCommand(wSelect, JalviRenSql.Connection)
+            For i As Integer = 0 To aParametros.Length - 2 Step 2
+                wCmd.Parameters.AddWithValue(CStr(aParametros(i)), aParametros(i + 1))
+            Next
+            Using wAdp As New SqlClient.SqlDataAdapter(wCmd) : wAdp.Fill(wDta) : End Using
+        End Using
+        Dvw.DataSource = wDta
+        Dvw.Visible = True
+        Dvw.BringToFront()
+        Dvw.AutoResizeColumns(DataGridViewAutoSizeColumnsMode.AllCells)
+        If wDta.Rows.Count = 0 And wMensagem <> "" Then FMsg(wMensagem, MessageBoxIcon.Exclamation)
+        Return wDta.Rows.Count > 0
+    End Function
 
 End Module

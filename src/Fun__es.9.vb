@@ -227,9 +227,9 @@ Partial Module Funções
     Public Function FPkrPeriodo(wCampo As String, ByRef DataDePkr As DateTimePicker, ByRef DataAtePkr As DateTimePicker, Optional PrefixoAND As Boolean = False, Optional SufixoAND As Boolean = False) As String
         Dim Wstring As String = ""
         ' A hidden picker leaves that side of the range open; both hidden gives "".
-        If DataDePkr.Visible And DataAtePkr.Visible Then Wstring = String.Format("{0} between {1} and {2}", wCampo, FSqlData(DataDePkr.Value), FSqlData(DataAtePkr.Value))
-        If DataDePkr.Visible And Not DataAtePkr.Visible Then Wstring = String.Format("{0}>={1}", wCampo, FSqlData(DataDePkr.Value))
-        If Not DataDePkr.Visible And DataAtePkr.Visible Then Wstring = String.Format("{0}<={1}", wCampo, FSqlData(DataAtePkr.Value))
+        If DataDePkr.Visible And DataAtePkr.Visible Then Wstring = String.Format("{0} between {1} and {2}", wCampo, FSqlData(DataDePkr.Value, ""), FSqlData(DataAtePkr.Value, ""))
+        If DataDePkr.Visible And Not DataAtePkr.Visible Then Wstring = String.Format("{0}>={1}", wCampo, FSqlData(DataDePkr.Value, ""))
+        If Not DataDePkr.Visible And DataAtePkr.Visible Then Wstring = String.Format("{0}<={1}", wCampo, FSqlData(DataAtePkr.Value, ""))
         Return If(Wstring = "", "", If(PrefixoAND, " and ", "") + Wstring + If(SufixoAND, " and ", ""))
     End Function
 
@@ -246,9 +246,9 @@ Partial Module Funções
     Public Function FDataPeriodo(wCampo As String, wDataDe As Date, wDataAte As Date, Optional IncluirAND As Boolean = False) As String
         Dim Wstring As String = ""
         ' A Date of Nothing is MinValue and leaves that side open.
-        If wDataDe <> Nothing And wDataAte <> Nothing Then Wstring = String.Format("{0} between {1} and {2}", wCampo, FSqlData(wDataDe), FSqlData(wDataAte))
-        If wDataDe <> Nothing And wDataAte = Nothing Then Wstring = String.Format("{0}>={1}", wCampo, FSqlData(wDataDe))
-        If wDataDe = Nothing And wDataAte <> Nothing Then Wstring = String.Format("{0}<={1}", wCampo, FSqlData(wDataAte))
+        If wDataDe <> Nothing And wDataAte <> Nothing Then Wstring = String.Format("{0} between {1} and {2}", wCampo, FSqlData(wDataDe, ""), FSqlData(wDataAte, ""))
+        If wDataDe <> Nothing And wDataAte = Nothing Then Wstring = String.Format("{0}>={1}", wCampo, FSqlData(wDataDe, ""))
+        If wDataDe = Nothing And wDataAte <> Nothing Then Wstring = String.Format("{0}<={1}", wCampo, FSqlData(wDataAte, ""))
         Return If(Wstring = "", "", If(IncluirAND, " and ", "") + Wstring)
     End Function
 

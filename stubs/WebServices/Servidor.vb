@@ -47,7 +47,7 @@ Module Servidor
 
     Private Sub Atender(wCliente As TcpClient)
         Try
-            Using wCliente, wStream As NetworkStream = wCliente.GetStream()
+            Using wConexao As TcpClient = wCliente, wStream As NetworkStream = wCliente.GetStream()
                 Dim aPedido As String() = FLinha(wStream).Split(" "c)
                 Dim lCabecalhos As New Dictionary(Of String, String)(StringComparer.OrdinalIgnoreCase)
                 Do
