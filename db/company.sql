@@ -1575,3 +1575,15 @@ GO
 -- One user who may do every task in every department (FPermitido: GERENCIAR / *).
 INSERT TB_PMS (PmsLogin, PmsTarefa, PmsDepto) VALUES ('Demo', 'GERENCIAR', '*')
 GO
+
+-- Web services through the stand-in stubs/WebServices (127.0.0.1:8090).
+INSERT TB_OCR (OcrTabela, OcrChave, OcrDataHora, OcrUsuario, OcrOcorrencia) VALUES
+    ('DIVERSOS', 'Taxi Machine WebService Taxistas', '2024-01-01T00:00:00', 'db', 'http://127.0.0.1:8090/taximachine/taxistas'),
+    ('DIVERSOS', 'Taxi Machine WebService Empresas', '2024-01-01T00:00:00', 'db', 'http://127.0.0.1:8090/taximachine/empresas'),
+    ('DIVERSOS', 'Taxi Machine WebService Corridas', '2024-01-01T00:00:00', 'db', 'http://127.0.0.1:8090/taximachine/corridas?desde={0}'),
+    ('DIVERSOS', 'URL consulta CEP', '2024-01-01T00:00:00', 'db', 'http://127.0.0.1:8090/cep/{0}/json'),
+    ('DIVERSOS', 'EvraVex/Web Service Faturas/cdFilial', '2024-01-01T00:00:00', 'db', '10'),
+    ('DIVERSOS', 'EvraVex/Web Service Faturas/dsSenha', '2024-01-01T00:00:00', 'db', 'demo10'),
+    ('DIVERSOS', 'EvraVex/Web Service Faturas/WsFaturaSoapClient/endpointConfigurationName', '2024-01-01T00:00:00', 'db', 'WsFaturaSoap'),
+    ('DIVERSOS', 'EvraVex/Web Service Faturas/WsFaturaSoapClient/remoteAddress', '2024-01-01T00:00:00', 'db', 'http://127.0.0.1:8090/evravex/WsFatura.asmx')
+GO

@@ -151,7 +151,7 @@ Partial Public Class FRMMTRI3
     Public Sub SVerificarDoCep(ByRef EnderecoTxt As TextBox, ByRef NumeroTxt As TextBox, ByRef ComplTxt As TextBox, ByRef BairroTxt As TextBox,
                                ByRef CidadeTxt As TextBox, ByRef EstadoTxt As TextBox, ByRef CepTxt As TextBox, ByRef wComplementoParaVerificarCep As String)
         Dim wCep As String = FSoAlgarismos(CepTxt.Text)
-        Dim wUrl As String = FTexto(FOcrSelect("URL consulta CEP"), 0)
+        Dim wUrl As String = FOcrSelect("URL consulta CEP").Trim
         Dim wJson As String
         If wCep.Length <> 8 Then FSemErrosAlertas("CEP incorreto", "") : Exit Sub
         If wUrl = "" Then FSemErrosAlertas("Consulta de CEP não configurada (URL consulta CEP)", "") : Exit Sub

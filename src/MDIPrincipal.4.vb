@@ -31,6 +31,9 @@ Partial Public Class MDIPrincipal
             For Each wTsm In aTSM
                 AddHandler wTsm.Click, AddressOf TSM_Click
             Next
+            AddHandler CopiarDvwTsm.Click, AddressOf CopiarDvwTsm_Click
+            AddHandler SalvarDvwTsm.Click, AddressOf SalvarDvwTsm_Click
+            AddHandler SelecionarTudoTsm.Click, AddressOf SelecionarTudoTsm_Click
             aVersaoInfo = wVersao.Split("|")
             If aVersaoInfo.Count >= 4 Then
                 iVersaoInfo = If(aVersaoInfo.Count = 4, 3, 4)

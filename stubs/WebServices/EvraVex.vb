@@ -15,13 +15,14 @@ Module EvraVex
     End Sub
 
     Function FResponder(wOperacao As String, xPedido As XElement) As XElement
+        If Not {"FaturaRegistra", "FaturaAnexo", "FaturaPaga", "FaturaCancela"}.Contains(wOperacao) Then Throw New NotSupportedException($"Operação {wOperacao} não atendida por este stand-in")
         Dim xDs As XElement = XElement.Parse(FValor(xPedido, "dsXML"))
         Dim wFilial As String = FValor(xDs, "cdFilial"), wContrato As String = FValor(xDs, "nrContrato"), wFatura As String = FValor(xDs, "nrFatura")
         Dim wChave As String = $"{wFilial}/{wContrato}/{wFatura}"
         Dim xFatura As XElement = Nothing
         lFaturas.TryGetValue(wChave, xFatura)
         Dim wAtiva As Boolean = xFatura IsNot Nothing AndAlso xFatura.@situacao <> "cancelada"
-        Dim wStatus As Integer = 0, wMsg As String, wId As Integer = If(xFatura Is Nothing, 0, CInt(xFatura.@id))
+        Dim wStatus As Integer = 0, wMsg As String = "", wId As Integer = If(xFatura Is Nothing, 0, CInt(xFatura.@id))
         Dim lData As New List(Of XElement)
         If Not xDados.Elements("filial").Any(Function(x) x.@cdFilial = wFilial AndAlso x.@dsSenha = FValor(xDs, "dsSenha")) Then
             wMsg = "Filial ou senha inválida"
@@ -74,8 +75,6 @@ Module EvraVex
                         lVouchers.Remove(wVoucher)
                     Next
                     wStatus = 1 : wMsg = $"Fatura {wFatura} cancelada"
-                Case Else
-                    Throw New NotSupportedException($"Operação {wOperacao} não atendida por este stand-in")
             End Select
         End If
         Dim xStatus As New XElement(wNs + (wOperacao & "Result"), New XElement(wNs + "Status", wStatus), New XElement(wNs + "Msg", wMsg),

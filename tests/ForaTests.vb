@@ -1,0 +1,118 @@
+''' <summary>
+''' O que o programa entrega fora dele (issue 5): PDF, impressora lpt2, e-mail, FTP e as imagens dos
+''' hosts fixos, cada um pelo código do programa, conferido no que chegou aos substitutos
+''' ($SOLNOLOR_OUT: mail/new e printer/lpt2.prn; $SOLNOLOR_HOST: a pasta da hospedagem).
+''' </summary>
+<Collection("Programa")>
+Public Class ForaTests
+
+    Private Shared ReadOnly wSaida As String = Environment.GetEnvironmentVariable("SOLNOLOR_OUT")
+    Private Shared ReadOnly wHospedagem As String = Environment.GetEnvironmentVariable("SOLNOLOR_HOST")
+
+    Private Shared Function FArquivo(wNome As String) As String
+        Return IO.Path.Combine(IO.Path.GetTempPath(), "solnolor-testes", wNome)
+    End Function
+
+    ''' <summary>Espera até 15 s que wTeste seja verdadeiro (os substitutos gravam depois).</summary>
+    Private Shared Function FEsperar(wTeste As Func(Of Boolean)) As Boolean
+        For iAux = 1 To 75
+            If wTeste() Then Return True
+            Application.DoEvents()
+            Threading.Thread.Sleep(200)
+        Next
+        Return wTeste()
+    End Function
+
+    ''' <summary>O clique no botão (as telas abertas pelo menu ficam ocultas com o MDIPrincipal, e PerformClick não age nelas).</summary>
+    Private Shared Sub SClicar(wBotao As Button)
+        GetType(Button).GetMethod("OnClick", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(wBotao, {EventArgs.Empty})
+    End Sub
+
+    <Fact>
+    Public Sub FGerarPdfGravaOPdfComAsPaginasDoHtml()
+        Dim wHtml = FArquivo("fora-fatura.html"), wPdf = FArquivo("fora-fatura.pdf")
+        IO.File.WriteAllText(wHtml, "<html><body><p style='page-break-after:always'>Fatura 1</p><p style='page-break-after:always'>Fatura 2</p><p>Fatura 3</p></body></html>")
+        IO.File.WriteAllText(wPdf, "anterior")
+        Dim wOk As Boolean
+        Dim lMsg = ProgramaFixture.FResponder(Sub() wOk = FGerarPdf(wHtml, wPdf, "R", 630, 891))
+        Assert.True(wOk, String.Join(" / ", lMsg))
+        Dim wTexto = Text.Encoding.GetEncoding(28591).GetString(IO.File.ReadAllBytes(wPdf))
+        Assert.StartsWith("%PDF-", wTexto)
+        Assert.Contains("/Count 3", wTexto)
+    End Sub
+
+    <Fact>
+    Public Sub FaturaAvulsaImpressaChegaAoArquivoDaImpressora()
+        ProgramaFixture.FEscalar("delete TB_CLD where CldContrato=94711")
+        ProgramaFixture.FEscalar("insert TB_CLD (CldContrato, CldEmpresa, CldNome, CldEndereco, CldNumero, CldBairro, CldCidade, CldEstado, CldPessoa, CldCpfCnpj, CldRgInscr, CldSituacao) values (94711, 1, 'Transportes Fora Impressao', 'Rua B', 10, 'Centro', 'Sao Paulo', 'SP', 2, 11222333000181, 'ISENTO', 1)")
+        Dim wImpressora = IO.Path.Combine(wSaida, "printer", "lpt2.prn")
+        Dim wAntes = If(IO.File.Exists(wImpressora), IO.File.ReadAllText(wImpressora).Length, 0)
+        Dim wFrm As FRMFTRR1 = CType(ProgramaFixture.FAbrir("TSMFTRR1"), FRMFTRR1)
+        wFrm.ContratoTxt.Text = "94711"
+        wFrm.VencimentoTxt.Text = Today.AddDays(10).ToString("dd/MM/yyyy")
+        wFrm.ValorTxt.Text = "123,45"
+        Dim lMsg = ProgramaFixture.FResponder(Sub() SClicar(wFrm.ImprimirBtn))
+        Dim wImpresso = ""
+        Assert.True(FEsperar(Function()
+                                 wImpresso = If(IO.File.Exists(wImpressora), IO.File.ReadAllText(wImpressora), "")
+                                 Return wImpresso.Length > wAntes AndAlso wImpresso.Contains("reais")
+                             End Function), String.Join(" / ", lMsg))
+        wImpresso = wImpresso.Substring(wAntes)
+        Assert.Contains("Transportes Fora Impressao", wImpresso)
+        Assert.Contains("123,45", wImpresso)
+        Assert.Contains("cento e vinte e tres reais e quarenta e cinco centavos", wImpresso.ToLower)
+        wFrm.Close()
+    End Sub
+
+    <Fact>
+    Public Sub EmailComPdfAnexoChegaAoServidorSmtp()
+        Dim wAnexo = FArquivo("fora-anexo.pdf")
+        IO.File.WriteAllText(wAnexo, "%PDF-1.4 anexo fora 4711")
+        Dim wPara = $"fora{Now.Ticks}@cooperativa.example"
+        Dim wFrm As FRMWEML1 = CType(ProgramaFixture.FAbrir("TSMWEML1"), FRMWEML1)
+        wFrm.EmpresaCbx.SelectedIndex = 1
+        wFrm.ArquivosLbx.Items.Add(wAnexo)
+        wFrm.ParaTxt.Text = wPara
+        wFrm.AssuntoTxt.Text = "Faturas"
+        wFrm.MensagemTxt.Text = "Seguem as faturas"
+        Dim lMsg = ProgramaFixture.FResponder(Sub() SClicar(wFrm.EnviarBtn))
+        wFrm.Close()
+        Dim wMensagem = ""
+        Assert.True(FEsperar(Function()
+                                 wMensagem = IO.Directory.GetFiles(IO.Path.Combine(wSaida, "mail", "new")).Select(Function(f) IO.File.ReadAllText(f)).FirstOrDefault(Function(t) t.Contains(wPara))
+                                 Return wMensagem IsNot Nothing
+                             End Function), String.Join(" / ", lMsg))
+        Assert.Contains("From: ""Coop Demo"" <financeiro@cooperativa.example>", wMensagem)
+        Assert.Contains("Subject: Faturas", wMensagem)
+        Assert.Contains("fora-anexo.pdf", wMensagem)
+        Assert.Contains(Convert.ToBase64String(IO.File.ReadAllBytes(wAnexo)), wMensagem)
+    End Sub
+
+    <Fact>
+    Public Sub FFtpUpLoadFileSubstituiOArquivoNaHospedagem()
+        Dim wNome = $"fora{Now.Ticks}.html"
+        IO.File.WriteAllText(IO.Path.Combine(wHospedagem, "faturas", wNome), "anterior")
+        Dim wOrigem = FArquivo(wNome)
+        IO.File.WriteAllText(wOrigem, "<html>Fatura 4711 enviada</html>")
+        Assert.Equal("", FFtpUpLoadFile(lEmpresaDados(1), wOrigem, "faturas/" & wNome))
+        Assert.Equal("<html>Fatura 4711 enviada</html>", IO.File.ReadAllText(IO.Path.Combine(wHospedagem, "faturas", wNome)))
+    End Sub
+
+    <Fact>
+    Public Sub FRMLDPI3AbreComAImagemDoDarf()
+        Dim wPasta = IO.Path.Combine(wHospedagem, "www.guias-fiscais.example")
+        IO.Directory.CreateDirectory(wPasta)
+        Using wImagem As New Bitmap(321, 123)
+            wImagem.Save(IO.Path.Combine(wPasta, "darf.jpg"), Imaging.ImageFormat.Jpeg)
+        End Using
+        Dim wFrm As FRMLDPI3 = Nothing
+        Dim lMsg = ProgramaFixture.FResponder(Sub()
+                                                   wFrm = New FRMLDPI3()
+                                                   wFrm.Show()
+                                               End Sub)
+        Assert.False(wFrm.IsDisposed, String.Join(" / ", lMsg))
+        Assert.Equal(New Size(321, 123), wFrm.DarfPbx.Image.Size)
+        Assert.Same(wFrm.DarfPbx.Image, wFrm.BackgroundImage)
+        wFrm.Close()
+    End Sub
+End Class
