@@ -10,8 +10,10 @@ Partial Public Class FRMCRFC1
         Try
             CampoCbx.DataSource = aCampo
             EmpresaCbx.DataSource = aEmpresa
-            FormaPagtoCbx.DataSource = aFormaPagto.Clone
-            NovaFormaPagtoCbx.DataSource = aFormaPagto.Clone
+            ' Formas de pagamento das corridas: as mesmas linhas de TB_OCR (tabela aFormaPagto) da consulta aDvwFormaPagto.
+            Dim lFormaPagto = FSqlStringList("select OcrOcorrencia from TB_OCR where OcrTabela='aFormaPagto' order by convert(int, OcrChave)", "")
+            FormaPagtoCbx.DataSource = lFormaPagto.ToArray
+            NovaFormaPagtoCbx.DataSource = lFormaPagto.ToArray
             SituacaoCbx.DataSource = New String() {"0-Em aberto", "1-Cancelada", "2-Finalizada", "3-Depositada", "4-Não faturar", "5-Faturada", "6-", "7-Todas"}
             SituacaoCbx.SelectedIndex = 7
             DataDePkr.Value = Today

@@ -15,7 +15,8 @@ Module JalviRenFuncoes
 #Region "SQL"
     Sub FSetDateTimeFormatPtBr()
         Try
-            With New System.Globalization.CultureInfo("pt-BR")
+            Dim wCultura As New System.Globalization.CultureInfo("pt-BR")
+            With wCultura
                 .DateTimeFormat.DateSeparator = "/"
                 .DateTimeFormat.TimeSeparator = ":"
                 .DateTimeFormat.FullDateTimePattern = "dddd, d' de 'MMMM' de 'yyyy HH:mm:ss" 'sexta-feira, 30 de outubro de 2020 11:30:48
@@ -32,6 +33,7 @@ Module JalviRenFuncoes
                 .NumberFormat.NegativeSign = "-"
                 .NumberFormat.PercentSymbol = "%"
             End With
+            Threading.Thread.CurrentThread.CurrentCulture = wCultura
         Catch ex As Exception
             MessageBox.Show("Este programa necessita da cultura PORTUGUÊS/BRASIL instalada para funcionar", wpProjeto, MessageBoxButtons.OK, MessageBoxIcon.Error)
             End

@@ -328,6 +328,12 @@ Partial Public Class MDIPrincipal
             aTipoConta = FOcrSelect("aTipoConta").Split(",")
             aTipoContaTxt = FOcrSelect("aTipoContaTxt").Split(",")
             aTipoPix = FOcrSelect("aTipoPix").Split(",")
+            aCldSituacao = FOcrSelect("aCldSituacao").Split(",")
+            aCldFechamento = FOcrSelect("aCldFechamento").Split(",")
+            aCldTipoDePrazo = FOcrSelect("aCldTipoDePrazo").Split(",")
+            aDbtSituacao = FOcrSelect("aDbtSituacao").Split(",")
+            aDbtTipo = FOcrSelect("aDbtTipo").Split(",")
+            aMtrSituacao = FOcrSelect("aMtrSituacao").Split(",")
             wpPadraoPlacasValidas = FTexto(FOcrSelect("aPadraoPlacasValidas"), 0)
             UtilizarLogoDoTamanhoCadastrado = FBoolean(FOcrSelect("HTML-utilizar EprImgWidth e EprImgHeight em FDvwImpressao()"))
             WappaIni = FOcrSelect("WAPPA").ToString & "|||11|0"

@@ -107,7 +107,9 @@ Public Class ForaTests
         End Using
         Dim wFrm As FRMLDPI3 = Nothing
         Dim lMsg = ProgramaFixture.FResponder(Sub()
-                                                   wFrm = New FRMLDPI3()
+                                                   ' Como FRMLDPI1.DarfBtn a abre, mas no MDIPrincipal oculto: uma janela
+                                                   ' exibida e fechada aqui deixa mensagens de pintura para um form descartado.
+                                                   wFrm = New FRMLDPI3() With {.MdiParent = SolnoLor.My.MyProject.Forms.MDIPrincipal}
                                                    wFrm.Show()
                                                End Sub)
         Assert.False(wFrm.IsDisposed, String.Join(" / ", lMsg))

@@ -52,6 +52,12 @@ Public Class ProgramaFixture
         aTipoConta = FOcrSelect("aTipoConta").Split(",")
         aTipoContaTxt = FOcrSelect("aTipoContaTxt").Split(",")
         aTipoPix = FOcrSelect("aTipoPix").Split(",")
+        aCldSituacao = FOcrSelect("aCldSituacao").Split(",")
+        aCldFechamento = FOcrSelect("aCldFechamento").Split(",")
+        aCldTipoDePrazo = FOcrSelect("aCldTipoDePrazo").Split(",")
+        aDbtSituacao = FOcrSelect("aDbtSituacao").Split(",")
+        aDbtTipo = FOcrSelect("aDbtTipo").Split(",")
+        aMtrSituacao = FOcrSelect("aMtrSituacao").Split(",")
         taEmpresa = aEmpresa
         taEmpresa(0) = "Todas"
         ' O que FRMLOGIN define para o usuário Demo (GERENCIAR em '*')
