@@ -5,7 +5,7 @@ Public Class InicioTests
     <Fact>
     Public Sub SqlServerDbAbreOBancoDoUltimoCampoDasConfiguracoes()
         ' MdiPrincipal_Load acrescenta "···" & wOutroDataBase: o último campo troca o banco.
-        Dim cSql As New SqlServerDb($"127.0.0.1,1433·Outro·sa·demo···{ProgramaFixture.Banco}")
+        Dim cSql As New SqlServerDb($"{ProgramaFixture.Servidor}·Outro·sa·demo···{ProgramaFixture.Banco}")
         Assert.True(cSql.Open(False))
         Assert.Equal(ProgramaFixture.Banco, cSql.Connection.Database)
         cSql.Connection.Close()

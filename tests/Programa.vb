@@ -8,11 +8,12 @@ Imports System.Data.SqlClient
 ''' </summary>
 Public Class ProgramaFixture
     Public Shared ReadOnly Banco As String = "JalviRenDemo"
+    Public Shared ReadOnly Servidor As String = If(Environment.GetEnvironmentVariable("SOLNOLOR_SQL"), "127.0.0.1,1433")
 
     Public Sub New()
         FSetDateTimeFormatPtBr()
-        JalviRenSql = New SqlServerDb($"127.0.0.1,1433·{Banco}·sa·demo···")
-        If Not JalviRenSql.Open(False) Then Throw New Exception("SQL Server stand-in not running on 127.0.0.1:1433")
+        JalviRenSql = New SqlServerDb($"{Servidor}·{Banco}·sa·demo···")
+        If Not JalviRenSql.Open(False) Then Throw New Exception($"SQL Server stand-in not running on {Servidor}")
         wpPastaDocumentos = Path.Combine(Path.GetTempPath(), "solnolor-testes", Banco)
         Directory.CreateDirectory(wpPastaDocumentos)
         For Each wTipo In GetType(MDIPrincipal).Assembly.GetTypes().Where(Function(t) GetType(Form).IsAssignableFrom(t))
