@@ -1590,6 +1590,15 @@ INSERT TB_OCR (OcrTabela, OcrChave, OcrDataHora, OcrUsuario, OcrOcorrencia) VALU
     ('DIVERSOS', 'URL consulta CEP', '2024-01-01T00:00:00', 'db', 'http://127.0.0.1:8090/cep/{0}/json'),
     ('DIVERSOS', 'EvraVex/Web Service Faturas/cdFilial', '2024-01-01T00:00:00', 'db', '10'),
     ('DIVERSOS', 'EvraVex/Web Service Faturas/dsSenha', '2024-01-01T00:00:00', 'db', 'demo10'),
+    ('DIVERSOS', 'EvraVex/Web Service Faturas/FtrFaturamento inicial', '2024-01-01T00:00:00', 'db', '01/01/2024'),
     ('DIVERSOS', 'EvraVex/Web Service Faturas/WsFaturaSoapClient/endpointConfigurationName', '2024-01-01T00:00:00', 'db', 'WsFaturaSoap'),
     ('DIVERSOS', 'EvraVex/Web Service Faturas/WsFaturaSoapClient/remoteAddress', '2024-01-01T00:00:00', 'db', 'http://127.0.0.1:8090/evravex/WsFatura.asmx')
+GO
+
+-- Client contracts (FRMCLDI1): company of a new contract, fine and interest % of a new contract (multa|mora),
+-- how many days ahead an invoice's due date may be moved.
+INSERT TB_OCR (OcrTabela, OcrChave, OcrDataHora, OcrUsuario, OcrOcorrencia) VALUES
+    ('DIVERSOS', 'FRMCLDI1', '2024-01-01T00:00:00', 'db', '1'),
+    ('DIVERSOS', 'Multa/mora faturamento', '2024-01-01T00:00:00', 'db', '2|1'),
+    ('DIVERSOS', 'PRAZO VENCIMENTO FATURAS', '2024-01-01T00:00:00', 'db', '60')
 GO

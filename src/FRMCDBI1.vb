@@ -662,7 +662,7 @@ Saida:
             Dim wSomenteHoje As Boolean = FYesNo("Quer consular somente o que você gerou hoje?", MessageBoxDefaultButton.Button2) = DialogResult.Yes
             ' Kept in a field because ExibirDbt adds it to the detail filter for the chosen due
             ' date.
-            wWhereDbt = "DbtTipo=2" & If(wSomenteHoje, $" and convert(date, DbtDtHrAlt)={FSqlData(Now.Date)} and DbtUsuarioAlt={FSqlStr(Publico.wpLogin, True)}", "")
+            wWhereDbt = "DbtTipo=2" & If(wSomenteHoje, $" and convert(date, DbtDtHrAlt)={FSqlData(Now.Date, "")} and DbtUsuarioAlt={FSqlStr(Publico.wpLogin, True, "")}", "")
             wSelect = String.Format(wResumoDbt, wWhereDbt)
             If Not FDvwFill(DvwResumoDbt, Publico.JalviRenSql.Connection, wSelect, "Nenhum débito encontrado nesta data") Then Exit Sub
             ' When there is a single due date, its debits open directly.
@@ -682,7 +682,7 @@ Saida:
             ' Guards against the header row, which reports index -1 on double click.
             If iRowIndex >= 0 Then
                 wVencimento = FData(DvwResumoDbt("vencimento", iRowIndex).Value, False)
-                wSelect = String.Format(wSelectDbt, vbCrLf, String.Format("DbtVencimento={0} and {1}", FSqlData(wVencimento), wWhereDbt))
+                wSelect = String.Format(wSelectDbt, vbCrLf, String.Format("DbtVencimento={0} and {1}", FSqlData(wVencimento, ""), wWhereDbt))
                 FDvwFill(DvwDbt, Publico.JalviRenSql.Connection, wSelect)
             End If
         Catch ex As Exception

@@ -9,10 +9,6 @@ Partial Public Class FRMCLDI1
     Private Sub GravarBtn_Click(sender As Object, e As EventArgs) Handles GravarBtn.Click
         Try
             If Not FTxtCorretos(lObjCampos.OfType(Of TextBox).ToArray) Then Exit Sub
-            If EmpresaCbx.SelectedIndex <= 0 Or SituacaoCbx.SelectedIndex <= 0 Or CldPessoaCbx.SelectedIndex <= 0 Then
-                FMsg("Selecione empresa, situação e pessoa", MessageBoxIcon.Exclamation)
-                Exit Sub
-            End If
             For iCampo As Integer = 0 To aCldCampos.Length - 1
                 Dim wPropriedade = GetType(CLD).GetProperty(aCldCampos(iCampo).Substring(3))
                 Dim wCampo As Object = lObjCampos.Item(iCampo)

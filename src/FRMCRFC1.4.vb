@@ -65,7 +65,7 @@ Partial Public Class FRMCRFC1
                                      "end catch", "---"}
         Try
             wPrestador = FInteiro(DvwQrus("prestador", wRowIndex).Value)
-            wTipoQru = FInteiro(DvwQrus("tipo qru", wRowIndex).Value)
+            wTipoQru = FInteiro(DvwQrus("tipo QRU", wRowIndex).Value)
             wQru = FInteiro(DvwQrus("qru", wRowIndex).Value)
             wCRF = New CRF(wPrestador, wTipoQru, wQru)
             If wCRF.Unidade > 0 Then
@@ -222,7 +222,7 @@ Partial Public Class FRMCRFC1
                     Exit Sub
                 End If
                 wPrestador = FInteiro(DvwQrus("prestador", wQruExibidaRowIndex).Value)
-                wTipoQru = FInteiro(DvwQrus("tipo qru", wQruExibidaRowIndex).Value)
+                wTipoQru = FInteiro(DvwQrus("tipo QRU", wQruExibidaRowIndex).Value)
                 wQru = FInteiro(DvwQrus("qru", wQruExibidaRowIndex).Value)
                 wUpdate = String.Format(wSQL0Por1, vbCrLf, FSqlNumeric(wPrestador, ",", True), FSqlNumeric(wTipoQru, ",", True), FSqlNumeric(wQru, ",", True), FSqlNumeric(wVrQru, ",", True))
                 wStatus = FTexto(FSqlExecuteScalar(wUpdate), 0)
@@ -254,7 +254,7 @@ Partial Public Class FRMCRFC1
                 End If
                 If wSituacaoPara <> wSituacaoDe Then
                     wPrestador = FInteiro(DvwQrus("prestador", wQruExibidaRowIndex).Value)
-                    wTipoQru = FInteiro(DvwQrus("tipo qru", wQruExibidaRowIndex).Value)
+                    wTipoQru = FInteiro(DvwQrus("tipo QRU", wQruExibidaRowIndex).Value)
                     wQru = FInteiro(DvwQrus("qru", wQruExibidaRowIndex).Value)
                     ' The CrfSituacao={5} condition applies the change only if the status is still
                     ' the one shown in the grid. Zero rows returns the message instead.

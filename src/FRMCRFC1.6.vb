@@ -81,7 +81,7 @@ Partial Public Class FRMCRFC1
             ' stops the whole batch before any database change.
             For Each Linha As DataGridViewRow In DvwQrus.SelectedRows
                 wPrestador = FInteiro(DvwQrus("prestador", Linha.Index).Value)
-                wTipoQru = FInteiro(DvwQrus("tipo qru", Linha.Index).Value)
+                wTipoQru = FInteiro(DvwQrus("tipo QRU", Linha.Index).Value)
                 wQru = FInteiro(DvwQrus("qru", Linha.Index).Value)
                 wSituacao = FInteiro(DvwQrus("situação", Linha.Index).Value)
                 If wSituacao <> 1 Then
@@ -106,7 +106,7 @@ Partial Public Class FRMCRFC1
             ' the situation again, because the grid may be out of date.
             For Each Linha As DataGridViewRow In DvwQrus.SelectedRows
                 wPrestador = FInteiro(DvwQrus("prestador", Linha.Index).Value)
-                wTipoQru = FInteiro(DvwQrus("tipo qru", Linha.Index).Value)
+                wTipoQru = FInteiro(DvwQrus("tipo QRU", Linha.Index).Value)
                 wQru = FInteiro(DvwQrus("qru", Linha.Index).Value)
 
                 wUpdate = String.Format(qrypattern, vbNewLine,
@@ -245,7 +245,7 @@ Partial Public Class FRMCRFC1
 
             For Each Linha As DataGridViewRow In DvwQrus.SelectedRows
                 wPrestador = FInteiro(DvwQrus("prestador", Linha.Index).Value)
-                wTipoQru = FInteiro(DvwQrus("tipo qru", Linha.Index).Value)
+                wTipoQru = FInteiro(DvwQrus("tipo QRU", Linha.Index).Value)
                 wQru = FInteiro(DvwQrus("qru", Linha.Index).Value)
                 wDeposito = FInteiro(DvwQrus("depósito", Linha.Index).Value)
                 wSituacao = FInteiro(DvwQrus("situação", Linha.Index).Value)
@@ -270,7 +270,7 @@ Partial Public Class FRMCRFC1
 
             For Each Linha As DataGridViewRow In DvwQrus.SelectedRows
                 wPrestador = FInteiro(DvwQrus("prestador", Linha.Index).Value)
-                wTipoQru = FInteiro(DvwQrus("tipo qru", Linha.Index).Value)
+                wTipoQru = FInteiro(DvwQrus("tipo QRU", Linha.Index).Value)
                 wQru = FInteiro(DvwQrus("qru", Linha.Index).Value)
                 wDeposito = FInteiro(DvwQrus("depósito", Linha.Index).Value)
                 wSituacao = FInteiro(DvwQrus("situação", Linha.Index).Value)

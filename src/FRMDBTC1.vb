@@ -177,7 +177,7 @@ Public Class FRMDBTC1
                 End If
                 ' Company 0 matches every FtmEmpresa; any other code matches only itself. Val
                 ' reads the leading number of the item, so "001-XYZ" gives 1.
-                wWhere = String.Format(" and {0} in (0, FtmEmpresa) and DbtVencimento between {1} and {2}", Val(EmpresaCbx.SelectedItem), FSqlDtHr(VencimentoDePkr.Value), FSqlDtHr(VencimentoAtePkr.Value))
+                wWhere = String.Format(" and {0} in (0, FtmEmpresa) and DbtVencimento between {1} and {2}", Val(EmpresaCbx.SelectedItem), FSqlDtHr(VencimentoDePkr.Value, True, ""), FSqlDtHr(VencimentoAtePkr.Value, True, ""))
             Else
                 wPrefixos = ""
                 Dim wTemPrxZero As Boolean = False

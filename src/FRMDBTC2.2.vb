@@ -96,7 +96,7 @@ Partial Public Class FRMDBTC2
     ''' 2 fix situação at 2. Mode 2 also relabels the range as crédito. Mode 3 fixes tipo 1 but
     ''' leaves situação editable. Mode 4 fixes tipo 2.
     ''' </summary>
-    Private Sub ResumirPorCbx_SelectedIndexChanged(sender As Object, e As EventArgs)
+    Private Sub ResumirPorCbx_SelectedIndexChanged(sender As Object, e As EventArgs) Handles ResumirPorCbx.SelectedIndexChanged
         SituacaoCbx.SelectedIndex = 0
         SituacaoCbx.Enabled = True
         TipoCbx.SelectedIndex = 0
@@ -126,7 +126,7 @@ Partial Public Class FRMDBTC2
     ''' Situação 1 shows the Cobrar filter. Situação 2 shows conta, BxRet and the pagamento/crédito
     ''' range in place of vencimento. wSituacao keeps the index for later use.
     ''' </summary>
-    Private Sub SituacaoCbx_SelectedIndexChanged(sender As Object, e As EventArgs)
+    Private Sub SituacaoCbx_SelectedIndexChanged(sender As Object, e As EventArgs) Handles SituacaoCbx.SelectedIndexChanged
         Try
             CobrarLbl.Visible = SituacaoCbx.SelectedIndex = 1
             CobrarCbx.Visible = SituacaoCbx.SelectedIndex = 1
@@ -147,7 +147,7 @@ Partial Public Class FRMDBTC2
         End Try
     End Sub
 
-    Private Sub TipoCbx_SelectedIndexChanged(sender As Object, e As EventArgs)
+    Private Sub TipoCbx_SelectedIndexChanged(sender As Object, e As EventArgs) Handles TipoCbx.SelectedIndexChanged
         ' Prévias are reset, and they can only be chosen with tipo index 1.
         PreviasCbx.SelectedIndex = 0
         PreviasCbx.Enabled = (TipoCbx.SelectedIndex = 1)
@@ -156,23 +156,23 @@ Partial Public Class FRMDBTC2
     ''' <summary>
     ''' Clicking a date label shows or hides its picker.
     ''' </summary>
-    Private Sub VencimentoDeLbl_Click(sender As Object, e As EventArgs)
+    Private Sub VencimentoDeLbl_Click(sender As Object, e As EventArgs) Handles VencimentoDeLbl.Click
         VencimentoDePkr.Visible = Not VencimentoDePkr.Visible
     End Sub
 
-    Private Sub VencimentoAteLbl_Click(sender As Object, e As EventArgs)
+    Private Sub VencimentoAteLbl_Click(sender As Object, e As EventArgs) Handles VencimentoAteLbl.Click
         VencimentoAtePkr.Visible = Not VencimentoAtePkr.Visible
     End Sub
 
-    Private Sub PagamentoCreditoDeLbl_Click(sender As Object, e As EventArgs)
+    Private Sub PagamentoCreditoDeLbl_Click(sender As Object, e As EventArgs) Handles PagamentoCreditoDeLbl.Click
         PagamentoCreditoDePkr.Visible = Not PagamentoCreditoDePkr.Visible
     End Sub
 
-    Private Sub PagamentoCreditoAteLbl_Click(sender As Object, e As EventArgs)
+    Private Sub PagamentoCreditoAteLbl_Click(sender As Object, e As EventArgs) Handles PagamentoCreditoAteLbl.Click
         PagamentoCreditoAtePkr.Visible = Not PagamentoCreditoAtePkr.Visible
     End Sub
 
-    Private Sub DvwTitulos_CellDoubleClick(sender As Object, e As DataGridViewCellEventArgs)
+    Private Sub DvwTitulos_CellDoubleClick(sender As Object, e As DataGridViewCellEventArgs) Handles DvwTitulos.CellDoubleClick
         ' RowIndex and ColumnIndex are −1 on header clicks.
         If e.RowIndex >= 0 And e.ColumnIndex >= 0 Then
             ' A double-click on pagamento or crédito, by a user allowed to change or reverse, goes

@@ -1,7 +1,7 @@
 Partial Public Class FRMDBTC2
     Inherits System.Windows.Forms.Form
 
-    Private Sub FechamentoChk_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub FechamentoChk_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles FechamentoChk.CheckedChanged
         ' Filters change only while the checkbox is both visible and checked. A hidden checkbox
         ' leaves every filter shown and keeps the current type selection. When the closing option
         ' applies, the type is fixed to the second entry.
@@ -20,7 +20,7 @@ Partial Public Class FRMDBTC2
         End If
 
     End Sub
-    Private Sub PesquisarBtn_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub PesquisarBtn_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles PesquisarBtn.Click
         DvwQRT.Visible = False
         Pesquisar()
     End Sub

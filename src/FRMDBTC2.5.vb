@@ -1,7 +1,7 @@
 Partial Public Class FRMDBTC2
     Inherits System.Windows.Forms.Form
 
-    Private Sub ResumoAnualBtn_Click(sender As Object, e As EventArgs)
+    Private Sub ResumoAnualBtn_Click(sender As Object, e As EventArgs) Handles ResumoAnualBtn.Click
         Try
             DvwQRT.Visible = False
             ' {0} is the line break. {1}-{12} are the "MM/yy" month labels used as column names.
@@ -118,7 +118,7 @@ Partial Public Class FRMDBTC2
 
         End Try
     End Sub
-    Private Sub SaldoMotoristasBtn_Click(sender As Object, e As EventArgs)
+    Private Sub SaldoMotoristasBtn_Click(sender As Object, e As EventArgs) Handles SaldoMotoristasBtn.Click
         Try
 
             ' Element 0 must already hold the query template. Element 1 receives the formatted
@@ -133,12 +133,12 @@ Partial Public Class FRMDBTC2
 
         End Try
     End Sub
-    Private Sub DvwQRT_CellDoubleClick(sender As Object, e As DataGridViewCellEventArgs)
+    Private Sub DvwQRT_CellDoubleClick(sender As Object, e As DataGridViewCellEventArgs) Handles DvwQRT.CellDoubleClick
         Try
             ' Both indexes are negative only on the top-left header cell, which opens printing.
             If e.ColumnIndex < 0 And e.RowIndex < 0 Then
 
-                FDvwImpressao(Me, DvwQRT, {}, aQRT, 1024)
+                FDvwImpressao(Me, DvwQRT, aQRT, {}, 1024)
 
             End If
         Catch ex As Exception
@@ -154,7 +154,7 @@ Partial Public Class FRMDBTC2
 
 
     End Sub
-    Private Sub SairBtn_Click(sender As Object, e As EventArgs)
+    Private Sub SairBtn_Click(sender As Object, e As EventArgs) Handles SairBtn.Click
         ' While result grids are showing, Exit only hides them and goes back to the drivers' grid
         ' if it has rows. The form closes only when none of the listed grids is visible.
         If DvwResumo.Visible Or DvwResumoFaturas.Visible Or DvwLancamentos.Visible Or DvwRecebimentos.Visible Or DvwTitulos.Visible Then

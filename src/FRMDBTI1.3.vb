@@ -207,10 +207,10 @@ Partial Public Class FRMDBTI1
             Return False
         End Try
     End Function
-    Private Sub GerarMensalidadesRdb_CheckedChanged(sender As Object, e As EventArgs)
+    Private Sub GerarMensalidadesRdb_CheckedChanged(sender As Object, e As EventArgs) Handles GerarMensalidadesRdb.CheckedChanged
         HabilitarOuDesabilitarBotoesGeracaodeDebitos()
     End Sub
-    Private Sub GerarDebitosAvulsosRdb_CheckedChanged(sender As Object, e As EventArgs)
+    Private Sub GerarDebitosAvulsosRdb_CheckedChanged(sender As Object, e As EventArgs) Handles GerarDebitosAvulsosRdb.CheckedChanged
         HabilitarOuDesabilitarBotoesGeracaodeDebitos()
     End Sub
     Private Sub HabilitarOuDesabilitarBotoesGeracaodeDebitos()
@@ -313,7 +313,7 @@ Partial Public Class FRMDBTI1
             FErro(ex, Me)
         End Try
     End Sub
-    Private Sub EmpresaCbx_SelectedIndexChanged(sender As Object, e As EventArgs)
+    Private Sub EmpresaCbx_SelectedIndexChanged(sender As Object, e As EventArgs) Handles EmpresaCbx.SelectedIndexChanged
         Try
             ' Val takes the leading number of the item text, so "Todas" gives 0.
             wEmpresa = Val(EmpresaCbx.SelectedItem)
@@ -323,7 +323,7 @@ Partial Public Class FRMDBTI1
             FErro(ex, Me)
         End Try
     End Sub
-    Private Sub ContaCbx_SelectedIndexChanged(sender As Object, e As EventArgs)
+    Private Sub ContaCbx_SelectedIndexChanged(sender As Object, e As EventArgs) Handles ContaCbx.SelectedIndexChanged
         Try
             ' Resetting first means the placeholder at index 0 leaves no account selected.
             cCTA = New CTA
@@ -354,7 +354,7 @@ Partial Public Class FRMDBTI1
             FErro(ex, Me)
         End Try
     End Sub
-    Private Sub PesquisarBtn_Click(sender As Object, e As EventArgs)
+    Private Sub PesquisarBtn_Click(sender As Object, e As EventArgs) Handles PesquisarBtn.Click
         Pesquisar()
     End Sub
 End Class

@@ -192,7 +192,7 @@ Partial Public Class FRMDBTI1
         End Try
     End Sub
 
-    Private Sub DvwMotoristas_CurrentCellChanged(sender As Object, e As EventArgs)
+    Private Sub DvwMotoristas_CurrentCellChanged(sender As Object, e As EventArgs) Handles DvwMotoristas.CurrentCellChanged
         Dim Cell As DataGridViewCell
         Dim wPrefixo As Integer
 
@@ -234,7 +234,7 @@ Partial Public Class FRMDBTI1
         End Try
     End Sub
 
-    Private Sub TodosBtn_Click(sender As Object, e As EventArgs)
+    Private Sub TodosBtn_Click(sender As Object, e As EventArgs) Handles TodosBtn.Click
         Todos()
     End Sub
 
@@ -245,7 +245,7 @@ Partial Public Class FRMDBTI1
         FDvwCheckBoxSet(DvwMotoristas, Not DvwMotoristas("_CheckBox", 0).Value)
     End Sub
 
-    Private Sub AtualizarLancamentosBtn_Click(sender As Object, e As EventArgs)
+    Private Sub AtualizarLancamentosBtn_Click(sender As Object, e As EventArgs) Handles AtualizarLancamentosBtn.Click
         wQtTotal = 0
         Try
             FFrmWait(Me)
@@ -323,7 +323,7 @@ Partial Public Class FRMDBTI1
         End Try
     End Sub
 
-    Private Sub DvwPrecos_CellDoubleClick(sender As Object, e As DataGridViewCellEventArgs)
+    Private Sub DvwPrecos_CellDoubleClick(sender As Object, e As DataGridViewCellEventArgs) Handles DvwPrecos.CellDoubleClick
         SelecionaHistorico()
     End Sub
 
@@ -356,7 +356,7 @@ Partial Public Class FRMDBTI1
         End Try
     End Sub
 
-    Private Sub HistoricoCbx_LostFocus(sender As Object, e As EventArgs)
+    Private Sub HistoricoCbx_LostFocus(sender As Object, e As EventArgs) Handles HistoricoCbx.LostFocus
         HistoricoValido()
     End Sub
 
@@ -411,7 +411,7 @@ Partial Public Class FRMDBTI1
         Return False
     End Function
 
-    Private Sub GravarValoresAvulsosBtn_Click(sender As Object, e As EventArgs)
+    Private Sub GravarValoresAvulsosBtn_Click(sender As Object, e As EventArgs) Handles GravarValoresAvulsosBtn.Click
         Try
 
         Catch ex As Exception

@@ -4,7 +4,7 @@ Imports System.IO
 Partial Public Class FRMDBTI1
     Inherits System.Windows.Forms.Form
 
-    Private Sub GerarDebitosAvulsosBtn_Click(sender As Object, e As EventArgs)
+    Private Sub GerarDebitosAvulsosBtn_Click(sender As Object, e As EventArgs) Handles GerarDebitosAvulsosBtn.Click
         Try
             Dim wMsg As String
             Dim wDate As Date
@@ -321,7 +321,7 @@ Partial Public Class FRMDBTI1
         FFrmDefault(Me, False)
     End Sub
 
-    Private Sub ImprimirBoletosBtn_Click(sender As Object, e As EventArgs)
+    Private Sub ImprimirBoletosBtn_Click(sender As Object, e As EventArgs) Handles ImprimirBoletosBtn.Click
         Try
             ' The writer is closed first so everything written is in the file before it is read.
             BoletosGeradosSw.Close()
@@ -348,7 +348,7 @@ Partial Public Class FRMDBTI1
         End Try
     End Sub
 
-    Private Sub PrefixosAvulsosTxt_Leave(sender As Object, e As EventArgs)
+    Private Sub PrefixosAvulsosTxt_Leave(sender As Object, e As EventArgs) Handles PrefixosAvulsosTxt.Leave
         Try
             If PrefixosAvulsosTxt.Enabled Then
                 PrefixosTxt.Text = PrefixosAvulsosTxt.Text
@@ -359,26 +359,26 @@ Partial Public Class FRMDBTI1
         End Try
     End Sub
 
-    Private Sub PeriodoDeLbl_Click(sender As Object, e As EventArgs)
+    Private Sub PeriodoDeLbl_Click(sender As Object, e As EventArgs) Handles PeriodoDeLbl.Click
         PeriodoDePkr.Visible = Not PeriodoDePkr.Visible
         PeriodoAteLbl.Visible = Not PeriodoAteLbl.Visible
         PeriodoAtePkr.Visible = Not PeriodoAtePkr.Visible
         PeriodoDeLbl.BackColor = If(PeriodoDePkr.Visible, Color.Yellow, SystemColors.Control)
     End Sub
 
-    Private Sub CompetenciaLbl_Click(sender As Object, e As EventArgs)
+    Private Sub CompetenciaLbl_Click(sender As Object, e As EventArgs) Handles CompetenciaLbl.Click
         If Not CompetenciaPkr.Visible Then
             CompetenciaPkr.Visible = True
         End If
     End Sub
 
-    Private Sub CompetenciaPkr_ValueChanged(sender As Object, e As EventArgs)
+    Private Sub CompetenciaPkr_ValueChanged(sender As Object, e As EventArgs) Handles CompetenciaPkr.ValueChanged
         wPesquisadoPara = 0
         DvwLancamentos.Visible = False
         DvwMotoristas.Visible = False
     End Sub
 
-    Private Sub VenctoMensalidadePkr_ValueChanged(sender As Object, e As EventArgs)
+    Private Sub VenctoMensalidadePkr_ValueChanged(sender As Object, e As EventArgs) Handles VenctoMensalidadePkr.ValueChanged
         CompetenciaPkr.Visible = False
         ' Competence follows the due date, and the picker is hidden until its label is clicked.
         CompetenciaPkr.Value = VenctoMensalidadePkr.Value

@@ -14,7 +14,7 @@ Partial Public Class FRMDBTI1
         VenctoMensalidade = 2
     End Enum
 
-    Private Sub GerarMensalidadesBtn_Click(sender As Object, e As EventArgs)
+    Private Sub GerarMensalidadesBtn_Click(sender As Object, e As EventArgs) Handles GerarMensalidadesBtn.Click
         Dim wErrado As String = ""
         Dim wValor As Decimal
         Dim wMontante As Decimal
@@ -321,7 +321,7 @@ Partial Public Class FRMDBTI1
         FFrmDefault(Me, False)
     End Sub
 
-    Private Sub AvulsoMensalBtn_Click(sender As Object, e As EventArgs)
+    Private Sub AvulsoMensalBtn_Click(sender As Object, e As EventArgs) Handles AvulsoMensalBtn.Click
         Call AvulsoMensal()
     End Sub
 
@@ -352,7 +352,7 @@ Partial Public Class FRMDBTI1
         FFrmSaveWLS(Me, "")
     End Sub
 
-    Private Sub SairBtn_Click(sender As Object, e As EventArgs)
+    Private Sub SairBtn_Click(sender As Object, e As EventArgs) Handles SairBtn.Click
         ' While the one-off panel is open, Exit returns to the summary instead of closing the
         ' form.
         If DebitoAvulsoGbx.Visible Then

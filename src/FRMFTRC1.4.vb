@@ -263,4 +263,86 @@ Partial Public Class FRMFTRC1
         MarcarLiberarPreviaBtn.Enabled = If(SomentePreviasChk.Checked, PodeLiberarPrevia, PodeMarcarFaturaComoPrevia)
     End Sub
 
+    ''' <summary>Lists in DvwAfaturar the contract's rides not yet invoiced (situação 3 or 4); without "FRMFTRC1-boletos a faturar independente da data", only those of the invoice's period.</summary>
+    Private Sub BoletosAfaturarBtn_Click(sender As Object, e As EventArgs) Handles BoletosAfaturarBtn.Click
+        Try
+            If iFatura < 0 Or iFatura >= DvwFaturas.RowCount Then Exit Sub
+            wFtrContrato = FInteiro(DvwFaturas("contrato", iFatura).Value)
+            Dim wDeAte As String = If(BoletosAFaturarIndependenteDaData, "", $" and CrfData between {FSqlData(DvwFaturas("faturado de", iFatura).Value, "")} and {FSqlData(DvwFaturas("faturado até", iFatura).Value, "")}")
+            wSelect = String.Format(wCrfSelect, vbCrLf, $"CrfContrato={wFtrContrato} and isnull(CrfFatura,0)=0 and CrfSituacao in (3,4){wDeAte}", "CrfData, CrfInicio")
+            DvwBoletos.Visible = False : DvwEmail.Visible = False
+            DvwAfaturar.Visible = FDvwFill(DvwAfaturar, wSelect, "", "Nenhum boleto a faturar", "", True)
+            AdicionarBtn.Enabled = DvwAfaturar.Visible And PodeAdicionarVouchersEmFaturas
+        Catch ex As Exception
+            FErro(ex, Me, "")
+        End Try
+    End Sub
+
+    ''' <summary>Adds the rides selected in DvwAfaturar to the invoice shown, the reverse of RetirarDaFaturaBtn: TB_FTR and TB_DBT values,
+    ''' the ride (situação 5, as invoicing leaves it), TB_OCR; then the taxes.</summary>
+    Private Sub AdicionarBtn_Click(sender As Object, e As EventArgs) Handles AdicionarBtn.Click
+        Const cSql As String = "begin try{0}    begin tran{0}        declare @Encontrado char(3)='NÃO', @VrCorrida numeric(12,2), @Prefixo smallint{0}" &
+            "        select @Encontrado='SIM', @VrCorrida=CrfVrCorrida-isnull(CrfVrDescontoCli,0), @Prefixo=CrfPrefixo from TB_CRF{0}" &
+            "               where CrfPrestador=@Prestador and CrfTipoQru=@TipoQru and CrfQru=@Qru and CrfContrato=@Contrato and isnull(CrfFatura,0)=0 and CrfSituacao in (3,4){0}" &
+            "        if @Encontrado='SIM'{0}            begin{0}" &
+            "                update TB_FTR set FtrQtBoletos+=1, FtrVrCorridas+=@VrCorrida, FtrVrLiquido+=@VrCorrida, FtrTributosOk=NULL, FtrDtHrAlt=SysDateTime(),{0}" &
+            "                       FtrVrEmpresa1+=case when @Prestador=1 and @Prefixo<=999 then @VrCorrida else 0 end, FtrVrEmpresa2+=case when @Prestador=1 and @Prefixo>999 then @VrCorrida else 0 end,{0}" &
+            "                       FtrVrConveniadas+=case when @Prestador=1 then 0 else @VrCorrida end where FtrEmpresa=@Empresa and FtrFatura=@Fatura{0}" &
+            "                update TB_DBT set DbtVrDebito+=@VrCorrida, DbtAlterado=1 where DbtEmpresa=@Empresa and DbtTipo=1 and DbtDocumento=@Fatura{0}" &
+            "                update TB_CRF set CrfEmpresaFtr=@Empresa, CrfFatura=@Fatura, CrfSituacao=5 where CrfPrestador=@Prestador and CrfTipoQru=@TipoQru and CrfQru=@Qru{0}" &
+            "                insert into TB_OCR (OcrTabela, OcrChave, OcrDataHora, OcrUsuario, OcrOcorrencia) values ('TB_FTR', @OcrChave, SysDateTime(), @OcrUsuario, @OcrOcorrencia){0}" &
+            "                select 1{0}            end{0}        else{0}            select 0{0}        commit tran{0}end try{0}begin catch{0}    rollback tran{0}    select -1{0}end catch"
+        Try
+            If Not PodeAdicionarVouchersEmFaturas Then FSemErrosAlertas("Você não tem permissão para adicionar corridas em faturas") : Exit Sub
+            Dim lLinhas = FDvwSelectedRows(DvwAfaturar)
+            If lLinhas.Count = 0 Then FMsg("Selecione as corridas a adicionar", MessageBoxIcon.Exclamation) : Exit Sub
+            If FYesNo($"Adicionar {lLinhas.Count} corrida{If(lLinhas.Count = 1, "", "s")} à fatura {wFtrFatura}?", MessageBoxDefaultButton.Button2) <> DialogResult.Yes Then Exit Sub
+            Dim wAdicionadas As Integer = 0
+            For Each wLinha In lLinhas
+                Dim wPrestador = FInteiro(DvwAfaturar("prestador", wLinha).Value), wTipoQru = FInteiro(DvwAfaturar("tipo qru", wLinha).Value), wQru = FInteiro(DvwAfaturar("qru", wLinha).Value)
+                Using wCmd As New SqlClient.SqlCommand(String.Format(cSql, vbCrLf), JalviRenSql.Connection)
+                    With wCmd.Parameters
+                        .AddWithValue("@Empresa", wFtrEmpresa) : .AddWithValue("@Fatura", wFtrFatura) : .AddWithValue("@Contrato", wFtrContrato)
+                        .AddWithValue("@Prestador", wPrestador) : .AddWithValue("@TipoQru", wTipoQru) : .AddWithValue("@Qru", wQru)
+                        .AddWithValue("@OcrChave", $"{wFtrEmpresa}|{wFtrFatura.ToString.PadLeft(6, "0"c)}|{wFtrContrato.ToString.PadLeft(6, "0"c)}|{wPrestador}|{wTipoQru}|{wQru} (corrida)")
+                        .AddWithValue("@OcrUsuario", wpLogin)
+                        .AddWithValue("@OcrOcorrencia", $"Empresa {wFtrEmpresa} / Fatura {wFtrFatura} / Contrato {wFtrContrato} / Corrida {wPrestador},{wTipoQru},{wQru} adicionada à fatura")
+                    End With
+                    Dim wResultado = FInteiro(wCmd.ExecuteScalar())
+                    If wResultado > 0 Then wAdicionadas += 1
+                    If wResultado < 0 Then FSemErrosAlertas($"Não foi possível adicionar a corrida {wQru}")
+                End Using
+            Next
+            If wAdicionadas > 0 Then FTR.FFtrVerificarTributos(wFtrEmpresa, wFtrFatura, wpLogin)
+            PesquisarPorCbx.SelectedIndex = 1
+            ContratoFaturaTxt.Text = wFtrFatura
+            Pesquisar()
+        Catch ex As Exception
+            FErro(ex, Me)
+        End Try
+    End Sub
+
+    ''' <summary>A double-click on "registrar" (column "reg web") or "cancelar" ("canc web") registers or cancels the invoice at
+    ''' EvraVex: the XML that wFaturaRegistraXml/wFaturaCancelaXml build goes to the web service (WsFaturaSoapClient of the settings).</summary>
+    Private Sub DvwFaturas_CellDoubleClick(sender As Object, e As DataGridViewCellEventArgs) Handles DvwFaturas.CellDoubleClick
+        Try
+            If e.RowIndex < 0 Or e.ColumnIndex < 0 Then Exit Sub
+            Dim wColuna = DvwFaturas.Columns(e.ColumnIndex).Name, wAcao = FTexto(DvwFaturas(e.ColumnIndex, e.RowIndex).Value, 0)
+            If Not ((wColuna = "reg web" And wAcao = "registrar") Or (wColuna = "canc web" And wAcao = "cancelar")) Then Exit Sub
+            Dim wContrato = FInteiro(DvwFaturas("contrato", e.RowIndex).Value), wFatura = FInteiro(DvwFaturas("fatura", e.RowIndex).Value)
+            If FYesNo($"{If(wAcao = "registrar", "Registrar", "Cancelar")} a fatura {wFatura} na EvraVex?", MessageBoxDefaultButton.Button2) <> DialogResult.Yes Then Exit Sub
+            Dim aXml = If(wAcao = "registrar", wFaturaRegistraXml, wFaturaCancelaXml)
+            Dim lXml = FSqlStringList(String.Format(aXml(0), vbCrLf, FSqlNumeric(wContrato, ","), FSqlNumeric(wFatura, ","), FSqlStr(cdFilial, True, ","), FSqlStr(dsSenha, True, ","), FSqlStr(wpLogin, True, ",")), "")
+            If lXml.Count = 0 OrElse lXml(0).StartsWith("ERRO") Then FSemErrosAlertas(If(lXml.Count = 0, "ERRO: fatura inexistente", lXml(0))) : Exit Sub
+            sbSoapXML = New Text.StringBuilder(String.Join(vbCrLf, lXml))
+            Dim wCliente As New EvraVexFatura.WsFaturaSoapClient(wEndpointName, wEndpointAddress)
+            wObStatus = If(wAcao = "registrar", wCliente.FaturaRegistra(sbSoapXML.ToString), wCliente.FaturaCancela(sbSoapXML.ToString))
+            wCliente.Close()
+            FMsg($"EvraVex: {wObStatus.Msg}", If(wObStatus.Status = 1, MessageBoxIcon.Information, MessageBoxIcon.Exclamation))
+            Pesquisar()
+        Catch ex As Exception
+            FErro(ex, Me, "")
+        End Try
+    End Sub
+
 End Class

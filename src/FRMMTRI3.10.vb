@@ -304,7 +304,7 @@ Partial Public Class FRMMTRI3
                 If cHTR.StatusLeitura = 0 Then FMsg("Histórico inexistente", MessageBoxIcon.Exclamation) : Exit Sub
                 aAlterarHistorico(1) = String.Format(aAlterarHistorico(0), vbCrLf, FSqlNumeric(cLdpAtual.Lancamento, ",", True), FSqlNumeric(cLdpAtual.Valor, ",", True),
                                                      FSqlNumeric(cLdpAtual.Valor, ",", True), FSqlNumeric(cLdpAtual.Historico, ",", True), FSqlNumeric(cHTR.Historico, ",", True),
-                                                     FSqlStr(cHTR.Nome, True, ","), FSqlNumeric(cLdpAtual.CtaConta, ",", True), FSqlNumeric(cLdpAtual.Situacao, ",", True), FSqlStr(wpLogin, True, ","))
+                                                     FSqlStr(cHTR.Nome, True, ","), FSqlNumeric(cLdpAtual.CtaConta, ",", True), FSqlNumeric(cLdpAtual.Situacao, ",", False), FSqlStr(wpLogin, True, ","))
                 wStatus = FTexto(FSqlExecuteScalar(aAlterarHistorico(1)), 0)
             Else
                 Exit Sub

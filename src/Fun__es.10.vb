@@ -86,6 +86,7 @@ Partial Module Funções
             Next
             Using wAdp As New SqlClient.SqlDataAdapter(wCmd) : wAdp.Fill(wDta) : End Using
         End Using
+        Dvw.AllowUserToAddRows = False
         Dvw.DataSource = wDta
         Dvw.Visible = True
         Dvw.BringToFront()

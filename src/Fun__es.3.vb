@@ -387,7 +387,9 @@ Partial Module Funções
                 End If
             Else
                 If F_At(vbNewLine, (Wf_string)) = 0 Then
-                    If F_Rat(" ", Left(Wf_string, Wf_tam)) = 0 Then
+                    If Len(Wf_string) <= Wf_tam Then
+                        Wf_string = ""
+                    ElseIf F_Rat(" ", Left(Wf_string, Wf_tam)) = 0 Then
                         Wf_string = Mid(Wf_string, Wf_tam + 1)
                     Else
                         Wf_string = Mid(Wf_string, F_Rat(" ", Left(Wf_string, Wf_tam)) + 1)

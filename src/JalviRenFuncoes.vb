@@ -1104,7 +1104,7 @@ Module JalviRenFuncoes
 
 
     Sub FExecutarBat(ArquivoBat As String, ConteudoBat As String, Optional AppWinStyle As AppWinStyle = AppWinStyle.MinimizedFocus, Optional Wait As Boolean = False, Optional wPasta As String = "")
-        Dim Arquivo As String = If(wPasta = "" And Not ArquivoBat.Contains(":"), wpPastaDocumentos & "\", wPasta) & ArquivoBat
+        Dim Arquivo As String = If(wPasta = "" And Not Path.IsPathRooted(ArquivoBat), wpPastaDocumentos & "\", wPasta) & ArquivoBat
         File.WriteAllText(Arquivo, ConteudoBat)
         Shell(Arquivo, AppWinStyle, Wait)
     End Sub

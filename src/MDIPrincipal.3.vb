@@ -93,6 +93,7 @@ Partial Public Class MDIPrincipal
                 ' kept, so "A_B_C" gives "B". The Tag is set before Show, so the form's own load
                 ' code can already read it.
                 wNewForm.Tag = (wTsmName & "_").Split("_"c)(1)
+                wNewForm.MdiParent = wForm
                 wNewForm.Show()
             Catch ex As Exception
 

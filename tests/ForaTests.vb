@@ -56,7 +56,7 @@ Public Class ForaTests
         Assert.True(FEsperar(Function()
                                  wImpresso = If(IO.File.Exists(wImpressora), IO.File.ReadAllText(wImpressora), "")
                                  Return wImpresso.Length > wAntes AndAlso wImpresso.Contains("reais")
-                             End Function), String.Join(" / ", lMsg))
+                             End Function), $"{wImpressora} sem a fatura; diálogos: {String.Join(" / ", lMsg)}")
         wImpresso = wImpresso.Substring(wAntes)
         Assert.Contains("Transportes Fora Impressao", wImpresso)
         Assert.Contains("123,45", wImpresso)
@@ -107,9 +107,7 @@ Public Class ForaTests
         End Using
         Dim wFrm As FRMLDPI3 = Nothing
         Dim lMsg = ProgramaFixture.FResponder(Sub()
-                                                   ' Como FRMLDPI1.DarfBtn a abre, mas no MDIPrincipal oculto: uma janela
-                                                   ' exibida e fechada aqui deixa mensagens de pintura para um form descartado.
-                                                   wFrm = New FRMLDPI3() With {.MdiParent = SolnoLor.My.MyProject.Forms.MDIPrincipal}
+                                                   wFrm = New FRMLDPI3 With {.MdiParent = SolnoLor.My.MyProject.Forms.MDIPrincipal}
                                                    wFrm.Show()
                                                End Sub)
         Assert.False(wFrm.IsDisposed, String.Join(" / ", lMsg))

@@ -36,7 +36,7 @@ Public Class InicioTests
     Public Sub LoginExibeSoOsMenusDoUsuario()
         Dim cMdi = SolnoLor.My.MyProject.Forms.MDIPrincipal
         MDIPrincipal.ATsmMenu = {cMdi.CadastrosTsm, cMdi.RdsTsm, cMdi.ClientesTsm, cMdi.FaturamentoTsm, cMdi.SuporteTsm}
-        ProgramaFixture.FEscalar("insert TB_PMS (PmsLogin, PmsTarefa, PmsDepto) values ('Caixa', 'ClientesTsm', 'FIN')")
+        ProgramaFixture.FEscalar("delete TB_PMS where PmsLogin='Caixa' insert TB_PMS (PmsLogin, PmsTarefa, PmsDepto) values ('Caixa', 'ClientesTsm', 'FIN')")
         Try
             Dim cLogin As New FRMLOGIN
             cLogin.Show()

@@ -61,16 +61,27 @@ Public Class ProgramaFixture
         aMtrSituacao = FOcrSelect("aMtrSituacao").Split(",")
         taEmpresa = aEmpresa
         taEmpresa(0) = "Todas"
-        ' O que FRMLOGIN define para o usuário Demo (GERENCIAR em '*')
-        wpLogin = "Demo" : Master = True : Gestor = True
+        ' O login do usuário Demo (GERENCIAR em '*') em FRMLOGIN, que MdiPrincipal_Load abre: wpLogin, Master, Gestor e aTarefas
+        MDIPrincipal.ATsmMenu = {}
+        Dim cLogin As New FRMLOGIN
+        cLogin.Show() : cLogin.LoginTxt.Text = "Demo" : cLogin.EntrarBtn.PerformClick()
+        ' A janela principal exibida sem o seu Load (o início, com a verificação de licença), para
+        ' que as telas abertas pelo menu fiquem visíveis dentro dela.
+        Dim cMdi = SolnoLor.My.MyProject.Forms.MDIPrincipal
+        Dim lEventos = CType(GetType(System.ComponentModel.Component).GetProperty("Events", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(cMdi), System.ComponentModel.EventHandlerList)
+        Dim wChave = GetType(Form).GetField("LoadEvent", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Static).GetValue(Nothing)
+        lEventos.RemoveHandler(wChave, lEventos(wChave))
+        cMdi.Show()
+        Application.DoEvents()
     End Sub
 
     ''' <summary>Abre a tela como o item de menu wTsm a abre (MDIPrincipal.AbrirForm).</summary>
     Public Shared Function FAbrir(wTsm As String) As Form
-        Dim wAntes = Application.OpenForms.Cast(Of Form).ToList
-        MDIPrincipal.AbrirForm(SolnoLor.My.MyProject.Forms.MDIPrincipal, wTsm)
+        Dim cMdi = SolnoLor.My.MyProject.Forms.MDIPrincipal
+        Dim wAntes = cMdi.MdiChildren.ToList
+        MDIPrincipal.AbrirForm(cMdi, wTsm)
         Application.DoEvents()
-        Return Application.OpenForms.Cast(Of Form).Except(wAntes).First(Function(f) f.Name.StartsWith("FRM"))
+        Return cMdi.MdiChildren.Except(wAntes).First()
     End Function
 
     ''' <summary>Executa wAcao respondendo com wBotao a cada MessageBox/InputBox que ela abrir; devolve os textos exibidos.</summary>
