@@ -1544,6 +1544,11 @@ INSERT TB_OCR (OcrTabela, OcrChave, OcrDataHora, OcrUsuario, OcrOcorrencia) VALU
     ('DIVERSOS', 'aMtrTabelaMensalidade', '2024-01-01T00:00:00', 'db', 'Selecione,Normal'),
     ('DIVERSOS', 'aMtrTabelaMensalidade 1', '2024-01-01T00:00:00', 'db', 'Normal'),
     ('DIVERSOS', 'aMtrCombustivel', '2024-01-01T00:00:00', 'db', 'Selecione,Gasolina,Etanol,Flex,Diesel,GNV,Elétrico,Híbrido'),
+    ('DIVERSOS', 'aMtrEscolaridade', '2024-01-01T00:00:00', 'db', 'Selecione,Fundamental,Médio,Superior'),
+    ('DIVERSOS', 'aMtrCnhCategoria', '2024-01-01T00:00:00', 'db', 'Selecione,A,B,C,D,E,AB,AC,AD,AE'),
+    ('DIVERSOS', 'Vencimentos mensalidades', '2024-01-01T00:00:00', 'db', '|5,10,15,20,25'),
+    ('DIVERSOS', 'FRMMTRI3-períodos mensalidade válidos', '2024-01-01T00:00:00', 'db', 'False,True,True,True'),
+    ('DIVERSOS', 'FRMCDBI1-tipos permitidos', '2024-01-01T00:00:00', 'db', '1,2,3,4,5,6'),
     ('DIVERSOS', 'aTipoConta', '2024-01-01T00:00:00', 'db', 'Selecione,Conta corrente,Poupança,Conta salário'),
     ('DIVERSOS', 'aTipoContaTxt', '2024-01-01T00:00:00', 'db', ',C/C,P/L,C/S'),
     ('DIVERSOS', 'aTipoPix', '2024-01-01T00:00:00', 'db', 'Selecione,20-pix conta,21-pix celular,22-pix e-mail,23-pix cpf/cnpj,24-pix ch.aleatória'),
@@ -1595,10 +1600,29 @@ INSERT TB_OCR (OcrTabela, OcrChave, OcrDataHora, OcrUsuario, OcrOcorrencia) VALU
     ('DIVERSOS', 'EvraVex/Web Service Faturas/WsFaturaSoapClient/remoteAddress', '2024-01-01T00:00:00', 'db', 'http://127.0.0.1:8090/evravex/WsFatura.asmx')
 GO
 
+-- The other systems' databases, served by the SQL Server stand-in (stubs/SqlServer/schemas).
+INSERT TB_OCR (OcrTabela, OcrChave, OcrDataHora, OcrUsuario, OcrOcorrencia) VALUES
+    ('DIVERSOS', 'AutoCab/Conexão', '2024-01-01T00:00:00', 'db', '127.0.0.1,1433|AutoCab|u|p|vwCorridas|1|1|100'),
+    ('DIVERSOS', 'EvraVex/Conexão', '2024-01-01T00:00:00', 'db', '127.0.0.1,1433|EvraVex|u|p|vwChamados|1'),
+    ('DIVERSOS', 'EvraVex/Conexão PET/WPET', '2024-01-01T00:00:00', 'db', '127.0.0.1,1433|EvraVexPet|u|p|vwPet'),
+    ('DIVERSOS', 'EvraVex/Conexão portal', '2024-01-01T00:00:00', 'db', '127.0.0.1,1433|Evravex|u|p|vwPortal|1|')
+GO
+
+-- FRMCRFI7 (QRUs Wappa) reads both on opening: Wappa rates' start dates and profiles, and the first date of its rides.
+INSERT TB_OCR (OcrTabela, OcrChave, OcrDataHora, OcrUsuario, OcrOcorrencia) VALUES
+    ('DIVERSOS', 'FRMCRFI7-Datas e perfis Wappa', '2024-01-01T00:00:00', 'db', '01/01/2024|1'),
+    ('DIVERSOS', 'FRMCRFI7-Data inicial', '2024-01-01T00:00:00', 'db', '01/01/2024')
+GO
+
 -- Client contracts (FRMCLDI1): company of a new contract, fine and interest % of a new contract (multa|mora),
 -- how many days ahead an invoice's due date may be moved.
 INSERT TB_OCR (OcrTabela, OcrChave, OcrDataHora, OcrUsuario, OcrOcorrencia) VALUES
     ('DIVERSOS', 'FRMCLDI1', '2024-01-01T00:00:00', 'db', '1'),
     ('DIVERSOS', 'Multa/mora faturamento', '2024-01-01T00:00:00', 'db', '2|1'),
     ('DIVERSOS', 'PRAZO VENCIMENTO FATURAS', '2024-01-01T00:00:00', 'db', '60')
+GO
+
+-- Vouchers for client companies (FRMBLTI1): the printer template of company 1 (FTextoImpressao fields).
+INSERT TB_OCR (OcrTabela, OcrChave, OcrDataHora, OcrUsuario, OcrOcorrencia) VALUES
+    ('DIVERSOS', 'Voucher empresa padrão EPSON', '2024-01-01T00:00:00', 'db', '[Nome][L]Contrato [Contrato] C.custo [Cc][L]Voucher [Boleto][L][Obs][FF]')
 GO

@@ -169,8 +169,8 @@ Public Class DBT
     ''' most 90 days in either direction. For example, moving from 10 March to 8 June is 90 days and
     ''' is accepted, while 10 June (92 days) is rejected.
     ''' </summary>
-    Public Function AlterarVencimento(wEmpresa As Integer, wDocumento As Integer, wVencimentoAtual As Date) As DBT
-        Dim wDBT As DBT = Nothing, JalviRenStr2 As String, wNovoVencimento As String
+    Public Function AlterarVencimento(wEmpresa As Integer, wDocumento As Integer, wVencimentoAtual As Date) As String
+        Dim wDBT As String = "", JalviRenStr2 As String, wNovoVencimento As String
 
         ' Seeded with a non-empty value so the loop runs at least once.
         wNovoVencimento = wVencimentoAtual.ToShortDateString

@@ -107,7 +107,7 @@ Public Class FRMCRFI1
                     wPickupDueTime = FTrim(DvwQrus("PickupDueTime", wL).Value.ToString, 0)
                     wCompletedAtTime = FTrim(DvwQrus("CompletedAtTime", wL).Value.ToString, 0)
                     wDistance = FRound(Val(FTrim(DvwQrus("Distance", wL).Value.ToString, 0)), 0)
-                    wCompanyID = FTrim(DvwQrus("CompanyID", wL).Value.ToString, 0)
+                    wCompanyID = FTrim(DvwQrus("CompanyId", wL).Value.ToString, 0)
                     wLoyaltyCardId = FTrim(DvwQrus("LoyaltyCardId", wL).Value.ToString, 25)
                     wYourReference = FTrim(DvwQrus("YourReference", wL).Value.ToString, 0)
                     wXml = DvwQrus("Xml", wL).Value.ToString

@@ -897,7 +897,7 @@ Public Class FRMCRFI2
                             End If
                         Next
                     End If
-                    dsCliente = FTexto(DvwQrus("dsCLiente", iQru).Value.ToString, 0)
+                    dsCliente = FTexto(DvwQrus("dsCliente", iQru).Value.ToString, 0)
                     Dim iContrato As Integer = 0
                     If Val(nrContrato) > 0 Then
                         iContrato = FInteiro(FSqlExecuteScalar($"select top 1 CldContrato from TB_CLD where CldNomeFantasia like '{dsCliente.Replace("'", "''")}/{nrContrato}'"))
@@ -995,7 +995,7 @@ Public Class FRMCRFI2
                     dtCorrida = FData(DvwQrus("dtInicio", iQru).Value, False)
                     dtInicio = FTrim(DvwQrus("dtInicio", iQru).Value.ToString, 0).Replace("N/D", "")
                     dtFinal = FTrim(DvwQrus("dtFinal", iQru).Value.ToString, 0).Replace("N/D", "")
-                    nrKM = Val(FTrim(DvwQrus("nrKM", iQru).Value.ToString, 0)) Mod 1000000
+                    nrKM = Val(FTrim(DvwQrus("nrKm", iQru).Value.ToString, 0)) Mod 1000000
                     nrMatricula = FTrim(DvwQrus("nrMatricula", iQru).Value.ToString, 25)
                     nrCentroCusto = FTrim(DvwQrus("nrCentroCusto", iQru).Value.ToString, 25)
                     dsInfoExtra1 = FTrim(DvwQrus("dsInfoExtra1", iQru).Value.ToString, 100)

@@ -180,12 +180,12 @@ Public Class FRMCRFT1
 
             For Each Linha As DataGridViewRow In DvwCorridas.SelectedRows
                 wPrestador = FInteiro(DvwCorridas("prestador", Linha.Index).Value)
-                wTipoQru = FInteiro(DvwCorridas("Tipo QRU", Linha.Index).Value)
+                wTipoQru = FInteiro(DvwCorridas("tipo QRU", Linha.Index).Value)
                 wQru = FInteiro(DvwCorridas("QRU", Linha.Index).Value)
                 wStatus = FTexto(DvwCorridas("status", Linha.Index).Value, 0)
 
                 wUpdate = String.Format("exec JalviRenCrfVrDescontoCli @Prestador={0}, @TipoQru={1}, @Qru={2}, @Usuario={3}", _
-                                        FSqlNumeric(wPrestador, ",", True), FSqlNumeric(wTipoQru, ",", True), FSqlNumeric(wQru, ",", True), FSqlStr(wpLogin, True, ""))
+                                        FSqlNumeric(wPrestador, "", True), FSqlNumeric(wTipoQru, "", True), FSqlNumeric(wQru, "", True), FSqlStr(wpLogin, True, ""))
                 ' The procedure runs only for rows whose status is still blank, so pressing
                 ' Transfer again on the same grid skips rows that already show a result. An empty
                 ' reply from the procedure counts as transferred.

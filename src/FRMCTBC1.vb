@@ -15,7 +15,8 @@ Public Class FRMCTBC1
             ExportarMotoristasBtn.Enabled = False
             PesquisarBtn.Enabled = False 'Variável Ssql ainda não está preenchida
             GravarBtn.Enabled = False
-            aEmpresaCbx = aEmpresa
+            ' A copy: "Selecione" stays out of the list the other screens share.
+            aEmpresaCbx = aEmpresa.Clone
             aEmpresaCbx(0) = "Selecione"
             EmpresaCbx.DataSource = aEmpresaCbx
             'Permite exportar a DataGridView para Excel usando o botão direito do mouse

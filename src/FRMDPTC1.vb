@@ -35,8 +35,8 @@ Public Class FRMDPTC1
     Dim aSelect() As String = {"DptDtDeposito[data]", "DptTpDepositante[tipo dep], DptPrefixo[prefixo], DptMatricula[matrícula]"}
     Dim aGroupBy() As String = {"DptDtDeposito", "DptTpDepositante, DptPrefixo, DptMatricula"}
     Dim aOrderBy() As String = {"[data] desc", "DptTpDepositante, DptPrefixo, DptMatricula"}
-    ''' <summary>Combo texts in the order of aSituacao (RD situations as in TB_LDP) and of DptTpDepositante.</summary>
-    Dim taDptSituacao() As String = {"Todas", "1/2-Com diferença", "1/2-Sem diferença", "3-Gerar remessa", "4-Aguardando retorno", "5-Rejeitado"}
+    ''' <summary>Combo texts in the order of aSituacao and of DptTpDepositante.</summary>
+    Dim taDptSituacao() As String = {"Todas", "1/2-Com diferença", "1/2-Sem diferença", "3-", "4-", "5-"}
     Dim taDptTpDepositante() As String = {"Todos", "1-Unidade", "2-Conveniada"}
     Dim wSituacao As Integer
     Dim wTpDepositante As Integer

@@ -33,8 +33,9 @@ Public Class FRMGRPI1
                 Dim cGRP As New GRP(CInt(FInteiro(Dvw("id", e.RowIndex).Value)))
                 GrupoIdTxt.Text = cGRP.GrupoId.ToString
                 TipoTxt.Text = cGRP.Tipo.ToString
-                GrupoTxt.Text = cGRP.Grupo.ToString
-                SubGrupoTxt.Text = cGRP.SubGrupo.ToString
+                ' A type's own row has no group and no sub-group (null, which GRP reads as 0).
+                GrupoTxt.Text = FTexto(Dvw("grupo", e.RowIndex).Value, 0)
+                SubGrupoTxt.Text = FTexto(Dvw("sub-grupo", e.RowIndex).Value, 0)
                 NomeTxt.Text = cGRP.Nome
                 SubstitutosTxt.Text = cGRP.Substitutos
                 SituacaoTxt.Text = cGRP.Situacao.ToString
@@ -64,8 +65,8 @@ Public Class FRMGRPI1
                     With wCmd.Parameters
                         .AddWithValue("@GrupoId", wGrupoId)
                         .AddWithValue("@Tipo", CShort(FInteiro(TipoTxt.Text)))
-                        .AddWithValue("@Grupo", CShort(FInteiro(GrupoTxt.Text)))
-                        .AddWithValue("@SubGrupo", CShort(FInteiro(SubGrupoTxt.Text)))
+                        .AddWithValue("@Grupo", If(FTrim(GrupoTxt.Text) = "", DBNull.Value, CShort(FInteiro(GrupoTxt.Text))))
+                        .AddWithValue("@SubGrupo", If(FTrim(SubGrupoTxt.Text) = "", DBNull.Value, CShort(FInteiro(SubGrupoTxt.Text))))
                         .AddWithValue("@Nome", FTrim(NomeTxt.Text))
                         .AddWithValue("@Substitutos", FTrim(SubstitutosTxt.Text))
                         .AddWithValue("@Situacao", CByte(FInteiro(SituacaoTxt.Text)))

@@ -1,4 +1,4 @@
-Imports System.Data.SqlClient
+﻿Imports System.Data.SqlClient
 Imports System.IO
 Imports System.Windows.Forms.VisualStyles.VisualStyleElement
 Imports System.Math
@@ -574,8 +574,10 @@ select @Remessa[remessa]"
                     If wSegmento = "N" Then wBruto = Val(wLista(L).Substring(13).Substring(95, 15)) / 100
                     If wSegmento = "O" Then wBruto = Val(wLista(L).Substring(13).Substring(107, 15)) / 100
                 ElseIf CFJ1.Banco = 341 Then
-                    ' Itaú lines carry no account in their prefix, so every Itaú lot belongs to
-                    ' the master account.
+                    ' Itaú's own Pix lines carry no account in their prefix; the Febraban lines
+                    ' (A/B, J, J52, N, O) lose their 9-character account here. Every Itaú lot
+                    ' belongs to the master account.
+                    If wLista(L).Length > 244 Then wLista(L) = wLista(L).Remove(0, 9)
                     wContaId = CFJ1.ContaId
                     wTipoPagamento = wLista(L).Substring(0, 2)
                     wFormaPagamento = wLista(L).Substring(2, 2)

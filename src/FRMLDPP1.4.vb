@@ -79,7 +79,7 @@ Partial Public Class FRMLDPP1
                 DvwResumo.Visible = False
                 DvwFinanceiro.Visible = False
                 ExibirFavorecido(0, 0, PrefixoTxt.Text)
-                wWhere = String.Format("LdpMatricula={0} and {1}={2}",
+                wWhere = String.Format(" and LdpMatricula={0} and {1}={2}",
                                        cMTR.Matricula,
                                        wCampoEmpresa,
                                        EmpresaPesquisada) &

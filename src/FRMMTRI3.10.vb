@@ -75,22 +75,6 @@ Partial Public Class FRMMTRI3
         FGravarDados()
     End Sub
 
-    ''' <summary>Fills a grid from a select whose values go as parameters (name, value pairs).</summary>
-    Private Function FDvwFillParametros(ByRef Dvw As DataGridView, wSelect As String, wMensagem As String, ParamArray aParametros() As Object) As Boolean
-        Dim wDta As New DataTable
-        Using wCmd As New SqlCommand(wSelect, JalviRenSql.Connection)
-            For i As Integer = 0 To aParametros.Length - 2 Step 2
-                wCmd.Parameters.AddWithValue(CStr(aParametros(i)), aParametros(i + 1))
-            Next
-            Using wAdp As New SqlDataAdapter(wCmd) : wAdp.Fill(wDta) : End Using
-        End Using
-        Dvw.DataSource = wDta
-        Dvw.Visible = wDta.Rows.Count > 0
-        Dvw.AutoResizeColumns(DataGridViewAutoSizeColumnsMode.AllCells)
-        If wDta.Rows.Count = 0 And wMensagem <> "" Then FMsg(wMensagem, MessageBoxIcon.Exclamation)
-        Return wDta.Rows.Count > 0
-    End Function
-
     '═══ Dismiss / reactivate ═══
     Private Sub DesligarBtn_Click(sender As Object, e As EventArgs) Handles DesligarBtn.Click
         Try
@@ -193,7 +177,8 @@ Partial Public Class FRMMTRI3
             If DvwBoletos.CurrentRow Is Nothing Then Exit Sub
             Dim i As Integer = DvwBoletos.CurrentRow.Index
             Try
-                cDBT = New DBT().AlterarVencimento(FInteiro(DvwBoletos("empresa", i).Value), FInteiro(DvwBoletos("boleto", i).Value), CDate(DvwBoletos("vencimento", i).Value))
+                wStatus = New DBT().AlterarVencimento(FInteiro(DvwBoletos("empresa", i).Value), FInteiro(DvwBoletos("boleto", i).Value), CDate(DvwBoletos("vencimento", i).Value))
+                If wStatus <> "" And wStatus <> "ok" Then FSemErrosAlertas(wStatus, "")
             Finally
                 ExibirDebitosDoMotorista()
             End Try
@@ -361,8 +346,8 @@ Partial Public Class FRMMTRI3
                     If Not PodeUploadMotoristas Then Exit Sub
                     ArquivoOfd.InitialDirectory = wPastaFotos
                     If ArquivoOfd.ShowDialog(Me) <> DialogResult.OK Then Exit Sub
-                    wUrl = $"MTR{lMTR(0).Matricula}{IO.Path.GetExtension(ArquivoOfd.FileName).ToLower}"
-                    If Not FSemErrosAlertas(FFtpUpLoadFile(lEmpresaDados(1), ArquivoOfd.FileName, wUrl, True), "") Then Exit Sub
+                    wUrl = IO.Path.GetFileName(ArquivoOfd.FileName)
+                    If Not FSemErrosAlertas(FFtpUpLoadFile(lEmpresaDados(1), ArquivoOfd.FileName), "") Then Exit Sub
                 Case EFoto.ExcluirFoto
                     If Not PodeUploadMotoristas Or lMTR(0).Url = "" Then Exit Sub
                     If FYesNo("Confirma a exclusão da foto?", MessageBoxDefaultButton.Button2) <> DialogResult.Yes Then Exit Sub

@@ -175,9 +175,12 @@ Public Class FRMPGPI1
             FTxtGotFocus(VrFaturasTxt, "Vr.faturas,N,9,2,,FALSE")
             '
             FUltimoRepasse()
-            RepassePkr.Value = uRepasse
-            RecebimentoDePkr.Value = wRecebimentoDeAnterior
-            RecebimentoAtePkr.Value = wRecebimentoAteAnterior
+            ' With no repasse yet (Date.MinValue) the pickers keep today.
+            If uRepasse > Date.MinValue Then
+                RepassePkr.Value = uRepasse
+                RecebimentoDePkr.Value = wRecebimentoDeAnterior
+                RecebimentoAtePkr.Value = wRecebimentoAteAnterior
+            End If
             ' The receipt period stays locked until "novo repasse" is ticked.
             RecebimentoDePkr.Enabled = False
             RecebimentoAtePkr.Enabled = False
@@ -201,12 +204,10 @@ Public Class FRMPGPI1
             'limpar os dados que caracterizem que o repasse já foi feito
             ReDim aDadosRepasse(-1)
             '
-            ' With no repasse yet, the last one is taken as the end of the previous month, so a new
-            ' one defaults to day 10 of this month for the receipts of the previous month.
-            uRepasse = Today.AddDays(-Today.Day)
-            uRecebimentoAte = uRepasse.AddDays(-uRepasse.Day)
-            wRecebimentoDeAnterior = uRecebimentoAte
-            wRecebimentoAteAnterior = uRecebimentoAte
+            uRepasse = Date.MinValue
+            wRecebimentoDeAnterior = Date.MinValue
+            wRecebimentoAteAnterior = Date.MinValue
+            uRecebimentoAte = Date.MinValue
             uReciboAteAnterior = 1
             '
         Else
@@ -266,9 +267,9 @@ Public Class FRMPGPI1
             ' repasse's month, then add 10 days. Day 10 of month M gives day 10 of M+1. Setting
             ' this value fires RepassePkr_ValueChanged, which rewrites both receipt dates, so the
             ' two receipt dates must be set after this line.
-            RepassePkr.Value = uRepasse.AddMonths(1).AddDays(-uRepasse.Day).AddDays(10)
+            If uRepasse > Date.MinValue Then RepassePkr.Value = uRepasse.AddMonths(1).AddDays(-uRepasse.Day).AddDays(10)
             RepassePkr.Enabled = True
-            RecebimentoDePkr.Value = uRecebimentoAte.AddDays(1)
+            If uRepasse > Date.MinValue Then RecebimentoDePkr.Value = uRecebimentoAte.AddDays(1)
             RecebimentoDePkr.Enabled = True
             ' This gives the last day of RecebimentoDe's month. Day 16 of a 30-day month becomes
             ' day 1, then day 1 of the next month, then day 30.

@@ -194,7 +194,8 @@ Public Class FRMPGPI3
 
     Private Sub FRMPGPI3_Load(sender As Object, e As EventArgs) Handles Me.Load
         Try
-            aEmpresaCbx = aEmpresa
+            ' A copy: "Selecione" stays out of the list the other screens share.
+            aEmpresaCbx = aEmpresa.Clone
             aEmpresaCbx(0) = "Selecione"
             EmpresaCbx.DataSource = aEmpresaCbx
             ' The default is the last day of the previous month: subtracting today's day number
