@@ -6,7 +6,8 @@ Public Class FRMWEML1
 
     Private Sub FRMWEML1_Load(sender As Object, e As EventArgs) Handles MyBase.Load
         Try
-            EmpresaCbx.DataSource = taEmpresa
+            ' A copy, so that the choice here does not move the other screens' company lists.
+            EmpresaCbx.DataSource = taEmpresa.Clone
             EmpresaCbx.SelectedIndex = Math.Min(1, EmpresaCbx.Items.Count - 1)
             MdiParent = MDIPrincipal
             CancelButton = SairBtn
