@@ -171,11 +171,11 @@ Public Class ContaMotorista
 		' The appended "-" makes sure Split always yields a second element: "1234-5" gives branch
 		' digit "5", while "1234" becomes "1234-" and gives "".
 		NAgenciaDv = Funções.FTrim((Colunas(6) & "-").Split("-")(1))
-		' The account type is the position in this list: C=0, P=1, S=2.
-		NTipoConta = Array.IndexOf(New String() {"C", "P", "S"}, Colunas(7))
+		' The account type is the position in this list, as ETipoConta: C=1, P=2, S=3.
+		NTipoConta = Array.IndexOf(New String() {"Selecione", "C", "P", "S"}, Colunas(7))
 		Long.TryParse(Colunas(8).Split("-")(0), NConta)
 		NContaDv = Funções.FTrim((Colunas(8) & "-").Split("-")(1))
-		NPessoaTitular = Array.IndexOf(JalviRenFunctions.aTipoTitular, Colunas(9))
+		NPessoaTitular = Array.IndexOf({"Selecione"}.Concat(JalviRenFunctions.aTipoTitular).ToArray, Colunas(9))
 		Long.TryParse(Funções.FSoAlgarismos(Colunas(10)), NCpfCnpjTitular)
 		NNomeTitular = Funções.FTrim(Colunas(11))
 

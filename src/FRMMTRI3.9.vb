@@ -42,7 +42,7 @@ Partial Public Class FRMMTRI3
             DadosDoMotoristaCorretos = False : DadosDaContaCorretos = False : DadosDiversosCorretos = False
             ExibindoFoto = False : FotoBrw.Visible = False : FotoBrw.Tag = False
             FDvwClear({DvwBoletos, DvwLancamentos, DvwMotoristas, DvwFtm, DvwDdb, DvwDpt, DvwLdp, DvwBlt})
-            GravarBtn.Enabled = False : DesligarBtn.Enabled = False : ReativarBtn.Enabled = False
+            GravarBtn.Enabled = False : DesligarBtn.Enabled = False
             MotoristaPnl.Tag = False
             Tbc.SelectedIndex = 0
             FTxtReadOnly(PrefixoTxt, False, False, True, True, True)
