@@ -91,7 +91,11 @@ Public Class ProgramaFixture
         AddHandler wTimer.Tick, Sub()
                                     For Each wForm In Application.OpenForms.Cast(Of Form).ToList
                                         If wForm.Modal Then
-                                            lTextos.Add(String.Join(" ", wForm.Controls.Cast(Of Control).Select(Function(c) c.Text)))
+                                            ' A MessageBox do Mono desenha o texto, que fica no campo msgbox_text.
+                                            Dim wCampo = wForm.GetType.GetField("msgbox_text", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)
+                                            lTextos.Add(String.Join(" ", wForm.Controls.Cast(Of Control).Select(Function(c) c.Text).Prepend(wCampo?.GetValue(wForm))))
+                                            ' Erro não tratado numa tela: "Continuar", como o usuário faria, em vez de encerrar o programa.
+                                            If TypeOf wForm Is ThreadExceptionDialog Then wForm.DialogResult = DialogResult.Ignore : Continue For
                                             Dim wTxt = wForm.Controls.OfType(Of TextBox).FirstOrDefault
                                             If wTxt IsNot Nothing Then wTxt.Text = wResposta
                                             If wForm.AcceptButton IsNot Nothing Then wForm.AcceptButton.PerformClick() Else wForm.Close()
