@@ -32,8 +32,12 @@ Public Class DptTests
         Return lTextos
     End Function
 
+    Private Shared Function FEscalar(wSql As String, ParamArray aParametros As Object()) As Object
+        Return ProgramaFixture.FEscalar(wSql, aParametros)
+    End Function
+
     Private Shared Sub Configurar(wChave As String, wValor As String)
-        ProgramaFixture.FEscalar("delete TB_OCR where OcrTabela='DIVERSOS' and OcrChave=@p0", wChave)
+        FEscalar("delete TB_OCR where OcrTabela='DIVERSOS' and OcrChave=@p0", wChave)
         FOcrInsert(wChave, wValor)
     End Sub
 
@@ -42,10 +46,10 @@ Public Class DptTests
     ''' posted, and one ride of 100,00 (QRU 800000 + RD number) in it.
     ''' </summary>
     Private Shared Function FNovoRd() As Integer
-        Dim wRd = FInteiro(ProgramaFixture.FEscalar("insert TB_DPT (DptTpDepositante, DptDtDeposito, DptMatricula, DptPrefixo, DptSituacao, DptEmpresa, DptQtBoletosInf, DptVrBoletosInf, DptQtBoletos, DptVrBoletos, DptPcBoletos, DptTxBoletos, DptVrDeposito)" &
+        Dim wRd = FInteiro(FEscalar("insert TB_DPT (DptTpDepositante, DptDtDeposito, DptMatricula, DptPrefixo, DptSituacao, DptEmpresa, DptQtBoletosInf, DptVrBoletosInf, DptQtBoletos, DptVrBoletos, DptPcBoletos, DptTxBoletos, DptVrDeposito)" &
                                 " values (1, convert(date, sysdatetime()), 7001, 701, 1, 1, 1, 100.00, 1, 100.00, 10.00, 10.00, 90.00) select scope_identity()"))
-        ProgramaFixture.FEscalar("insert TB_LDP (LdpDeposito, LdpData, LdpValor, LdpHistorico, LdpSituacao, LdpEmpresa) values (@p0, sysdatetime(), 100.00, 505, 1, 1), (@p0, sysdatetime(), 10.00, 105, 1, 1)", wRd)
-        ProgramaFixture.FEscalar("insert TB_CRF (CrfPrestador, CrfTipoQru, CrfQru, CrfDeposito, CrfSituacao, CrfEmitente, CrfVrCorrida, CrfVrDepositado, CrfPcTaxa, CrfVrTaxa, CrfContrato, CrfPrefixo, CrfData)" &
+        FEscalar("insert TB_LDP (LdpDeposito, LdpData, LdpValor, LdpHistorico, LdpSituacao, LdpEmpresa) values (@p0, sysdatetime(), 100.00, 505, 1, 1), (@p0, sysdatetime(), 10.00, 105, 1, 1)", wRd)
+        FEscalar("insert TB_CRF (CrfPrestador, CrfTipoQru, CrfQru, CrfDeposito, CrfSituacao, CrfEmitente, CrfVrCorrida, CrfVrDepositado, CrfPcTaxa, CrfVrTaxa, CrfContrato, CrfPrefixo, CrfData)" &
              " values (1, 1, @p0, @p1, 3, 1, 100.00, 100.00, 10.00, 10.00, 1, 701, convert(date, sysdatetime()))", 800000 + wRd, wRd)
         Return wRd
     End Function
@@ -55,11 +59,11 @@ Public Class DptTests
         Configurar("Faturar por qual período?", "DATA DEPÓSITO")
         Dim wFrm As FRMDPTI1 = Nothing
         Dim lMsg = ProgramaFixture.FResponder(Sub()
-                              wFrm = CType(ProgramaFixture.FAbrir("TSMDPTI1"), FRMDPTI1)
-                              If wRd = 0 Then Exit Sub
-                              wFrm.DepositoTxt.Text = wRd.ToString
-                              SClicar(wFrm.DepositoPesquisarBtn)
-                          End Sub)
+            wFrm = CType(ProgramaFixture.FAbrir("TSMDPTI1"), FRMDPTI1)
+            If wRd = 0 Then Exit Sub
+            wFrm.DepositoTxt.Text = wRd.ToString
+            SClicar(wFrm.DepositoPesquisarBtn)
+        End Sub)
         Assert.False(wFrm.IsDisposed, String.Join(" / ", lMsg))
         If wRd > 0 Then Assert.StartsWith($"RD {wRd}: 1 corridas", wFrm.StatusTxt.Text)
         Return wFrm
@@ -70,18 +74,18 @@ Public Class DptTests
         Dim wRd = FNovoRd()
         Dim wFrm = FAbrirRd(0)
         Dim lMsg = ProgramaFixture.FResponder(Sub()
-                              wFrm.PrefixoConveniadaDataCbx.SelectedIndex = 1
-                              wFrm.PrefixoConveniadaTxt.Text = "701"
-                              SClicar(wFrm.DepositoPesquisarBtn)
-                          End Sub)
+            wFrm.PrefixoConveniadaDataCbx.SelectedIndex = 1
+            wFrm.PrefixoConveniadaTxt.Text = "701"
+            SClicar(wFrm.DepositoPesquisarBtn)
+        End Sub)
         Dim lRds = wFrm.DvwDepositos.Rows.Cast(Of DataGridViewRow).Where(Function(r) Not r.IsNewRow).Select(Function(r) $"{r.Cells("depósito").Value}:{r.Cells("prefixo").Value}").ToList
         Assert.Contains($"{wRd}:701", lRds)
         Assert.All(lRds, Sub(r) Assert.EndsWith(":701", r))
         lMsg = ProgramaFixture.FResponder(Sub()
-                          wFrm.DepositoTxt.Text = wRd.ToString
-                          SClicar(wFrm.DepositoPesquisarBtn)
-                          SClicar(wFrm.AuditarBtn)
-                      End Sub)
+            wFrm.DepositoTxt.Text = wRd.ToString
+            SClicar(wFrm.DepositoPesquisarBtn)
+            SClicar(wFrm.AuditarBtn)
+        End Sub)
         Assert.Equal((800000 + wRd).ToString, wFrm.DvwBoletos("qru", 0).Value.ToString)
         Assert.Equal(2, wFrm.DvwLancamentos.Rows.Cast(Of DataGridViewRow).Count(Function(r) Not r.IsNewRow))
         Assert.Contains("saldo R$ 90,00", wFrm.StatusTxt.Text)
@@ -90,15 +94,15 @@ Public Class DptTests
 
     <Fact>
     Public Sub FRMDPTI1_CreditarDebitarLancaOHistoricoNoRd()
-        ProgramaFixture.FEscalar("if not exists (select 1 from TB_HTR where HtrHistorico=931) insert TB_HTR (HtrHistorico, HtrDescricao, HtrGrupo) values (931, 'Crédito teste', 'F')")
+        FEscalar("if not exists (select 1 from TB_HTR where HtrHistorico=931) insert TB_HTR (HtrHistorico, HtrDescricao, HtrGrupo) values (931, 'Crédito teste', 'F')")
         Dim wRd = FNovoRd()
         Dim wFrm = FAbrirRd(wRd)
         Dim lMsg = ProgramaFixture.FResponder(Sub()
-                              wFrm.CreditarDebitarCbx.SelectedItem = "931-Crédito teste"
-                              wFrm.CreditarDebitarTxt.Text = "12,34"
-                              SClicar(wFrm.CreditarDebitarBtn)
-                          End Sub)
-        Assert.Equal(12.34D, Fdecimal(ProgramaFixture.FEscalar("select sum(LdpValor) from TB_LDP where LdpDeposito=@p0 and LdpHistorico=931 and LdpSituacao=1", wRd)))
+            wFrm.CreditarDebitarCbx.SelectedItem = "931-Crédito teste"
+            wFrm.CreditarDebitarTxt.Text = "12,34"
+            SClicar(wFrm.CreditarDebitarBtn)
+        End Sub)
+        Assert.Equal(12.34D, Fdecimal(FEscalar("select sum(LdpValor) from TB_LDP where LdpDeposito=@p0 and LdpHistorico=931 and LdpSituacao=1", wRd)))
         Assert.Contains("saldo R$ 77,66", wFrm.StatusTxt.Text)
         wFrm.Close()
     End Sub
@@ -108,11 +112,11 @@ Public Class DptTests
         Dim wRd = FNovoRd()
         Dim wFrm = FAbrirRd(wRd)
         Dim lMsg = ProgramaFixture.FResponder(Sub()
-                              wFrm.DvwBoletos.Rows(0).Selected = True
-                              SClicar(wFrm.RetirarBoletoDeRdBtn)
-                          End Sub)
-        Assert.Equal(2, FInteiro(ProgramaFixture.FEscalar("select CrfSituacao from TB_CRF where CrfPrestador=1 and CrfTipoQru=1 and CrfQru=@p0 and CrfDeposito is null", 800000 + wRd)))
-        Assert.Equal("0|0.00", FTexto(ProgramaFixture.FEscalar("select ltrim(str(DptQtBoletos))+'|'+ltrim(str(DptVrDeposito, 10, 2)) from TB_DPT where DptDeposito=@p0", wRd)))
+            wFrm.DvwBoletos.Rows(0).Selected = True
+            SClicar(wFrm.RetirarBoletoDeRdBtn)
+        End Sub)
+        Assert.Equal(2, FInteiro(FEscalar("select CrfSituacao from TB_CRF where CrfPrestador=1 and CrfTipoQru=1 and CrfQru=@p0 and CrfDeposito is null", 800000 + wRd)))
+        Assert.Equal("0|0.00", FTexto(FEscalar("select ltrim(str(DptQtBoletos))+'|'+ltrim(str(DptVrDeposito, 10, 2)) from TB_DPT where DptDeposito=@p0", wRd)))
         Assert.Equal(0, wFrm.DvwBoletos.RowCount)
         wFrm.Close()
     End Sub
@@ -128,21 +132,21 @@ Public Class DptTests
         wFrm.Close()
     End Sub
 
-    ''' <summary>Rides of contract wContrato paid by e-boleto (forma 8, situação 2) today, unit wMatricula; QRU q is worth (q mod 100)*10.</summary>
+    ''' <summary>Today's e-boleto rides (forma 8, situação 2) of a contract; QRU q is worth (q mod 100)*10.</summary>
     Private Shared Sub SCorridasEletronicas(wContrato As Integer, wMatricula As Integer, ParamArray aQrus As Integer())
-        ProgramaFixture.FEscalar("if not exists (select 1 from TB_CLD where CldContrato=@p0) insert TB_CLD (CldContrato, CldEmpresa, CldNome, CldSituacao) values (@p0, 1, 'Cliente ' + ltrim(str(@p0)), 1)", wContrato)
+        FEscalar("if not exists (select 1 from TB_CLD where CldContrato=@p0) insert TB_CLD (CldContrato, CldEmpresa, CldNome, CldSituacao) values (@p0, 1, 'Cliente ' + ltrim(str(@p0)), 1)", wContrato)
         For Each wQru In aQrus
-            ProgramaFixture.FEscalar("insert TB_CRF (CrfPrestador, CrfTipoQru, CrfQru, CrfContrato, CrfData, CrfVrCorrida, CrfSituacao, CrfFormaPagto, CrfUnidade, CrfPrefixo, CrfEmpresa) values (1, 1, @p0, @p1, convert(date, sysdatetime()), @p2, 2, 8, @p3, 702, 1)",
+            FEscalar("insert TB_CRF (CrfPrestador, CrfTipoQru, CrfQru, CrfContrato, CrfData, CrfVrCorrida, CrfSituacao, CrfFormaPagto, CrfUnidade, CrfPrefixo, CrfEmpresa) values (1, 1, @p0, @p1, convert(date, sysdatetime()), @p2, 2, 8, @p3, 702, 1)",
                  wQru, wContrato, (wQru Mod 100) * 10, wMatricula)
         Next
     End Sub
 
     Private Shared Function FCrf(wQru As Integer, wCampos As String) As String
-        Return FTexto(ProgramaFixture.FEscalar($"select concat({wCampos}) from TB_CRF where CrfPrestador=1 and CrfTipoQru=1 and CrfQru=@p0", wQru), 0)
+        Return FTexto(FEscalar($"select concat({wCampos}) from TB_CRF where CrfPrestador=1 and CrfTipoQru=1 and CrfQru=@p0", wQru), 0)
     End Function
 
     Private Shared Function FMotorista(wPrefixo As Integer) As Integer
-        Return FInteiro(ProgramaFixture.FEscalar("insert TB_MTR (MtrNome, MtrPrefixo, MtrSituacao) values ('Motorista', @p0, 1) select scope_identity()", wPrefixo))
+        Return FInteiro(FEscalar("insert TB_MTR (MtrNome, MtrPrefixo, MtrSituacao) values ('Motorista', @p0, 1) select scope_identity()", wPrefixo))
     End Function
 
     Private Shared Function FAbrir(Of T As Form)(wTsm As String) As T
@@ -153,24 +157,29 @@ Public Class DptTests
 
     <Fact>
     Public Sub FRMDPTC1_ResumoDoDiaListaORdESeuSaldo()
-        ProgramaFixture.FEscalar("if not exists (select 1 from TB_HTR where HtrHistorico=505) insert TB_HTR (HtrHistorico, HtrDescricao, HtrSequencia) values (505, 'Vouchers', 1), (105, 'Taxa', 2)")
+        FEscalar("if not exists (select 1 from TB_HTR where HtrHistorico=505) insert TB_HTR (HtrHistorico, HtrDescricao, HtrSequencia) values (505, 'Vouchers', 1), (105, 'Taxa', 2)")
         Dim wData = #2005-03-14#
-        Dim wRd = FInteiro(ProgramaFixture.FEscalar("insert TB_DPT (DptTpDepositante, DptDtDeposito, DptMatricula, DptPrefixo, DptSituacao, DptQtBoletosInf, DptVrBoletosInf, DptQtBoletos, DptVrBoletos, DptQtWappaInf, DptVrWappaInf, DptQtWappa, DptVrWappa, DptLancado)" &
+        Dim wRd = FInteiro(FEscalar("insert TB_DPT (DptTpDepositante, DptDtDeposito, DptMatricula, DptPrefixo, DptSituacao, DptQtBoletosInf, DptVrBoletosInf, DptQtBoletos, DptVrBoletos, DptQtWappaInf, DptVrWappaInf, DptQtWappa, DptVrWappa, DptLancado)" &
                                 " values (1, @p0, 7002, 702, 1, 1, 100.00, 1, 90.00, 0, 0, 0, 0, 1) select scope_identity()", wData))
-        ProgramaFixture.FEscalar("insert TB_LDP (LdpDeposito, LdpData, LdpValor, LdpHistorico, LdpSituacao) values (@p0, @p1, 90.00, 505, 1), (@p0, @p1, 9.00, 105, 1)", wRd, wData)
+        FEscalar("insert TB_LDP (LdpDeposito, LdpData, LdpValor, LdpHistorico, LdpSituacao) values (@p0, @p1, 90.00, 505, 1), (@p0, @p1, 9.00, 105, 1)", wRd, wData)
         Dim wFrm = FAbrir(Of FRMDPTC1)("TSMDPTC1")
         Try
-            Dim lMsg = FResponder(Sub()
-                  SClicar(wFrm.DtDepositoDeLbl) : SClicar(wFrm.DtDepositoAteLbl)
-                  wFrm.DtDepositoDePkr.Value = wData : wFrm.DtDepositoAtePkr.Value = wData
-                  wFrm.SituacaoCbx.SelectedIndex = 1 : wFrm.TpDepositanteCbx.SelectedIndex = 1
-                  SClicar(wFrm.PesquisarBtn)
-                  SCelula(wFrm.DvwDepositos, 0)
-              End Sub)
-            Assert.True(wFrm.DvwResumo.RowCount = 1, String.Join(" / ", lMsg))
+            FResponder(Sub()
+                SClicar(wFrm.DtDepositoDeLbl) : SClicar(wFrm.DtDepositoAteLbl)
+                wFrm.DtDepositoDePkr.Value = wData : wFrm.DtDepositoAtePkr.Value = wData
+                wFrm.SituacaoCbx.SelectedIndex = 1 : wFrm.TpDepositanteCbx.SelectedIndex = 1
+                SClicar(wFrm.PesquisarBtn)
+                SCelula(wFrm.DvwDepositos, 0)
+            End Sub)
+            Assert.Equal(1, wFrm.DvwResumo.RowCount)
             Assert.Equal($"-10,00|{wRd}|2", $"{wFrm.DvwResumo("vr.diferença", 0).Value}|{wFrm.DvwDepositos("depósito", 0).Value}|{wFrm.DvwLancamentos.RowCount}")
             Assert.Equal("R$ 81,00", wFrm.VrSaldoRdTxt.Text)
             Assert.Equal(Color.Yellow, wFrm.VrSaldoRdTxt.BackColor)
+            FResponder(Sub()
+                wFrm.AgruparCbx.SelectedIndex = 1 : SClicar(wFrm.PesquisarBtn)
+                SCelula(wFrm.DvwResumo, 0, True)
+            End Sub)
+            Assert.Equal($"702|{wRd}|False", $"{wFrm.DvwResumo("prefixo", 0).Value}|{wFrm.DvwDepositos("depósito", 0).Value}|{wFrm.DvwDepositos.Columns("tipo dep").Visible}")
         Finally
             wFrm.Close()
         End Try
@@ -178,17 +187,17 @@ Public Class DptTests
 
     <Fact>
     Public Sub FRMDPTC1_AvisaCreditosPendentesERecusaPeriodoInvertido()
-        ProgramaFixture.FEscalar("insert TB_LDP (LdpData, LdpValor, LdpHistorico, LdpSituacao, LdpPrefixo) values (sysdatetime(), 12.34, 201, 1, 703)")
+        FEscalar("insert TB_LDP (LdpData, LdpValor, LdpHistorico, LdpSituacao, LdpPrefixo) values (sysdatetime(), 12.34, 201, 1, 703)")
         Dim wFrm As FRMDPTC1 = Nothing
         Dim lMsg = FResponder(Sub() wFrm = CType(ProgramaFixture.FAbrir("TSMDPTC1"), FRMDPTC1))
         Try
             Assert.Contains(lMsg, Function(m) m.Contains("aguardam liberação do faturamento"))
             Assert.Contains(wFrm.DvwPendentes.Rows.Cast(Of DataGridViewRow), Function(r) FInteiro(r.Cells("prefixo").Value) = 703 And Fdecimal(r.Cells("valor").Value) = 12.34D)
             lMsg = FResponder(Sub()
-              SClicar(wFrm.DtDepositoDeLbl) : SClicar(wFrm.DtDepositoAteLbl)
-              wFrm.DtDepositoDePkr.Value = #2005-03-14# : wFrm.DtDepositoAtePkr.Value = #2005-03-13#
-              SClicar(wFrm.PesquisarBtn)
-          End Sub)
+                SClicar(wFrm.DtDepositoDeLbl) : SClicar(wFrm.DtDepositoAteLbl)
+                wFrm.DtDepositoDePkr.Value = #2005-03-14# : wFrm.DtDepositoAtePkr.Value = #2005-03-13#
+                SClicar(wFrm.PesquisarBtn)
+            End Sub)
             Assert.Contains(lMsg, Function(m) m.Contains("Data final anterior à data inicial"))
             Assert.False(wFrm.DvwResumo.Visible)
         Finally
@@ -201,28 +210,28 @@ Public Class DptTests
         SCorridasEletronicas(97071, 0, 871005, 871003)
         Dim wFrm = FAbrir(Of FRMCRFT1)("TSMCRFT1")
         Try
-            Dim lMsg = FResponder(Sub()
-                  wFrm.ContratoTxt.Text = ""
-                  wFrm.DePkr.Value = Today.AddDays(1 - Today.Day) : wFrm.AtePkr.Value = Today
-                  SClicar(wFrm.PesquisarBtn)
-                  SCelula(wFrm.DvwContratos, wFrm.DvwContratos.Rows.Cast(Of DataGridViewRow).First(Function(r) FInteiro(r.Cells("CT").Value) = 97071).Index, True)
-              End Sub)
-            Assert.True(wFrm.DvwCorridas.RowCount = 2, String.Join(" / ", lMsg))
-            Assert.Equal("Cliente 97071|2 corrida(s) / R$ 80,00", $"{wFrm.NomeTxt.Text}|{wFrm.TotalTxt.Text}")
-            ' Only the row selected (Mono's SelectAll selects no rows here, so none selected would transfer none)
-            lMsg = FResponder(Sub()
-              wFrm.DvwCorridas.ClearSelection()
-              wFrm.DvwCorridas.Rows.Cast(Of DataGridViewRow).First(Function(r) FInteiro(r.Cells("QRU").Value) = 871003).Selected = True
-              SClicar(wFrm.TransferirBtn)
-          End Sub)
-            Assert.True(FCrf(871003, "CrfSituacao, '|', CrfUsuarioDep") = "3|Demo", String.Join(" / ", lMsg))
-            Assert.Equal($"2|1|871005", $"{FCrf(871005, "CrfSituacao")}|{wFrm.DvwCorridas.RowCount}|{wFrm.DvwCorridas("QRU", 0).Value}")
-            ' A ride changed after the search: the procedure refuses it and the row keeps the reason
-            ProgramaFixture.FEscalar("update TB_CRF set CrfSituacao=5 where CrfPrestador=1 and CrfTipoQru=1 and CrfQru=871005")
             FResponder(Sub()
-                           wFrm.DvwCorridas.Rows(0).Selected = True
-                           SClicar(wFrm.TransferirBtn)
-                       End Sub)
+                wFrm.ContratoTxt.Text = ""
+                wFrm.DePkr.Value = Today.AddDays(1 - Today.Day) : wFrm.AtePkr.Value = Today
+                SClicar(wFrm.PesquisarBtn)
+                SCelula(wFrm.DvwContratos, wFrm.DvwContratos.Rows.Cast(Of DataGridViewRow).First(Function(r) FInteiro(r.Cells("CT").Value) = 97071).Index, True)
+            End Sub)
+            Assert.Equal(2, wFrm.DvwCorridas.RowCount)
+            Assert.Equal("Cliente 97071|2 corrida(s) / R$ 80,00", $"{wFrm.NomeTxt.Text}|{wFrm.TotalTxt.Text}")
+            ' Only the row selected: under Mono SelectAll (none selected = all) selects no rows
+            FResponder(Sub()
+                wFrm.DvwCorridas.ClearSelection()
+                wFrm.DvwCorridas.Rows.Cast(Of DataGridViewRow).First(Function(r) FInteiro(r.Cells("QRU").Value) = 871003).Selected = True
+                SClicar(wFrm.TransferirBtn)
+            End Sub)
+            Assert.Equal("3|Demo", FCrf(871003, "CrfSituacao, '|', CrfUsuarioDep"))
+            Assert.Equal("2|1|871005", $"{FCrf(871005, "CrfSituacao")}|{wFrm.DvwCorridas.RowCount}|{wFrm.DvwCorridas("QRU", 0).Value}")
+            ' A ride changed after the search keeps the procedure's reason
+            FEscalar("update TB_CRF set CrfSituacao=5 where CrfPrestador=1 and CrfTipoQru=1 and CrfQru=871005")
+            FResponder(Sub()
+                wFrm.DvwCorridas.Rows(0).Selected = True
+                SClicar(wFrm.TransferirBtn)
+            End Sub)
             Assert.StartsWith("Corrida não finalizada", FTexto(wFrm.DvwCorridas("status", 0).Value, 0))
             Assert.Equal("5|", FCrf(871005, "CrfSituacao, '|', CrfUsuarioDep"))
         Finally
@@ -230,7 +239,7 @@ Public Class DptTests
         End Try
     End Sub
 
-    ''' <summary>FRMCRFL1's Load ends the program at HorarioEVersaoCorretos here: its jobs run the screen's own SQL as it formats it.</summary>
+    ''' <summary>FRMCRFL1's Load ends at HorarioEVersaoCorretos: its jobs run the screen's SQL as it formats it.</summary>
     Private Shared Function FSqlCrfl1(wCampo As String, ParamArray aValores As Object()) As Integer
         Using wFrm As New FRMCRFL1
             Dim aSql = CType(GetType(FRMCRFL1).GetField(wCampo, BF).GetValue(wFrm), String())
@@ -243,7 +252,7 @@ Public Class DptTests
         Dim wMtr = FMotorista(703)
         SCorridasEletronicas(97073, wMtr, 873005, 873015)
         SCorridasEletronicas(97074, wMtr, 874020)
-        ' Load: mínimo 1,00, máximo 100,00, contrato 97074 sem limite, WHERE adicional dos contratos deste teste
+        ' Load: mínimo 1,00, máximo 100,00, 97074 sem limite, WHERE adicional
         Assert.Equal(3, FSqlCrfl1("aUpdateCrf", FSqlNumeric(1D), FSqlNumeric(100D), FSqlData(Today.AddDays(-45)), FSqlStr("Demo"), " or CrfContrato in (97074)", " and CrfContrato in (97073, 97074)"))
         Assert.Equal("-2|3|Demo -1|3|Demo -2|3|Demo", String.Join(" ", {873005, 873015, 874020}.Select(Function(q) FCrf(q, "CrfDeposito, '|', CrfSituacao, '|', CrfUsuarioDep"))))
         ' LIBERAR a bloqueada, de novo (já liberada: nada), BLOQUEAR a liberada
@@ -255,18 +264,37 @@ Public Class DptTests
     Public Sub FRMDPTI1_PesquisaEletronicaSomaAsLiberadasPorMotorista()
         Dim wMtr = FMotorista(704)
         SCorridasEletronicas(97076, wMtr, 876010, 876020)
-        ProgramaFixture.FEscalar("update TB_CRF set CrfDeposito=-2, CrfSituacao=3 where CrfContrato=97076")
+        FEscalar("update TB_CRF set CrfDeposito=-2, CrfSituacao=3 where CrfContrato=97076")
         Dim wFrm = FAbrirRd(0)
         Try
-            Dim lMsg = FResponder(Sub()
-                  wFrm.EletronicoDePkr.Value = Today : wFrm.EletronicoAtePkr.Value = Today
-                  wFrm.EletronicoContratosTxt.Text = "97076"
-                  SClicar(wFrm.EletronicoPesquisarBtn)
-                  SCelula(wFrm.DvwEletronicoResumo, 0, True)
-              End Sub)
-            Assert.True(wFrm.DvwEletronicoResumo.RowCount = 1, String.Join(" / ", lMsg))
+            FResponder(Sub()
+                wFrm.EletronicoDePkr.Value = Today : wFrm.EletronicoAtePkr.Value = Today
+                wFrm.EletronicoContratosTxt.Text = "97076"
+                SClicar(wFrm.EletronicoPesquisarBtn)
+                SCelula(wFrm.DvwEletronicoResumo, 0, True)
+            End Sub)
+            Assert.Equal(1, wFrm.DvwEletronicoResumo.RowCount)
             Assert.Equal($"{wMtr}|2|300,00|2", $"{wFrm.DvwEletronicoResumo("matr", 0).Value}|{wFrm.DvwEletronicoResumo("qt", 0).Value}|{wFrm.DvwEletronicoResumo("valor", 0).Value}|{wFrm.DvwEletronicoCorridas.RowCount}")
             Assert.True(wFrm.EletronicoDepositarBtn.Enabled)
+        Finally
+            wFrm.Close()
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub FRMDPTI1_ImagensDoRdGravamOValorDaImagem()
+        Dim wRd = FNovoRd()
+        FEscalar("insert TB_IBL (IblId, IblDeposito, IblVrCorrida) values (@p0 + 9000000, @p0, 100.00)", wRd)
+        Dim wFrm = FAbrirRd(wRd)
+        Try
+            FResponder(Sub()
+                SClicar(wFrm.BoletosImagensBtn)
+                wFrm.DvwImagens.CurrentCell = wFrm.DvwImagens("valor", 0)
+                wFrm.ValorImagemTxt.Text = "95,50"
+                SClicar(wFrm.ValorImagemBtn)
+            End Sub)
+            Assert.Equal(95.5D, Fdecimal(FEscalar("select IblVrCorrida from TB_IBL where IblId=@p0", wRd + 9000000)))
+            Assert.Equal($"{wRd + 9000000}|Valor da imagem gravado", $"{wFrm.IdImagemTxt.Text}|{wFrm.StatusTxt.Text}")
         Finally
             wFrm.Close()
         End Try
@@ -278,15 +306,15 @@ Public Class DptTests
         IO.File.Delete(wArquivo)
         For Each aDigitados In {({"155056", "1"}), ({"99012"})}
             Dim lMsg = FResponder(Sub()
-                  ' filled as FRMDPTI1's ConferenciaBtn fills it: value (7) and 2 digits of the voucher
-                  Dim wFrm As New FRMDPTI2 With {.wArquivo = wArquivo}
-                  wFrm.aConferirTxt.Text = $"0015,50 56{vbCrLf}0009,90 12{vbCrLf}"
-                  wFrm.Show()
-                  For Each wDigitado In aDigitados
-                      wFrm.ValorVoucherTxt.Text = wDigitado : SClicar(wFrm.VerificarBtn)
-                  Next
-                  If Not wFrm.IsDisposed Then wFrm.Close()
-              End Sub)
+                ' as FRMDPTI1's ConferenciaBtn fills it
+                Dim wFrm As New FRMDPTI2 With {.wArquivo = wArquivo}
+                wFrm.aConferirTxt.Text = $"0015,50 56{vbCrLf}0009,90 12{vbCrLf}"
+                wFrm.Show()
+                For Each wDigitado In aDigitados
+                    wFrm.ValorVoucherTxt.Text = wDigitado : SClicar(wFrm.VerificarBtn)
+                Next
+                If Not wFrm.IsDisposed Then wFrm.Close()
+            End Sub)
             If aDigitados.Length = 2 Then
                 Assert.Contains(lMsg, Function(m) m.Contains("Valor/voucher não encontrado"))
                 Assert.Equal($"0009,90 12{vbCrLf}|0015,50 56{vbCrLf}", IO.File.ReadAllText(wArquivo))
