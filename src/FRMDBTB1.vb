@@ -538,8 +538,8 @@ Prosseguir:
                     If wVrDiferenca <> 0 Then
                         DvwTitulos.Item("VrDiferenca", iTitulos).Style = DvwCellYellow
                         If wAtraso > 0 Then
-                            DvwTitulos.Item("vencimento", iTitulos).Style = DvwCellYellow
-                            DvwTitulos.Item("pagamento", iTitulos).Style = DvwCellYellow
+                            DvwTitulos.Item("Vencimento", iTitulos).Style = DvwCellYellow
+                            DvwTitulos.Item("Pagamento", iTitulos).Style = DvwCellYellow
                             DvwTitulos.Item("Atraso", iTitulos).Style = DvwCellYellow
                         End If
                     End If
@@ -738,7 +738,7 @@ ProximoRegistro:
                 ' FlagStatus counts rows not written. The processed file name and the final
                 ' message depend on it.
                 If FInteiro(DvwTitulos.Item("Situacao", j).Value) <> 1 Then FlagStatus += 1 : GoTo ProximoRegistro                         'Título já baixado
-                If FTexto(DvwTitulos.Item("obs", j).Value, 0).ToLower.Contains("inexistente") Then FlagStatus += 1 : GoTo ProximoRegistro  'Título inexistente
+                If FTexto(DvwTitulos.Item("Obs", j).Value, 0).ToLower.Contains("inexistente") Then FlagStatus += 1 : GoTo ProximoRegistro  'Título inexistente
                 wEmpresa = FInteiro(DvwTitulos.Item("Empresa", j).Value)                    'Cedente
                 wTipo = FInteiro(DvwTitulos.Item("Tipo", j).Value)                          'Carteira, custodiada ou administrada
                 wConta = FInteiro(DvwTitulos.Item("Conta", j).Value)                        'Número da conta
