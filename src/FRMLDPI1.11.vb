@@ -10,11 +10,7 @@ Imports SolnoLor.Pagamentos.OrdemDePagamentoEstruturado
 Partial Public Class FRMLDPI1
     Inherits System.Windows.Forms.Form
 
-    ''' <summary>
-    ''' FRMLDPP1 hands in its own grid of payments and its remittance folder; the file is then made
-    ''' from that grid's selected rows.
-    ''' </summary>
-    Friend Sub GerarRemessa(Optional DvwSelecao As DataGridView = Nothing, Optional wPastaRemessas As String = Nothing)
+    Private Sub GerarRemessa()
         Dim wLctos As String = ""
         Dim wContasId As New List(Of Integer)
         Dim cfj2 As New CFJ
@@ -44,14 +40,13 @@ Partial Public Class FRMLDPI1
             wTrailerLote = New Pagamentos.Febraban.TrailerLote
             wTrailerArquivo = New Pagamentos.Febraban.TrailerArquivo
             If Not HorarioEVersaoCorretos() Then Exit Sub
-            If DvwSelecao Is Nothing Then DvwSelecao = DvwPagamentos Else PastaRemessas = wPastaRemessas
-            If DvwSelecao.SelectedRows.Count = 0 Then DvwSelecao.SelectAll()
+            If DvwPagamentos.SelectedRows.Count = 0 Then DvwPagamentos.SelectAll()
             wQuantOutros = 0
             wValorOutros = 0
             wQuantLiberados = 0
             wValorLiberados = 0
             'CONTAR SELEÇÃO
-            For Each Row As DataGridViewRow In DvwSelecao.SelectedRows
+            For Each Row As DataGridViewRow In DvwPagamentos.SelectedRows
                 wBruto = Fdecimal(Row.Cells("valor").Value)
                 wDesconto = Fdecimal(Row.Cells("desconto").Value)
                 wAcrescimo = Fdecimal(Row.Cells("acréscimo").Value)

@@ -98,13 +98,7 @@ Partial Public Class FRMLDPP1
   Private Sub PagarGerarRemessaBtn_Click(sender As Object, e As EventArgs) Handles PagarGerarRemessaBtn.Click
     ' The button's caption decides the action, so renaming it changes the behaviour.
     If PagarGerarRemessaBtn.Text.ToLower.Contains("pagar") Then Pagar()
-    If PagarGerarRemessaBtn.Text.ToLower.Contains("gerar remessa") Then
-      ' The remittance file is written by FRMLDPI1's routine, from the rows selected here.
-      Using wFrmLdpi1 As New FRMLDPI1
-        wFrmLdpi1.GerarRemessa(DvwPagamentos, PastaRemessas)
-      End Using
-      Pesquisar("")
-    End If
+    If PagarGerarRemessaBtn.Text.ToLower.Contains("gerar remessa") Then GerarRemessa()
   End Sub
   Private Sub RejeitadoBtn_Click(sender As Object, e As EventArgs) Handles RejeitadoBtn.Click
     Dim wDvwCell As DataGridViewCell = DvwPagamentos.CurrentCell
