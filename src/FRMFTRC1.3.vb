@@ -302,7 +302,7 @@ Partial Public Class FRMFTRC1
         Me.DePkr.Visible = Not Me.DePkr.Visible
     End Sub
 
-    Private Sub DeLbl_DoubleClick(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub DeLbl_DoubleClick(ByVal sender As Object, ByVal e As System.EventArgs) Handles DeLbl.DoubleClick
         ' A double-click switches the label between the two captions in aDeLbl.
         Me.DeLbl.Text = If(Me.DeLbl.Text = aDeLbl(0), aDeLbl(1), aDeLbl(0))
     End Sub

@@ -358,7 +358,8 @@ Partial Public Class FRMFTRC1
                                     'Atualizando a variável rotinas no SqlsqlScriptsForaDeFormatting
                                     rotinaSqlScripts(1) = String.Format(rotinaSqlScripts(0), vbCrLf, FSqlNumeric(cFTR.Fatura, ",", True), FSqlStr(WebFaturaPasta & WebFaturaArquivo, True, ","), "Fatura")
                                     wStatus = FTexto(FSqlExecuteScalar(rotinaSqlScripts(1)), 0)
-                                    File.Delete(FaturasArquivoHtml)
+                                    ' The PDF step after the loop reads this file for a single invoice.
+                                    If Not (lFaturas.Count = 1 And GerarPdfChk.Checked) Then File.Delete(FaturasArquivoHtml)
                                     If FSemErrosAlertas(wStatus, "") Then
                                         'Atualizando a tabela FTR
                                         cFTR.UrlFatura = WebFaturaPasta & WebFaturaArquivo

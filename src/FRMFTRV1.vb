@@ -8,14 +8,8 @@ Public Class FRMFTRV1
                             "       left join TB_HTR on HtrHistorico=DftHistorico{0}" &
                             "       where DftEmpresa=@Empresa and DftFatura=@Fatura{0}" &
                             "       order by DftHistorico"
-    Dim wGravar As String = "if @Valor=0{0}" &
-                            "    delete TB_DFT where DftEmpresa=@Empresa and DftFatura=@Fatura and DftHistorico=@Historico{0}" &
-                            "else if exists (select 1 from TB_DFT where DftEmpresa=@Empresa and DftFatura=@Fatura and DftHistorico=@Historico){0}" &
-                            "    update TB_DFT set DftValor=@Valor, DftDescricao=@Descricao, DftAlteradoPor=@AlteradoPor, DftAlteradoEm=SysDateTime(){0}" &
-                            "           where DftEmpresa=@Empresa and DftFatura=@Fatura and DftHistorico=@Historico{0}" &
-                            "else{0}" &
-                            "    insert TB_DFT (DftEmpresa, DftFatura, DftHistorico, DftValor, DftDescricao, DftAlteradoPor, DftAlteradoEm){0}" &
-                            "           values (@Empresa, @Fatura, @Historico, @Valor, @Descricao, @AlteradoPor, SysDateTime())"
+    ''' <summary>The line is kept by dbo.JalviRenDftUpdate, as FTR.FFtrVerificarTributos keeps its lines (value 0 removes it).</summary>
+    Dim wGravar As String = "declare @Status int{0}exec @Status=dbo.JalviRenDftUpdate @Empresa, @Fatura, @Historico, @Descricao, @Valor, @AlteradoPor{0}select @Status"
     Dim cFTR As New FTR
 
     Private Sub FRMFTRV1_Load(sender As Object, e As EventArgs) Handles MyBase.Load
@@ -93,7 +87,7 @@ Public Class FRMFTRV1
                         .AddWithValue("@Descricao", DescricaoTxt.Text)
                         .AddWithValue("@AlteradoPor", wpLogin)
                     End With
-                    wCmd.ExecuteNonQuery()
+                    If FInteiro(wCmd.ExecuteScalar()) < 0 Then FSemErrosAlertas("Não foi possível gravar", "") : Exit Sub
                 End Using
                 VerificarTributos()
             End If

@@ -397,7 +397,8 @@ Partial Public Class FRMMTRI3
     Private Sub EmpresaCbx_SelectedIndexChanged(sender As Object, e As EventArgs) Handles EmpresaCbx.SelectedIndexChanged
         Dim wEmpresa As Integer = EmpresaCbx.SelectedIndex
         EmpresaPbx.Visible = wEmpresa > 0 AndAlso wEmpresa < lEmpresaDados.Count AndAlso FTexto(lEmpresaDados(wEmpresa).UrlLogo, 0) <> ""
-        If EmpresaPbx.Visible Then EmpresaPbx.LoadAsync(lEmpresaDados(wEmpresa).UrlLogo)
+        ' Loaded once a logo: the box has one WebClient, busy while the logo loads.
+        If EmpresaPbx.Visible And EmpresaPbx.ImageLocation <> lEmpresaDados(wEmpresa).UrlLogo Then EmpresaPbx.LoadAsync(lEmpresaDados(wEmpresa).UrlLogo)
     End Sub
 
     ''' <summary>On a new driver the profile brings its company and the unit type of the prefix.</summary>
