@@ -272,9 +272,9 @@ Partial Public Class FRMCRFC1
                 ' Saved before DvwResumo is hidden below, so its earlier visibility is still
                 ' known.
                 wDvwResumoVisible = DvwResumo.Visible
-                wPrestador = FInteiro(DvwQrus("Prestador", wQruExibidaRowIndex).Value)
-                wTipoQru = FInteiro(DvwQrus("Tipo QRU", wQruExibidaRowIndex).Value)
-                wQru = FInteiro(DvwQrus("Qru", wQruExibidaRowIndex).Value)
+                wPrestador = FInteiro(DvwQrus("prestador", wQruExibidaRowIndex).Value)
+                wTipoQru = FInteiro(DvwQrus("tipo QRU", wQruExibidaRowIndex).Value)
+                wQru = FInteiro(DvwQrus("qru", wQruExibidaRowIndex).Value)
                 AtualizarMatriculaChk.Checked = True
                 cCRF = New CRF(wPrestador, wTipoQru, wQru)
                 cDPT = New DPT(cCRF.Deposito)

@@ -142,8 +142,8 @@ Public Class FRMPFJI1
             If cPfjLido.StatusLeitura = 1 Then
                 wStatus = PFJ.FUpdate(cPFJ, cPfjLido)
             Else
-                ' As FRMPFJI2 does, a new person takes the next cadastro and code of its group.
-                cPFJ.Cadastro = CInt(FProximo("select isnull(max(PfjCadastro),0)+1 from TB_PFJ where PfjGrupo=@Grupo", cPFJ.Grupo))
+                ' The next cadastro (the key of TB_PFJ) and the next code of its group.
+                cPFJ.Cadastro = CInt(FProximo("select isnull(max(PfjCadastro),0)+1 from TB_PFJ", cPFJ.Grupo))
                 cPFJ.Codigo = CInt(FProximo("select isnull(max(PfjCodigo),0)+1 from TB_PFJ where PfjGrupo=@Grupo", cPFJ.Grupo))
                 cPFJ.Situacao = 1
                 wStatus = PFJ.FInsert(cPFJ)

@@ -80,7 +80,7 @@ Public Class FRMPFJI2
                 "    if @Acao='I'{0}" &
                 "       if isnull(@Cadastro,0)=0{0}" &
                 "          begin{0}" &
-                "            select top 1 @Cadastro=PfjCadastro from TB_PFJ where PfjGrupo=@Grupo order by PfjCadastro desc{0}" &
+                "            select top 1 @Cadastro=PfjCadastro from TB_PFJ order by PfjCadastro desc{0}" &
                 "            select top 1 @Codigo=PfjCodigo from TB_PFJ where PfjGrupo=@Grupo order by PfjCodigo desc{0}" &
                 "            set @Cadastro=isnull(@Cadastro,0)+1{0}" &
                 "            set @Codigo=isnull(@Codigo,0)+1{0}" &
@@ -439,7 +439,7 @@ Public Class FRMPFJI2
                 If Not FSemErrosAlertas(wErros, "") Then Exit Sub
                 ' Despite its name, wContaId receives the number of accounts with the same bank,
                 ' agency, number and type.
-                wSelect = String.Format("declare @Qt int=0 select @Qt=count(1) from TB_CFJ where CfjBanco={0} and CfjAgencia={1} and CfjConta={2} and CfjTipoConta={3} select @Qt", wBanco, wAgencia, wConta, Val(TipoContaCbx.SelectedItem))
+                wSelect = String.Format("declare @Qt int=0 select @Qt=count(1) from TB_CFJ where CfjBanco={0} and CfjAgencia={1} and CfjConta={2} and CfjTipoConta={3} select @Qt", wBanco, wAgencia, wConta, TipoContaCbx.SelectedIndex)
                 wContaId = FInteiro(FSqlExecuteScalar(wSelect))
                 If wContaId > 0 Then wErros &= String.Format("Conta já cadastrada ({0}){1}", wContaId, L)
                 If Not FSemErrosAlertas(wErros, "") Then Exit Sub
@@ -656,7 +656,7 @@ Public Class FRMPFJI2
             ExcluirContaBtn.Visible = DvwContas.Rows.Count > 0 And PodeExcluirContasSemLancamentos
             ' A single account is selected automatically; any selection other than exactly one row
             ' is cleared, leaving the button on "Selecione uma conta".
-            If DvwContas.Rows.Count = 1 Then DvwContas.SelectAll()
+            If DvwContas.Rows.Count = 1 Then DvwContas.Rows(0).Selected = True
             If DvwContas.SelectedRows.Count <> 1 Then DvwContas.ClearSelection()
             If DvwContas.SelectedRows.Count = 1 Then
                 SituacaoContaBtn.Text = If(FTexto(DvwContas.SelectedRows(0).Cells("sit").Value, 0) = "A", "INATIVAR conta", "ATIVAR conta")

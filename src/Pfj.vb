@@ -233,7 +233,7 @@ Public Class PFJ
     Public Shared Function FInsert(ByRef cPFJ As PFJ) As String
         Dim wPfjInsert As String = "{1}" +
             "        if exists (select 1 from TB_PFJ where PfjPessoa=@Pessoa and PfjCpfCnpj=@CpfCnpj){0}" +
-            "            select 'CPF/CNPJ já cadastrado'[status]{0}" +
+            "            begin rollback tran select 'CPF/CNPJ já cadastrado'[status] end{0}" +
             "        else{0}" +
             "            begin{0}" +
             "                insert TB_PFJ (PfjCadastro, PfjGrupo, PfjCodigo, PfjChave, PfjPessoa, PfjSexo, PfjCpfCnpj, PfjRgInscr, PfjCcm, PfjCei, PfjInss, PfjTitulo, PfjNome, PfjNomeFantasia, PfjEndereco,{0}" +

@@ -203,7 +203,7 @@ Public Class RFJ
         Dim wSql As String
 
         wInsert = "{1}        if exists (select 1 from TB_RFJ where RfjTipo=@Tipo and RfjCodigo=@Codigo){0}" &
-                  "            select 'Código já cadastrado'[status]{0}" &
+                  "            begin rollback tran select 'Código já cadastrado'[status] end{0}" &
                   "        else{0}" &
                   "            begin{0}" &
                   "                insert TB_RFJ (RfjCadastro, RfjTipo, RfjCodigo, RfjInicio, RfjTermino, RfjSituacao, RfjTelefone, RfjEmail, RfjContato, RfjObs, RfjAlteradoPor, RfjAlteradoEm){0}" &
