@@ -6,19 +6,12 @@ Public Class CadastrosQrus2Tests
 
     Private Shared ReadOnly wSufixo As Integer = Environment.TickCount And &HFFFFF
 
-    Private Shared Function Configurar(wChave As String, wValor As String) As String
-        Dim wAntes = FOcrSelect(wChave)
-        FEscalar("delete TB_OCR where OcrTabela='DIVERSOS' and OcrChave=@p0", wChave)
-        If wValor IsNot Nothing AndAlso wValor <> "" Then FOcrInsert(wChave, wValor)
-        Return wAntes
-    End Function
-
     Private Shared Sub SEvento(wControle As Control, wMetodo As String, wArgs As EventArgs)
         wControle.GetType().GetMethod(wMetodo, BindingFlags.NonPublic Or BindingFlags.Instance, Nothing, {wArgs.GetType()}, Nothing).Invoke(wControle, {wArgs})
     End Sub
 
     Private Shared Function FConfigurar(aChaves As String(), aValores As String()) As String()
-        Return aChaves.Zip(aValores, Function(c, v) Configurar(c, v)).ToArray
+        Return aChaves.Zip(aValores, Function(c, v) ProgramaFixture.Configurar(c, v)).ToArray
     End Function
 
     Private Shared Function N(wSql As String, ParamArray aPar As Object()) As Long
@@ -28,10 +21,6 @@ Public Class CadastrosQrus2Tests
     Private Shared Function J(lMsg As List(Of String)) As String
         Return String.Join(" / ", lMsg)
     End Function
-
-    Private Shared Sub SClicar(wBotao As Control)
-        SEvento(wBotao, "OnClick", EventArgs.Empty)
-    End Sub
 
     Private Shared Function FCpf(wBase As Long) As String
         Dim wCpf = Format(wBase Mod 1000000000, "000000000")
@@ -48,27 +37,6 @@ Public Class CadastrosQrus2Tests
         Next
     End Sub
 
-    Private Shared Sub SEscolherArquivo(wArquivo As String, wAcao As Action)
-        Dim wTimer As New Timer With {.Interval = 300}
-        AddHandler wTimer.Tick,
-            Sub()
-                For Each wDlg In Application.OpenForms.Cast(Of Form).Where(Function(f) f.Modal AndAlso f.AcceptButton IsNot Nothing).ToList
-                    Dim wCbx = FControles(wDlg).OfType(Of ComboBox).FirstOrDefault(Function(c) c.DropDownStyle = ComboBoxStyle.DropDown)
-                    If wCbx IsNot Nothing Then wCbx.Text = wArquivo : wDlg.AcceptButton.PerformClick()
-                Next
-            End Sub
-        wTimer.Start()
-        Try
-            wAcao()
-        Finally
-            wTimer.Stop()
-        End Try
-    End Sub
-
-    Private Shared Function FControles(wPai As Control) As IEnumerable(Of Control)
-        Return wPai.Controls.Cast(Of Control).SelectMany(Function(c) {c}.Concat(FControles(c)))
-    End Function
-
 
     <Fact>
     Public Sub FRMPFJI2_ContaConferidaGravadaInativadaEExcluida()
@@ -78,7 +46,7 @@ Public Class CadastrosQrus2Tests
         Dim wFrm = CType(FAbrir("TSMPFJI2"), FRMPFJI2)
         Try
             wFrm.CadastroTxt.Text = wCpf
-            Dim lMsg = FResponder(Sub() SClicar(wFrm.PesquisarBtn))
+            Dim lMsg = FResponder(Sub() ProgramaFixture.SClicar(wFrm.PesquisarBtn))
             Assert.Equal("NOVO", wFrm.CadastroTxt.Text)
             wFrm.NomeTxt.Text = $"Favorecido Banco {wSufixo}"
             Dim SConta = Sub(wDv As String)
@@ -86,26 +54,26 @@ Public Class CadastrosQrus2Tests
                              wFrm.BancoTxt.Text = "237" : wFrm.AgenciaTxt.Text = "1234" : wFrm.ContaTxt.Text = $"{wConta}-{wDv}"
                          End Sub
             SConta("X")
-            lMsg = FResponder(Sub() SClicar(wFrm.GravarBtn))
+            lMsg = FResponder(Sub() ProgramaFixture.SClicar(wFrm.GravarBtn))
             Assert.Contains(lMsg, Function(m) m.Contains("DV conta incorreto"))
             SConta(JalviRenFunctions.FBradescoDv(wConta))
-            lMsg = FResponder(Sub() SClicar(wFrm.GravarBtn))
+            lMsg = FResponder(Sub() ProgramaFixture.SClicar(wFrm.GravarBtn))
             Dim wId = N("select CfjContaId from TB_CFJ join TB_PFJ on PfjCadastro=CfjCadastro where PfjCpfCnpj=@p0 and CfjBanco=237 and CfjAgencia=1234 and CfjConta=@p1 and CfjTipoConta=1 and CfjSituacao=1", CLng(wCpf), wConta)
             Assert.True(wId > 0, J(lMsg))
             wFrm.CadastroTxt.Text = FCpf(711000000 + wSufixo)
-            FResponder(Sub() SClicar(wFrm.PesquisarBtn))
+            FResponder(Sub() ProgramaFixture.SClicar(wFrm.PesquisarBtn))
             wFrm.NomeTxt.Text = $"Outro Favorecido {wSufixo}"
             SConta(JalviRenFunctions.FBradescoDv(wConta))
-            lMsg = FResponder(Sub() SClicar(wFrm.GravarBtn))
+            lMsg = FResponder(Sub() ProgramaFixture.SClicar(wFrm.GravarBtn))
             Assert.Contains(lMsg, Function(m) m.Contains("Conta já cadastrada"))
-            SClicar(wFrm.SairBtn)
+            ProgramaFixture.SClicar(wFrm.SairBtn)
             wFrm.CadastroTxt.Text = wCpf
-            lMsg = FResponder(Sub() SClicar(wFrm.PesquisarBtn))
+            lMsg = FResponder(Sub() ProgramaFixture.SClicar(wFrm.PesquisarBtn))
             Assert.True(wFrm.SituacaoContaBtn.Text = "INATIVAR conta", J(lMsg))
-            lMsg = FResponder(Sub() SClicar(wFrm.SituacaoContaBtn))
+            lMsg = FResponder(Sub() ProgramaFixture.SClicar(wFrm.SituacaoContaBtn))
             Assert.True(N("select CfjSituacao from TB_CFJ where CfjContaId=@p0", wId) = 2, J(lMsg))
             Assert.Equal("ATIVAR conta", wFrm.SituacaoContaBtn.Text)
-            lMsg = FResponder(Sub() SClicar(wFrm.ExcluirContaBtn))
+            lMsg = FResponder(Sub() ProgramaFixture.SClicar(wFrm.ExcluirContaBtn))
             Assert.True(N("select count(1) from TB_CFJ where CfjContaId=@p0", wId) = 0, J(lMsg))
         Finally
             wFrm.Close()
@@ -118,22 +86,22 @@ Public Class CadastrosQrus2Tests
         Dim wNome = $"Funcionario Cadastro {wSufixo}"
         Dim wFrm = CType(FAbrir("TSMPFJI1_5"), FRMPFJI1)
         Try
-            SClicar(wFrm.NovoBtn)
+            ProgramaFixture.SClicar(wFrm.NovoBtn)
             wFrm.NomeTxt.Text = wNome
             wFrm.PessoaCbx.SelectedIndex = 1
             wFrm.CpfCnpjTxt.Text = FCpf(720000000 + wSufixo)
-            Dim lMsg = FResponder(Sub() SClicar(wFrm.GravarBtn))
+            Dim lMsg = FResponder(Sub() ProgramaFixture.SClicar(wFrm.GravarBtn))
             Dim wCadastro = N("select PfjCadastro from TB_PFJ where PfjNome=@p0 and PfjGrupo=5 and PfjPessoa=1", wNome)
             Assert.True(wCadastro > 0, J(lMsg))
             Dim wCodigo = FTexto(FEscalar("select RfjCodigo from TB_RFJ where RfjCadastro=@p0 and RfjTipo=5 and RfjSituacao=1", wCadastro), 0)
             Assert.True(wCodigo <> "" AndAlso wCodigo = wFrm.CodigoTxt.Text, J(lMsg))
             wFrm.SituacaoCbx.SelectedIndex = RFJ.ESituacao.Inativo
-            lMsg = FResponder(Sub() SClicar(wFrm.GravarBtn))
+            lMsg = FResponder(Sub() ProgramaFixture.SClicar(wFrm.GravarBtn))
             Assert.True(N("select RfjSituacao from TB_RFJ where RfjCadastro=@p0 and RfjTipo=5 and RfjCodigo=@p1", wCadastro, wCodigo) = RFJ.ESituacao.Inativo, J(lMsg))
             Dim wCpf = wFrm.CpfCnpjTxt.Text
-            SClicar(wFrm.NovoBtn)
+            ProgramaFixture.SClicar(wFrm.NovoBtn)
             wFrm.NomeTxt.Text = "Funcionario Repetido" : wFrm.PessoaCbx.SelectedIndex = 1 : wFrm.CpfCnpjTxt.Text = wCpf
-            Assert.Contains(FResponder(Sub() SClicar(wFrm.GravarBtn)), Function(m) m.Contains("CPF/CNPJ já cadastrado"))
+            Assert.Contains(FResponder(Sub() ProgramaFixture.SClicar(wFrm.GravarBtn)), Function(m) m.Contains("CPF/CNPJ já cadastrado"))
             Assert.Equal(0, FInteiro(FSqlExecuteScalar("select @@trancount")))
         Finally
             wFrm.Close()
@@ -151,12 +119,12 @@ Public Class CadastrosQrus2Tests
         Dim wQru = 811000000 + wSufixo
         Dim wContrato = 1
         SCorrida(wQru, wContrato, 2, 20D) : SCorrida(wQru + 1, wContrato, 1, 0D)
-        Dim wAntes = Configurar("FRMCRFC1-Reativar corridas como eletrônico depositado", "True")
+        Dim wAntes = ProgramaFixture.Configurar("FRMCRFC1-Reativar corridas como eletrônico depositado", "True")
         Dim wFrm = CType(FAbrir("TSMCRFC1"), FRMCRFC1)
         Try
             wFrm.CampoCbx.SelectedIndex = 0
             wFrm.DataDePkr.Value = Today.AddDays(-3) : wFrm.DataAtePkr.Value = Today.AddDays(-3)
-            Dim lMsg = FResponder(Sub() SClicar(wFrm.PesquisarBtn))
+            Dim lMsg = FResponder(Sub() ProgramaFixture.SClicar(wFrm.PesquisarBtn))
             Dim wLinha = wFrm.DvwResumo.Rows.Cast(Of DataGridViewRow).FirstOrDefault(Function(r) FInteiro(r.Cells("Contrato").Value) = wContrato)
             Assert.True(wLinha IsNot Nothing, J(lMsg))
             lMsg = FResponder(Sub() SEvento(wFrm.DvwResumo, "OnCellDoubleClick", New DataGridViewCellEventArgs(0, wLinha.Index)))
@@ -167,15 +135,15 @@ Public Class CadastrosQrus2Tests
             wFrm.AtualizarMatriculaChk.Checked = False
             wFrm.NovoVrCorridaTxt.Text = "27,50"
             wFrm.NovaOrigemTxt.Text = "Rua Nova"
-            lMsg = FResponder(Sub() SClicar(wFrm.GravarBtn))
+            lMsg = FResponder(Sub() ProgramaFixture.SClicar(wFrm.GravarBtn))
             Assert.True(N("select count(1) from TB_CRF where CrfQru=@p0 and CrfVrCorrida=27.5 and CrfOrigem='Rua Nova'", wQru) = 1, J(lMsg))
             wFrm.DvwQrus.ClearSelection()
             wFrm.DvwQrus.Rows.Cast(Of DataGridViewRow).First(Function(r) FInteiro(r.Cells("qru").Value) = wQru + 1).Selected = True
-            lMsg = FResponder(Sub() SClicar(wFrm.ReativarCorridaBtn))
+            lMsg = FResponder(Sub() ProgramaFixture.SClicar(wFrm.ReativarCorridaBtn))
             Assert.True(N("select count(1) from TB_CRF where CrfQru=@p0 and CrfSituacao=3 and CrfFormaPagto=8 and CrfBoleto=@p0", wQru + 1) = 1, J(lMsg))
         Finally
             wFrm.Close()
-            Configurar("FRMCRFC1-Reativar corridas como eletrônico depositado", wAntes)
+            ProgramaFixture.Configurar("FRMCRFC1-Reativar corridas como eletrônico depositado", wAntes)
         End Try
     End Sub
 
@@ -191,9 +159,9 @@ Public Class CadastrosQrus2Tests
         Dim wFrm As FRMCRFI8
         Try
             Dim lMsg = FResponder(Sub() wFrm = CType(FAbrir("TSMCRFI8"), FRMCRFI8))
-            lMsg = FResponder(Sub() SEscolherArquivo(wArquivo, Sub() SClicar(wFrm.ArquivoCsvBtn)))
+            lMsg = FResponder(Sub() ProgramaFixture.SClicar(wFrm.ArquivoCsvBtn), wArquivo:=wArquivo)
             Assert.True(wFrm.DvwCorridas.RowCount = 1 AndAlso wFrm.ProcessarBtn.Enabled, wFrm.ErrosTxt.Text & J(lMsg))
-            lMsg = FResponder(Sub() SClicar(wFrm.ProcessarBtn))
+            lMsg = FResponder(Sub() ProgramaFixture.SClicar(wFrm.ProcessarBtn))
             Assert.True(N("select count(1) from TB_CRF where CrfPrestador=1 and CrfTipoQru=8 and CrfQru=@p0 and CrfContrato=96061 and CrfFormaPagto=8 and CrfVrCorrida=31.5", wId) = 1, J(lMsg))
         Finally
             wFrm?.Close()
@@ -215,9 +183,9 @@ Public Class CadastrosQrus2Tests
         Dim wFrm As FRMCRFI7
         Try
             Dim lMsg = FResponder(Sub() wFrm = CType(FAbrir("TSMCRFI7"), FRMCRFI7))
-            lMsg = FResponder(Sub() SEscolherArquivo(wArquivo, Sub() SClicar(wFrm.ExtratosBtn)))
+            lMsg = FResponder(Sub() ProgramaFixture.SClicar(wFrm.ExtratosBtn), wArquivo:=wArquivo)
             Assert.True(wFrm.DvwCorridas.RowCount = 1 AndAlso wFrm.ProcessarBtn.Enabled, wFrm.ErrosTxt.Text & J(lMsg))
-            lMsg = FResponder(Sub() SClicar(wFrm.ProcessarBtn))
+            lMsg = FResponder(Sub() ProgramaFixture.SClicar(wFrm.ProcessarBtn))
             Assert.True(N("select count(1) from TB_CRF where CrfPrestador=1 and CrfTipoQru=7 and CrfQru=@p0 and CrfContrato=5555 and CrfVrCorrida=45.9 and CrfCc=@p1", wQru, $"{wData:dd/MM/yyyy}") = 1, J(lMsg))
             Assert.False(IO.File.Exists(wArquivo))
         Finally
@@ -232,9 +200,9 @@ Public Class CadastrosQrus2Tests
         FEscalar("delete TB_MTR where MtrIdPrefixo in (501, 502) and MtrPrefixo in (101, 102) delete TB_CLD where CldContrato in (7001, 7002) and CldIdContrato in (901, 902)")
         Dim wFrm = CType(FAbrir("TSMCRFI5"), FRMCRFI5)
         Try
-            Dim lMsg = FResponder(Sub() SClicar(wFrm.TaxistasBtn))
+            Dim lMsg = FResponder(Sub() ProgramaFixture.SClicar(wFrm.TaxistasBtn))
             Assert.True(N("select count(1) from TB_MTR where MtrIdPrefixo=501 and MtrPrefixo=101 and MtrCpfCnpj=12345678909 and MtrPlaca='FKT2B45'") = 1, J(lMsg))
-            lMsg = FResponder(Sub() SClicar(wFrm.EmpresasBtn))
+            lMsg = FResponder(Sub() ProgramaFixture.SClicar(wFrm.EmpresasBtn))
             Assert.True(N("select count(1) from TB_CLD where CldContrato=7001 and CldIdContrato=901 and CldNome='Alfa Engenharia Ltda' and CldCpfCnpj=44555666000181") = 1, J(lMsg))
         Finally
             wFrm.Close()

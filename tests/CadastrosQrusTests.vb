@@ -9,28 +9,6 @@ Public Class CadastrosQrusTests
 
     Private Shared ReadOnly wSufixo As String = (Environment.TickCount And &HFFFFF).ToString
 
-    ''' <summary>Grava a configuração (Nothing apaga) e devolve a anterior, para restaurá-la.</summary>
-    Private Shared Function Configurar(wChave As String, wValor As String) As String
-        Dim wAntes = FOcrSelect(wChave)
-        ProgramaFixture.FEscalar("delete TB_OCR where OcrTabela='DIVERSOS' and OcrChave=@p0", wChave)
-        If wValor IsNot Nothing AndAlso wValor <> "" Then FOcrInsert(wChave, wValor)
-        Return wAntes
-    End Function
-
-    ''' <summary>O clique no botão (as telas abertas pelo menu ficam ocultas com o MDIPrincipal, e PerformClick não age nelas).</summary>
-    Private Shared Sub SClicar(wBotao As Button)
-        GetType(Button).GetMethod("OnClick", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(wBotao, {EventArgs.Empty})
-    End Sub
-
-    Private Shared Function FEsperar(wTeste As Func(Of Boolean)) As Boolean
-        For iAux = 1 To 100
-            If wTeste() Then Return True
-            Application.DoEvents()
-            Threading.Thread.Sleep(100)
-        Next
-        Return wTeste()
-    End Function
-
     ''' <summary>Executa SQL com parâmetros num banco de outro sistema (AutoCab, EvraVex...) no substituto.</summary>
     Private Shared Sub SOutroBanco(wBanco As String, wSql As String, ParamArray aParametros As Object())
         Using wCon As New SqlConnection($"Server={ProgramaFixture.Servidor};Database={wBanco};User Id=sa;Password=demo")
@@ -43,53 +21,6 @@ Public Class CadastrosQrusTests
             End Using
         End Using
     End Sub
-
-    ''' <summary>Responde com o caminho wArquivo o diálogo de arquivo que wAcao abrir (no Mono, a caixa do nome é o ComboBox editável).</summary>
-    Private Shared Function FEscolherArquivo(wArquivo As String, wAcao As Action) As List(Of String)
-        Dim lTextos As New List(Of String)
-        Dim wTimer As New Timer With {.Interval = 300}
-        AddHandler wTimer.Tick, Sub()
-                                    For Each wForm In Application.OpenForms.Cast(Of Form).ToList
-                                        If Not wForm.Modal Then Continue For
-                                        Dim wCbx = FControles(wForm).OfType(Of ComboBox).FirstOrDefault(Function(c) c.GetType() Is GetType(ComboBox) AndAlso c.DropDownStyle = ComboBoxStyle.DropDown)
-                                        If wCbx IsNot Nothing Then wCbx.Text = wArquivo Else lTextos.Add(String.Join(" ", wForm.Controls.Cast(Of Control).Select(Function(c) c.Text)))
-                                        If wForm.AcceptButton IsNot Nothing Then wForm.AcceptButton.PerformClick() Else wForm.Close()
-                                    Next
-                                End Sub
-        wTimer.Start()
-        Try
-            wAcao()
-        Finally
-            wTimer.Stop()
-        End Try
-        Return lTextos
-    End Function
-
-    Private Shared Function FControles(wPai As Control) As IEnumerable(Of Control)
-        Return wPai.Controls.Cast(Of Control).SelectMany(Function(c) {c}.Concat(FControles(c)))
-    End Function
-
-    ''' <summary>Como ProgramaFixture.FResponder, mas devolve também o texto das caixas de mensagem (campos da janela no Mono).</summary>
-    Private Shared Function FResponder(wAcao As Action, Optional wResposta As String = "") As List(Of String)
-        Dim lTextos As New List(Of String)
-        Dim wTimer As New Timer With {.Interval = 200}
-        AddHandler wTimer.Tick, Sub()
-                                    For Each wForm In Application.OpenForms.Cast(Of Form).ToList
-                                        If Not wForm.Modal Then Continue For
-                                        lTextos.Add(String.Join(" ", wForm.GetType().GetFields(Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Where(Function(f) f.FieldType Is GetType(String)).Select(Function(f) f.GetValue(wForm))))
-                                        Dim wTxt = FControles(wForm).OfType(Of TextBox).FirstOrDefault
-                                        If wTxt IsNot Nothing Then wTxt.Text = wResposta
-                                        If wForm.AcceptButton IsNot Nothing Then wForm.AcceptButton.PerformClick() Else wForm.Close()
-                                    Next
-                                End Sub
-        wTimer.Start()
-        Try
-            wAcao()
-        Finally
-            wTimer.Stop()
-        End Try
-        Return lTextos
-    End Function
 
     Private Shared Function FCpf(wBase As Long) As String
         Dim wCpf = Format(wBase Mod 1000000000, "000000000")
@@ -119,17 +50,17 @@ Public Class CadastrosQrusTests
         Dim wFrm As FRMPFJI1 = CType(ProgramaFixture.FAbrir("TSMPFJI1_4"), FRMPFJI1)
         Try
             Assert.Equal("4", Val(wFrm.GrupoCbx.SelectedItem).ToString)
-            SClicar(wFrm.NovoBtn)
+            ProgramaFixture.SClicar(wFrm.NovoBtn)
             wFrm.NomeTxt.Text = wNome
             wFrm.PessoaCbx.SelectedIndex = 2
             wFrm.EmailTxt.Text = "fornecedor@cooperativa.example"
-            Dim lMsg = FResponder(Sub() SClicar(wFrm.GravarBtn))
+            Dim lMsg = ProgramaFixture.FResponder(Sub() ProgramaFixture.SClicar(wFrm.GravarBtn))
             Dim wCadastro = FInteiro(ProgramaFixture.FEscalar("select PfjCadastro from TB_PFJ where PfjNome=@p0 and PfjGrupo=4", wNome))
             Assert.True(wCadastro > 0, String.Join(" / ", lMsg))
             Assert.Equal(1, FInteiro(ProgramaFixture.FEscalar("select count(1) from TB_RFJ where RfjCadastro=@p0 and RfjTipo=4 and RfjSituacao=1", wCadastro)))
             ' A pesquisa pelo nome o encontra e mostra o código do relacionamento
             wFrm.PesquisarTxt.Text = $"Cadastro {wSufixo}"
-            lMsg = FResponder(Sub() SClicar(wFrm.PesquisarBtn))
+            lMsg = ProgramaFixture.FResponder(Sub() ProgramaFixture.SClicar(wFrm.PesquisarBtn))
             Assert.Equal(wCadastro.ToString, wFrm.CadastroTxt.Text)
             Assert.NotEqual("", wFrm.CodigoTxt.Text)
         Finally
@@ -140,20 +71,20 @@ Public Class CadastrosQrusTests
     <Fact>
     Public Sub FRMPFJI2_CpfNaoEncontradoAbreNovoEGravaNoGrupoPadrao()
         STipos()
-        Dim wAntes = Configurar("FRMLDPI1-Grupo padrão pagamento favorecidos", "4")
+        Dim wAntes = ProgramaFixture.Configurar("FRMLDPI1-Grupo padrão pagamento favorecidos", "4")
         Dim wCpf = FCpf(700000000 + CLng(wSufixo))
         Dim wFrm As FRMPFJI2 = CType(ProgramaFixture.FAbrir("TSMPFJI2"), FRMPFJI2)
         Try
             wFrm.CadastroTxt.Text = wCpf
-            Dim lMsg = FResponder(Sub() SClicar(wFrm.PesquisarBtn))
+            Dim lMsg = ProgramaFixture.FResponder(Sub() ProgramaFixture.SClicar(wFrm.PesquisarBtn))
             Assert.Equal("NOVO", wFrm.CadastroTxt.Text)
             wFrm.NomeTxt.Text = $"Favorecido Conta {wSufixo}"
             wFrm.TelefoneTxt.Text = "(11) 3333-4444"
-            lMsg.AddRange(FResponder(Sub() SClicar(wFrm.GravarBtn)))
+            lMsg.AddRange(ProgramaFixture.FResponder(Sub() ProgramaFixture.SClicar(wFrm.GravarBtn)))
             Assert.True(FInteiro(ProgramaFixture.FEscalar("select count(1) from TB_PFJ where PfjCpfCnpj=@p0 and PfjPessoa=1 and PfjGrupo=4", CLng(wCpf))) = 1, String.Join(" / ", lMsg))
         Finally
             wFrm.Close()
-            Configurar("FRMLDPI1-Grupo padrão pagamento favorecidos", wAntes)
+            ProgramaFixture.Configurar("FRMLDPI1-Grupo padrão pagamento favorecidos", wAntes)
         End Try
     End Sub
 
@@ -167,10 +98,10 @@ Public Class CadastrosQrusTests
         Try
             wFrm.CampoCbx.SelectedIndex = 3
             wFrm.QrusTxt.Text = wQru.ToString
-            Dim lMsg = FResponder(Sub() SClicar(wFrm.PesquisarBtn))
+            Dim lMsg = ProgramaFixture.FResponder(Sub() ProgramaFixture.SClicar(wFrm.PesquisarBtn))
             Assert.True(wFrm.DvwQrus.RowCount = 1, String.Join(" / ", lMsg))
             wFrm.DvwQrus.Rows(0).Selected = True
-            lMsg = FResponder(Sub() SClicar(wFrm.QtaBtn), "")
+            lMsg = ProgramaFixture.FResponder(Sub() ProgramaFixture.SClicar(wFrm.QtaBtn), "")
             Assert.True(FInteiro(ProgramaFixture.FEscalar("select CrfSituacao from TB_CRF where CrfQru=@p0", wQru)) = 1, $"{wFrm.DvwQrus.SelectedRows.Count} {wFrm.StatusTxt.Text} {String.Join(" / ", lMsg)}")
         Finally
             wFrm.Close()
@@ -183,18 +114,18 @@ Public Class CadastrosQrusTests
         Dim wQru = 820000000 + CInt(wSufixo)
         SOutroBanco("AutoCab", "insert vwCorridas (Id, CompanyId, OriginalAutoID, CustomerName, PickupAddress, DestinationAddress, Fare, PickupDueTime, CompletedAtTime, Distance, LoyaltyCardId, YourReference, Customer, DriverID, Reason) values (@p0, 7, @p1, 'Passageiro AutoCab', 'Rua A', 'Rua B', '1,042.50', @p2, @p3, '12.4', '123', '', 1, 101, 'Completed')",
                     wId, wQru, Today.AddHours(10), Today.AddHours(10.5))
-        Dim aAntes = {Configurar("AutoCab/Conexão", $"{ProgramaFixture.Servidor}|AutoCab|sa|demo|vwCorridas|1|7|100"), Configurar("AutoCab/Importação", (wId - 1).ToString)}
+        Dim aAntes = {ProgramaFixture.Configurar("AutoCab/Conexão", $"{ProgramaFixture.Servidor}|AutoCab|sa|demo|vwCorridas|1|7|100"), ProgramaFixture.Configurar("AutoCab/Importação", (wId - 1).ToString)}
         Dim wFrm As FRMCRFI1 = Nothing
         Try
-            Dim lMsg = FResponder(Sub()
+            Dim lMsg = ProgramaFixture.FResponder(Sub()
                                                       wFrm = CType(ProgramaFixture.FAbrir("TSMCRFI1"), FRMCRFI1)
-                                                      FEsperar(Function() FInteiro(ProgramaFixture.FEscalar("select count(1) from TB_CRF where CrfQru=@p0", wQru)) > 0)
+                                                      ProgramaFixture.FEsperar(Function() FInteiro(ProgramaFixture.FEscalar("select count(1) from TB_CRF where CrfQru=@p0", wQru)) > 0)
                                                   End Sub)
             Assert.True(FInteiro(ProgramaFixture.FEscalar("select count(1) from TB_CRF where CrfPrestador=1 and CrfTipoQru=1 and CrfQru=@p0 and CrfSituacao=2 and CrfKmTotal=12 and CrfPrefixo=101 and CrfVrCorrida=1042.50", wQru)) = 1, $"{ProgramaFixture.FEscalar("select concat(CrfTipoQru,'|',CrfSituacao,'|',CrfVrCorrida,'|',CrfData,'|',CrfKmTotal,'|',CrfEmpresa,'|',CrfPrefixo) from TB_CRF where CrfQru=@p0", wQru)} {wFrm.StatusTxt.Text} {String.Join(" / ", lMsg)}")
             Assert.True(FInteiro(FOcrSelect("AutoCab/Importação")) >= wId)
         Finally
             wFrm?.Close()
-            Configurar("AutoCab/Conexão", aAntes(0)) : Configurar("AutoCab/Importação", aAntes(1))
+            ProgramaFixture.Configurar("AutoCab/Conexão", aAntes(0)) : ProgramaFixture.Configurar("AutoCab/Importação", aAntes(1))
         End Try
     End Sub
 
@@ -203,34 +134,34 @@ Public Class CadastrosQrusTests
         Dim wQru = 830000000 + CInt(wSufixo)
         SOutroBanco("EvraVex", "insert vwChamados (nrChamado, dsNomePassageiro, dsLogradouroOrigem, dsNumeroOrigem, dsBairroOrigem, dsCidadeOrigem, dsLogradouroDestino, dsCidadeDestino, vlChamado, dtCadastro, dtInicio, dtFinal, nrKm, nrContrato, dsCliente, dsSiglaMoto, dsStatus, cdFormaPagamento) values (@p0, 'Passageiro EvraVex', 'Rua A', '10', 'Centro', 'Campinas', 'Rua B', 'Campinas', 33, @p1, @p1, @p2, 7, '1', 'Cliente', '101', 'Final', 5)",
                     wQru.ToString, Today.AddHours(9), Today.AddHours(9.5))
-        Dim aAntes = {Configurar("EvraVex/Conexão", $"{ProgramaFixture.Servidor}|EvraVex|sa|demo|vwChamados|1"),
-                      Configurar("EvraVex/Conexão PET/WPET", $"{ProgramaFixture.Servidor}|EvraVexPet|sa|demo|vwPet"),
-                      Configurar("EvraVex/Forma Pagamento", "1,5|2,8|1-Dinheiro,5-Voucher|")}
+        Dim aAntes = {ProgramaFixture.Configurar("EvraVex/Conexão", $"{ProgramaFixture.Servidor}|EvraVex|sa|demo|vwChamados|1"),
+                      ProgramaFixture.Configurar("EvraVex/Conexão PET/WPET", $"{ProgramaFixture.Servidor}|EvraVexPet|sa|demo|vwPet"),
+                      ProgramaFixture.Configurar("EvraVex/Forma Pagamento", "1,5|2,8|1-Dinheiro,5-Voucher|")}
         Dim wFrm As FRMCRFI2 = Nothing
         Try
-            Dim lMsg = FResponder(Sub() wFrm = CType(ProgramaFixture.FAbrir("TSMCRFI2"), FRMCRFI2))
+            Dim lMsg = ProgramaFixture.FResponder(Sub() wFrm = CType(ProgramaFixture.FAbrir("TSMCRFI2"), FRMCRFI2))
             wFrm.QrusTxt.Text = wQru.ToString
-            lMsg.AddRange(FResponder(Sub() SClicar(wFrm.ImportarAgoraBtn)))
+            lMsg.AddRange(ProgramaFixture.FResponder(Sub() ProgramaFixture.SClicar(wFrm.ImportarAgoraBtn)))
             Assert.True(FInteiro(ProgramaFixture.FEscalar("select count(1) from TB_CRF where CrfPrestador=1 and CrfTipoQru=1 and CrfQru=@p0 and CrfSituacao=2 and CrfFormaPagto=8 and CrfVrCorrida=33 and CrfPrefixo=101", wQru)) = 1, String.Join(" / ", lMsg))
         Finally
             wFrm?.Close()
-            Configurar("EvraVex/Conexão", aAntes(0)) : Configurar("EvraVex/Conexão PET/WPET", aAntes(1)) : Configurar("EvraVex/Forma Pagamento", aAntes(2))
+            ProgramaFixture.Configurar("EvraVex/Conexão", aAntes(0)) : ProgramaFixture.Configurar("EvraVex/Conexão PET/WPET", aAntes(1)) : ProgramaFixture.Configurar("EvraVex/Forma Pagamento", aAntes(2))
         End Try
     End Sub
 
     <Fact>
     Public Sub FRMCRFI5_ImportaCorridasDoTaxiMachine()
-        Dim wAntes = Configurar("Taxi Machine importado até", Nothing)
+        Dim wAntes = ProgramaFixture.Configurar("Taxi Machine importado até", Nothing)
         ProgramaFixture.FEscalar("delete TB_CRF where CrfPrestador=1 and CrfQru in (880001, 880002)")
         Dim wFrm As FRMCRFI5 = CType(ProgramaFixture.FAbrir("TSMCRFI5"), FRMCRFI5)
         Try
-            Dim lMsg = FResponder(Sub() SClicar(wFrm.QrusBtn))
+            Dim lMsg = ProgramaFixture.FResponder(Sub() ProgramaFixture.SClicar(wFrm.QrusBtn))
             Assert.True(FInteiro(ProgramaFixture.FEscalar("select count(1) from TB_CRF where CrfPrestador=1 and CrfQru=880002 and CrfVrCorrida=1125.40")) = 1, $"{wFrm.StatusTxt.Text} {String.Join(" / ", lMsg)}")
             Assert.Equal(58.7D, CDec(ProgramaFixture.FEscalar("select CrfVrCorrida from TB_CRF where CrfPrestador=1 and CrfQru=880001")))
             Assert.StartsWith("06/03/2024 07:05", FOcrSelect("Taxi Machine importado até"))
         Finally
             wFrm.Close()
-            Configurar("Taxi Machine importado até", wAntes)
+            ProgramaFixture.Configurar("Taxi Machine importado até", wAntes)
         End Try
     End Sub
 
@@ -238,15 +169,15 @@ Public Class CadastrosQrusTests
     Public Sub FRMCRFI7_PendentesListaCorridasWappaComPrevisao()
         Dim wQru = 850000000 + CInt(wSufixo)
         ProgramaFixture.FEscalar("insert TB_CRF (CrfPrestador, CrfTipoQru, CrfQru, CrfData, CrfVrCorrida, CrfContrato, CrfSituacao, CrfCc, CrfPrefixo) values (1, 7, @p0, @p1, 41, 5555, 3, @p2, 101)", wQru, Today, $"{Today:dd/MM/yyyy} (previsão)")
-        Dim aAntes = {Configurar("FRMCRFI7-Datas e perfis Wappa", "01/01/2020|1"), Configurar("FRMCRFI7-Data inicial", "01/01/2020")}
+        Dim aAntes = {ProgramaFixture.Configurar("FRMCRFI7-Datas e perfis Wappa", "01/01/2020|1"), ProgramaFixture.Configurar("FRMCRFI7-Data inicial", "01/01/2020")}
         Dim wFrm As FRMCRFI7 = Nothing
         Try
-            Dim lMsg = FResponder(Sub() wFrm = CType(ProgramaFixture.FAbrir("TSMCRFI7"), FRMCRFI7))
-            lMsg.AddRange(FResponder(Sub() SClicar(wFrm.PendentesBtn)))
+            Dim lMsg = ProgramaFixture.FResponder(Sub() wFrm = CType(ProgramaFixture.FAbrir("TSMCRFI7"), FRMCRFI7))
+            lMsg.AddRange(ProgramaFixture.FResponder(Sub() ProgramaFixture.SClicar(wFrm.PendentesBtn)))
             Assert.True(wFrm.DvwPendentes.Rows.Cast(Of DataGridViewRow).Any(Function(r) FInteiro(r.Cells("qru").Value) = wQru), String.Join(" / ", lMsg))
         Finally
             wFrm?.Close()
-            Configurar("FRMCRFI7-Datas e perfis Wappa", aAntes(0)) : Configurar("FRMCRFI7-Data inicial", aAntes(1))
+            ProgramaFixture.Configurar("FRMCRFI7-Datas e perfis Wappa", aAntes(0)) : ProgramaFixture.Configurar("FRMCRFI7-Data inicial", aAntes(1))
         End Try
     End Sub
 
@@ -255,19 +186,19 @@ Public Class CadastrosQrusTests
         Dim wId = 840000000 + CInt(wSufixo)
         ProgramaFixture.FEscalar("if not exists (select 1 from TB_CLD where CldContrato=96061) insert TB_CLD (CldContrato, CldEmpresa, CldNome, CldSituacao) values (96061, 1, 'Rappi Pay', 1)")
         Dim aChaves = {"FRMCRFI8-contrato", "FRMCRFI8-tipo de QRU", "FRMCRFI8-perfil corridas/campanhas", "FRMCRFI8-palavras válidas para compras", "FRMCRFI8-importar corridas a partir de dd/mm/aaaa"}
-        Dim aAntes = aChaves.Zip({"96061", "8", "0,1,2", "Reembolso", "01/01/2020"}, Function(c, v) Configurar(c, v)).ToArray
+        Dim aAntes = aChaves.Zip({"96061", "8", "0,1,2", "Reembolso", "01/01/2020"}, Function(c, v) ProgramaFixture.Configurar(c, v)).ToArray
         Dim wFrm As FRMCRFI8 = CType(ProgramaFixture.FAbrir("TSMCRFI8"), FRMCRFI8)
         Try
             Dim wTexto = String.Join(vbCrLf, {"ID", "CONTA", "ORIGEM", "DATA", "TOTAL", "REF.", "TRANS.", wId.ToString, "maria da silva", "Compre da caixa: 4321",
                                              $"{Today.Month}/{Today.Day}/{Today.Year}, 10:30", "R$ 25,00", "Reembolso", ""})
-            Dim lMsg = FResponder(Sub() wFrm.CorridasTxt.Text = wTexto)
+            Dim lMsg = ProgramaFixture.FResponder(Sub() wFrm.CorridasTxt.Text = wTexto)
             Assert.True(wFrm.ProcessarBtn.Enabled, $"{wFrm.ErrosTxt.Text} {String.Join(" / ", lMsg)}")
-            lMsg.AddRange(FResponder(Sub() SClicar(wFrm.ProcessarBtn)))
+            lMsg.AddRange(ProgramaFixture.FResponder(Sub() ProgramaFixture.SClicar(wFrm.ProcessarBtn)))
             Assert.True(FInteiro(ProgramaFixture.FEscalar("select count(1) from TB_CRF where CrfPrestador=1 and CrfTipoQru=8 and CrfQru=@p0 and CrfContrato=96061 and CrfFormaPagto=8 and CrfVrCorrida=25 and CrfPerfil=1", wId)) = 1, String.Join(" / ", lMsg))
         Finally
             wFrm.Close()
             For iAux = 0 To aChaves.Length - 1
-                Configurar(aChaves(iAux), aAntes(iAux))
+                ProgramaFixture.Configurar(aChaves(iAux), aAntes(iAux))
             Next
         End Try
     End Sub
@@ -279,7 +210,7 @@ Public Class CadastrosQrusTests
             wFrm.CampoCbx.SelectedIndex = 0
             wFrm.DataDePkr.Value = Today
             wFrm.DataAtePkr.Value = Today.AddDays(-1)
-            Dim lMsg = FResponder(Sub() SClicar(wFrm.PesquisarBtn))
+            Dim lMsg = ProgramaFixture.FResponder(Sub() ProgramaFixture.SClicar(wFrm.PesquisarBtn))
             Assert.Contains(lMsg, Function(m) m.Contains("A data final não pode ser anterior à data inicial"))
             Assert.False(wFrm.DvwResumo.Visible)
         Finally
@@ -290,9 +221,9 @@ Public Class CadastrosQrusTests
     <Fact>
     Public Sub FRMCRFI8_CabecalhoIncorretoNaoLiberaProcessar()
         Dim wFrm As FRMCRFI8 = Nothing
-        FResponder(Sub() wFrm = CType(ProgramaFixture.FAbrir("TSMCRFI8"), FRMCRFI8))
+        ProgramaFixture.FResponder(Sub() wFrm = CType(ProgramaFixture.FAbrir("TSMCRFI8"), FRMCRFI8))
         Try
-            FResponder(Sub() wFrm.CorridasTxt.Text = String.Join(vbCrLf, {"ID", "CONTA", "DATA", "TOTAL", "1", "x", "y", "z", "w", "v", "u", "t", "s"}))
+            ProgramaFixture.FResponder(Sub() wFrm.CorridasTxt.Text = String.Join(vbCrLf, {"ID", "CONTA", "DATA", "TOTAL", "1", "x", "y", "z", "w", "v", "u", "t", "s"}))
             Assert.Contains("Cabeçalho das colunas incorreto", wFrm.ErrosTxt.Text)
             Assert.False(wFrm.ProcessarBtn.Enabled)
         Finally
@@ -309,7 +240,7 @@ Public Class CadastrosQrusTests
         IO.File.WriteAllBytes(wArquivo, aCabecalho.Take(65).Concat(wRegistros).ToArray)
         Dim wFrm As FRMCRFI4 = CType(ProgramaFixture.FAbrir("TSMCRFI4"), FRMCRFI4)
         Try
-            Dim lMsg = FEscolherArquivo(wArquivo, Sub() SClicar(wFrm.ArquivoBtn))
+            Dim lMsg = ProgramaFixture.FResponder(Sub() ProgramaFixture.SClicar(wFrm.ArquivoBtn), wArquivo:=wArquivo)
             Assert.True(wFrm.Dvw.RowCount = 2, String.Join(" / ", lMsg))
             Assert.Equal(" QRU0000002", wFrm.Dvw("conteúdo", 1).Value.ToString)
         Finally

@@ -12,16 +12,6 @@ Public Class ClientesTests
         Return CStr(FSql("select top 1 OcrOcorrencia from TB_OCR where OcrTabela=@p0 and OcrChave=@p1 order by OcrDataHora desc", wTabela, wChave))
     End Function
 
-    Private Shared Sub SClicar(wControle As Control)
-        GetType(Control).GetMethod("OnClick", wPrivado).Invoke(wControle, {EventArgs.Empty})
-    End Sub
-
-    ''' <summary>Fecha a tela depois de ocultá-la (fechada visível, o Mono ainda lhe entrega eventos que falham e encerram a aplicação).</summary>
-    Private Shared Sub SFechar(wFrm As Form)
-        wFrm.Hide() : Application.DoEvents()
-        wFrm.Close() : Application.DoEvents()
-    End Sub
-
     Private Shared Sub SDuploClique(wDvw As DataGridView, wColuna As String, iLinha As Integer)
         GetType(DataGridView).GetMethod("OnCellDoubleClick", wPrivado).Invoke(wDvw, {New DataGridViewCellEventArgs(wDvw.Columns(wColuna).Index, iLinha)})
     End Sub
@@ -69,7 +59,7 @@ Public Class ClientesTests
         Dim wFrm As FRMCLDI1 = Nothing
         FResponder(Sub() wFrm = CType(ProgramaFixture.FAbrir("TSMCLDI1"), FRMCLDI1))
         wFrm.ContratoTxt.Text = wTexto
-        FResponder(Sub() SClicar(wFrm.PesquisarBtn))
+        FResponder(Sub() ProgramaFixture.SClicar(wFrm.PesquisarBtn))
         Return wFrm
     End Function
 
@@ -81,16 +71,16 @@ Public Class ClientesTests
             Assert.True(wFrm.GravarBtn.Enabled)
             wFrm.NomeTxt.Text = "Transportes Clientes Teste" : wFrm.EnderecoTxt.Text = "Rua A" : wFrm.NumeroTxt.Text = "10" : wFrm.BairroTxt.Text = "Centro"
             wFrm.CepTxt.Text = "01001-000" : wFrm.CpfCnpjTxt.Text = "11222333000181" : wFrm.TelefoneTxt.Text = "1133334444" : wFrm.DiaDeCorteTxt.Text = "25"
-            FResponder(Sub() SClicar(wFrm.GravarBtn))
+            FResponder(Sub() ProgramaFixture.SClicar(wFrm.GravarBtn))
             Assert.Equal("Transportes Clientes Teste|1|1|2.00|1.00", FSql("select CldNome+'|'+ltrim(str(CldEmpresa))+'|'+ltrim(str(CldSituacao))+'|'+ltrim(str(CldPcMulta,5,2))+'|'+ltrim(str(CldPcMora,5,2)) from TB_CLD where CldContrato=88101"))
             wFrm.ContratoTxt.Text = "88101"
-            FResponder(Sub() SClicar(wFrm.PesquisarBtn))
+            FResponder(Sub() ProgramaFixture.SClicar(wFrm.PesquisarBtn))
             wFrm.NomeTxt.Text = "Transportes Clientes Alterado"
-            FResponder(Sub() SClicar(wFrm.GravarBtn))
+            FResponder(Sub() ProgramaFixture.SClicar(wFrm.GravarBtn))
             Assert.Equal("Transportes Clientes Alterado", FSql("select CldNome from TB_CLD where CldContrato=88101"))
             Assert.Contains("Transportes Clientes Alterado", FOcr("TB_CLD", "000088101"))
         Finally
-            SFechar(wFrm)
+            ProgramaFixture.SFechar(wFrm)
         End Try
     End Sub
 
@@ -101,10 +91,10 @@ Public Class ClientesTests
         Try
             FSql("update TB_CLD set CldDtHrAlt='2024-02-01T00:00:00' where CldContrato=88102")
             wFrm.NomeTxt.Text = "Cliente Concorrente"
-            Assert.Contains(FResponder(Sub() SClicar(wFrm.GravarBtn)), Function(m) m.Contains("alterado ou excluído por outro usuário"))
+            Assert.Contains(FResponder(Sub() ProgramaFixture.SClicar(wFrm.GravarBtn)), Function(m) m.Contains("alterado ou excluído por outro usuário"))
             Assert.Equal("Cliente 88102", FSql("select CldNome from TB_CLD where CldContrato=88102"))
         Finally
-            SFechar(wFrm)
+            ProgramaFixture.SFechar(wFrm)
         End Try
     End Sub
 
@@ -119,7 +109,7 @@ Public Class ClientesTests
             Assert.Equal("Cliente 88122", wFrm.NomeTxt.Text)
             Assert.Equal(1, wFrm.DvwTitulos.RowCount)
         Finally
-            SFechar(wFrm)
+            ProgramaFixture.SFechar(wFrm)
         End Try
     End Sub
 
@@ -129,13 +119,13 @@ Public Class ClientesTests
         Dim wFrm = FContratos("88103")
         Try
             wFrm.CepTxt.Text = "01001000" : wFrm.NumeroTxt.Text = "10"
-            Dim lMsg = FResponder(Sub() SClicar(wFrm.PesquisarCepBtn))
+            Dim lMsg = FResponder(Sub() ProgramaFixture.SClicar(wFrm.PesquisarCepBtn))
             Assert.Equal("Praça da Sé|Sé|São Paulo|SP|01001-000", $"{wFrm.EnderecoTxt.Text}|{wFrm.BairroTxt.Text}|{wFrm.CidadeTxt.Text}|{wFrm.EstadoTxt.Text}|{wFrm.CepTxt.Text}")
             Assert.Contains(lMsg, Function(m) m.Contains("CEP válido para números lado"))
             wFrm.CepTxt.Text = "99999999"
-            Assert.Contains(FResponder(Sub() SClicar(wFrm.PesquisarCepBtn)), Function(m) m.Contains("CEP inexistente"))
+            Assert.Contains(FResponder(Sub() ProgramaFixture.SClicar(wFrm.PesquisarCepBtn)), Function(m) m.Contains("CEP inexistente"))
         Finally
-            SFechar(wFrm)
+            ProgramaFixture.SFechar(wFrm)
         End Try
     End Sub
 
@@ -145,11 +135,11 @@ Public Class ClientesTests
         FSql("delete TB_CLD where CldContrato=88199")
         Dim wFrm = FContratos("88104")
         Try
-            Assert.Contains(FResponder(Sub() SClicar(wFrm.CobCobrancaLbl), "88199", "S", "88105", "S"), Function(m) m.Contains("Contrato inexistente: 88199"))
+            Assert.Contains(FResponder(Sub() ProgramaFixture.SClicar(wFrm.CobCobrancaLbl), "88199", "S", "88105", "S"), Function(m) m.Contains("Contrato inexistente: 88199"))
             Assert.Equal(88105, FSql("select CldCobranca from TB_CLD where CldContrato=88104"))
             Assert.Contains("CT.cobrança alterado", FOcr("TB_CLD", "000088104"))
         Finally
-            SFechar(wFrm)
+            ProgramaFixture.SFechar(wFrm)
         End Try
     End Sub
 
@@ -158,13 +148,13 @@ Public Class ClientesTests
         SDados(88106, 1, "Um@teste.example;dois@teste.example") : SDados(88107, 1, "mau@x.example@y.example")
         Dim wFrm = FContratos("")
         Try
-            Dim lMsg = FResponder(Sub() SClicar(wFrm.EmailBtn))
+            Dim lMsg = FResponder(Sub() ProgramaFixture.SClicar(wFrm.EmailBtn))
             Dim lLinhas = IO.File.ReadAllLines(IO.Path.Combine(wpPastaDocumentos, "JalviRenEmails.xls"), Text.Encoding.GetEncoding(850))
             Assert.Contains($"88106{vbTab}Cliente 88106{vbTab}um@teste.example", lLinhas)
             Assert.Contains($"88106{vbTab}Cliente 88106{vbTab}dois@teste.example", lLinhas)
             Assert.Contains(lMsg, Function(m) m.Contains("Contratos com erro no e-mail") And m.Contains("88107"))
         Finally
-            SFechar(wFrm)
+            ProgramaFixture.SFechar(wFrm)
         End Try
     End Sub
 
@@ -182,10 +172,10 @@ Public Class ClientesTests
         Dim wFrm = FFatura(88108)
         Try
             wFrm.NovoVencimentoTxt.Text = Today.AddDays(20).ToString("dd/MM/yyyy")
-            FResponder(Sub() SClicar(wFrm.AlterarVencimentoBtn), "S")
+            FResponder(Sub() ProgramaFixture.SClicar(wFrm.AlterarVencimentoBtn), "S")
             Assert.Equal(Today.AddDays(20), CDate(FSql("select DbtVencimento from TB_DBT where DbtEmpresa=1 and DbtTipo=1 and DbtDocumento=88108")))
         Finally
-            SFechar(wFrm)
+            ProgramaFixture.SFechar(wFrm)
         End Try
     End Sub
 
@@ -196,14 +186,14 @@ Public Class ClientesTests
         Try
             wFrm.NfTxt.Text = "4321" : wFrm.CodigoVerificacaoTxt.Text = "ABCD1234"
             wFrm.NfEmitidaEmDataTxt.Text = Today.ToString("dd/MM/yyyy") : wFrm.NfEmitidaEmHoraTxt.Text = "10:00:00"
-            FResponder(Sub() SClicar(wFrm.GravarDadosNfBtn))
+            FResponder(Sub() ProgramaFixture.SClicar(wFrm.GravarDadosNfBtn))
             Assert.Equal("4321|ABCD1234", FSql("select ltrim(str(FtrNf))+'|'+FtrCodigoVerificacao from TB_FTR where FtrEmpresa=1 and FtrFatura=88109"))
-            FResponder(Sub() SClicar(wFrm.VisualizarNfBtn))
+            FResponder(Sub() ProgramaFixture.SClicar(wFrm.VisualizarNfBtn))
             Assert.Contains("nf=4321&verificacao=ABCD1234", IO.File.ReadAllText(IO.Path.Combine(wpPastaDocumentos, "Fatura.html")))
-            FResponder(Sub() SClicar(wFrm.ApagarDadosNfBtn), "S")
+            FResponder(Sub() ProgramaFixture.SClicar(wFrm.ApagarDadosNfBtn), "S")
             Assert.IsType(Of DBNull)(FSql("select FtrNf from TB_FTR where FtrEmpresa=1 and FtrFatura=88109"))
         Finally
-            SFechar(wFrm)
+            ProgramaFixture.SFechar(wFrm)
         End Try
     End Sub
 
@@ -213,11 +203,11 @@ Public Class ClientesTests
         Dim wFrm = FFatura(88110)
         Try
             Assert.True(wFrm.EstornarPagamentoBtn.Enabled)
-            FResponder(Sub() SClicar(wFrm.EstornarPagamentoBtn), "S")
+            FResponder(Sub() ProgramaFixture.SClicar(wFrm.EstornarPagamentoBtn), "S")
             Assert.Equal("1|", FSql("select ltrim(str(DbtSituacao))+'|'+isnull(convert(varchar(10), DbtPagamento, 103), '') from TB_DBT where DbtEmpresa=1 and DbtTipo=1 and DbtDocumento=88110"))
             Assert.IsType(Of DBNull)(FSql("select FtrPagamento from TB_FTR where FtrEmpresa=1 and FtrFatura=88110"))
         Finally
-            SFechar(wFrm)
+            ProgramaFixture.SFechar(wFrm)
         End Try
     End Sub
 
@@ -238,16 +228,16 @@ Public Class ClientesTests
         Try
             wFrm.SituacaoCbx.SelectedIndex = 1
             wFrm.VencimentoDePkr.Value = Today.AddDays(-10) : wFrm.VencimentoAtePkr.Value = Today.AddDays(-10)
-            FResponder(Sub() SClicar(wFrm.PesquisarBtn))
+            FResponder(Sub() ProgramaFixture.SClicar(wFrm.PesquisarBtn))
             Assert.Contains(88201, FFaturas(wFrm.DvwTitulos))
             Assert.DoesNotContain(88202, FFaturas(wFrm.DvwTitulos))
             wFrm.SituacaoCbx.SelectedIndex = 2
             wFrm.PagamentoCreditoDePkr.Value = Today.AddDays(-3) : wFrm.PagamentoCreditoAtePkr.Value = Today.AddDays(-3)
-            FResponder(Sub() SClicar(wFrm.PesquisarBtn))
+            FResponder(Sub() ProgramaFixture.SClicar(wFrm.PesquisarBtn))
             Assert.Contains(88202, FFaturas(wFrm.DvwTitulos))
             Assert.DoesNotContain(88201, FFaturas(wFrm.DvwTitulos))
         Finally
-            SFechar(wFrm)
+            ProgramaFixture.SFechar(wFrm)
         End Try
     End Sub
 
@@ -259,14 +249,14 @@ Public Class ClientesTests
         Try
             wFrm.SituacaoCbx.SelectedIndex = 2
             wFrm.PagamentoCreditoDePkr.Value = Today.AddDays(-3) : wFrm.PagamentoCreditoAtePkr.Value = Today.AddDays(-3)
-            FResponder(Sub() SClicar(wFrm.PesquisarBtn))
+            FResponder(Sub() ProgramaFixture.SClicar(wFrm.PesquisarBtn))
             Assert.Contains(FResponder(Sub() SDuploClique(wFrm.DvwTitulos, "pagamento", FFaturas(wFrm.DvwTitulos).IndexOf(88204))), Function(m) m.Contains("títulos baixados manualmente"))
             FResponder(Sub() SDuploClique(wFrm.DvwTitulos, "pagamento", FFaturas(wFrm.DvwTitulos).IndexOf(88203)), "E", "S")
             Assert.Equal(1, FSql("select DbtSituacao from TB_DBT where DbtEmpresa=1 and DbtTipo=1 and DbtDocumento=88203"))
             Assert.Contains("Pagamento estornado: conta 101", FOcr("TB_DBT", "1|1|88203"))
             Assert.Equal(2, FSql("select DbtSituacao from TB_DBT where DbtEmpresa=1 and DbtTipo=1 and DbtDocumento=88204"))
         Finally
-            SFechar(wFrm)
+            ProgramaFixture.SFechar(wFrm)
         End Try
     End Sub
 
@@ -275,11 +265,11 @@ Public Class ClientesTests
         SDados(88205, 1)
         Dim wFrm = FTitulos()
         Try
-            FResponder(Sub() SClicar(wFrm.ResumoAnualBtn))
+            FResponder(Sub() ProgramaFixture.SClicar(wFrm.ResumoAnualBtn))
             Dim wLinha = wFrm.DvwTitulos.Rows.Cast(Of DataGridViewRow).Single(Function(r) FInteiro(r.Cells("ct").Value) = 88205)
             Assert.Equal("1|150", $"{wLinha.Cells("meses").Value}|{CInt(Fdecimal(wLinha.Cells("total").Value))}")
         Finally
-            SFechar(wFrm)
+            ProgramaFixture.SFechar(wFrm)
         End Try
     End Sub
 
@@ -290,13 +280,13 @@ Public Class ClientesTests
         FSql("insert TB_FTM (FtmNumero, FtmMatricula) values (88210001, @p0); insert TB_DBT (DbtEmpresa, DbtTipo, DbtDocumento, DbtVencimento, DbtVrDebito, DbtSituacao) values (1, 2, 88210001, @p1, 80.00, 1)", wMatricula, Today.AddDays(-5))
         Dim wFrm = FTitulos()
         Try
-            FResponder(Sub() SClicar(wFrm.SaldoMotoristasBtn))
+            FResponder(Sub() ProgramaFixture.SClicar(wFrm.SaldoMotoristasBtn))
             Dim wLinha = wFrm.DvwQRT.Rows.Cast(Of DataGridViewRow).Single(Function(r) FInteiro(r.Cells("matr").Value) = wMatricula)
             Assert.Equal("QRT", wLinha.Cells("QRT").Value)
             ' O canto do grid (o Mono não o entrega por OnCellDoubleClick)
             Assert.Empty(FResponder(Sub() GetType(FRMDBTC2).GetMethod("DvwQRT_CellDoubleClick", wPrivado).Invoke(wFrm, {wFrm.DvwQRT, New DataGridViewCellEventArgs(-1, -1)})))
         Finally
-            SFechar(wFrm)
+            ProgramaFixture.SFechar(wFrm)
         End Try
     End Sub
     <Fact>
@@ -305,21 +295,21 @@ Public Class ClientesTests
         Dim wFrm As FRMDBTC3 = Nothing
         FResponder(Sub() wFrm = CType(ProgramaFixture.FAbrir("TSMDBTC3_B"), FRMDBTC3))
         Try
-            Assert.Equal(2, FResponder(Sub() SClicar(wFrm.PesquisarBtn), "88301,abc", "88301").Count)
+            Assert.Equal(2, FResponder(Sub() ProgramaFixture.SClicar(wFrm.PesquisarBtn), "88301,abc", "88301").Count)
             Assert.Equal(88301, CInt(FInteiro(wFrm.DvwDevedores("CT/Pref", 0).Value)))
             wFrm.DvwDevedores.CurrentCell = wFrm.DvwDevedores("nome", 0)
             wFrm.DvwTitulos.CurrentCell = wFrm.DvwTitulos("fatura", 0) : wFrm.DvwTitulos.Rows(0).Selected = True
             Assert.StartsWith("Vencido R$ 150,00", wFrm.TotaisTxt.Text)
-            SClicar(wFrm.ContatoPnl)
+            ProgramaFixture.SClicar(wFrm.ContatoPnl)
             wFrm.OcorrenciaTxt.Text = "Prometeu pagar"
             wFrm.PagamentoTxt.Text = Today.AddDays(5).ToString("dd/MM/yyyy")
-            FResponder(Sub() SClicar(wFrm.GravarBtn))
+            FResponder(Sub() ProgramaFixture.SClicar(wFrm.GravarBtn))
             Assert.Equal(Today.AddDays(5), CDate(FSql("select DbtPagamento from TB_DBT where DbtEmpresa=1 and DbtTipo=1 and DbtDocumento=88301")))
             Dim wOcorrencia = FOcr("TB_DBT", "1|1|88301")
             Assert.Contains("Prometeu pagar", wOcorrencia)
             Assert.Contains($"para {Today.AddDays(5):dd/MM/yyyy}", wOcorrencia)
         Finally
-            SFechar(wFrm)
+            ProgramaFixture.SFechar(wFrm)
         End Try
     End Sub
 
@@ -331,26 +321,26 @@ Public Class ClientesTests
         FResponder(Sub() wFrm = CType(ProgramaFixture.FAbrir("TSMBLTI1"), FRMBLTI1))
         Try
             wFrm.CldContratoTxt.Text = "88401"
-            FResponder(Sub() SClicar(wFrm.PesquisarBtn))
+            FResponder(Sub() ProgramaFixture.SClicar(wFrm.PesquisarBtn))
             Assert.Equal("Cliente 88401", wFrm.CldNomeTxt.Text)
             wFrm.BltQtBoletosTxt.Text = "15"
-            Assert.Contains(FResponder(Sub() SClicar(wFrm.NovaSequenciaBtn)), Function(m) m.Contains("múltipla de 10"))
+            Assert.Contains(FResponder(Sub() ProgramaFixture.SClicar(wFrm.NovaSequenciaBtn)), Function(m) m.Contains("múltipla de 10"))
             wFrm.BltQtBoletosTxt.Text = "20" : wFrm.BltCcTxt.Text = "RH"
-            FResponder(Sub() SClicar(wFrm.NovaSequenciaBtn), "S")
+            FResponder(Sub() ProgramaFixture.SClicar(wFrm.NovaSequenciaBtn), "S")
             Assert.Equal("88401000001|88401000020", FSql("select ltrim(str(BltBoletoInicial,15))+'|'+ltrim(str(BltBoletoFinal,15)) from TB_BLT where BltContrato=88401"))
             wFrm.Dvw.CurrentCell = wFrm.Dvw("núm.inicial", 0) : wFrm.Dvw.Rows(0).Selected = True
             wFrm.BltBoletoFinalTxt.Text = "88401000002"
-            FResponder(Sub() SClicar(wFrm.ImprimirBtn), "S")
+            FResponder(Sub() ProgramaFixture.SClicar(wFrm.ImprimirBtn), "S")
             Dim wImpresso = IO.File.ReadAllText(IO.Path.Combine(wpPastaDocumentos, "Arquivo.txt"))
             Assert.Contains("Contrato 88401 C.custo RH", wImpresso)
             Assert.Contains("Voucher 001-", wImpresso)
             Assert.DoesNotContain("Voucher 003-", wImpresso)
-            FResponder(Sub() SClicar(wFrm.ProtocoloBtn))
+            FResponder(Sub() ProgramaFixture.SClicar(wFrm.ProtocoloBtn))
             Assert.Contains("Segue anexo 20 (vinte) boletos numerados de 001 a 020", IO.File.ReadAllText(IO.Path.Combine(wpPastaDocumentos, "protocolo.html")))
-            FResponder(Sub() SClicar(wFrm.EnvelopeBtn))
+            FResponder(Sub() ProgramaFixture.SClicar(wFrm.EnvelopeBtn))
             Assert.Contains("Cliente 88401", IO.File.ReadAllText(IO.Path.Combine(wpPastaDocumentos, "envelope.html")))
         Finally
-            SFechar(wFrm)
+            ProgramaFixture.SFechar(wFrm)
         End Try
     End Sub
 End Class

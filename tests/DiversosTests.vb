@@ -15,7 +15,7 @@ Public Class DiversosTests
                 If wCampoTexto IsNot Nothing AndAlso wCampoTexto.DeclaringType.IsInstanceOfType(wForm) Then
                     If Not lTextos.Contains(CStr(wCampoTexto.GetValue(wForm))) Then lTextos.Add(CStr(wCampoTexto.GetValue(wForm)))
                 ElseIf wArquivo IsNot Nothing Then ' Mono's file dialog: the file name is its editable ComboBox
-                    Dim wCbx = FControles(wForm).OfType(Of ComboBox).FirstOrDefault(Function(c) c.GetType() Is GetType(ComboBox) AndAlso c.DropDownStyle = ComboBoxStyle.DropDown)
+                    Dim wCbx = ProgramaFixture.FControles(wForm).OfType(Of ComboBox).FirstOrDefault(Function(c) c.GetType() Is GetType(ComboBox) AndAlso c.DropDownStyle = ComboBoxStyle.DropDown)
                     If wCbx IsNot Nothing Then wCbx.Text = wArquivo : wForm.AcceptButton?.PerformClick()
                 End If
             Next
@@ -31,21 +31,12 @@ Public Class DiversosTests
         Return lTextos
     End Function
 
-    Private Shared Function FControles(wPai As Control) As IEnumerable(Of Control)
-        Return wPai.Controls.Cast(Of Control).SelectMany(Function(c) {c}.Concat(FControles(c)))
-    End Function
-
     Private Shared Function FAbrir(Of T As Form)(wTsm As String) As T
         Dim wFrm As Form = Nothing
         Dim lMsg = FMensagens(Sub() wFrm = ProgramaFixture.FAbrir(wTsm))
         Assert.False(wFrm.IsDisposed, String.Join(" / ", lMsg))
         Return CType(wFrm, T)
     End Function
-
-    Private Shared Sub SFechar(wFrm As Form)
-        If Not wFrm.IsDisposed Then wFrm.Close()
-        Application.DoEvents()
-    End Sub
 
     ' ---- T07 Repasse / Geração (FRMPGPI1) ----
 
@@ -75,7 +66,7 @@ Public Class DiversosTests
             Dim wRecibo = Directory.GetFiles(wpPastaDocumentos, "Repasse 2001.03.10*.html").Single
             Assert.Contains("712 Motorista Repasse", File.ReadAllText(wRecibo))
         Finally
-            SFechar(wFrm)
+            ProgramaFixture.SFechar(wFrm)
         End Try
     End Sub
 
@@ -107,7 +98,7 @@ Public Class DiversosTests
             Assert.StartsWith("0000077" & "0000000913" & "200101" & "TRANSPORTE DE PASSAGEIROS", wRegistro)
             Assert.Equal("1", FOcrSelect("FRMPGPI3-último lançamento exportado empresa 1 200101"))
         Finally
-            SFechar(wFrm)
+            ProgramaFixture.SFechar(wFrm)
             aEmpresa(0) = wEmpresa0
         End Try
     End Sub
@@ -116,7 +107,7 @@ Public Class DiversosTests
     Public Sub FRMPGPI2_AbreComOTitulo()
         Dim wFrm = FAbrir(Of FRMPGPI2)("TSMPGPI2")
         Assert.Equal("FRMPGPI2 - Apuração", wFrm.Text)
-        SFechar(wFrm)
+        ProgramaFixture.SFechar(wFrm)
     End Sub
 
     ' ---- T07 Classificar lançamentos (FRMLDPI4): its jobs begin at the licence check; the company's closings come before ----
@@ -135,7 +126,7 @@ Public Class DiversosTests
             Assert.True(#3/5/2001# = wFrm.DataDePkr.Value.Date AndAlso #3/28/2001# = wFrm.DataAtePkr.Value.Date, $"{wFrm.DataDePkr.Value} {wFrm.DataAtePkr.Value}")
             Assert.True(wFrm.ClassificadosRdb.Checked)
         Finally
-            SFechar(wFrm)
+            ProgramaFixture.SFechar(wFrm)
         End Try
     End Sub
 
@@ -164,7 +155,7 @@ Public Class DiversosTests
                        End Sub)
             Assert.Equal(1, FInteiro(ProgramaFixture.FEscalar("select count(1) from TB_GRP where GrpGrupoId=912000 and GrpNome='Tipo teste alterado' and GrpGrupo is null and GrpSubGrupo is null")))
         Finally
-            SFechar(wFrm)
+            ProgramaFixture.SFechar(wFrm)
         End Try
     End Sub
 
@@ -190,7 +181,7 @@ Public Class DiversosTests
                        End Sub)
             Assert.False(FPermitido(JalviRenSql.Connection, "U12", "usuario12", "USRI1 teste"))
         Finally
-            SFechar(wFrm)
+            ProgramaFixture.SFechar(wFrm)
             ProgramaFixture.FEscalar("delete TB_PMS where PmsTarefa='USRI1 teste'")
         End Try
     End Sub
@@ -210,7 +201,7 @@ Public Class DiversosTests
             Dim wLinha = wFrm.DvwMotoristas.Rows.Cast(Of DataGridViewRow).Single(Function(r) FInteiro(r.Cells("matr").Value) = wMatricula)
             Assert.Equal(912, FInteiro(wLinha.Cells("cód.folha").Value))
         Finally
-            SFechar(wFrm)
+            ProgramaFixture.SFechar(wFrm)
             aEmpresa(0) = wEmpresa0
         End Try
     End Sub
@@ -235,7 +226,7 @@ Public Class DiversosTests
             Assert.Equal("Lidos: 2 / Gravados: 2 / Erros: 0", wFrm.StatusTxt.Text)
             Assert.Equal("Importado B", FTexto(ProgramaFixture.FEscalar("select HtrDescricao from TB_HTR where HtrHistorico=9122"), 0))
         Finally
-            SFechar(wFrm)
+            ProgramaFixture.SFechar(wFrm)
         End Try
     End Sub
 
@@ -263,7 +254,7 @@ Public Class DiversosTests
             Assert.Equal("Documento do departamento 09", File.ReadAllText(Path.Combine(wpPastaDocumentos, $"{wId}.txt")))
             Assert.Equal(7, FInteiro(ProgramaFixture.FEscalar("select DctSituacao from TB_DCT where DctId=@p0", wId)))
         Finally
-            SFechar(wFrm)
+            ProgramaFixture.SFechar(wFrm)
         End Try
     End Sub
 
@@ -294,7 +285,7 @@ Public Class DiversosTests
             Assert.Contains("cliente912@cliente.example", wMensagem)
             Assert.Contains("weml1-fatura-912.pdf", wMensagem)
         Finally
-            SFechar(wFrm)
+            ProgramaFixture.SFechar(wFrm)
         End Try
     End Sub
 

@@ -3,43 +3,14 @@
 Public Class DptTests
     Const BF = Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance
 
-    ''' <summary>A click on a button or label, as Click raises it.</summary>
-    Private Shared Sub SClicar(wControle As Control)
-        GetType(Control).GetMethod("OnClick", BF).Invoke(wControle, {EventArgs.Empty})
-    End Sub
-
     ''' <summary>A click (wDuplo: double click) on row iLinha of a grid.</summary>
     Private Shared Sub SCelula(wDvw As DataGridView, iLinha As Integer, Optional wDuplo As Boolean = False)
         GetType(DataGridView).GetMethod(If(wDuplo, "OnCellDoubleClick", "OnCellClick"), BF).Invoke(wDvw, {New DataGridViewCellEventArgs(0, iLinha)})
     End Sub
 
-    ''' <summary>As ProgramaFixture.FResponder (the default button answers), giving also the message boxes' texts.</summary>
-    Private Shared Function FResponder(wAcao As Action) As List(Of String)
-        Dim lTextos As New List(Of String)
-        Dim wTimer As New Timer With {.Interval = 200}
-        AddHandler wTimer.Tick, Sub()
-                For Each wForm In Application.OpenForms.Cast(Of Form).Where(Function(f) f.Modal).ToList
-                    lTextos.Add(String.Join(" ", wForm.GetType().GetFields(BF).Where(Function(f) f.FieldType Is GetType(String)).Select(Function(f) f.GetValue(wForm))))
-                    If wForm.AcceptButton IsNot Nothing Then wForm.AcceptButton.PerformClick() Else wForm.Close()
-                Next
-            End Sub
-        wTimer.Start()
-        Try
-            wAcao()
-        Finally
-            wTimer.Stop()
-        End Try
-        Return lTextos
-    End Function
-
     Private Shared Function FEscalar(wSql As String, ParamArray aParametros As Object()) As Object
         Return ProgramaFixture.FEscalar(wSql, aParametros)
     End Function
-
-    Private Shared Sub Configurar(wChave As String, wValor As String)
-        FEscalar("delete TB_OCR where OcrTabela='DIVERSOS' and OcrChave=@p0", wChave)
-        FOcrInsert(wChave, wValor)
-    End Sub
 
     ''' <summary>
     ''' An RD of the unit of prefix 701 with vouchers of 100,00 (505) and the fee of 10,00 (105)
@@ -56,13 +27,13 @@ Public Class DptTests
 
     ''' <summary>Opens FRMDPTI1 from its menu item (wRd > 0: and the RD wRd in it), answering every message box.</summary>
     Private Shared Function FAbrirRd(wRd As Integer) As FRMDPTI1
-        Configurar("Faturar por qual período?", "DATA DEPÓSITO")
+        ProgramaFixture.Configurar("Faturar por qual período?", "DATA DEPÓSITO")
         Dim wFrm As FRMDPTI1 = Nothing
         Dim lMsg = ProgramaFixture.FResponder(Sub()
             wFrm = CType(ProgramaFixture.FAbrir("TSMDPTI1"), FRMDPTI1)
             If wRd = 0 Then Exit Sub
             wFrm.DepositoTxt.Text = wRd.ToString
-            SClicar(wFrm.DepositoPesquisarBtn)
+            ProgramaFixture.SClicar(wFrm.DepositoPesquisarBtn)
         End Sub)
         Assert.False(wFrm.IsDisposed, String.Join(" / ", lMsg))
         If wRd > 0 Then Assert.StartsWith($"RD {wRd}: 1 corridas", wFrm.StatusTxt.Text)
@@ -76,15 +47,15 @@ Public Class DptTests
         Dim lMsg = ProgramaFixture.FResponder(Sub()
             wFrm.PrefixoConveniadaDataCbx.SelectedIndex = 1
             wFrm.PrefixoConveniadaTxt.Text = "701"
-            SClicar(wFrm.DepositoPesquisarBtn)
+            ProgramaFixture.SClicar(wFrm.DepositoPesquisarBtn)
         End Sub)
         Dim lRds = wFrm.DvwDepositos.Rows.Cast(Of DataGridViewRow).Where(Function(r) Not r.IsNewRow).Select(Function(r) $"{r.Cells("depósito").Value}:{r.Cells("prefixo").Value}").ToList
         Assert.Contains($"{wRd}:701", lRds)
         Assert.All(lRds, Sub(r) Assert.EndsWith(":701", r))
         lMsg = ProgramaFixture.FResponder(Sub()
             wFrm.DepositoTxt.Text = wRd.ToString
-            SClicar(wFrm.DepositoPesquisarBtn)
-            SClicar(wFrm.AuditarBtn)
+            ProgramaFixture.SClicar(wFrm.DepositoPesquisarBtn)
+            ProgramaFixture.SClicar(wFrm.AuditarBtn)
         End Sub)
         Assert.Equal((800000 + wRd).ToString, wFrm.DvwBoletos("qru", 0).Value.ToString)
         Assert.Equal(2, wFrm.DvwLancamentos.Rows.Cast(Of DataGridViewRow).Count(Function(r) Not r.IsNewRow))
@@ -100,7 +71,7 @@ Public Class DptTests
         Dim lMsg = ProgramaFixture.FResponder(Sub()
             wFrm.CreditarDebitarCbx.SelectedItem = "931-Crédito teste"
             wFrm.CreditarDebitarTxt.Text = "12,34"
-            SClicar(wFrm.CreditarDebitarBtn)
+            ProgramaFixture.SClicar(wFrm.CreditarDebitarBtn)
         End Sub)
         Assert.Equal(12.34D, Fdecimal(FEscalar("select sum(LdpValor) from TB_LDP where LdpDeposito=@p0 and LdpHistorico=931 and LdpSituacao=1", wRd)))
         Assert.Contains("saldo R$ 77,66", wFrm.StatusTxt.Text)
@@ -113,7 +84,7 @@ Public Class DptTests
         Dim wFrm = FAbrirRd(wRd)
         Dim lMsg = ProgramaFixture.FResponder(Sub()
             wFrm.DvwBoletos.Rows(0).Selected = True
-            SClicar(wFrm.RetirarBoletoDeRdBtn)
+            ProgramaFixture.SClicar(wFrm.RetirarBoletoDeRdBtn)
         End Sub)
         Assert.Equal(2, FInteiro(FEscalar("select CrfSituacao from TB_CRF where CrfPrestador=1 and CrfTipoQru=1 and CrfQru=@p0 and CrfDeposito is null", 800000 + wRd)))
         Assert.Equal("0|0.00", FTexto(FEscalar("select ltrim(str(DptQtBoletos))+'|'+ltrim(str(DptVrDeposito, 10, 2)) from TB_DPT where DptDeposito=@p0", wRd)))
@@ -123,7 +94,7 @@ Public Class DptTests
 
     <Fact>
     Public Sub FRMDPTI3_AbreComPerfisEFormasDePagamento()
-        Configurar("FRMDPTI3-perfis", "1|2|3|4")
+        ProgramaFixture.Configurar("FRMDPTI3-perfis", "1|2|3|4")
         Dim wFrm As FRMDPTI3 = Nothing
         Dim lMsg = ProgramaFixture.FResponder(Sub() wFrm = CType(ProgramaFixture.FAbrir("TSMDPTI3"), FRMDPTI3))
         Assert.False(wFrm.IsDisposed, String.Join(" / ", lMsg))
@@ -151,7 +122,7 @@ Public Class DptTests
 
     Private Shared Function FAbrir(Of T As Form)(wTsm As String) As T
         Dim wFrm As T = Nothing
-        FResponder(Sub() wFrm = CType(ProgramaFixture.FAbrir(wTsm), T))
+        ProgramaFixture.FResponder(Sub() wFrm = CType(ProgramaFixture.FAbrir(wTsm), T))
         Return wFrm
     End Function
 
@@ -164,19 +135,19 @@ Public Class DptTests
         FEscalar("insert TB_LDP (LdpDeposito, LdpData, LdpValor, LdpHistorico, LdpSituacao) values (@p0, @p1, 90.00, 505, 1), (@p0, @p1, 9.00, 105, 1)", wRd, wData)
         Dim wFrm = FAbrir(Of FRMDPTC1)("TSMDPTC1")
         Try
-            FResponder(Sub()
-                SClicar(wFrm.DtDepositoDeLbl) : SClicar(wFrm.DtDepositoAteLbl)
+            ProgramaFixture.FResponder(Sub()
+                ProgramaFixture.SClicar(wFrm.DtDepositoDeLbl) : ProgramaFixture.SClicar(wFrm.DtDepositoAteLbl)
                 wFrm.DtDepositoDePkr.Value = wData : wFrm.DtDepositoAtePkr.Value = wData
                 wFrm.SituacaoCbx.SelectedIndex = 1 : wFrm.TpDepositanteCbx.SelectedIndex = 1
-                SClicar(wFrm.PesquisarBtn)
+                ProgramaFixture.SClicar(wFrm.PesquisarBtn)
                 SCelula(wFrm.DvwDepositos, 0)
             End Sub)
             Assert.Equal(1, wFrm.DvwResumo.RowCount)
             Assert.Equal($"-10,00|{wRd}|2", $"{wFrm.DvwResumo("vr.diferença", 0).Value}|{wFrm.DvwDepositos("depósito", 0).Value}|{wFrm.DvwLancamentos.RowCount}")
             Assert.Equal("R$ 81,00", wFrm.VrSaldoRdTxt.Text)
             Assert.Equal(Color.Yellow, wFrm.VrSaldoRdTxt.BackColor)
-            FResponder(Sub()
-                wFrm.AgruparCbx.SelectedIndex = 1 : SClicar(wFrm.PesquisarBtn)
+            ProgramaFixture.FResponder(Sub()
+                wFrm.AgruparCbx.SelectedIndex = 1 : ProgramaFixture.SClicar(wFrm.PesquisarBtn)
                 SCelula(wFrm.DvwResumo, 0, True)
             End Sub)
             Assert.Equal($"702|{wRd}|False", $"{wFrm.DvwResumo("prefixo", 0).Value}|{wFrm.DvwDepositos("depósito", 0).Value}|{wFrm.DvwDepositos.Columns("tipo dep").Visible}")
@@ -189,14 +160,14 @@ Public Class DptTests
     Public Sub FRMDPTC1_AvisaCreditosPendentesERecusaPeriodoInvertido()
         FEscalar("insert TB_LDP (LdpData, LdpValor, LdpHistorico, LdpSituacao, LdpPrefixo) values (sysdatetime(), 12.34, 201, 1, 703)")
         Dim wFrm As FRMDPTC1 = Nothing
-        Dim lMsg = FResponder(Sub() wFrm = CType(ProgramaFixture.FAbrir("TSMDPTC1"), FRMDPTC1))
+        Dim lMsg = ProgramaFixture.FResponder(Sub() wFrm = CType(ProgramaFixture.FAbrir("TSMDPTC1"), FRMDPTC1))
         Try
             Assert.Contains(lMsg, Function(m) m.Contains("aguardam liberação do faturamento"))
             Assert.Contains(wFrm.DvwPendentes.Rows.Cast(Of DataGridViewRow), Function(r) FInteiro(r.Cells("prefixo").Value) = 703 And Fdecimal(r.Cells("valor").Value) = 12.34D)
-            lMsg = FResponder(Sub()
-                SClicar(wFrm.DtDepositoDeLbl) : SClicar(wFrm.DtDepositoAteLbl)
+            lMsg = ProgramaFixture.FResponder(Sub()
+                ProgramaFixture.SClicar(wFrm.DtDepositoDeLbl) : ProgramaFixture.SClicar(wFrm.DtDepositoAteLbl)
                 wFrm.DtDepositoDePkr.Value = #2005-03-14# : wFrm.DtDepositoAtePkr.Value = #2005-03-13#
-                SClicar(wFrm.PesquisarBtn)
+                ProgramaFixture.SClicar(wFrm.PesquisarBtn)
             End Sub)
             Assert.Contains(lMsg, Function(m) m.Contains("Data final anterior à data inicial"))
             Assert.False(wFrm.DvwResumo.Visible)
@@ -210,27 +181,27 @@ Public Class DptTests
         SCorridasEletronicas(97071, 0, 871005, 871003)
         Dim wFrm = FAbrir(Of FRMCRFT1)("TSMCRFT1")
         Try
-            FResponder(Sub()
+            ProgramaFixture.FResponder(Sub()
                 wFrm.ContratoTxt.Text = ""
                 wFrm.DePkr.Value = Today.AddDays(1 - Today.Day) : wFrm.AtePkr.Value = Today
-                SClicar(wFrm.PesquisarBtn)
+                ProgramaFixture.SClicar(wFrm.PesquisarBtn)
                 SCelula(wFrm.DvwContratos, wFrm.DvwContratos.Rows.Cast(Of DataGridViewRow).First(Function(r) FInteiro(r.Cells("CT").Value) = 97071).Index, True)
             End Sub)
             Assert.Equal(2, wFrm.DvwCorridas.RowCount)
             Assert.Equal("Cliente 97071|2 corrida(s) / R$ 80,00", $"{wFrm.NomeTxt.Text}|{wFrm.TotalTxt.Text}")
             ' Only the row selected: under Mono SelectAll (none selected = all) selects no rows
-            FResponder(Sub()
+            ProgramaFixture.FResponder(Sub()
                 wFrm.DvwCorridas.ClearSelection()
                 wFrm.DvwCorridas.Rows.Cast(Of DataGridViewRow).First(Function(r) FInteiro(r.Cells("QRU").Value) = 871003).Selected = True
-                SClicar(wFrm.TransferirBtn)
+                ProgramaFixture.SClicar(wFrm.TransferirBtn)
             End Sub)
             Assert.Equal("3|Demo", FCrf(871003, "CrfSituacao, '|', CrfUsuarioDep"))
             Assert.Equal("2|1|871005", $"{FCrf(871005, "CrfSituacao")}|{wFrm.DvwCorridas.RowCount}|{wFrm.DvwCorridas("QRU", 0).Value}")
             ' A ride changed after the search keeps the procedure's reason
             FEscalar("update TB_CRF set CrfSituacao=5 where CrfPrestador=1 and CrfTipoQru=1 and CrfQru=871005")
-            FResponder(Sub()
+            ProgramaFixture.FResponder(Sub()
                 wFrm.DvwCorridas.Rows(0).Selected = True
-                SClicar(wFrm.TransferirBtn)
+                ProgramaFixture.SClicar(wFrm.TransferirBtn)
             End Sub)
             Assert.StartsWith("Corrida não finalizada", FTexto(wFrm.DvwCorridas("status", 0).Value, 0))
             Assert.Equal("5|", FCrf(871005, "CrfSituacao, '|', CrfUsuarioDep"))
@@ -267,10 +238,10 @@ Public Class DptTests
         FEscalar("update TB_CRF set CrfDeposito=-2, CrfSituacao=3 where CrfContrato=97076")
         Dim wFrm = FAbrirRd(0)
         Try
-            FResponder(Sub()
+            ProgramaFixture.FResponder(Sub()
                 wFrm.EletronicoDePkr.Value = Today : wFrm.EletronicoAtePkr.Value = Today
                 wFrm.EletronicoContratosTxt.Text = "97076"
-                SClicar(wFrm.EletronicoPesquisarBtn)
+                ProgramaFixture.SClicar(wFrm.EletronicoPesquisarBtn)
                 SCelula(wFrm.DvwEletronicoResumo, 0, True)
             End Sub)
             Assert.Equal(1, wFrm.DvwEletronicoResumo.RowCount)
@@ -287,11 +258,11 @@ Public Class DptTests
         FEscalar("insert TB_IBL (IblId, IblDeposito, IblVrCorrida) values (@p0 + 9000000, @p0, 100.00)", wRd)
         Dim wFrm = FAbrirRd(wRd)
         Try
-            FResponder(Sub()
-                SClicar(wFrm.BoletosImagensBtn)
+            ProgramaFixture.FResponder(Sub()
+                ProgramaFixture.SClicar(wFrm.BoletosImagensBtn)
                 wFrm.DvwImagens.CurrentCell = wFrm.DvwImagens("valor", 0)
                 wFrm.ValorImagemTxt.Text = "95,50"
-                SClicar(wFrm.ValorImagemBtn)
+                ProgramaFixture.SClicar(wFrm.ValorImagemBtn)
             End Sub)
             Assert.Equal(95.5D, Fdecimal(FEscalar("select IblVrCorrida from TB_IBL where IblId=@p0", wRd + 9000000)))
             Assert.Equal($"{wRd + 9000000}|Valor da imagem gravado", $"{wFrm.IdImagemTxt.Text}|{wFrm.StatusTxt.Text}")
@@ -305,13 +276,13 @@ Public Class DptTests
         Dim wArquivo = IO.Path.Combine(wpPastaDocumentos, "Conferencia.97075.txt")
         IO.File.Delete(wArquivo)
         For Each aDigitados In {({"155056", "1"}), ({"99012"})}
-            Dim lMsg = FResponder(Sub()
+            Dim lMsg = ProgramaFixture.FResponder(Sub()
                 ' as FRMDPTI1's ConferenciaBtn fills it
                 Dim wFrm As New FRMDPTI2 With {.wArquivo = wArquivo}
                 wFrm.aConferirTxt.Text = $"0015,50 56{vbCrLf}0009,90 12{vbCrLf}"
                 wFrm.Show()
                 For Each wDigitado In aDigitados
-                    wFrm.ValorVoucherTxt.Text = wDigitado : SClicar(wFrm.VerificarBtn)
+                    wFrm.ValorVoucherTxt.Text = wDigitado : ProgramaFixture.SClicar(wFrm.VerificarBtn)
                 Next
                 If Not wFrm.IsDisposed Then wFrm.Close()
             End Sub)

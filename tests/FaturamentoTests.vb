@@ -5,31 +5,6 @@
 <Collection("Programa")>
 Public Class FaturamentoTests
 
-    ''' <summary>O clique no botão (PerformClick não age em telas ocultas).</summary>
-    Private Shared Sub SClicar(wBotao As Button)
-        GetType(Button).GetMethod("OnClick", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(wBotao, {EventArgs.Empty})
-    End Sub
-
-    ''' <summary>Executa wAcao clicando wResposta ("Sim"/"Yes") em cada pergunta (ou OK); devolve as mensagens exibidas.</summary>
-    Private Shared Function FSim(wAcao As Action, Optional wResposta As String = "YES|SIM") As List(Of String)
-        Dim lTextos As New List(Of String)
-        Dim wTimer As New Timer With {.Interval = 200}
-        AddHandler wTimer.Tick, Sub()
-                                    For Each wForm In Application.OpenForms.Cast(Of Form).Where(Function(f) f.Modal).ToList
-                                        lTextos.Add(CStr(If(wForm.GetType.GetField("msgbox_text", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)?.GetValue(wForm), wForm.Text)))
-                                        Dim wSim = wForm.Controls.OfType(Of Button).FirstOrDefault(Function(b) wResposta.Split("|"c).Contains(b.Text.Replace("&", "").ToUpper))
-                                        If wSim IsNot Nothing Then wSim.PerformClick() Else If wForm.AcceptButton IsNot Nothing Then wForm.AcceptButton.PerformClick() Else wForm.Close()
-                                    Next
-                                End Sub
-        wTimer.Start()
-        Try
-            wAcao()
-        Finally
-            wTimer.Stop()
-        End Try
-        Return lTextos
-    End Function
-
     ''' <summary>Contrato wContrato com a fatura de mesmo número (empresa 1, em aberto) e duas corridas faturadas (50,00 e 30,00),
     ''' mais uma corrida depositada a faturar (20,00).</summary>
     Private Shared Sub SCriar(wContrato As Integer, Optional wPrevia As Boolean = True)
@@ -64,7 +39,7 @@ Public Class FaturamentoTests
         wFrm.DbtSituacaoCbx.SelectedIndex = 0
         wFrm.SomentePreviasChk.Checked = wSomentePrevias
         wFrm.ContratoFaturaTxt.Text = wFatura.ToString
-        Dim lMsg = FSim(Sub() SClicar(wFrm.PesquisarBtn))
+        Dim lMsg = ProgramaFixture.FResponder(Sub() ProgramaFixture.SClicar(wFrm.PesquisarBtn), wBotao:=DialogResult.Yes)
         Assert.True(wFrm.DvwFaturas.RowCount = 1, String.Join(" / ", lMsg))
         Return wFrm
     End Function
@@ -103,7 +78,7 @@ Public Class FaturamentoTests
         Dim wFrm = FPesquisarFatura(94802)
         Try
             wFrm.DvwFaturas.Rows(0).Selected = True
-            Dim lMsg = FSim(Sub() SClicar(wFrm.MarcarLiberarPreviaBtn))
+            Dim lMsg = ProgramaFixture.FResponder(Sub() ProgramaFixture.SClicar(wFrm.MarcarLiberarPreviaBtn), wBotao:=DialogResult.Yes)
             Assert.True(CBool(FFtr("FtrPrevia", 94802)), String.Join(" / ", lMsg))
             Assert.Equal(1, CInt(FSql("select count(1) from TB_OCR where OcrTabela='TB_FTR' and OcrChave='1|94802'")))
         Finally
@@ -112,7 +87,7 @@ Public Class FaturamentoTests
         wFrm = FPesquisarFatura(94802, True)
         Try
             wFrm.DvwFaturas.Rows(0).Selected = True
-            Dim lMsg = FSim(Sub() SClicar(wFrm.MarcarLiberarPreviaBtn))
+            Dim lMsg = ProgramaFixture.FResponder(Sub() ProgramaFixture.SClicar(wFrm.MarcarLiberarPreviaBtn), wBotao:=DialogResult.Yes)
             Assert.True(IsDBNull(FFtr("FtrPrevia", 94802)), String.Join(" / ", lMsg))
             Assert.Equal(Today, CDate(FFtr("FtrFaturamento", 94802)).Date)
         Finally
@@ -126,7 +101,7 @@ Public Class FaturamentoTests
         Dim wFrm = FPesquisarFatura(94803)
         Try
             wFrm.DvwFaturas.Rows(0).Selected = True
-            Dim lMsg = FSim(Sub() SClicar(wFrm.MarcarLiberarPreviaBtn))
+            Dim lMsg = ProgramaFixture.FResponder(Sub() ProgramaFixture.SClicar(wFrm.MarcarLiberarPreviaBtn), wBotao:=DialogResult.Yes)
             Assert.Contains(lMsg, Function(m) m.Contains("Este contrato não gera prévias"))
             Assert.True(IsDBNull(FFtr("FtrPrevia", 94803)))
             Assert.Equal(0, CInt(FSql("select count(1) from TB_OCR where OcrTabela='TB_FTR' and OcrChave='1|94803'")))
@@ -141,7 +116,7 @@ Public Class FaturamentoTests
         Dim wFrm = FPesquisarFatura(94804)
         Try
             wFrm.SelecionarBoletosTxt.Text = (94804 * 10 + 1).ToString
-            Dim lMsg = FSim(Sub() SClicar(wFrm.RetirarDaFaturaBtn))
+            Dim lMsg = ProgramaFixture.FResponder(Sub() ProgramaFixture.SClicar(wFrm.RetirarDaFaturaBtn), wBotao:=DialogResult.Yes)
             Assert.Equal(1, CInt(FFtr("FtrQtBoletos", 94804)))
             Assert.Equal(30D, CDec(FFtr("FtrVrCorridas", 94804)))
             Assert.Equal(30D, CDec(FSql("select DbtVrDebito from TB_DBT where DbtEmpresa=1 and DbtTipo=1 and DbtDocumento=94804")))
@@ -156,10 +131,10 @@ Public Class FaturamentoTests
         SCriar(94805)
         Dim wFrm = FPesquisarFatura(94805)
         Try
-            SClicar(wFrm.BoletosAfaturarBtn)
+            ProgramaFixture.SClicar(wFrm.BoletosAfaturarBtn)
             Assert.Equal(1, wFrm.DvwAfaturar.RowCount)
             wFrm.DvwAfaturar.Rows(0).Selected = True
-            Dim lMsg = FSim(Sub() SClicar(wFrm.AdicionarBtn))
+            Dim lMsg = ProgramaFixture.FResponder(Sub() ProgramaFixture.SClicar(wFrm.AdicionarBtn), wBotao:=DialogResult.Yes)
             Assert.Equal(3, CInt(FFtr("FtrQtBoletos", 94805)))
             Assert.Equal(100D, CDec(FFtr("FtrVrCorridas", 94805)))
             Assert.Equal(100D, CDec(FSql("select DbtVrDebito from TB_DBT where DbtEmpresa=1 and DbtTipo=1 and DbtDocumento=94805")))
@@ -176,7 +151,7 @@ Public Class FaturamentoTests
         Dim wFrm = FPesquisarFatura(94806)
         Try
             wFrm.CrfDestinoTxt.Text = "Congonhas"
-            Dim lMsg = FSim(Sub() SClicar(wFrm.GravarBtn))
+            Dim lMsg = ProgramaFixture.FResponder(Sub() ProgramaFixture.SClicar(wFrm.GravarBtn), wBotao:=DialogResult.Yes)
             Assert.True(1 = CInt(FSql("select count(1) from TB_CRF where CrfFatura=94806 and CrfDestino='Congonhas'")), String.Join(" / ", lMsg))
         Finally
             wFrm.Close()
@@ -191,11 +166,11 @@ Public Class FaturamentoTests
         Try
             Dim wCol = wFrm.DvwFaturas.Columns("reg web").Index
             Assert.Equal("registrar", wFrm.DvwFaturas(wCol, 0).Value)
-            Dim lMsg = FSim(Sub() SDuploClique(wFrm.DvwFaturas, wCol, 0))
+            Dim lMsg = ProgramaFixture.FResponder(Sub() SDuploClique(wFrm.DvwFaturas, wCol, 0), wBotao:=DialogResult.Yes)
             Assert.True(lMsg.Any(Function(m) m.Contains("Fatura 94818 registrada com 2 voucher(s)")), String.Join(" / ", lMsg))
             Assert.Equal("Demo", FFtr("FtrGeradaWebPor", 94818))
             wCol = wFrm.DvwFaturas.Columns("canc web").Index
-            lMsg = FSim(Sub() SDuploClique(wFrm.DvwFaturas, wCol, 0))
+            lMsg = ProgramaFixture.FResponder(Sub() SDuploClique(wFrm.DvwFaturas, wCol, 0), wBotao:=DialogResult.Yes)
             Assert.True(lMsg.Any(Function(m) m.Contains("Fatura 94818 cancelada")), String.Join(" / ", lMsg))
             Assert.Equal("Demo", FFtr("FtrCanceladaWebPor", 94818))
         Finally
@@ -211,7 +186,7 @@ Public Class FaturamentoTests
         Dim wFrm = FPesquisarFatura(94808)
         Try
             Dim wCol = wFrm.DvwFaturas.Columns("reg web").Index
-            Dim lMsg = FSim(Sub() SDuploClique(wFrm.DvwFaturas, wCol, 0))
+            Dim lMsg = ProgramaFixture.FResponder(Sub() SDuploClique(wFrm.DvwFaturas, wCol, 0), wBotao:=DialogResult.Yes)
             Assert.Contains(lMsg, Function(m) m.Contains("1 corrida(s) sem cdVoucher"))
             Assert.True(IsDBNull(FFtr("FtrGeradaWebPor", 94808)))
         Finally
@@ -226,7 +201,7 @@ Public Class FaturamentoTests
         Try
             wFrm.ContratoTxt.Text = "94811"
             wFrm.DePkr.Value = Today.AddDays(-5)
-            Dim lMsg = FSim(Sub() SClicar(wFrm.PesquisarBtn))
+            Dim lMsg = ProgramaFixture.FResponder(Sub() ProgramaFixture.SClicar(wFrm.PesquisarBtn), wBotao:=DialogResult.Yes)
             Assert.True(wFrm.DvwResumo.RowCount = 1, String.Join(" / ", lMsg))
             Assert.Equal(20D, CDec(wFrm.DvwResumo("valor", 0).Value))
             Assert.Equal(1, wFrm.DvwCorridas.RowCount)
@@ -248,7 +223,7 @@ Public Class FaturamentoTests
         Try
             wFrm.DvwFaturas.Rows(0).Selected = True
             wFrm.GerarPdfChk.Checked = True
-            Dim lMsg = FSim(Sub() SClicar(wFrm.ImprimirGerarPdfBtn), "NO|NÃO")
+            Dim lMsg = ProgramaFixture.FResponder(Sub() ProgramaFixture.SClicar(wFrm.ImprimirGerarPdfBtn), wBotao:=DialogResult.No)
             Assert.True(IO.File.Exists(wPdf), String.Join(" / ", lMsg))
             Assert.StartsWith("%PDF-", IO.File.ReadAllText(wPdf))
             Dim wUrl = CStr(FFtr("FtrUrlFatura", 94809))
@@ -277,16 +252,16 @@ Public Class FaturamentoTests
         Try
             wFrm.EmpresaCbx.SelectedIndex = 1
             wFrm.FaturaTxt.Text = "94816"
-            SClicar(wFrm.PesquisarBtn)
+            ProgramaFixture.SClicar(wFrm.PesquisarBtn)
             Assert.Contains("fatura 94816", wFrm.FaturaDadosTxt.Text)
             wFrm.HistoricoTxt.Text = "9483" : wFrm.ValorTxt.Text = "12,50" : wFrm.DescricaoTxt.Text = "Taxa teste"
-            Dim lMsg = FSim(Sub() SClicar(wFrm.GravarBtn))
+            Dim lMsg = ProgramaFixture.FResponder(Sub() ProgramaFixture.SClicar(wFrm.GravarBtn), wBotao:=DialogResult.Yes)
             Assert.True(12.5D = CDec(FSql("select DftValor from TB_DFT where DftEmpresa=1 and DftFatura=94816 and DftHistorico=9483")), String.Join(" / ", lMsg))
             Assert.True(CBool(FFtr("FtrTributosOk", 94816)))
             Assert.Contains(wFrm.Dvw.Rows.Cast(Of DataGridViewRow), Function(r) FInteiro(r.Cells("histórico").Value) = 9483)
             ' Valor zero retira a linha.
             wFrm.ValorTxt.Text = "0"
-            FSim(Sub() SClicar(wFrm.GravarBtn))
+            ProgramaFixture.FResponder(Sub() ProgramaFixture.SClicar(wFrm.GravarBtn), wBotao:=DialogResult.Yes)
             Assert.Equal(0, CInt(FSql("select count(1) from TB_DFT where DftFatura=94816 and DftHistorico=9483")))
         Finally
             wFrm.Close()
@@ -302,9 +277,9 @@ Public Class FaturamentoTests
         Try
             wFrm.EmpresaCbx.SelectedIndex = 1
             wFrm.FaturaTxt.Text = "94817"
-            SClicar(wFrm.PesquisarBtn)
+            ProgramaFixture.SClicar(wFrm.PesquisarBtn)
             wFrm.HistoricoTxt.Text = "9483" : wFrm.ValorTxt.Text = "12,50"
-            Dim lMsg = FSim(Sub() SClicar(wFrm.GravarBtn))
+            Dim lMsg = ProgramaFixture.FResponder(Sub() ProgramaFixture.SClicar(wFrm.GravarBtn), wBotao:=DialogResult.Yes)
             Assert.Contains(lMsg, Function(m) m.Contains("Fatura não está em aberto"))
             Assert.Equal(0, CInt(FSql("select count(1) from TB_DFT where DftFatura=94817")))
         Finally
@@ -319,11 +294,11 @@ Public Class FaturamentoTests
         Try
             wFrm.ContratoTxt.Text = "94813"
             wFrm.DePkr.Value = Today.AddDays(-5)
-            Dim lMsg = FSim(Sub() SClicar(wFrm.PesquisarBtn))
+            Dim lMsg = ProgramaFixture.FResponder(Sub() ProgramaFixture.SClicar(wFrm.PesquisarBtn), wBotao:=DialogResult.Yes)
             Assert.True(wFrm.Dvw.RowCount = 2, String.Join(" / ", lMsg))
             Assert.StartsWith("2 corridas", wFrm.TotalTxt.Text)
             wFrm.ContratoTxt.Text = "94899"
-            lMsg = FSim(Sub() SClicar(wFrm.PesquisarBtn))
+            lMsg = ProgramaFixture.FResponder(Sub() ProgramaFixture.SClicar(wFrm.PesquisarBtn), wBotao:=DialogResult.Yes)
             Assert.Contains(lMsg, Function(m) m.Contains("Contrato inexistente"))
         Finally
             wFrm.Close()
@@ -337,7 +312,7 @@ Public Class FaturamentoTests
         Dim wFrm As FRMCRFC4 = CType(ProgramaFixture.FAbrir("TSMCRFC4"), FRMCRFC4)
         Try
             wFrm.DePkr.Value = Today
-            FSim(Sub() SClicar(wFrm.PesquisarBtn))
+            ProgramaFixture.FResponder(Sub() ProgramaFixture.SClicar(wFrm.PesquisarBtn), wBotao:=DialogResult.Yes)
             Dim wLinha = wFrm.DvwResumo.Rows.Cast(Of DataGridViewRow).First(Function(r) CStr(r.Cells("usuário").Value) = "Digitador 94812")
             Assert.Equal(3, FInteiro(wLinha.Cells("corridas").Value))
             Assert.Equal(100D, CDec(wLinha.Cells("valor").Value))
@@ -357,7 +332,7 @@ Public Class FaturamentoTests
             wFrm.EmpresaCbx.SelectedIndex = 1
             wFrm.SituacaoCbx.SelectedIndex = 2
             wFrm.DePkr.Value = Today.AddDays(-5)
-            FSim(Sub() SClicar(wFrm.PesquisarBtn))
+            ProgramaFixture.FResponder(Sub() ProgramaFixture.SClicar(wFrm.PesquisarBtn), wBotao:=DialogResult.Yes)
             Dim wLinha = wFrm.Dvw.Rows.Cast(Of DataGridViewRow).First(Function(r) FInteiro(r.Cells("fatura").Value) = 94814)
             Assert.Equal(5001, FInteiro(wLinha.Cells("NF").Value))
             Assert.Equal("ABCD1234", wLinha.Cells("cód.verificação").Value)
@@ -375,13 +350,13 @@ Public Class FaturamentoTests
             FOcrInsert(aOcr(0), aOcr(1))
         Next
         Dim wFrm As FRMFTRC2 = Nothing
-        Dim lMsg = FSim(Sub() wFrm = CType(ProgramaFixture.FAbrir("TSMFTRC2"), FRMFTRC2))
+        Dim lMsg = ProgramaFixture.FResponder(Sub() wFrm = CType(ProgramaFixture.FAbrir("TSMFTRC2"), FRMFTRC2), wBotao:=DialogResult.Yes)
         Try
             Assert.True(lMsg.Count = 0, String.Join(" / ", lMsg))
             wFrm.EmpresaCbx.SelectedIndex = 1
             wFrm.DbtSituacaoCbx.SelectedIndex = 0
             wFrm.DePkr.Value = Today.AddDays(-5) : wFrm.AtePkr.Value = Today
-            lMsg = FSim(Sub() SClicar(wFrm.PesquisarBtn))
+            lMsg = ProgramaFixture.FResponder(Sub() ProgramaFixture.SClicar(wFrm.PesquisarBtn), wBotao:=DialogResult.Yes)
             Assert.True(wFrm.DvwFaturas.Rows.Cast(Of DataGridViewRow).Any(Function(r) r.Cells.Cast(Of DataGridViewCell).Any(Function(c) FTexto(c.Value, 0) = "94815")), String.Join(" / ", lMsg))
             Assert.Contains(wFrm.DvwFaturas.Columns.Cast(Of DataGridViewColumn), Function(c) c.Name = "rec.menor")
         Finally

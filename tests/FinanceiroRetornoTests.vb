@@ -16,7 +16,7 @@ Public Class FinanceiroRetornoTests
                                         If TypeOf wForm Is ThreadExceptionDialog Then wForm.DialogResult = DialogResult.Ignore : Continue For
                                         If wForm.GetType.FullName.EndsWith("CommonDialog+DialogForm") Then
                                             If iArquivo >= lArquivos.Length Then wForm.CancelButton.PerformClick() : Continue For
-                                            FControles(wForm).Where(Function(c) c.GetType Is GetType(ComboBox)).Cast(Of ComboBox).Last(Function(c) c.DropDownStyle = ComboBoxStyle.DropDown).Text = lArquivos(iArquivo)
+                                            ProgramaFixture.FControles(wForm).Where(Function(c) c.GetType Is GetType(ComboBox)).Cast(Of ComboBox).Last(Function(c) c.DropDownStyle = ComboBoxStyle.DropDown).Text = lArquivos(iArquivo)
                                             iArquivo += 1
                                         End If
                                         If wForm.AcceptButton IsNot Nothing Then wForm.AcceptButton.PerformClick() Else wForm.Close()
@@ -33,10 +33,6 @@ Public Class FinanceiroRetornoTests
             RemoveHandler Application.ThreadException, wErro
         End Try
         Return lTextos
-    End Function
-
-    Private Shared Function FControles(wPai As Control) As IEnumerable(Of Control)
-        Return wPai.Controls.Cast(Of Control).SelectMany(Function(c) {c}.Concat(FControles(c)))
     End Function
 
     ''' <summary>A fresh folder for the bank files of one test.</summary>

@@ -2,11 +2,6 @@
 <Collection("Programa")>
 Public Class FinanceiroTests
 
-    ''' <summary>O clique no botão (também com o botão ainda desabilitado, como a seleção de linha o deixaria).</summary>
-    Private Shared Sub SClicar(wBotao As Button)
-        GetType(Button).GetMethod("OnClick", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(wBotao, {EventArgs.Empty})
-    End Sub
-
     Private Shared Function FAbrir(Of T As Form)(wTsm As String) As T
         Dim wFrm As Form = Nothing
         Dim lMsg = ProgramaFixture.FResponder(Sub() wFrm = ProgramaFixture.FAbrir(wTsm))
@@ -30,11 +25,11 @@ Public Class FinanceiroTests
         Try
             wFrm.SituacaoCbx.SelectedIndex = LDP.ELdpSituacao.Pendente
             wFrm.CadastroTxt.Text = "91101"
-            Dim lMsg = ProgramaFixture.FResponder(Sub() SClicar(wFrm.PesquisarBtn))
+            Dim lMsg = ProgramaFixture.FResponder(Sub() ProgramaFixture.SClicar(wFrm.PesquisarBtn))
             Assert.Equal(1, wFrm.DvwPagamentos.RowCount)
             Assert.Equal(wLancamento, CInt(wFrm.DvwPagamentos("lançamento", 0).Value))
             wFrm.DvwPagamentos.Rows(0).Selected = True
-            lMsg.AddRange(ProgramaFixture.FResponder(Sub() SClicar(wFrm.LiberarBtn)))
+            lMsg.AddRange(ProgramaFixture.FResponder(Sub() ProgramaFixture.SClicar(wFrm.LiberarBtn)))
             Assert.Equal("ok", wFrm.DvwPagamentos("obs", 0).Value)
             Assert.Equal(2, CInt(ProgramaFixture.FEscalar("select LdpSituacao from TB_LDP where LdpLancamento=@p0", wLancamento)))
             Assert.Equal("Demo", ProgramaFixture.FEscalar("select LdpLiberadoPor from TB_LDP where LdpLancamento=@p0", wLancamento))
@@ -57,7 +52,7 @@ Public Class FinanceiroTests
         wFrm.SituacaoCbx.SelectedIndex = wSituacao
         wFrm.PrefixoTxt.Enabled = True
         wFrm.PrefixoTxt.Text = wPrefixo.ToString
-        Dim lMsg = ProgramaFixture.FResponder(Sub() SClicar(wFrm.PesquisarBtn))
+        Dim lMsg = ProgramaFixture.FResponder(Sub() ProgramaFixture.SClicar(wFrm.PesquisarBtn))
         Assert.True(wFrm.DvwPagamentos.RowCount = 1, String.Join(" / ", lMsg))
     End Sub
 
@@ -70,7 +65,7 @@ Public Class FinanceiroTests
             Assert.Equal(wLancamento, CInt(wFrm.DvwPagamentos("lançamento", 0).Value))
             Assert.Equal(341, CInt(wFrm.DvwPagamentos("banco", 0).Value))
             wFrm.DvwPagamentos.Rows(0).Selected = True
-            Dim lMsg = ProgramaFixture.FResponder(Sub() SClicar(wFrm.LiberarBtn))
+            Dim lMsg = ProgramaFixture.FResponder(Sub() ProgramaFixture.SClicar(wFrm.LiberarBtn))
             Assert.Equal(2, CInt(ProgramaFixture.FEscalar("select LdpSituacao from TB_LDP where LdpLancamento=@p0", wLancamento)))
         Finally
             wFrm.Close()
@@ -88,7 +83,7 @@ Public Class FinanceiroTests
             wFrm.ContaCbx.SelectedIndex = wFrm.ContaCbx.Items.Cast(Of Object).ToList.FindIndex(Function(c) c.ToString = "9112")
             SPesquisarPrefixo(wFrm, 9112, LDP.ELdpSituacao.GerarRemessa)
             wFrm.DvwPagamentos.Rows(0).Selected = True
-            ProgramaFixture.FResponder(Sub() SClicar(wFrm.LiberarBtn))
+            ProgramaFixture.FResponder(Sub() ProgramaFixture.SClicar(wFrm.LiberarBtn))
             Assert.Equal(100D, CDec(ProgramaFixture.FEscalar("select LdpValor from TB_LDP where LdpLancamento=@p0", wLancamento)))
             Assert.Equal(2, CInt(ProgramaFixture.FEscalar("select LdpSituacao from TB_LDP where LdpLancamento=@p0", wLancamento)))
             Assert.Equal(0, CInt(ProgramaFixture.FEscalar("select count(1) from TB_LDP where LdpDeposito=911201 and LdpHistorico=113")))
@@ -108,7 +103,7 @@ Public Class FinanceiroTests
         Dim wFrm = FAbrir(Of FRMCRFC5)("TSMCRFC5")
         Try
             wFrm.EmpresaCbx.SelectedIndex = 1
-            Dim lMsg = ProgramaFixture.FResponder(Sub() SClicar(wFrm.PesquisarBtn))
+            Dim lMsg = ProgramaFixture.FResponder(Sub() ProgramaFixture.SClicar(wFrm.PesquisarBtn))
             Dim lQrus = wFrm.Dvw.Rows.Cast(Of DataGridViewRow).Where(Function(r) CInt(r.Cells("fatura").Value) = 911301).Select(Function(r) CInt(r.Cells("qru").Value)).ToList
             Assert.True(lQrus.SequenceEqual({1}), String.Join(" / ", lMsg))
         Finally
@@ -124,11 +119,11 @@ Public Class FinanceiroTests
         Try
             wFrm.SituacaoCbx.SelectedIndex = LDP.ELdpSituacao.AguardandoRetorno
             wFrm.CadastroTxt.Text = "91102"
-            ProgramaFixture.FResponder(Sub() SClicar(wFrm.PesquisarBtn))
+            ProgramaFixture.FResponder(Sub() ProgramaFixture.SClicar(wFrm.PesquisarBtn))
             Dim lMsg = ProgramaFixture.FResponder(Sub()
                                           wFrm.DvwPagamentos.CurrentCell = wFrm.DvwPagamentos("obs", 0)
                                           wFrm.DvwPagamentos.Rows(0).Selected = True
-                                          SClicar(wFrm.RejeitadoBtn)
+                                          ProgramaFixture.SClicar(wFrm.RejeitadoBtn)
                                       End Sub)
             Assert.Equal("rejeitado", wFrm.DvwPagamentos("obs", 0).Value)
             Assert.Equal("RJ", ProgramaFixture.FEscalar("select LdpMotivoRejeicao from TB_LDP where LdpLancamento=@p0 and LdpSituacao=5", wLancamento))
@@ -137,26 +132,6 @@ Public Class FinanceiroTests
             wFrm.Close()
         End Try
     End Sub
-
-    ''' <summary>Como ProgramaFixture.FResponder, respondendo "Sim" às perguntas (FYesNo).</summary>
-    Private Shared Function FResponderSim(wAcao As Action) As List(Of String)
-        Dim lTextos As New List(Of String)
-        Dim wTimer As New Timer With {.Interval = 200}
-        AddHandler wTimer.Tick, Sub()
-                                    For Each wForm In Application.OpenForms.Cast(Of Form).Where(Function(f) f.Modal).ToList
-                                        lTextos.Add(String.Join(" ", wForm.Controls.Cast(Of Control).Select(Function(c) c.Text)))
-                                        Dim wSim = wForm.Controls.OfType(Of Button).FirstOrDefault(Function(b) {"Yes", "&Yes", "Sim", "&Sim"}.Contains(b.Text))
-                                        If wSim IsNot Nothing Then wSim.PerformClick() Else If wForm.AcceptButton IsNot Nothing Then wForm.AcceptButton.PerformClick() Else wForm.Close()
-                                    Next
-                                End Sub
-        wTimer.Start()
-        Try
-            wAcao()
-        Finally
-            wTimer.Stop()
-        End Try
-        Return lTextos
-    End Function
 
     <Fact>
     Public Sub FRMDBTB2_BaixaTituloCreditadoEmConta()
@@ -173,11 +148,11 @@ Public Class FinanceiroTests
             wFrm.EmpresaCbx.SelectedIndex = 1
             wFrm.CtaContaCbx.SelectedIndex = wFrm.CtaContaCbx.Items.Cast(Of Object).ToList.FindIndex(Function(c) c.ToString.StartsWith("9114-"))
             wFrm.DocumentoTxt.Text = "911401"
-            Dim lMsg = ProgramaFixture.FResponder(Sub() SClicar(wFrm.PesquisarBtn))
+            Dim lMsg = ProgramaFixture.FResponder(Sub() ProgramaFixture.SClicar(wFrm.PesquisarBtn))
             Assert.True(wFrm.Dvw.RowCount = 1, String.Join(" / ", lMsg))
             wFrm.Dvw.CurrentCell = wFrm.Dvw("fatura", 0)
             wFrm.Dvw.Rows(0).Selected = True
-            lMsg = FResponderSim(Sub() SClicar(wFrm.BaixarBtn))
+            lMsg = ProgramaFixture.FResponder(wBotao:=DialogResult.Yes, wAcao:=Sub() ProgramaFixture.SClicar(wFrm.BaixarBtn))
             Assert.Equal(9114, CInt(ProgramaFixture.FEscalar("select DbtConta from TB_DBT where DbtEmpresa=1 and DbtTipo=1 and DbtDocumento=911401")))
             Assert.NotEqual(1, CInt(ProgramaFixture.FEscalar("select DbtSituacao from TB_DBT where DbtEmpresa=1 and DbtTipo=1 and DbtDocumento=911401")))
         Finally
@@ -197,7 +172,7 @@ Public Class FinanceiroTests
         Dim wFrm = FAbrir(Of FRMLDPP3)("TSMLDPP3")
         Try
             wFrm.VencimentoDePkr.Value = Today : wFrm.VencimentoAtePkr.Value = Today
-            Dim lMsg = ProgramaFixture.FResponder(Sub() SClicar(wFrm.PesquisarBtn))
+            Dim lMsg = ProgramaFixture.FResponder(Sub() ProgramaFixture.SClicar(wFrm.PesquisarBtn))
             Dim wLinha = wFrm.DvwResumo.Rows.Cast(Of DataGridViewRow).FirstOrDefault(Function(r) CInt(r.Cells("prest").Value) = 9115)
             Assert.True(wLinha IsNot Nothing, String.Join(" / ", lMsg))
             Assert.Equal(300D, CDec(wLinha.Cells("vr.líquido").Value))
@@ -240,7 +215,7 @@ Public Class FinanceiroTests
             wFrm = FAbrir(Of FRMLDPC1)("TSMLDPC1")
             wFrm.EmpresaCbx.SelectedIndex = 1
             wFrm.UsuarioTxt.Text = "Caixa9116"
-            Dim lMsg = ProgramaFixture.FResponder(Sub() SClicar(wFrm.PesquisarBtn))
+            Dim lMsg = ProgramaFixture.FResponder(Sub() ProgramaFixture.SClicar(wFrm.PesquisarBtn))
             Assert.True(wFrm.DvwResumo.RowCount = 1, String.Join(" / ", lMsg))
             Assert.Equal(201, CInt(wFrm.DvwResumo("hist", 0).Value))
             Assert.Equal(2, CInt(wFrm.DvwResumo("quant", 0).Value))
@@ -265,7 +240,7 @@ Public Class FinanceiroTests
         Try
             wFrm.DePkr.Value = Today : wFrm.AtePkr.Value = Today
             wFrm.ContaIdTxt.Text = "91104"
-            Dim lMsg = ProgramaFixture.FResponder(Sub() SClicar(wFrm.ExtratoBtn))
+            Dim lMsg = ProgramaFixture.FResponder(Sub() ProgramaFixture.SClicar(wFrm.ExtratoBtn))
             Dim lLinhas = wFrm.DvwPesquisa.Rows.Cast(Of DataGridViewRow).ToList
             Assert.True(lLinhas.Count > 0, String.Join(" / ", lMsg))
             Assert.Equal(50D, CDec(lLinhas.First(Function(r) FTexto(r.Cells("alt").Value, 0) = "B").Cells("saldo").Value))

@@ -13,21 +13,6 @@ Public Class ForaTests
         Return IO.Path.Combine(IO.Path.GetTempPath(), "solnolor-testes", wNome)
     End Function
 
-    ''' <summary>Espera até 15 s que wTeste seja verdadeiro (os substitutos gravam depois).</summary>
-    Private Shared Function FEsperar(wTeste As Func(Of Boolean)) As Boolean
-        For iAux = 1 To 75
-            If wTeste() Then Return True
-            Application.DoEvents()
-            Threading.Thread.Sleep(200)
-        Next
-        Return wTeste()
-    End Function
-
-    ''' <summary>O clique no botão (as telas abertas pelo menu ficam ocultas com o MDIPrincipal, e PerformClick não age nelas).</summary>
-    Private Shared Sub SClicar(wBotao As Button)
-        GetType(Button).GetMethod("OnClick", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(wBotao, {EventArgs.Empty})
-    End Sub
-
     <Fact>
     Public Sub FGerarPdfGravaOPdfComAsPaginasDoHtml()
         Dim wHtml = FArquivo("fora-fatura.html"), wPdf = FArquivo("fora-fatura.pdf")
@@ -51,9 +36,9 @@ Public Class ForaTests
         wFrm.ContratoTxt.Text = "94711"
         wFrm.VencimentoTxt.Text = Today.AddDays(10).ToString("dd/MM/yyyy")
         wFrm.ValorTxt.Text = "123,45"
-        Dim lMsg = ProgramaFixture.FResponder(Sub() SClicar(wFrm.ImprimirBtn))
+        Dim lMsg = ProgramaFixture.FResponder(Sub() ProgramaFixture.SClicar(wFrm.ImprimirBtn))
         Dim wImpresso = ""
-        Assert.True(FEsperar(Function()
+        Assert.True(ProgramaFixture.FEsperar(Function()
                                  wImpresso = If(IO.File.Exists(wImpressora), IO.File.ReadAllText(wImpressora), "")
                                  Return wImpresso.Length > wAntes AndAlso wImpresso.Contains("reais")
                              End Function), $"{wImpressora} sem a fatura; diálogos: {String.Join(" / ", lMsg)}")
@@ -75,10 +60,10 @@ Public Class ForaTests
         wFrm.ParaTxt.Text = wPara
         wFrm.AssuntoTxt.Text = "Faturas"
         wFrm.MensagemTxt.Text = "Seguem as faturas"
-        Dim lMsg = ProgramaFixture.FResponder(Sub() SClicar(wFrm.EnviarBtn))
+        Dim lMsg = ProgramaFixture.FResponder(Sub() ProgramaFixture.SClicar(wFrm.EnviarBtn))
         wFrm.Close()
         Dim wMensagem = ""
-        Assert.True(FEsperar(Function()
+        Assert.True(ProgramaFixture.FEsperar(Function()
                                  wMensagem = IO.Directory.GetFiles(IO.Path.Combine(wSaida, "mail", "new")).Select(Function(f) IO.File.ReadAllText(f)).FirstOrDefault(Function(t) t.Contains(wPara))
                                  Return wMensagem IsNot Nothing
                              End Function), String.Join(" / ", lMsg))

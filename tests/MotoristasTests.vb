@@ -3,35 +3,11 @@
 Public Class MotoristasTests
 	Implements IClassFixture(Of TelaMotoristas)
 
-	''' <summary>As ProgramaFixture's, also filling file dialogs; Yes if wSim.</summary>
+	''' <summary>ProgramaFixture.FResponder, typing wResposta also in file dialogs; Yes if wSim; the texts kept for Ok.</summary>
 	Private Shared Sub FResponder(wAcao As Action, Optional wResposta As String = "", Optional wSim As Boolean = False)
-		Dim lTextos As New List(Of String)
-		lUltimas = lTextos
-		Dim wTimer As New Timer With {.Interval = 150}
-		AddHandler wTimer.Tick, Sub()
-				For Each wForm In Application.OpenForms.Cast(Of Form).ToList.Where(Function(f) f.Modal)
-					Dim wCampo = wForm.GetType.GetField("msgbox_text", NI)
-					lTextos.Add(wCampo?.GetValue(wForm) & " " & String.Join(" ", wForm.Controls.Cast(Of Control).Select(Function(c) c.Text)))
-					If TypeOf wForm Is ThreadExceptionDialog Then wForm.DialogResult = DialogResult.Ignore : Continue For
-					Dim wTxt As Control = If(wForm.GetType.FullName.EndsWith("CommonDialog+DialogForm"), FControles(wForm).OfType(Of ComboBox).Last(Function(c) c.GetType Is GetType(ComboBox) And c.DropDownStyle = ComboBoxStyle.DropDown), wForm.Controls.OfType(Of TextBox).FirstOrDefault)
-					If wTxt IsNot Nothing Then wTxt.Text = wResposta
-					Dim wBtn As IButtonControl = If(wSim, FControles(wForm).OfType(Of Button).FirstOrDefault(Function(c) c.DialogResult = DialogResult.Yes), Nothing)
-					wBtn = If(wBtn, wForm.AcceptButton)
-					If wBtn Is Nothing Then wForm.Close() Else wBtn.PerformClick()
-				Next
-			End Sub
-		wTimer.Start()
-		Try
-			wAcao()
-		Finally
-			wTimer.Stop()
-		End Try
+		lUltimas = ProgramaFixture.FResponder(wAcao, wResposta, If(wSim, DialogResult.Yes, DialogResult.None), wResposta)
 	End Sub
 	Private Shared lUltimas As List(Of String)
-
-	Private Shared Function FControles(wPai As Control) As IEnumerable(Of Control)
-		Return wPai.Controls.Cast(Of Control).SelectMany(Function(c) {c}.Concat(FControles(c)))
-	End Function
 
 	Private Const NI = Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance
 	Private Shared ReadOnly wSaida As String = If(Environment.GetEnvironmentVariable("SOLNOLOR_OUT"), "/tmp/solnolor-out")
@@ -57,10 +33,6 @@ Public Class MotoristasTests
 	Private Shared Sub Ok(wCondicao As Boolean, Optional wMais As String = "")
 		Assert.True(wCondicao, wMais & String.Join(" / ", lUltimas))
 	End Sub
-	Private Shared Sub Configurar(wChave As String, wValor As String)
-		E("delete TB_OCR where OcrTabela='DIVERSOS' and OcrChave=@p0", wChave)
-		If wValor IsNot Nothing Then FOcrInsert(wChave, wValor)
-	End Sub
 
 	''' <summary>An active driver of prefix wPrefixo (profile 90).</summary>
 	Private Shared Function FNovoMotorista(wPrefixo As Integer) As Integer
@@ -85,11 +57,11 @@ Public Class MotoristasTests
 				E("delete JalviRen.dbo.TB_OCR where OcrTabela='HTML' and OcrChave=@p0 insert JalviRen.dbo.TB_OCR (OcrTabela, OcrChave, OcrDataHora, OcrUsuario, OcrOcorrencia) values ('HTML', @p0, sysdatetime(), 'teste', @p1)",
 				  $"Boleto 3 por página v001/{wParte}", If(wParte = "body", "<p>[Pagador] [NossoNumero] [Valor]</p>", $"<html>{wParte}"))
 			Next
-			Configurar("FRMMTRI3-Históricos de débitos/créditos", "|9381|")
+			ProgramaFixture.Configurar("FRMMTRI3-Históricos de débitos/créditos", "|9381|")
 		End Sub
 		Public Sub Dispose() Implements IDisposable.Dispose
 			cFrm?.Close()
-			Configurar("FRMMTRI3-Históricos de débitos/créditos", Nothing)
+			ProgramaFixture.Configurar("FRMMTRI3-Históricos de débitos/créditos", Nothing)
 			cFrm = Nothing
 		End Sub
 	End Class
@@ -147,7 +119,7 @@ Public Class MotoristasTests
 	<Fact>
 	Public Sub FRMBLTI2_ReservaEImprimeVouchers()
 		Dim wMatricula = FNovoMotorista(9031)
-		Configurar("Voucher motorista padrão EPSON", "Voucher [Boleto] prefixo [Prefixo][L]")
+		ProgramaFixture.Configurar("Voucher motorista padrão EPSON", "Voucher [Boleto] prefixo [Prefixo][L]")
 		Dim wImpressora = FSemArquivo(IO.Path.Combine(wSaida, "printer", "lpt2.prn"))
 		NaTela(Of FRMBLTI2)("TSMBLTI2", Sub(wFrm)
 			FResponder(Sub()
@@ -299,7 +271,7 @@ Public Class MotoristasTests
 				End Sub)
 			Assert.Contains(lUltimas, Function(m) m.Contains("Indique o mês/ano de competência"))
 			FResponder(Sub()
-					GetType(Control).GetMethod("OnClick", NI).Invoke(wFrm.CompetenciaLbl, {EventArgs.Empty}) : wFrm.PesquisarBtn.PerformClick()
+					ProgramaFixture.SClicar(wFrm.CompetenciaLbl) : wFrm.PesquisarBtn.PerformClick()
 				End Sub)
 			Ok(wFrm.StatusTxt.Text = "Motoristas encontrados: 1 / Gerar: 1", wFrm.StatusTxt.Text)
 		Finally

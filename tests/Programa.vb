@@ -84,8 +84,8 @@ Public Class ProgramaFixture
         Return cMdi.MdiChildren.Except(wAntes).First()
     End Function
 
-    ''' <summary>Executa wAcao respondendo com wBotao a cada MessageBox/InputBox que ela abrir; devolve os textos exibidos.</summary>
-    Public Shared Function FResponder(wAcao As Action, Optional wResposta As String = "") As List(Of String)
+    ''' <summary>Executa wAcao respondendo com wResposta a cada MessageBox/InputBox que ela abrir (wBotao: o botão de mensagem que clica, em vez do padrão; wArquivo: o caminho que digita nos diálogos de arquivo); devolve os textos exibidos.</summary>
+    Public Shared Function FResponder(wAcao As Action, Optional wResposta As String = "", Optional wBotao As DialogResult = DialogResult.None, Optional wArquivo As String = Nothing) As List(Of String)
         Dim lTextos As New List(Of String)
         Dim wTimer As New Timer With {.Interval = 200}
         AddHandler wTimer.Tick, Sub()
@@ -96,9 +96,13 @@ Public Class ProgramaFixture
                                             lTextos.Add(String.Join(" ", wForm.Controls.Cast(Of Control).Select(Function(c) c.Text).Prepend(wCampo?.GetValue(wForm))))
                                             ' Erro não tratado numa tela: "Continuar", como o usuário faria, em vez de encerrar o programa.
                                             If TypeOf wForm Is ThreadExceptionDialog Then wForm.DialogResult = DialogResult.Ignore : Continue For
-                                            Dim wTxt = wForm.Controls.OfType(Of TextBox).FirstOrDefault
-                                            If wTxt IsNot Nothing Then wTxt.Text = wResposta
-                                            If wForm.AcceptButton IsNot Nothing Then wForm.AcceptButton.PerformClick() Else wForm.Close()
+                                            Dim wTxt As Control = wForm.Controls.OfType(Of TextBox).FirstOrDefault, wTexto = wResposta
+                                            ' O diálogo de arquivo do Mono: o nome do arquivo é o seu ComboBox editável.
+                                            If wArquivo IsNot Nothing AndAlso wForm.GetType.FullName.EndsWith("CommonDialog+DialogForm") Then wTxt = FControles(wForm).OfType(Of ComboBox).Last(Function(c) c.GetType Is GetType(ComboBox) AndAlso c.DropDownStyle = ComboBoxStyle.DropDown) : wTexto = wArquivo
+                                            If wTxt IsNot Nothing Then wTxt.Text = wTexto
+                                            Dim wBtn As IButtonControl = wForm.Controls.OfType(Of Button).FirstOrDefault(Function(b) wBotao <> DialogResult.None AndAlso b.DialogResult = wBotao)
+                                            wBtn = If(wBtn, wForm.AcceptButton)
+                                            If wBtn IsNot Nothing Then wBtn.PerformClick() Else wForm.Close()
                                         End If
                                     Next
                                 End Sub
@@ -109,6 +113,40 @@ Public Class ProgramaFixture
             wTimer.Stop()
         End Try
         Return lTextos
+    End Function
+
+    ''' <summary>O clique no controle, como Click o dispara (as telas abertas pelo menu ficam ocultas com o MDIPrincipal, e PerformClick não age nelas; age também com o botão desabilitado).</summary>
+    Public Shared Sub SClicar(wControle As Control)
+        GetType(Control).GetMethod("OnClick", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(wControle, {EventArgs.Empty})
+    End Sub
+
+    ''' <summary>Grava a configuração DIVERSOS wChave de TB_OCR (Nothing ou "" apaga) e devolve a anterior, para restaurá-la.</summary>
+    Public Shared Function Configurar(wChave As String, wValor As String) As String
+        Dim wAntes = FOcrSelect(wChave)
+        FEscalar("delete TB_OCR where OcrTabela='DIVERSOS' and OcrChave=@p0", wChave)
+        If wValor IsNot Nothing AndAlso wValor <> "" Then FOcrInsert(wChave, wValor)
+        Return wAntes
+    End Function
+
+    ''' <summary>Espera até 15 s que wTeste seja verdadeiro, tratando as mensagens (os substitutos gravam depois).</summary>
+    Public Shared Function FEsperar(wTeste As Func(Of Boolean)) As Boolean
+        For iAux = 1 To 75
+            If wTeste() Then Return True
+            Application.DoEvents()
+            Threading.Thread.Sleep(200)
+        Next
+        Return wTeste()
+    End Function
+
+    ''' <summary>Fecha a tela depois de ocultá-la (fechada visível, o Mono ainda lhe entrega eventos que falham e encerram a aplicação).</summary>
+    Public Shared Sub SFechar(wFrm As Form)
+        If wFrm.IsDisposed Then Return
+        wFrm.Hide() : Application.DoEvents()
+        wFrm.Close() : Application.DoEvents()
+    End Sub
+
+    Public Shared Function FControles(wPai As Control) As IEnumerable(Of Control)
+        Return wPai.Controls.Cast(Of Control).SelectMany(Function(c) {c}.Concat(FControles(c)))
     End Function
 
     Public Shared Function FEscalar(wSql As String, ParamArray aParametros As Object()) As Object
