@@ -8,7 +8,7 @@ Partial Public Class FRMCLDI1
       If MDIPrincipal.ComputadorMaster Then FMsg("Adicionar verificação de e-mail com System.ComponentModel.DataAnnotations.EmailAddressAttribute", MessageBoxIcon.Exclamation)
       BancoCbx.DataSource = lBanco
       TitularCbx.DataSource = aSimNao
-      PessoaTitularCbx.DataSource = aPessoa
+      PessoaTitularCbx.DataSource = aPessoa.Clone
       TipoContaCbx.DataSource = aTipoConta
       ContaTipoPixCbx.DataSource = New String() {"Selecione", "20-pix conta", "21-pix celular", "22-pix e-mail", "23-pix cpf/cnpj", "24-pix ch.aleatória"}
       aCldCobranca = {CobNomeTxt, CobEnderecoTxt, CobNumeroTxt, CobComplTxt, CobBairroTxt, CobCidadeTxt, CobEstadoTxt, CobCepTxt, CobPessoaTxt, CobCpfCnpjTxt, CobRgInscrTxt, CobCcmTxt, CobDtHrAltTxt, CobUsuarioAltTxt, CobCobrancaTxt}
