@@ -70,6 +70,7 @@ Partial Public Class FRMDBTC2
             ' The default payment range is that single business day.
             PagamentoCreditoAtePkr.Value = PagamentoCreditoDePkr.Value
             TipoCbx.SelectedIndex = 1
+            PermitirFechamento = FBoolean(FOcrSelect("DIVERSOS", "FRMDBTC2/fechamento", JalviRenSql.Connection))
             ' Index 2 is the situação that shows the pagamento/crédito pickers and hides the
             ' vencimento ones, so the vencimento pickers start hidden to match.
             SituacaoCbx.SelectedIndex = 2
@@ -85,7 +86,6 @@ Partial Public Class FRMDBTC2
             CancelButton = SairBtn
             FFrmLoadWLS(Me)
             FechamentoPnl.Visible = False
-            PermitirFechamento = FBoolean(FOcrSelect("DIVERSOS", "FRMDBTC2/fechamento", JalviRenSql.Connection))
         Catch ex As Exception
             FErro(ex, Me)
         End Try
