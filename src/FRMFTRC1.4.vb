@@ -239,8 +239,8 @@ Partial Public Class FRMFTRC1
         wCrfRowIndex = DvwBoletos.CurrentCell.RowIndex
         wCrfVoucherAnt = FTexto(DvwBoletos("voucher/boleto", wCrfRowIndex).Value)
         wCrfDataAnt = If(IsDBNull(DvwBoletos("data", wCrfRowIndex).Value), "", CDate(DvwBoletos("data", wCrfRowIndex).Value).ToShortDateString)
-        wCrfInicioAnt = FTexto(DvwBoletos("início", wCrfRowIndex).Value)
-        wCrfTerminoAnt = FTexto(DvwBoletos("término", wCrfRowIndex).Value)
+        wCrfInicioAnt = FTexto(DvwBoletos("início", wCrfRowIndex).Value, 5).Trim
+        wCrfTerminoAnt = FTexto(DvwBoletos("término", wCrfRowIndex).Value, 5).Trim
         wCrfKmTotalAnt = FTexto(DvwBoletos("km", wCrfRowIndex).Value)
         wCrfMatriculaAnt = FTexto(DvwBoletos("matrícula", wCrfRowIndex).Value)
         wCrfCcAnt = FTexto(DvwBoletos("cc", wCrfRowIndex).Value)
