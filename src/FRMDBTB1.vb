@@ -897,6 +897,7 @@ ProximoRegistro:
                         'Arquivo de imagens QRCode
                         Dim wPastaWebSite As String = $"{wpPastaDocumentos}\QrCodeBoletoJalviRen.jpg"
                         Dim wPastaFtp As String = FPastaWeb("V", cDFJ.Id)
+                        JalviRenFuncoes.FFtpCreateDirectory(lEmpresaDados(1), wPastaFtp.Remove(wPastaFtp.TrimEnd("/"c).LastIndexOf("/") + 1)) : JalviRenFuncoes.FFtpCreateDirectory(lEmpresaDados(1), wPastaFtp)
                         Dim wArquivoFtp As String = FArquivoWeb("b", cDFJ.Id, wPastaWebSite, True, 0L)
                         Try
                             'Preparar o arquivo para fazer o upload para o FTP

@@ -322,6 +322,7 @@ Partial Public Class FRMFTRC1
 
                                         'Enviando o boleto para a web
                                         Dim WebBoletoPasta$ = FPastaWeb("faturas/f", cFTR.Fatura)
+                                        FFtpCreateDirectory(lEmpresaDados(1), WebBoletoPasta.Remove(WebBoletoPasta.TrimEnd("/"c).LastIndexOf("/") + 1)) : FFtpCreateDirectory(lEmpresaDados(1), WebBoletoPasta)
                                         Dim WebBoletoArquivo$ = FArquivoWeb("b", cFTR.Fatura, BoletosArquivoHtml, True, cFTR.Fatura)
                                         ' Uploads always use company 1's settings, whatever
                                         ' company the invoice belongs to.
@@ -352,6 +353,7 @@ Partial Public Class FRMFTRC1
                                 File.WriteAllText(FaturasArquivoHtml, FaturasHtml.ToString)
                                 '
                                 Dim WebFaturaPasta$ = FPastaWeb("faturas/f", cFTR.Fatura)
+                                FFtpCreateDirectory(lEmpresaDados(1), WebFaturaPasta.Remove(WebFaturaPasta.TrimEnd("/"c).LastIndexOf("/") + 1)) : FFtpCreateDirectory(lEmpresaDados(1), WebFaturaPasta)
                                 Dim WebFaturaArquivo$ = FArquivoWeb("f", cFTR.Fatura, FaturasArquivoHtml, True, cFTR.Fatura)
                                 Dim wResultado$ = FFtpUpLoadFile(lEmpresaDados(1), FaturasArquivoHtml, WebFaturaPasta & WebFaturaArquivo, True, Nothing)
                                 If FSemErrosAlertas(wResultado, "") Then
