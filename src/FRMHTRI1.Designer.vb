@@ -37,6 +37,14 @@ Partial Class FRMHTRI1
         Me.SequenciaLbl = New System.Windows.Forms.Label()
         Me.SequenciaTxt = New System.Windows.Forms.TextBox()
         Me.RestritoChk = New System.Windows.Forms.CheckBox()
+        Me.TituloLbl = New System.Windows.Forms.Label()
+        Me.TituloTxt = New System.Windows.Forms.TextBox()
+        Me.SituacaoLbl = New System.Windows.Forms.Label()
+        Me.SituacaoTxt = New System.Windows.Forms.TextBox()
+        Me.TipoPixLbl = New System.Windows.Forms.Label()
+        Me.TipoPixTxt = New System.Windows.Forms.TextBox()
+        Me.ContasLbl = New System.Windows.Forms.Label()
+        Me.ContasTxt = New System.Windows.Forms.TextBox()
         Me.NovoBtn = New System.Windows.Forms.Button()
         Me.GravarBtn = New System.Windows.Forms.Button()
         Me.SairBtn = New System.Windows.Forms.Button()
@@ -165,9 +173,69 @@ Partial Class FRMHTRI1
         Me.RestritoChk.Text = "Restrito ao sistema"
         Me.RestritoChk.UseVisualStyleBackColor = True
         '
+        'TituloLbl
+        '
+        Me.TituloLbl.AutoSize = True
+        Me.TituloLbl.Location = New System.Drawing.Point(12, 52)
+        Me.TituloLbl.Name = "TituloLbl"
+        Me.TituloLbl.TabIndex = 19
+        Me.TituloLbl.Text = "Título"
+        '
+        'TituloTxt
+        '
+        Me.TituloTxt.Location = New System.Drawing.Point(12, 68)
+        Me.TituloTxt.Name = "TituloTxt"
+        Me.TituloTxt.Size = New System.Drawing.Size(270, 20)
+        Me.TituloTxt.TabIndex = 20
+        '
+        'SituacaoLbl
+        '
+        Me.SituacaoLbl.AutoSize = True
+        Me.SituacaoLbl.Location = New System.Drawing.Point(292, 52)
+        Me.SituacaoLbl.Name = "SituacaoLbl"
+        Me.SituacaoLbl.TabIndex = 21
+        Me.SituacaoLbl.Text = "Situação"
+        '
+        'SituacaoTxt
+        '
+        Me.SituacaoTxt.Location = New System.Drawing.Point(292, 68)
+        Me.SituacaoTxt.Name = "SituacaoTxt"
+        Me.SituacaoTxt.Size = New System.Drawing.Size(50, 20)
+        Me.SituacaoTxt.TabIndex = 22
+        '
+        'TipoPixLbl
+        '
+        Me.TipoPixLbl.AutoSize = True
+        Me.TipoPixLbl.Location = New System.Drawing.Point(352, 52)
+        Me.TipoPixLbl.Name = "TipoPixLbl"
+        Me.TipoPixLbl.TabIndex = 23
+        Me.TipoPixLbl.Text = "Tipo pix"
+        '
+        'TipoPixTxt
+        '
+        Me.TipoPixTxt.Location = New System.Drawing.Point(352, 68)
+        Me.TipoPixTxt.Name = "TipoPixTxt"
+        Me.TipoPixTxt.Size = New System.Drawing.Size(50, 20)
+        Me.TipoPixTxt.TabIndex = 24
+        '
+        'ContasLbl
+        '
+        Me.ContasLbl.AutoSize = True
+        Me.ContasLbl.Location = New System.Drawing.Point(412, 52)
+        Me.ContasLbl.Name = "ContasLbl"
+        Me.ContasLbl.TabIndex = 25
+        Me.ContasLbl.Text = "Contas"
+        '
+        'ContasTxt
+        '
+        Me.ContasTxt.Location = New System.Drawing.Point(412, 68)
+        Me.ContasTxt.Name = "ContasTxt"
+        Me.ContasTxt.Size = New System.Drawing.Size(200, 20)
+        Me.ContasTxt.TabIndex = 26
+        '
         'NovoBtn
         '
-        Me.NovoBtn.Location = New System.Drawing.Point(12, 52)
+        Me.NovoBtn.Location = New System.Drawing.Point(12, 96)
         Me.NovoBtn.Name = "NovoBtn"
         Me.NovoBtn.Size = New System.Drawing.Size(100, 25)
         Me.NovoBtn.TabIndex = 15
@@ -176,7 +244,7 @@ Partial Class FRMHTRI1
         '
         'GravarBtn
         '
-        Me.GravarBtn.Location = New System.Drawing.Point(122, 52)
+        Me.GravarBtn.Location = New System.Drawing.Point(122, 96)
         Me.GravarBtn.Name = "GravarBtn"
         Me.GravarBtn.Size = New System.Drawing.Size(100, 25)
         Me.GravarBtn.TabIndex = 16
@@ -185,7 +253,7 @@ Partial Class FRMHTRI1
         '
         'SairBtn
         '
-        Me.SairBtn.Location = New System.Drawing.Point(232, 52)
+        Me.SairBtn.Location = New System.Drawing.Point(232, 96)
         Me.SairBtn.Name = "SairBtn"
         Me.SairBtn.Size = New System.Drawing.Size(80, 25)
         Me.SairBtn.TabIndex = 17
@@ -201,10 +269,10 @@ Partial Class FRMHTRI1
             Or System.Windows.Forms.AnchorStyles.Left) _
             Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
         Me.Dvw.ColumnHeadersHeightSizeMode = System.Windows.Forms.DataGridViewColumnHeadersHeightSizeMode.AutoSize
-        Me.Dvw.Location = New System.Drawing.Point(12, 85)
+        Me.Dvw.Location = New System.Drawing.Point(12, 129)
         Me.Dvw.Name = "Dvw"
         Me.Dvw.ReadOnly = True
-        Me.Dvw.Size = New System.Drawing.Size(876, 423)
+        Me.Dvw.Size = New System.Drawing.Size(876, 379)
         Me.Dvw.TabIndex = 18
         '
         'FRMHTRI1
@@ -227,6 +295,14 @@ Partial Class FRMHTRI1
         Me.Controls.Add(Me.SequenciaLbl)
         Me.Controls.Add(Me.SequenciaTxt)
         Me.Controls.Add(Me.RestritoChk)
+        Me.Controls.Add(Me.TituloLbl)
+        Me.Controls.Add(Me.TituloTxt)
+        Me.Controls.Add(Me.SituacaoLbl)
+        Me.Controls.Add(Me.SituacaoTxt)
+        Me.Controls.Add(Me.TipoPixLbl)
+        Me.Controls.Add(Me.TipoPixTxt)
+        Me.Controls.Add(Me.ContasLbl)
+        Me.Controls.Add(Me.ContasTxt)
         Me.Controls.Add(Me.NovoBtn)
         Me.Controls.Add(Me.GravarBtn)
         Me.Controls.Add(Me.SairBtn)
@@ -254,6 +330,14 @@ Partial Class FRMHTRI1
     Friend WithEvents SequenciaLbl As System.Windows.Forms.Label
     Friend WithEvents SequenciaTxt As System.Windows.Forms.TextBox
     Friend WithEvents RestritoChk As System.Windows.Forms.CheckBox
+    Friend WithEvents TituloLbl As System.Windows.Forms.Label
+    Friend WithEvents TituloTxt As System.Windows.Forms.TextBox
+    Friend WithEvents SituacaoLbl As System.Windows.Forms.Label
+    Friend WithEvents SituacaoTxt As System.Windows.Forms.TextBox
+    Friend WithEvents TipoPixLbl As System.Windows.Forms.Label
+    Friend WithEvents TipoPixTxt As System.Windows.Forms.TextBox
+    Friend WithEvents ContasLbl As System.Windows.Forms.Label
+    Friend WithEvents ContasTxt As System.Windows.Forms.TextBox
     Friend WithEvents NovoBtn As System.Windows.Forms.Button
     Friend WithEvents GravarBtn As System.Windows.Forms.Button
     Friend WithEvents SairBtn As System.Windows.Forms.Button

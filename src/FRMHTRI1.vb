@@ -4,12 +4,14 @@
 ''' </summary>
 Public Class FRMHTRI1
     Dim wSelect As String = "select HtrHistorico[histórico], HtrNome[nome], HtrDescricao[descrição], HtrTipo[tipo], HtrGrupo[grupo], HtrMultiplicador[multiplicador],{0}" &
-                            "       HtrSequencia[sequência], HtrRestritoSistema[restrito], HtrUsuarioAlt[alterado por], HtrDtHrAlt[alterado em] from TB_HTR{0}" &
+                            "       HtrSequencia[sequência], HtrRestritoSistema[restrito], HtrTitulo[título], HtrSituacao[situação], HtrTipoPix[tipo pix], HtrContas[contas],{0}" &
+                            "       HtrUsuarioAlt[alterado por], HtrDtHrAlt[alterado em] from TB_HTR{0}" &
                             "       order by HtrHistorico"
-    Dim wInsert As String = "insert TB_HTR (HtrHistorico, HtrNome, HtrDescricao, HtrTipo, HtrGrupo, HtrMultiplicador, HtrSequencia, HtrRestritoSistema, HtrUsuarioAlt, HtrDtHrAlt){0}" &
-                            "       values (@Historico, @Nome, @Descricao, @Tipo, @Grupo, @Multiplicador, @Sequencia, @RestritoSistema, @UsuarioAlt, SysDateTime())"
+    Dim wInsert As String = "insert TB_HTR (HtrHistorico, HtrNome, HtrDescricao, HtrTipo, HtrGrupo, HtrMultiplicador, HtrSequencia, HtrRestritoSistema, HtrTitulo, HtrSituacao, HtrTipoPix, HtrContas,{0}" &
+                            "       HtrUsuarioAlt, HtrDtHrAlt){0}" &
+                            "       values (@Historico, @Nome, @Descricao, @Tipo, @Grupo, @Multiplicador, @Sequencia, @RestritoSistema, @Titulo, @Situacao, @TipoPix, @Contas, @UsuarioAlt, SysDateTime())"
     Dim wUpdate As String = "update TB_HTR set HtrNome=@Nome, HtrDescricao=@Descricao, HtrTipo=@Tipo, HtrGrupo=@Grupo, HtrMultiplicador=@Multiplicador, HtrSequencia=@Sequencia,{0}" &
-                            "       HtrRestritoSistema=@RestritoSistema, HtrUsuarioAlt=@UsuarioAlt, HtrDtHrAlt=SysDateTime() where HtrHistorico=@Historico"
+                            "       HtrRestritoSistema=@RestritoSistema, HtrTitulo=@Titulo, HtrSituacao=@Situacao, HtrTipoPix=@TipoPix, HtrContas=@Contas, HtrUsuarioAlt=@UsuarioAlt, HtrDtHrAlt=SysDateTime() where HtrHistorico=@Historico"
 
     Private Sub FRMHTRI1_Load(sender As Object, e As EventArgs) Handles MyBase.Load
         Try
@@ -38,6 +40,10 @@ Public Class FRMHTRI1
                 MultiplicadorTxt.Text = FTexto(Dvw("multiplicador", e.RowIndex).Value, 0)
                 SequenciaTxt.Text = FTexto(Dvw("sequência", e.RowIndex).Value, 0)
                 RestritoChk.Checked = FBoolean(Dvw("restrito", e.RowIndex).Value)
+                TituloTxt.Text = FTexto(Dvw("título", e.RowIndex).Value, 0)
+                SituacaoTxt.Text = FTexto(Dvw("situação", e.RowIndex).Value, 0)
+                TipoPixTxt.Text = FTexto(Dvw("tipo pix", e.RowIndex).Value, 0)
+                ContasTxt.Text = FTexto(Dvw("contas", e.RowIndex).Value, 0)
             End If
         Catch ex As Exception
             FErro(ex, Me, "")
@@ -45,7 +51,7 @@ Public Class FRMHTRI1
     End Sub
 
     Private Sub NovoBtn_Click(sender As Object, e As EventArgs) Handles NovoBtn.Click
-        For Each wTxt As TextBox In {HistoricoTxt, NomeTxt, DescricaoTxt, TipoTxt, GrupoTxt, MultiplicadorTxt, SequenciaTxt}
+        For Each wTxt As TextBox In {HistoricoTxt, NomeTxt, DescricaoTxt, TipoTxt, GrupoTxt, MultiplicadorTxt, SequenciaTxt, TituloTxt, SituacaoTxt, TipoPixTxt, ContasTxt}
             wTxt.Text = ""
         Next
         RestritoChk.Checked = False
@@ -70,6 +76,10 @@ Public Class FRMHTRI1
                         .AddWithValue("@Multiplicador", CShort(FInteiro(MultiplicadorTxt.Text)))
                         .AddWithValue("@Sequencia", CShort(FInteiro(SequenciaTxt.Text)))
                         .AddWithValue("@RestritoSistema", RestritoChk.Checked)
+                        .AddWithValue("@Titulo", FTrim(TituloTxt.Text))
+                        .AddWithValue("@Situacao", CByte(FInteiro(SituacaoTxt.Text)))
+                        .AddWithValue("@TipoPix", CByte(FInteiro(TipoPixTxt.Text)))
+                        .AddWithValue("@Contas", FTrim(ContasTxt.Text))
                         .AddWithValue("@UsuarioAlt", wpLogin)
                     End With
                     wCmd.ExecuteNonQuery()
