@@ -134,7 +134,7 @@ Partial Public Class FRMDPTI1
         CrfTipoQruTxt.Text = wCampo("tipo qru") : CrfQruTxt.Text = wCampo("qru") : CrfBoletoTxt.Text = wCampo("voucher")
         CrfVoucherTxt.Text = wCampo("voucher/boleto") : CrfContratoTxt.Text = wCampo("contrato") : CrfVrCorridaTxt.Text = wCampo("valor")
         CrfPrefixoTxt.Text = wCampo("prefixo") : CrfDataTxt.Text = If(wCampo("data") = "", "", CDate(DvwBoletos("data", RowIndex).Value).ToShortDateString)
-        CrfInicioTxt.Text = wCampo("início") : CrfTerminoTxt.Text = wCampo("término") : CrfKmTotalTxt.Text = wCampo("km")
+        CrfInicioTxt.Text = Strings.Left(wCampo("início"), 5) : CrfTerminoTxt.Text = Strings.Left(wCampo("término"), 5) : CrfKmTotalTxt.Text = wCampo("km")
         CrfMatriculaTxt.Text = wCampo("matrícula") : CrfCcTxt.Text = wCampo("cc") : CrfUsuarioTxt.Text = wCampo("usuário")
         CrfOrigemTxt.Text = wCampo("origem") : CrfDestinoTxt.Text = wCampo("destino")
         CrfExtra1Txt.Text = wCampo("extra1") : CrfExtra2Txt.Text = wCampo("extra2")
