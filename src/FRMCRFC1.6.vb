@@ -339,6 +339,42 @@ Partial Public Class FRMCRFC1
     End Sub
 
     ''' <summary>
+    ''' Summary by contract of the period's rides of the contracts that pay a commission (CldPcCom),
+    ''' with each one's commission. A double-click on a contract lists its rides: the
+    ''' cComissionadasTag branch of DvwResumo_CellDoubleClick, which adds the contract to wWhere.
+    ''' </summary>
+    Private Sub ComissionadasBtn_Click(sender As Object, e As EventArgs) Handles ComissionadasBtn.Click
+        Try
+            DvwQrus.Visible = False : DvwFormaPagto.Visible = False : DvwQrusDepositos.Visible = False : DvwResumoDepositos.Visible = False
+            ValoresQruBtn.Visible = False : ValoresMotBtn.Visible = False
+            wWhere = $"       where {FPkrPeriodo("CrfData", DataDePkr, DataAtePkr)}{If(SituacaoCbx.SelectedIndex = 7, " and CrfSituacao>=2", $" and CrfSituacao={SituacaoCbx.SelectedIndex}")} and CrfContrato in (select CldContrato from TB_CLD where CldPcCom>0){vbCrLf}"
+            FDvwFill(DvwResumo, $"select CrfContrato[contrato], count(1)[quant], sum(CrfVrCorrida)[valor], CldNomeFantasia[empresa], CldPcCom[% comissão], round(sum(CrfVrCorrida)*CldPcCom/100, 2)[comissão] from TB_CRF{vbCrLf}" &
+                                $"       left join TB_CLD on CldContrato=CrfContrato{vbCrLf}{wWhere}       group by CrfContrato, CldNomeFantasia, CldPcCom{vbCrLf}       order by CrfContrato",
+                     "I|I|V║75|T|V|V", "Nenhuma corrida comissionada encontrada", $"{cComissionadasTag}.no.periodo.de.{Format(DataDePkr.Value, "dd.MM.yyyy")}.a.{Format(DataAtePkr.Value, "dd.MM.yyyy")}")
+        Catch ex As Exception
+            FErro(ex, Me, "")
+        End Try
+    End Sub
+
+    ''' <summary>
+    ''' The period's rides deposited in an RD (1 to 999999, as AlterarPrefixoQru counts them): the
+    ''' number of rides and value of each RD (DvwResumoDepositos) and the rides, RD by RD
+    ''' (DvwQrusDepositos).
+    ''' </summary>
+    Private Sub QrusPorDepositoBtn_Click(sender As Object, e As EventArgs) Handles QrusPorDepositoBtn.Click
+        Dim wWhereDepositos As String = $"       where CrfData between @De and @Ate and CrfDeposito between 1 and 999999{vbCrLf}"
+        Try
+            DvwResumo.Visible = False : DvwQrus.Visible = False : DvwFormaPagto.Visible = False
+            If FDvwFillParametros(DvwResumoDepositos, $"select CrfDeposito[depósito], count(1)[quant], sum(CrfVrCorrida)[valor] from TB_CRF{vbCrLf}{wWhereDepositos}       group by CrfDeposito{vbCrLf}       order by CrfDeposito",
+                                  "Nenhuma corrida depositada encontrada", "@De", DataDePkr.Value.Date, "@Ate", DataAtePkr.Value.Date) Then
+                FDvwFillParametros(DvwQrusDepositos, String.Format(SelectQrus, vbCrLf, "", wWhereDepositos, "CrfDeposito, CrfData, CrfInicio"), "", "@De", DataDePkr.Value.Date, "@Ate", DataAtePkr.Value.Date)
+            End If
+        Catch ex As Exception
+            FErro(ex, Me, "")
+        End Try
+    End Sub
+
+    ''' <summary>
     ''' Asks one new value and writes it to the selected rides of the list (all of them when none is
     ''' selected): "QRU" sets the ride's QRU value (CrfVrQruOrigem), "MOT" the driver's value
     ''' (CrfVrMotorista).
