@@ -124,6 +124,8 @@ Public Class FRMPFJI1
                 If cTFJ.TipoCodigo <> TFJ.ETipoCodigo.Automatico And FTrim(CodigoTxt.Text) = "" Then wErro &= $"Código não informado{vbCrLf}"
                 If cTFJ.TipoCodigo = TFJ.ETipoCodigo.Numerico And FTrim(CodigoTxt.Text) <> FSoAlgarismos(CodigoTxt.Text) Then wErro &= $"Código deve ser numérico{vbCrLf}"
             End If
+            ' A new relationship's code may not stand on another (RFJ.FInsert refuses it): checked before the person is written.
+            If wTipo > 0 And cRfjLido.StatusLeitura = 0 And FTrim(CodigoTxt.Text) <> "" AndAlso New RFJ(wTipo, FTrim(CodigoTxt.Text)).StatusLeitura = 1 Then wErro &= $"Código já cadastrado{vbCrLf}"
             If wErro <> "" Then
                 FSemErrosAlertas(wErro, "")
                 Exit Sub

@@ -37,7 +37,7 @@ Public Class FRMPFJI2
             {"select PfjCadastro[ID], PfjGrupo[grupo], PfjCodigo[cód], PfjNome[nome], PfjCpfCnpj[cpf/cnpj], PfjTelefone[ddd/telefone], PfjEmail[e-mail], PfjContato[contato], PfjSituacao[sit] from TB_PFJ{0}{1}" &
                 "       order by PfjNome, PfjGrupo, PfjCadastro",
              "---",
-             "I|I|I|T|TD|T|T|T",
+             "I|I|I|T|TD|T|T|T|TC",
              "", "Dados cadastrais básicos"}
     ''' <summary>
     ''' Aliases "sit" and "ID" are read back by name in AtivarInativarExcluirConta and the account
