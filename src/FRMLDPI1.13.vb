@@ -159,10 +159,64 @@ Partial Public Class FRMLDPI1
     End Sub
 
     ''' <summary>
-    ''' Saves the DARF/GPS slips read into DvwPesquisa (GravarDarfGps).
+    ''' Saves the DARF/GPS slips read into DvwPesquisa (GravarDarfGps), otherwise the entry of the
+    ''' fields (GravarLancamento).
     ''' </summary>
     Private Sub GravarBtn_Click(sender As Object, e As EventArgs) Handles GravarBtn.Click
-        GravarDarfGps()
+        If DvwPesquisa.Visible And FTexto(DvwPesquisa.Tag, 0) = wDarfGps Then GravarDarfGps() Else GravarLancamento()
+    End Sub
+
+    ''' <summary>
+    ''' Writes the entry of the fields through aLdpInsertUpdate: a new one (NOVO) in the situação of
+    ''' "FRMLDPI1-situação novos pagamentos", or the one shown for ALTERAÇÃO (ExibirLancamento),
+    ''' which must still hold the last change (LdpPagoEm) it was read with. The description is the
+    ''' history's name followed by the complement, as ExibirLancamento splits it.
+    ''' </summary>
+    Private Sub GravarLancamento()
+        Try
+            If Not FTxtCorretos({ContaIdTxt, HistoricoTxt, PagamentoTxt, VrPagamentoTxt}, True) Then Exit Sub
+            If Not AlteracaoTxt.Visible Then cLdpAtual = New LDP
+            aLdpInsertUpdate(1) = String.Format(aLdpInsertUpdate(0), New Object() {vbCrLf,
+                                                FSqlData(PagamentoTxt.Text, ","),
+                                                FSqlNumeric(Fdecimal(VrPagamentoTxt.Text), ",", True),
+                                                FSqlNumeric(cHTR.Historico, ",", True),
+                                                FSqlStr($"{cHTR.Nome} {ComplementoTxt.Text}".Trim, True, ","),
+                                                FSqlNumeric(cCfjDebito.ContaId, ",", True),
+                                                FSqlStr(wpLogin, True, ","),
+                                                FSqlStr(wpLogin, True, ","),
+                                                FSqlStr(wpLogin, True, ","),
+                                                FSqlData(cLdpAtual.Pagamento, ","),
+                                                FSqlNumeric(If(AlteracaoTxt.Visible, cLdpAtual.Situacao, wSituacaoNovosPagamentos), ",", True),
+                                                FSqlNumeric(cPfjRef.Cadastro, ",", True),
+                                                FSqlNumeric(cPfjFavorecido.Cadastro, ",", True),
+                                                FSqlNumeric(Val(FormaPagamentoCbx.SelectedItem), ",", True),
+                                                FSqlStr(FormaPagamentoTxt.Text, True, ","),
+                                                FSqlNumeric(cCfjFavorecido.ContaId, ",", True),
+                                                FSqlNumeric(Val(TipoAplicacaoCbx.SelectedItem), ",", True),
+                                                FSqlNumeric(cGRP.GrupoId, ",", True),
+                                                FSqlNumeric(cCfjFavorecido.Banco, ",", True),
+                                                FSqlNumeric(cCfjFavorecido.Agencia, ",", True),
+                                                FSqlStr(cCfjFavorecido.AgenciaDv, True, ","),
+                                                FSqlNumeric(cCfjFavorecido.TipoConta, ",", True),
+                                                FSqlNumeric(cCfjFavorecido.Conta, ",", True),
+                                                FSqlStr(cCfjFavorecido.ContaDv, True, ","),
+                                                FSqlNumeric(cCfjFavorecido.Pessoa, ",", True),
+                                                FSqlNumeric(cCfjFavorecido.CpfCnpj, ",", True),
+                                                FSqlStr(cCfjFavorecido.Nome, True, ","),
+                                                FSqlStr(If(AlteracaoTxt.Visible, "A", "I"), True, ","),
+                                                FSqlNumeric(cLdpAtual.Lancamento, ",", True),
+                                                FSqlDataHora(cLdpAtual.PagoEm, ",", True),
+                                                FSqlNumeric(0, ",", True),
+                                                FSqlNumeric(0, ",", True),
+                                                FSqlNumeric(If(GravarGrupoIdEmLdpGrupoIdContabil, cGRP.GrupoId, cLdpAtual.GrupoIdContabil), ",", True)})
+            ' The batch answers "lançamento|" or "0|message".
+            aStatus = (FTexto(FSqlExecuteScalar(aLdpInsertUpdate(1)), 0) & "|").Split("|")
+            If Not FSemErrosAlertas(aStatus(1), "") Then Exit Sub
+            FTxtTextoCor(TotalTxt, $"Lançamento {aStatus(0)} gravado", Color.LightGreen, True)
+            IniciarLancamento(True)
+        Catch ex As Exception
+            FErro(ex, Me, "")
+        End Try
     End Sub
 
     Private Sub ImagemPbx_MouseClick(sender As Object, e As MouseEventArgs) Handles ImagemPbx.MouseClick
