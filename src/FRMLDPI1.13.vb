@@ -3,8 +3,8 @@ Partial Public Class FRMLDPI1
 
     ''' <summary>
     ''' The entry numbers typed or pasted into LancamentosTxt (one a line or separated by commas) are
-    ''' listed in DvwLancamentos, where ExcluirLancamentosBtn deletes them. Pesquisar detaches this
-    ''' handler while it clears the box.
+    ''' listed in DvwLancamentos, where ExcluirLancamentosBtn deletes them and ProcessarBtn pays them.
+    ''' Pesquisar detaches this handler while it clears the box.
     ''' </summary>
     Private Sub LancamentosTxt_TextChanged(sender As Object, e As EventArgs) Handles LancamentosTxt.TextChanged
         Dim wTabela As New DataTable
@@ -17,6 +17,7 @@ Partial Public Class FRMLDPI1
                     wCommand.Parameters.AddWithValue(lParametros.Last, wLancamento)
                 Next
                 ExcluirLancamentosBtn.Enabled = False
+                ProcessarBtn.Enabled = False
                 ExcluirLancamentosBtn.Visible = lParametros.Count > 0
                 DvwLancamentos.Visible = lParametros.Count > 0
                 If lParametros.Count = 0 Then Exit Sub
@@ -28,6 +29,7 @@ Partial Public Class FRMLDPI1
             DvwLancamentos.Tag = "Lançamentos a excluir"
             DvwLancamentos.DataSource = wTabela
             ExcluirLancamentosBtn.Enabled = PodeExcluirLancamentos And wTabela.Rows.Count > 0
+            ProcessarBtn.Enabled = PodeImportarPlanilhaDePagamentos And wTabela.Rows.Count > 0
         Catch ex As Exception
             FErro(ex, Me, "")
         End Try
@@ -221,6 +223,172 @@ Partial Public Class FRMLDPI1
 
     Private Sub ImagemPbx_MouseClick(sender As Object, e As MouseEventArgs) Handles ImagemPbx.MouseClick
         OcultarImagem()
+    End Sub
+
+    ''' <summary>
+    ''' Lists in DvwNfPrestadores the providers' NFs of a São Paulo NFS-e file (a header and detail
+    ''' lines "2" of layout 1 or 4, NfSpSaoPaulo), each with the PIX key of the provider's active
+    ''' account and the link to the NF.
+    ''' </summary>
+    Private Sub NfPrestadoresBtn_Click(sender As Object, e As EventArgs) Handles NfPrestadoresBtn.Click
+        Dim cCabecalho As NfSpSaoPaulo.Cabecalho, cNf As NfSpSaoPaulo.RetornoDetalheV1V4CSV, aPix() As String
+        Try
+            Ofd = New OpenFileDialog With {.Title = "Selecione o arquivo de NFs de prestadores", .InitialDirectory = PastaNfPrestadores, .Filter = "Arquivos de NFs|*.txt", .Multiselect = False}
+            If Ofd.ShowDialog <> DialogResult.OK Then Exit Sub
+            PastaNfPrestadores = IO.Path.GetDirectoryName(Ofd.FileName)
+            Using wSr As New IO.StreamReader(Ofd.FileName, NfSpSaoPaulo.NfEncoding),
+                  wCommand As New SqlClient.SqlCommand("select top 1 convert(varchar(3), CfjTipoPix)+'|'+CfjChavePix from TB_CFJ" & vbCrLf &
+                                                       "       left join TB_PFJ on PfjCadastro=CfjCadastro" & vbCrLf &
+                                                       "       where isnull(CfjCpfCnpj, PfjCpfCnpj)=@CpfCnpj and CfjSituacao=1 and CfjTipoPix>0 order by CfjContaId", JalviRenSql.Connection)
+                cCabecalho = New NfSpSaoPaulo.Cabecalho("", FTexto(wSr.ReadLine, 0))
+                If cCabecalho.Status = 0 Then FMsg("Arquivo de NFs não previsto", MessageBoxIcon.Exclamation) : Exit Sub
+                FDvwCreate(DvwNfPrestadores, aDvwNfPrestadores, True, aDvwNfPrestadoresImpressao(4))
+                wCommand.Parameters.Add("@CpfCnpj", SqlDbType.BigInt)
+                While Not wSr.EndOfStream
+                    wRegistro = wSr.ReadLine
+                    If Not wRegistro.StartsWith("2") Then Continue While
+                    cNf = New NfSpSaoPaulo.RetornoDetalheV1V4CSV(wRegistro, cCabecalho.Versao)
+                    wCommand.Parameters("@CpfCnpj").Value = FInteiro(cNf.CpfCnpjPrestador)
+                    aPix = (FTexto(wCommand.ExecuteScalar, 0) & "|").Split("|")
+                    iRowIndex = DvwNfPrestadores.Rows.Add()
+                    DvwNfPrestadores("Seq", iRowIndex).Value = iRowIndex + 1
+                    DvwNfPrestadores("Data", iRowIndex).Value = cNf.EmissaoNf
+                    DvwNfPrestadores("Nome", iRowIndex).Value = cNf.NomePrestador
+                    DvwNfPrestadores(If(cNf.PessoaPrestador = 1, "Cpf", "Cnpj"), iRowIndex).Value = FCpfCnpj(cNf.PessoaPrestador, FTexto(cNf.CpfCnpjPrestador, 0), False)
+                    DvwNfPrestadores("Ccm", iRowIndex).Value = cNf.CcmPrestador
+                    DvwNfPrestadores("Nf", iRowIndex).Value = cNf.NumeroNf
+                    DvwNfPrestadores("CodigoVerificacao", iRowIndex).Value = cNf.CodigoVerificacao
+                    If cNf.CancelamentoNf > Date.MinValue Then DvwNfPrestadores("CanceladaEm", iRowIndex).Value = cNf.CancelamentoNf
+                    DvwNfPrestadores("Valor", iRowIndex).Value = cNf.VrServicos
+                    DvwNfPrestadores("TipoPix", iRowIndex).Value = aPix(0)
+                    DvwNfPrestadores("ChavePix", iRowIndex).Value = aPix(1)
+                    DvwNfPrestadores("Obs", iRowIndex).Value = If(cNf.Status = 0, "NF com erro", If(cNf.SituacaoNf = "C", "cancelada", If(aPix(0) = "", "prestador sem PIX", "")))
+                    DvwNfPrestadores("LinkNf", iRowIndex).Value = wLinkNf.Replace("[Ccm]", cNf.CcmPrestador).Replace("[Nf]", cNf.NumeroNf).Replace("[CodigoVerificacao]", cNf.CodigoVerificacao)
+                End While
+            End Using
+            FDvwAutoSize(DvwNfPrestadores, 1000)
+            If DvwNfPrestadores.Rows.Count = 0 Then FMsg("Nenhuma NF encontrada no arquivo", MessageBoxIcon.Exclamation)
+        Catch ex As Exception
+            FErro(ex, Me, "")
+        End Try
+    End Sub
+
+    ''' <summary>
+    ''' A click on the NF column shows the provider's NF from the prefeitura's site.
+    ''' </summary>
+    Private Sub DvwNfPrestadores_CellClick(sender As Object, e As DataGridViewCellEventArgs) Handles DvwNfPrestadores.CellClick
+        If e.RowIndex < 0 Or e.ColumnIndex < 0 Then Exit Sub
+        If DvwNfPrestadores.Columns(e.ColumnIndex).Name <> "LinkNf" Then Exit Sub
+        FExibirHtml($"{wpPastaDocumentos}\NfPrestador.html", $"<!DOCTYPE html>{vbCrLf}<html>{vbCrLf}    <frameset cols=""100%"">{vbCrLf}        <frame src=""{DvwNfPrestadores("LinkNf", e.RowIndex).Value}"" />{vbCrLf}    </frameset>{vbCrLf}</html>")
+    End Sub
+
+    ''' <summary>
+    ''' A double click on an NF starts the entry that pays it: the provider (by CPF/CNPJ in the
+    ''' payee type chosen), its PIX key, the NF's value and the date of "Pagar em".
+    ''' </summary>
+    Private Sub DvwNfPrestadores_CellDoubleClick(sender As Object, e As DataGridViewCellEventArgs) Handles DvwNfPrestadores.CellDoubleClick
+        If e.RowIndex < 0 Then Exit Sub
+        IniciarLancamento(False)
+        FavorecidoTxt.Text = FSoAlgarismos($"{DvwNfPrestadores("Cpf", e.RowIndex).Value}{DvwNfPrestadores("Cnpj", e.RowIndex).Value}")
+        FavorecidoBtn_Click(FavorecidoBtn, EventArgs.Empty)
+        ComplementoTxt.Text = $"NF {DvwNfPrestadores("Nf", e.RowIndex).Value}"
+        FCbxSetItem(FormaPagamentoCbx, FInteiro(DvwNfPrestadores("TipoPix", e.RowIndex).Value))
+        FormaPagamentoTxt.Text = FTexto(DvwNfPrestadores("ChavePix", e.RowIndex).Value, 0)
+        PagamentoTxt.Text = PagarEmPkr.Value.ToShortDateString
+        VrPagamentoTxt.Text = FdecimalMask(Fdecimal(DvwNfPrestadores("Valor", e.RowIndex).Value), True, False, 0)
+    End Sub
+
+    ''' <summary>
+    ''' Pays the released entries listed from LancamentosTxt on the date of "Pagar em", as Pagar
+    ''' does without a remittance, and marks each row with its result.
+    ''' </summary>
+    Private Sub ProcessarBtn_Click(sender As Object, e As EventArgs) Handles ProcessarBtn.Click
+        Dim wPagos As Integer = 0
+        Try
+            If DvwLancamentos.Rows.Count = 0 Then Exit Sub
+            If FYesNo($"Confirma o pagamento de {DvwLancamentos.Rows.Count} lançamento(s) em {PagarEmPkr.Value.ToShortDateString}?", MessageBoxDefaultButton.Button2) = DialogResult.No Then Exit Sub
+            If Not DvwLancamentos.Columns.Contains("status") Then DvwLancamentos.Columns.Add("status", "status")
+            Using wCommand As New SqlClient.SqlCommand("update TB_LDP set LdpSituacao=@SituacaoPago, LdpPagamento=@Pagamento, LdpPagoPor=@PagoPor, LdpPagoEm=SysDateTime()" & vbCrLf &
+                                                       "       where LdpLancamento=@Lancamento and LdpSituacao=@SituacaoLiberado", JalviRenSql.Connection)
+                wCommand.Parameters.AddWithValue("@SituacaoPago", CInt(LDP.ELdpSituacao.Pago))
+                wCommand.Parameters.AddWithValue("@SituacaoLiberado", CInt(LDP.ELdpSituacao.Liberado))
+                wCommand.Parameters.AddWithValue("@Pagamento", PagarEmPkr.Value.Date)
+                wCommand.Parameters.AddWithValue("@PagoPor", wpLogin)
+                wCommand.Parameters.Add("@Lancamento", SqlDbType.Int)
+                For Each Row As DataGridViewRow In DvwLancamentos.Rows
+                    wCommand.Parameters("@Lancamento").Value = FInteiro(Row.Cells("lanç").Value)
+                    wStatus = If(wCommand.ExecuteNonQuery() = 1, "pago", "situação")
+                    Row.Cells("status").Value = wStatus
+                    wPagos += If(wStatus = "pago", 1, 0)
+                Next
+            End Using
+            ProcessarBtn.Enabled = False
+            FTxtTextoCor(TotalTxt, $"{wPagos} lançamento(s) pago(s)", If(wPagos = DvwLancamentos.Rows.Count, Color.LightGreen, Color.Yellow), True)
+        Catch ex As Exception
+            FErro(ex, Me, "")
+        End Try
+    End Sub
+
+    ''' <summary>
+    ''' Shows a PDF (a bill to be typed in, for instance) where the images are shown.
+    ''' </summary>
+    Private Sub ArquivoPdfBtn_Click(sender As Object, e As EventArgs) Handles ArquivoPdfBtn.Click
+        Try
+            Ofd = New OpenFileDialog With {.Title = "Selecione o arquivo PDF", .Filter = "Arquivos PDF|*.pdf", .Multiselect = False}
+            If Ofd.ShowDialog <> DialogResult.OK Then Exit Sub
+            Brw.Navigate(Ofd.FileName)
+            Brw.Visible = True
+            Brw.BringToFront()
+        Catch ex As Exception
+            FErro(ex, Me, "")
+        End Try
+    End Sub
+
+    ''' <summary>
+    ''' An application moves money into an investment of the debited account itself, so it is paid
+    ''' by no payment form.
+    ''' </summary>
+    Private Sub TipoAplicacaoCbx_SelectedIndexChanged(sender As Object, e As EventArgs) Handles TipoAplicacaoCbx.SelectedIndexChanged
+        If TipoAplicacaoCbx.SelectedIndex > 0 Then FormaPagamentoCbx.SelectedIndex = 0
+    End Sub
+
+    ''' <summary>
+    ''' The "fechar" column closes the group or company search and the statement of income and
+    ''' expenses shown over the results grid.
+    ''' </summary>
+    Private Sub DvwOutros_CellClick(sender As Object, e As DataGridViewCellEventArgs) Handles DvwOutros.CellClick
+        If e.ColumnIndex < 0 Then Exit Sub
+        If DvwOutros.Columns(e.ColumnIndex).Name = "fechar" Then DvwOutros.Visible = False
+    End Sub
+
+    ''' <summary>
+    ''' In the accounts, companies, payees, histories or groups found (aPesquisa), a double click on
+    ''' the situação activates (1) or inactivates (2) the record, for users who may
+    ''' (aPesquisaCampos names the grid's and the table's columns).
+    ''' </summary>
+    Private Sub DvwPesquisa_CellDoubleClick(sender As Object, e As DataGridViewCellEventArgs) Handles DvwPesquisa.CellDoubleClick
+        Dim wId, wSituacao As Integer
+        Try
+            iPesquisa = Array.IndexOf(aPesquisa, FTexto(DvwPesquisa.Tag, 0))
+            If iPesquisa < 0 Or e.RowIndex < 0 Or e.ColumnIndex < 0 Or Not PodeAtivarInativarCadastros Then Exit Sub
+            aCamposDvwSql = aPesquisaCampos(iPesquisa).Split("|")
+            If DvwPesquisa.Columns(e.ColumnIndex).Name <> aCamposDvwSql(EDvw.SituacaoDvw) Then Exit Sub
+            wId = FInteiro(DvwPesquisa(aCamposDvwSql(EDvw.IdDvw), e.RowIndex).Value)
+            wSituacao = If(FInteiro(DvwPesquisa(aCamposDvwSql(EDvw.SituacaoDvw), e.RowIndex).Value) = 1, 2, 1)
+            If FYesNo($"{If(wSituacao = 1, "Ativar", "Inativar")} {aPesquisa(iPesquisa)}: {aCamposDvwSql(EDvw.IdDvw)} {wId}?", MessageBoxDefaultButton.Button2) = DialogResult.No Then Exit Sub
+            Using wCommand As New SqlClient.SqlCommand($"update {aCamposDvwSql(EDvw.TabelaSql)} set {aCamposDvwSql(EDvw.SituacaoSql)}=@Situacao, {aCamposDvwSql(EDvw.AlteradoPorSql)}=@AlteradoPor," &
+                                                       $" {aCamposDvwSql(EDvw.AlteradoEmSql)}=SysDateTime() where {aCamposDvwSql(EDvw.IdSql)}=@Id", JalviRenSql.Connection)
+                wCommand.Parameters.AddWithValue("@Situacao", wSituacao)
+                wCommand.Parameters.AddWithValue("@AlteradoPor", wpLogin)
+                wCommand.Parameters.AddWithValue("@Id", wId)
+                wCommand.ExecuteNonQuery()
+            End Using
+            DvwPesquisa(aCamposDvwSql(EDvw.SituacaoDvw), e.RowIndex).Value = wSituacao
+            DvwPesquisa(aCamposDvwSql(EDvw.AlteradoPorDvw), e.RowIndex).Value = wpLogin
+            DvwPesquisa(aCamposDvwSql(EDvw.AlteradoEmDvw), e.RowIndex).Value = Now
+        Catch ex As Exception
+            FErro(ex, Me, "")
+        End Try
     End Sub
 
 End Class

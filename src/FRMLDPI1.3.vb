@@ -167,11 +167,12 @@ Partial Public Class FRMLDPI1
             ' The form cannot be shrunk below its size at load.
             Me.MinimumSize = Me.Size
             Me.CancelButton = SairBtn
-            ' Appending "||" makes the split produce at least three items, so indexes 0 and 1 are
+            ' Appending "||" makes the split produce at least three items, so indexes 0 to 2 are
             ' always valid.
             aParametros = (FTexto(FFrmLoadWLS(Me, True, True), 0) & "||").Split("|")
             PastaRemessas = aParametros(0)
             PastaDarfGps = aParametros(1)
+            PastaNfPrestadores = aParametros(2)
             ' Users who cannot make payments get the search as the Enter key action.
             If Not PodeRealizarPagamentosTransferencias Then Me.AcceptButton = PesquisarBtn
             ' This returns a single "count|value" string, for example "3|1250.75". isnull turns
