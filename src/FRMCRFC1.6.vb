@@ -344,7 +344,7 @@ Partial Public Class FRMCRFC1
     ''' (CrfVrMotorista).
     ''' </summary>
     Private Sub AlterarValoresQru_e_ValoresMot(ByVal wModo As String)
-        Dim wColuna As String = If(wModo = "QRU", "vr.qru", "valor MOT")
+        Dim wColuna As String = If(wModo = "QRU", "vr.qru", If(wOrdemDasColunasNaConsulta = 1, "valor mot", "valor MOT"))
         Dim wCampo As String = If(wModo = "QRU", "CrfVrQruOrigem", "CrfVrMotorista")
         Try
             If DvwQrus.SelectedRows.Count = 0 Then DvwQrus.SelectAll()

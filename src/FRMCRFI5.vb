@@ -151,7 +151,7 @@ Public Class FRMCRFI5
         If e.RowIndex >= 0 Then
             ' Drill-down queries always use both pickers, whatever the label toggles did to the
             ' summary filter.
-            wSelect = String.Format(wCrfSelect, "" & vbCrLf & "", Funções.FSqlData(DataDePkr.Value, ""), Funções.FSqlData(DataAtePkr.Value, ""), "Data", Funções.FSqlData(DvwDatas("Data", e.RowIndex).Value, ""))
+            wSelect = String.Format(wCrfSelect, "" & vbCrLf & "", Funções.FSqlData(DataDePkr.Value, ""), Funções.FSqlData(DataAtePkr.Value, ""), "Data", Funções.FSqlData(DvwDatas("data", e.RowIndex).Value, ""))
             Funções.FDvwFill(DvwDiversos, Publico.JalviRenSql.Connection, wSelect, "Nenhuma QRU encontrada", True, False, True, "")
         End If
     End Sub
@@ -160,14 +160,14 @@ Public Class FRMCRFI5
         If e.RowIndex >= 0 Then
             ' "Prefixo" becomes column CrfPrefixo in the select, and the clicked value is passed
             ' as a numeric literal.
-            wSelect = String.Format(wCrfSelect, "" & vbCrLf & "", Funções.FSqlData(DataDePkr.Value, ""), Funções.FSqlData(DataAtePkr.Value, ""), "Prefixo", Funções.FSqlNumeric(DvwPrefixos("Prefixo", e.RowIndex).Value, "", True))
+            wSelect = String.Format(wCrfSelect, "" & vbCrLf & "", Funções.FSqlData(DataDePkr.Value, ""), Funções.FSqlData(DataAtePkr.Value, ""), "Prefixo", Funções.FSqlNumeric(DvwPrefixos("prefixo", e.RowIndex).Value, "", True))
             Funções.FDvwFill(DvwDiversos, Publico.JalviRenSql.Connection, wSelect, "Nenhuma QRU encontrada", True, False, True, "")
         End If
     End Sub
 
     Private Sub DvwContratos_CellDoubleClick(sender As Object, e As DataGridViewCellEventArgs) Handles DvwContratos.CellDoubleClick
         If e.RowIndex >= 0 Then
-            wSelect = String.Format(wCrfSelect, "" & vbCrLf & "", Funções.FSqlData(DataDePkr.Value, ""), Funções.FSqlData(DataAtePkr.Value, ""), "Contrato", Funções.FSqlNumeric(DvwContratos("Contrato", e.RowIndex).Value, "", True))
+            wSelect = String.Format(wCrfSelect, "" & vbCrLf & "", Funções.FSqlData(DataDePkr.Value, ""), Funções.FSqlData(DataAtePkr.Value, ""), "Contrato", Funções.FSqlNumeric(DvwContratos("contrato", e.RowIndex).Value, "", True))
             Funções.FDvwFill(DvwDiversos, Publico.JalviRenSql.Connection, wSelect, "Nenhuma QRU encontrada", True, False, True, "")
         End If
     End Sub

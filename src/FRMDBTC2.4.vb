@@ -738,7 +738,7 @@ Partial Public Class FRMDBTC2
                         wMultaJurosTitulo = Fdecimal(DvwTitulos.Item("multa/juros", RowTitulos).Value)
                         ViaCor = Fdecimal(DvwTitulos.Item("via", RowTitulos).Value)
                         BrilanixCor = Fdecimal(DvwTitulos.Item("brilanix", RowTitulos).Value)
-                        wConveniadasTitulo = Fdecimal(DvwTitulos.Item("conveniadas", RowTitulos).Value)
+                        wConveniadasTitulo = Fdecimal(DvwTitulos.Item("Conveniadas", RowTitulos).Value)
                         VrTaxaInvestidor = 0
                         ' An aggregate without group by always returns one row, so Read succeeds
                         ' for every title and the previous title's values are overwritten. Only
@@ -754,8 +754,8 @@ Partial Public Class FRMDBTC2
                             End Using
                         End Using
                         wInvestidorLiquido = VrTaxaInvestidor
-                        wTaxaAdmSp = Fdecimal(DvwTitulos.Item("Taxa adm SP", RowTitulos).Value)
-                        wTaxaForaSp = Fdecimal(DvwTitulos.Item("Taxa fora SP", RowTitulos).Value)
+                        wTaxaAdmSp = Fdecimal(DvwTitulos.Item("taxa adm SP", RowTitulos).Value)
+                        wTaxaForaSp = Fdecimal(DvwTitulos.Item("taxa fora SP", RowTitulos).Value)
                         ' This is what is left of the amount received after multa/juros, the
                         ' driver's net, the investors' fees, conveniadas and both administration
                         ' fees. Example: 1,000.00 − 20.00 − 700.00 − 100.00 − 50.00 − 30.00 − 0.00

@@ -383,7 +383,7 @@ Partial Public Class FRMDPTI1
             wSelect = String.Format(TotalizarCc, vbCrLf, FSqlNumeric(wFaturarTxCorridaCli, ",", True), wWhere.Replace("[@sit]", "2,3"), wWhere.Replace("[@sit]", "4"))
 
             If FDvwFill(DvwResumoCc, JalviRenSql.Connection, wSelect, "", True, True, True, "") Then    ' Ao medir o saldo a apropriar
-                If c.CcTitulo <> "" Then DvwResumoCc.Columns("cc").HeaderText = c.CcTitulo
+                If c.CcTitulo <> "" Then DvwResumoCc.Columns("CC").HeaderText = c.CcTitulo
             End If
 
             ' aCrfSelect(0) placeholders are {0} line break, {1} company image source, {2} filter
@@ -416,7 +416,7 @@ Partial Public Class FRMDPTI1
                 DvwResumoCc(0, x).Value = (FTexto(DvwResumoCc("faturar", x).Value, 0) = "SIM")
                 ' The key must match the CC/CT format from wSelectCtTroca. For example, CC ADM in
                 ' contract 15 gives "ADM,15", and ltrim(str()) there strips the padding.
-                wkey = $"{FTexto(DvwResumoCc("cc", x).Value, 0)},{wIndex.ToString}"
+                wkey = $"{FTexto(DvwResumoCc("CC", x).Value, 0)},{wIndex.ToString}"
                 wPosicao = lCcComErro.IndexOf(wkey)
                 If wPosicao < 0 Then DvwResumoCc("obs", x).Value = ""
             Next

@@ -364,7 +364,7 @@ Public Class FRMFTRW1
                                 If FSemErrosAlertas(wLinha, "") Then
                                     wLinha = FSqlExecuteScalar(wInsertUpdate, Publico.JalviRenSql.Connection)
                                     If FSemErrosAlertas(wLinha, "") Then
-                                        DvwFaturas.Item("url xls", wRowFat).Value = wArquivoWeb
+                                        DvwFaturas.Item("url XLS", wRowFat).Value = wArquivoWeb
                                         wUrlXls = wArquivoWeb
                                     End If
                                 End If

@@ -72,7 +72,7 @@ Partial Public Class FRMLDPI1
             ' already saved or already marked as failed are left for the second pass to count.
             For Each RecolhimentoDvr As DataGridViewRow In DvwPesquisa.SelectedRows
                 FTxtTextoCor(TotalTxt, String.Format("Verificando {0}", RecolhimentoDvr.Index), Color.Yellow, True)
-                wGuiaAtual = FInteiro(DvwPesquisa("GuiaId", RecolhimentoDvr.Index).Value)
+                wGuiaAtual = FInteiro(DvwPesquisa("GuiaID", RecolhimentoDvr.Index).Value)
                 wErro = FTexto(DvwPesquisa("Erro", RecolhimentoDvr.Index).Value, 0)
                 If wGuiaAtual = 0 And wErro = "" Then
                     wPrestadorId = FInteiro(DvwPesquisa("Prestador", RecolhimentoDvr.Index).Value)
@@ -119,7 +119,7 @@ Partial Public Class FRMLDPI1
             FFrmWait(Me)
             For Each RecolhimentoDvr As DataGridViewRow In DvwPesquisa.SelectedRows
                 FTxtTextoCor(TotalTxt, String.Format("Gravando {0}", RecolhimentoDvr.Index), Color.Yellow, True)
-                wGuiaAtual = FInteiro(DvwPesquisa("GuiaId", RecolhimentoDvr.Index).Value)
+                wGuiaAtual = FInteiro(DvwPesquisa("GuiaID", RecolhimentoDvr.Index).Value)
                 wErro = FTexto(DvwPesquisa("Erro", RecolhimentoDvr.Index).Value, 0)
                 ' "1-ok" is the marker written after a successful insert below. Running the save
                 ' again on the same rows skips them instead of inserting twice.
@@ -241,7 +241,7 @@ Partial Public Class FRMLDPI1
                     ' treated as success.
                     cGtrNovo.GuiaId = FInteiro(FSqlExecuteScalar(wInsert))
                     If cGtrNovo.GuiaId > 0 Then
-                        DvwPesquisa("GuiaId", RecolhimentoDvr.Index).Value = cGtrNovo.GuiaId
+                        DvwPesquisa("GuiaID", RecolhimentoDvr.Index).Value = cGtrNovo.GuiaId
                         ' This marker makes later runs skip the row in both passes.
                         DvwPesquisa("Erro", RecolhimentoDvr.Index).Value = "1-ok"
                         FDvwCellStyle(DvwPesquisa, RecolhimentoDvr.Index, DvwCellLightGreen)

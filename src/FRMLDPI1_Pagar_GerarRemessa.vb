@@ -68,16 +68,16 @@ Partial Public Class FRMLDPI1
         wValor = Fdecimal(DvwPagamentos("valor", iRowIndex).Value)
         wSituacao = FInteiro(DvwPagamentos("situação", iRowIndex).Value)
         wAgc = FTexto(DvwPagamentos("agência/dv", iRowIndex).Value, 0)
-        wConta = FTexto(DvwPagamentos("Conta/dv", iRowIndex).Value, 0)
+        wConta = FTexto(DvwPagamentos("conta/dv", iRowIndex).Value, 0)
         wCelular = FTexto(DvwPagamentos("celular", iRowIndex).Value, 0)
         wNasc = If(IsDBNull(DvwPagamentos("nascimento", iRowIndex).Value), Nothing, FData(DvwPagamentos("nascimento", iRowIndex).Value, False))
         ' Blocks only when both the debit account and the payee bank are 237 and the option is on.
         ' Any such row aborts the whole run at the check after the loop.
         If cCFJ.Banco = 237 And wBco = 237 And BradescoObrigarDvAgencia And Not wAgc.Contains("-") Then
-          DvwPagamentos("Obs", iRowIndex).Value = "agência sem DV"
+          DvwPagamentos("obs", iRowIndex).Value = "agência sem DV"
           nRowSB += 1
         ElseIf wConta = "" Then
-          DvwPagamentos("Obs", iRowIndex).Value = "s/conta"
+          DvwPagamentos("obs", iRowIndex).Value = "s/conta"
           nRowSC += 1
         End If
         ' A non-released situation overwrites any "s/conta" note, so that row is no longer counted

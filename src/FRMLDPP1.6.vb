@@ -81,7 +81,7 @@ Partial Public Class FRMLDPP1
         wValor = Fdecimal(DvwPagamentos.Item("valor", iRowIndex).Value)
         wSituacao = FInteiro(DvwPagamentos.Item("situação", iRowIndex).Value)
         wAgencia = FTexto(DvwPagamentos.Item("agência/dv", iRowIndex).Value, 0)
-        wConta = FTexto(DvwPagamentos.Item("Conta/dv", iRowIndex).Value, 0)
+        wConta = FTexto(DvwPagamentos.Item("conta/dv", iRowIndex).Value, 0)
         wCelular = FTexto(DvwPagamentos.Item("celular", iRowIndex).Value, 0)
         wNascimento = If(IsDBNull(DvwPagamentos.Item("nascimento", iRowIndex).Value), DateTime.MinValue, FData(DvwPagamentos.Item("nascimento", iRowIndex).Value, False))
         wPix = FBoolean(DvwPagamentos.Item("usar PIX", iRowIndex).Value)
@@ -92,23 +92,23 @@ Partial Public Class FRMLDPP1
           ' With the flag set and both the debit and the payee bank being 237, the agency must
           ' contain "-".
           If lCTA(iConta).BcoCodigo = 237 And wBanco = 237 And BradescoObrigarDvAgencia And Not wAgencia.Contains("-") Then
-            DvwPagamentos.Item("Obs", iRowIndex).Value = "agência sem DV"
+            DvwPagamentos.Item("obs", iRowIndex).Value = "agência sem DV"
             wComErro += 1
           ElseIf wBanco = 5258 Then
             If wCelular = "" Then
-              DvwPagamentos.Item("Obs", iRowIndex).Value = "s/celular"
+              DvwPagamentos.Item("obs", iRowIndex).Value = "s/celular"
               wSemCelular += 1
             End If
           ElseIf wBanco = 5305 Then
             If wNascimento = DateTime.MinValue Then
-              DvwPagamentos.Item("Obs", iRowIndex).Value = "s/nascimento"
+              DvwPagamentos.Item("obs", iRowIndex).Value = "s/nascimento"
               ' A missing birth date is only a warning when settling without a remittance. For a
               ' remittance it is an error that stops the whole batch.
               wSemNascimento += If(BaixarSemRemessaChk.Checked, 1, 0)
               wComErro += If(BaixarSemRemessaChk.Checked, 0, 1)
             End If
           ElseIf wConta = "" And wPixChave = "" Then
-            DvwPagamentos.Item("Obs", iRowIndex).Value = "s/conta"
+            DvwPagamentos.Item("obs", iRowIndex).Value = "s/conta"
             wSemConta += 1
           End If
         End If

@@ -222,7 +222,7 @@ Public Class FRMNFEC1
                     ElseIf wRegistro.Substring(0, 1) = "9" Then
                         wQtRodapes += 1
                     Else
-                        Dvw("obs", wNumeroDaLinha).Value = "tipo de registro não previsto"
+                        Dvw("Obs", wNumeroDaLinha).Value = "tipo de registro não previsto"
                         wQtErros += 1
                         End If
                 Loop
@@ -246,7 +246,7 @@ Public Class FRMNFEC1
 
                 If wQtErros > 0 Then If Not FSemErrosAlertas("Arquivo com erros (Verifique na coluna obs)", "") Then Exit Sub
                 If wQtAlertas = 0 Then
-                    Dvw.Columns("obs").Visible = False
+                    Dvw.Columns("Obs").Visible = False
                 End If
 
                 ' The position of C.Ccm in lCCM picks the company at the same position in
