@@ -455,7 +455,7 @@ Public Class FRMCDBI1
             FFrmWait(Me)
             If AlterarLancamentosChk.Checked Then
                 ' When only one entry is listed, it is selected automatically.
-                If DvwCdb.Rows.Count = 1 Then DvwCdb.SelectAll()
+                If DvwCdb.Rows.Count = 1 Then FDvwSelectAll(DvwCdb)
                 If DvwCdb.SelectedRows.Count = 0 Then FMsg("Não há lançamentos a serem alterados", MessageBoxIcon.Exclamation) : Exit Try
                 wWhereCdb = FSqlInteiros(FDvwListaDeInteiros(DvwCdb, "matrícula"), "CdbMatricula", True)
                 Chave = FDvwListaDeInteiros(DvwCdb, "prefixo")
@@ -485,7 +485,7 @@ Public Class FRMCDBI1
                 End If
             Else
                 ' When only one driver is listed, it is selected automatically.
-                If DvwMtr.Visible And DvwMtr.Rows.Count = 1 Then DvwMtr.SelectAll()
+                If DvwMtr.Visible And DvwMtr.Rows.Count = 1 Then FDvwSelectAll(DvwMtr)
                 If DvwMtr.SelectedRows.Count = 0 Then FMsg("Selecione ao menos um motorista", MessageBoxIcon.Exclamation) : Exit Try
                 ' Iterates every row of DvwMtr. The selection only decides at 997 whether the save
                 ' goes ahead.
@@ -572,14 +572,14 @@ Public Class FRMCDBI1
 
         Try
             If Not DvwCdb.Visible Then Exit Sub
-            If DvwCdb.Visible And DvwCdb.Rows.Count = 1 Then DvwCdb.SelectAll()
+            If DvwCdb.Visible And DvwCdb.Rows.Count = 1 Then FDvwSelectAll(DvwCdb)
             If DvwCdb.SelectedRows.Count = 0 Or Not DvwCdb.Visible Then FMsg("Selecione ao menos um lançamento para exclusão", MessageBoxIcon.Exclamation) : Exit Sub
             '
             ' se selecionou todos os lançamentos, mas eles estão escondidos, traz dvw lançamentos de volta
             '
             If Not DvwCdb.Visible And DvwResumoCdb.Visible And DvwMtr.Visible And DvwMtr.Rows.Count = 1 Then
                 ExibirLancamentos(FDvwListaDeInteiros(DvwResumoCdb, "hist"))
-                If DvwCdb.Rows.Count > 0 Then DvwCdb.SelectAll()
+                If DvwCdb.Rows.Count > 0 Then FDvwSelectAll(DvwCdb)
             End If
             '
             ' prepara o comando de exclusão

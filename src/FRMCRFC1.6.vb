@@ -347,7 +347,7 @@ Partial Public Class FRMCRFC1
         Dim wColuna As String = If(wModo = "QRU", "vr.qru", If(wOrdemDasColunasNaConsulta = 1, "valor mot", "valor MOT"))
         Dim wCampo As String = If(wModo = "QRU", "CrfVrQruOrigem", "CrfVrMotorista")
         Try
-            If DvwQrus.SelectedRows.Count = 0 Then DvwQrus.SelectAll()
+            If DvwQrus.SelectedRows.Count = 0 Then FDvwSelectAll(DvwQrus)
             Dim wNovoValor As String = InputBox($"Novo valor {wModo} para {DvwQrus.SelectedRows.Count} corrida(s):", wpProjeto)
             If wNovoValor = "" Then Exit Sub
             If Not FValorValido(wNovoValor, 9, 2, False, False) Then

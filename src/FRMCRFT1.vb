@@ -171,7 +171,7 @@ Public Class FRMCRFT1
             If DvwCorridas.RowCount = 0 Then Exit Sub
             ' With no selection every ride is transferred. The confirmation below is asked only
             ' when more than one row is selected, so a single ride goes without a prompt.
-            If DvwCorridas.SelectedRows.Count = 0 Then DvwCorridas.SelectAll()
+            If DvwCorridas.SelectedRows.Count = 0 Then FDvwSelectAll(DvwCorridas)
             If DvwCorridas.SelectedRows.Count > 1 Then
                 If FYesNo("Transfere as corridas selecionadas para o faturamento?", MessageBoxDefaultButton.Button2) = Windows.Forms.DialogResult.No Then Exit Sub
             End If

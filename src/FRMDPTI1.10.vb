@@ -179,7 +179,7 @@ Partial Public Class FRMDPTI1
                 Return
             End If
             'Se ele clicou  depositar com apenas uma linha no resumo, seleciona todo ele
-            If DvwEletronicoResumo.Rows.Count = 1 Then DvwEletronicoResumo.SelectAll()
+            If DvwEletronicoResumo.Rows.Count = 1 Then FDvwSelectAll(DvwEletronicoResumo)
             If DvwEletronicoResumo.SelectedRows.Count = 0 Then
                 FMsg("Selecione os motoristas a serem pagos", MessageBoxIcon.Exclamation)
                 Return

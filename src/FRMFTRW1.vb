@@ -110,7 +110,7 @@ Public Class FRMFTRW1
             ' When exactly one contract is found, it is selected and shown at once, and publishing
             ' is offered immediately.
             If DvwResumo.RowCount = 1 Then
-                DvwResumo.SelectAll()
+                FDvwSelectAll(DvwResumo)
 
                 ExibirFaturas(0)
 

@@ -41,7 +41,7 @@ Partial Public Class FRMLDPI1
             If DvwPagamentos.RowCount > 1 And DvwPagamentos.SelectedRows.Count <> 1 Then
                 If FYesNo("Os pagamentos serão CONFIRMADOS{0}{0}(exceto os já marcados){0}{0}Confirma?", MessageBoxDefaultButton.Button2) = Windows.Forms.DialogResult.No Then Exit Sub
                 FFrmWait(Me)
-                If DvwPagamentos.SelectedRows.Count = 0 Then DvwPagamentos.SelectAll()
+                If DvwPagamentos.SelectedRows.Count = 0 Then FDvwSelectAll(DvwPagamentos)
             End If
             Dim wConfirmados As Integer = 0, wDesconsiderados = 0
             For Each wRow As DataGridViewRow In DvwPagamentos.SelectedRows

@@ -40,7 +40,7 @@ Partial Public Class FRMLDPI1
             wTrailerLote = New Pagamentos.Febraban.TrailerLote
             wTrailerArquivo = New Pagamentos.Febraban.TrailerArquivo
             If Not HorarioEVersaoCorretos() Then Exit Sub
-            If DvwPagamentos.SelectedRows.Count = 0 Then DvwPagamentos.SelectAll()
+            If DvwPagamentos.SelectedRows.Count = 0 Then FDvwSelectAll(DvwPagamentos)
             wQuantOutros = 0
             wValorOutros = 0
             wQuantLiberados = 0
@@ -181,7 +181,7 @@ select @Remessa[remessa]"
             DvwPagamentos.Tag = cTagGerandoRemessa
             wLancamentoExibido = -1
             If Not FDvwFill(DvwPagamentos, JalviRenSql.Connection, wSelect, "Nenhum pagamento encontrado na remessa", False, False, True, "") Then Exit Try
-            DvwPagamentos.SelectAll()
+            FDvwSelectAll(DvwPagamentos)
             Dim wSq As Integer = 0
             ' This counter only has to rise, because each record's lot and sequence are rewritten
             ' when the file is written.

@@ -186,7 +186,7 @@ Partial Public Class FRMLDPI1
             sbHtml.Append(aSql(0).Replace("[Title]", aRelatConf(4)))
 
             ' With nothing selected, the whole list is printed.
-            If DvwLancamentos.SelectedRows.Count = 0 Then DvwLancamentos.SelectAll()
+            If DvwLancamentos.SelectedRows.Count = 0 Then FDvwSelectAll(DvwLancamentos)
             wForm = Me : FFrmWait(wForm)
             ' SelectedRows need not follow grid order, so the indexes are sorted to print entries
             ' top to bottom.

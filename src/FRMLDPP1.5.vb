@@ -143,7 +143,7 @@ Partial Public Class FRMLDPP1
       If DvwPagamentos.RowCount > 1 And DvwPagamentos.SelectedRows.Count <> 1 Then
         If FYesNo("Os pagamentos serão CONFIRMADOS{0}{0}(exceto os já marcados){0}{0}Confirma?", MessageBoxDefaultButton.Button2) = DialogResult.No Then Exit Sub
         FFrmWait(Me)
-        If DvwPagamentos.SelectedRows.Count = 0 Then DvwPagamentos.SelectAll()
+        If DvwPagamentos.SelectedRows.Count = 0 Then FDvwSelectAll(DvwPagamentos)
       End If
 
       For Each wDvw As DataGridViewRow In DvwPagamentos.SelectedRows

@@ -20,7 +20,7 @@ Partial Public Class FRMLDPP1
       Next
       If iConta < 0 Then FMsg("Conta para pagamento não localizada", MessageBoxIcon.Warning) : Exit Sub
       Dim cCTA As CTA = lCTA(iConta)
-      If DvwPagamentos.SelectedRows.Count = 0 Then DvwPagamentos.SelectAll()
+      If DvwPagamentos.SelectedRows.Count = 0 Then FDvwSelectAll(DvwPagamentos)
       Dim lLinhas As New List(Of DataGridViewRow)
       wQuantLiberados = 0 : wValorLiberados = 0
       For Each Row As DataGridViewRow In DvwPagamentos.SelectedRows

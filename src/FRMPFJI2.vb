@@ -674,7 +674,7 @@ Public Class FRMPFJI2
 
     Private Sub SituacaoContaBtn_Click(sender As Object, e As EventArgs) Handles SituacaoContaBtn.Click
         Try
-            If DvwContas.Rows.Count = 1 Then DvwContas.SelectAll()
+            If DvwContas.Rows.Count = 1 Then FDvwSelectAll(DvwContas)
             If DvwContas.SelectedRows.Count = 0 Then
                 FMsg("Selecione uma conta", MessageBoxIcon.Exclamation)
                 Exit Sub
@@ -711,7 +711,7 @@ Public Class FRMPFJI2
 
     Private Sub ExcluirContaBtn_Click(sender As Object, e As EventArgs) Handles ExcluirContaBtn.Click
         Try
-            If DvwContas.Rows.Count = 1 Then DvwContas.SelectAll()
+            If DvwContas.Rows.Count = 1 Then FDvwSelectAll(DvwContas)
             If DvwContas.SelectedRows.Count = 0 Then
                 FMsg("Selecione a conta a ser excluída", MessageBoxIcon.Exclamation)
                 Exit Sub

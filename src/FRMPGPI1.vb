@@ -584,7 +584,7 @@ Public Class FRMPGPI1
         Try
             BoletoPbx.Visible = False
             ' With nothing selected, every summary row gets a receipt.
-            If DvwResumo.SelectedRows.Count = 0 Then DvwResumo.SelectAll()
+            If DvwResumo.SelectedRows.Count = 0 Then FDvwSelectAll(DvwResumo)
             '
             RecibosHtml = New StringBuilder
             PrimeiroRecibo = True

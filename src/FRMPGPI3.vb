@@ -578,7 +578,7 @@ Public Class FRMPGPI3
             ' the first line here is 121.
             wLancamento = wLancamentoAnterior
             ' With nothing selected, all rows are processed.
-            If DvwRepasse.SelectedRows.Count = 0 Then DvwRepasse.SelectAll()
+            If DvwRepasse.SelectedRows.Count = 0 Then FDvwSelectAll(DvwRepasse)
             For Each wLinhaSelecionada In DvwRepasse.SelectedRows
                 NIT = FInteiro(DvwRepasse("NIT", wLinhaSelecionada.Index).Value)
                 wPrefixo = FInteiro(DvwRepasse("ID folha", wLinhaSelecionada.Index).Value)
@@ -723,7 +723,7 @@ Public Class FRMPGPI3
             ' The form is re-enabled after the Try, even when a row fails.
             Enabled = False
             ' With nothing selected, all rows are processed.
-            If DvwRepasse.SelectedRows.Count = 0 Then DvwRepasse.SelectAll()
+            If DvwRepasse.SelectedRows.Count = 0 Then FDvwSelectAll(DvwRepasse)
             For Each wLinhaSelecionada In DvwRepasse.SelectedRows
                 wMatricula = FInteiro(DvwRepasse("matr", wLinhaSelecionada.Index).Value)
                 wPrefixo = FInteiro(DvwRepasse("pref", wLinhaSelecionada.Index).Value)

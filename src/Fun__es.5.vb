@@ -479,7 +479,7 @@ Sair:
             '--------------------------------------------------------------------------------------------------------------------------
             If Dvw.RowCount = 0 Then GoTo Sair
 
-            If wAuto And Dvw.SelectedCells.Count = 1 Then Dvw.SelectAll()
+            If wAuto And Dvw.SelectedCells.Count = 1 Then FDvwSelectAll(Dvw)
 
             '--------------------------------------------------------------------------------------------------------------------------
             '   Limpa a área de cópia, ignorando eventuais falhas
@@ -659,12 +659,19 @@ Sair:
             Next
         End If
     End Sub
+    ''' <summary>Dvw.SelectAll() with every row selected, as Windows does in RowHeaderSelect mode (Mono's SelectAll selects only the cells there).</summary>
+    Sub FDvwSelectAll(Dvw As DataGridView)
+        Dvw.SelectAll()
+        If Dvw.SelectionMode = DataGridViewSelectionMode.RowHeaderSelect And Dvw.SelectedRows.Count = 0 Then
+            For Each wRow As DataGridViewRow In Dvw.Rows : wRow.Selected = True : Next
+        End If
+    End Sub
     Function FDvwSelectedRows(ByRef dvw As DataGridView, Optional SeNenhumaMarcarTotas As Boolean = False) As List(Of Integer)
         Dim DvwSelectedRows As New List(Of Integer)
 
         ' With the option set and no rows selected, every row is selected, and that selection
         ' stays on the grid.
-        If SeNenhumaMarcarTotas And dvw.SelectedRows.Count = 0 Then dvw.SelectAll()
+        If SeNenhumaMarcarTotas And dvw.SelectedRows.Count = 0 Then FDvwSelectAll(dvw)
         For Each DvwLinha As DataGridViewRow In dvw.SelectedRows
             DvwSelectedRows.Add(DvwLinha.Index)
         Next

@@ -8,7 +8,7 @@ Partial Module Funções
         Dim Lista As String = ""
         ' With SomenteSelecionados False every row is selected, and the selection is cleared at
         ' the end, not restored.
-        If SomenteSelecionados = False Then Dvw.SelectAll()
+        If SomenteSelecionados = False Then FDvwSelectAll(Dvw)
         If Dvw.SelectedRows.Count > 0 Then
             For Each LinhaSel As DataGridViewRow In Dvw.SelectedRows
                 If CampoComparar = "" Then
@@ -26,7 +26,7 @@ Partial Module Funções
     End Function
     Function FDvwListaDeInteiros(ByRef Dvw As DataGridView, Campo As String, ByRef List As List(Of Long), Optional SomenteSelecionados As Boolean = True) As Boolean
         List = New List(Of Long)
-        If SomenteSelecionados = False Then Dvw.SelectAll()
+        If SomenteSelecionados = False Then FDvwSelectAll(Dvw)
         If Dvw.SelectedRows.Count > 0 Then
             For Each LinhaSel As DataGridViewRow In Dvw.SelectedRows
                 ' "#" collects row indexes instead of cell values.

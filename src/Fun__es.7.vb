@@ -84,7 +84,7 @@ Partial Module Funções
 
 
             'joga todas linhas do grid
-            If Dvw.SelectedRows.Count = 0 Then Dvw.SelectAll()
+            If Dvw.SelectedRows.Count = 0 Then FDvwSelectAll(Dvw)
 
 
             'quebras de linha no título

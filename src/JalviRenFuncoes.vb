@@ -936,7 +936,7 @@ Module JalviRenFuncoes
     End Sub
     Sub SelecionarTudoTsm_Click(sender As Object, e As EventArgs)
         If DvwFocused IsNot Nothing Then
-            DvwFocused.SelectAll()
+            FDvwSelectAll(DvwFocused)
         End If
     End Sub
     Public WithEvents SalvarComo As New SaveFileDialog
