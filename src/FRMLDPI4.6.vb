@@ -217,8 +217,8 @@ Partial Public Class FRMLDPI4
             aLancamentos(1) = String.Format(aLancamentos(0), vbNewLine, FSqlNumeric(wContaId, ",", True), wWhere)
 
             If FDvwFill(Me, DvwLancamentos, aLancamentos) Then
-                ' Width 0 keeps "obs" in the grid but out of view.
-                DvwLancamentos.Columns("obs").Width = 0
+                ' The minimum width (Windows raises 0 to it) keeps "obs" in the grid but out of view.
+                DvwLancamentos.Columns("obs").Width = DvwLancamentos.Columns("obs").MinimumWidth
                 IncluirNoFechamentoBtn.Enabled = PodeIncluirExcluirLancamentosDoFechamento
                 RetirarDoFechamentoBtn.Enabled = PodeIncluirExcluirLancamentosDoFechamento
                 ExcluirLancamentoBtn.Enabled = PodeExcluirLancamentos
@@ -275,7 +275,7 @@ Partial Public Class FRMLDPI4
             aLancamentos(1) = String.Format(aLancamentos(0), vbNewLine, FSqlNumeric(wContaId, ",", True), wWhere)
 
             If FDvwFill(Me, DvwLancamentos, aLancamentos) Then
-                DvwLancamentos.Columns("obs").Width = 0
+                DvwLancamentos.Columns("obs").Width = DvwLancamentos.Columns("obs").MinimumWidth
                 IncluirNoFechamentoBtn.Enabled = PodeIncluirExcluirLancamentosDoFechamento
                 RetirarDoFechamentoBtn.Enabled = PodeIncluirExcluirLancamentosDoFechamento
                 ExcluirLancamentoBtn.Enabled = PodeExcluirLancamentos
