@@ -94,7 +94,18 @@ Partial Public Class MDIPrincipal
                 ' code can already read it.
                 wNewForm.Tag = (wTsmName & "_").Split("_"c)(1)
                 wNewForm.MdiParent = wForm
+                ' A screen that closes itself in its Load (no permission, a missing setting, FErro)
+                ' closes once shown: under Mono, a child disposed inside Show takes the main window
+                ' down with it (its MDI window manager fails), where Windows closes only the screen.
+                Dim wFecharAposShow As Boolean = False
+                Dim wAdiarFechamento As FormClosingEventHandler = Sub(s, e)
+                                                                      wFecharAposShow = Not e.Cancel
+                                                                      e.Cancel = True
+                                                                  End Sub
+                If Type.GetType("Mono.Runtime") IsNot Nothing Then AddHandler wNewForm.FormClosing, wAdiarFechamento
                 wNewForm.Show()
+                RemoveHandler wNewForm.FormClosing, wAdiarFechamento
+                If wFecharAposShow Then wNewForm.Close()
             Catch ex As Exception
 
             End Try
