@@ -1614,6 +1614,12 @@ INSERT TB_OCR (OcrTabela, OcrChave, OcrDataHora, OcrUsuario, OcrOcorrencia) VALU
     ('DIVERSOS', 'FRMCRFI7-Data inicial', '2024-01-01T00:00:00', 'db', '01/01/2024')
 GO
 
+-- FRMNFEC1 (NFS-e return file): the company's municipality (IBGE code); with no 'NFSe campos CSV <code>' row in
+-- JalviRen's TB_OCR the file is read in the prefeitura's text layout.
+INSERT TB_OCR (OcrTabela, OcrChave, OcrDataHora, OcrUsuario, OcrOcorrencia) VALUES
+    ('DIVERSOS', 'NFSe código município', '2024-01-01T00:00:00', 'db', '3550308')
+GO
+
 -- Client contracts (FRMCLDI1): company of a new contract, fine and interest % of a new contract (multa|mora),
 -- how many days ahead an invoice's due date may be moved.
 INSERT TB_OCR (OcrTabela, OcrChave, OcrDataHora, OcrUsuario, OcrOcorrencia) VALUES

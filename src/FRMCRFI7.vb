@@ -924,7 +924,7 @@ Public Class FRMCRFI7
                     wFileInfo = New System.IO.FileInfo(ArquivoOfd.FileName)
                     ' Case-sensitive substring test. The folder created after processing uses the
                     ' same spelling.
-                    If wFileInfo.DirectoryName.Contains("\Processados") Then
+                    If wFileInfo.DirectoryName.Replace("/", "\").Contains("\Processados") Then
                         FMsg("Não é permitido processar arquivos na pasta PROCESSADOS", MessageBoxIcon.Exclamation)
                     Else
                         If ArquivoOfd.FileName.ToLower.EndsWith(".bmp") Then

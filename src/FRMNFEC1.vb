@@ -169,14 +169,14 @@ Public Class FRMNFEC1
 
                 If ArquivoOfd.ShowDialog <> DialogResult.OK Then Exit Sub
                 ' The test is case-insensitive, so any path containing \processados is refused.
-                If ArquivoOfd.FileName.ToLower.Contains("\processados") Then
+                If ArquivoOfd.FileName.ToLower.Replace("/", "\").Contains("\processados") Then
                     FSemErrosAlertas("Não é permitido processar arquivos na pasta PROCESSADOS", "")
                     Continue Do
                 End If
 
                 ' E.g. C:\Ret\a.txt gives C:\Ret, and the processed folder becomes
                 ' C:\Ret\Processados.
-                PastaRetornos = ArquivoOfd.FileName.Substring(0, ArquivoOfd.FileName.LastIndexOf("\"))
+                PastaRetornos = ArquivoOfd.FileName.Substring(0, ArquivoOfd.FileName.LastIndexOfAny({"\"c, "/"c}))
                 PastaProcessados = $"{PastaRetornos}\{"Processados"}"
 
 
@@ -256,7 +256,7 @@ Public Class FRMNFEC1
                 wEmpresa = If(iEmpresa < 0, 0, lEmpresa(iEmpresa))
 
                 If Not IO.Directory.Exists(pastaProcessados) Then IO.Directory.CreateDirectory(pastaProcessados)
-                Dim ArquivoProcessado As String = PastaProcessados & ArquivoOfd.FileName.Substring(ArquivoOfd.FileName.LastIndexOf("\"))
+                Dim ArquivoProcessado As String = PastaProcessados & ArquivoOfd.FileName.Substring(ArquivoOfd.FileName.LastIndexOfAny({"\"c, "/"c}))
                 ' File.Move throws when the target exists, so an earlier copy with the same name
                 ' is deleted first.
                 If IO.File.Exists(ArquivoProcessado) Then IO.File.Delete(ArquivoProcessado)

@@ -66,7 +66,7 @@ Partial Public Class MDIPrincipal
             End If
 
             For iAux = 0 To aArquivosIni.Count - 1
-                wComputadorNaoNotificado = aArquivosIni(iAux).Substring(aArquivosIni(iAux).LastIndexOf("\") + 1).Substring(6)
+                wComputadorNaoNotificado = aArquivosIni(iAux).Substring(aArquivosIni(iAux).LastIndexOfAny({"\"c, "/"c}) + 1).Substring(6)
                 wOcrOcorrencia &= $"{iAux + 1}-{wComputadorNaoNotificado.Substring(0, wComputadorNaoNotificado.LastIndexOf("."))}{vbCrLf}"
             Next
             wIndiceEmpresa = "1"
