@@ -134,8 +134,8 @@ Public Class FRMDBTB1
                 wNovosVencimentos = ""
                 If ArquivoOfd.ShowDialog() <> Windows.Forms.DialogResult.OK Then Me.Close() : Exit Sub
                 ' Files already in Processados are refused.
-                If ArquivoOfd.FileName.ToLower.Contains("\processados") Then FSemErrosAlertas("Não é permitido processar arquivos na pasta PROCESSADOS", "") : Me.Close() : Exit Sub
-                aNomeArquivo = ArquivoOfd.FileName.Substring(ArquivoOfd.FileName.LastIndexOf("\") + 1).Split(".")
+                If ArquivoOfd.FileName.ToLower.Replace("/", "\").Contains("\processados") Then FSemErrosAlertas("Não é permitido processar arquivos na pasta PROCESSADOS", "") : Me.Close() : Exit Sub
+                aNomeArquivo = ArquivoOfd.FileName.Substring(ArquivoOfd.FileName.LastIndexOfAny({"\"c, "/"c}) + 1).Split(".")
                 ' A renamed file splits on dots into bank, agency, account, return number, year,
                 ' month, day and extension, eight parts in all. Such a file skips the content
                 ' check below.
@@ -199,7 +199,7 @@ Public Class FRMDBTB1
                     Next
                     ' After the rename the loop goes on, so the user picks the renamed file, which
                     ' then passes the name check above.
-                    wNovoNomeArquivo = ArquivoOfd.FileName.Substring(0, ArquivoOfd.FileName.LastIndexOf("\")) & "\" & wNovoNomeArquivo & ".ret"
+                    wNovoNomeArquivo = ArquivoOfd.FileName.Substring(0, ArquivoOfd.FileName.LastIndexOfAny({"\"c, "/"c})) & "\" & wNovoNomeArquivo & ".ret"
                     ' An existing file with this name is left as it is and nothing is renamed; the
                     ' dialog opens again.
                     If File.Exists(wNovoNomeArquivo) Then           'Já existe um arquivo com o padrão dos retornos
@@ -215,11 +215,11 @@ ArquivoInvalido:
             End While               'Loop infinito, interrompido com Close no abandono de arquivos na pasta Processados
             '
             'Arquivo escolhido é válido - leitura dos registros
-            PastaProcessados = ArquivoOfd.FileName.Substring(0, ArquivoOfd.FileName.LastIndexOf("\")) & "\Processados"     'Pasta Processados
-            PastaRetornos = ArquivoOfd.FileName.Substring(0, ArquivoOfd.FileName.LastIndexOf("\"))                          'Pasta com os arquivos de retorno
+            PastaProcessados = ArquivoOfd.FileName.Substring(0, ArquivoOfd.FileName.LastIndexOfAny({"\"c, "/"c})) & "\Processados"     'Pasta Processados
+            PastaRetornos = ArquivoOfd.FileName.Substring(0, ArquivoOfd.FileName.LastIndexOfAny({"\"c, "/"c}))                          'Pasta com os arquivos de retorno
             ' The processed file keeps its name and moves to the Processados subfolder of the
             ' folder it was read from.
-            ArquivoProcessado = ArquivoOfd.FileName.Insert(ArquivoOfd.FileName.LastIndexOf("\"), "\Processados")            'Novo nome do arquivo após processado
+            ArquivoProcessado = ArquivoOfd.FileName.Insert(ArquivoOfd.FileName.LastIndexOfAny({"\"c, "/"c}), "\Processados")            'Novo nome do arquivo após processado
             FFrmWait(Me)
             FDvwCreate(DvwResumo, aDvwResumo, False, "")
             FDvwCreate(DvwTitulos, aDvwTitulos, False, "")

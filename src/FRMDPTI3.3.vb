@@ -41,7 +41,7 @@ Partial Public Class FRMDPTI3
             QrusTxt.Text = wQrus
             ' The dialog is used only to pick a folder. For example, "C:\img\imagem.jpg" gives
             ' "C:\img".
-            wPastaImagens = Sfd.FileName.Substring(0, Sfd.FileName.LastIndexOf("\"))
+            wPastaImagens = Sfd.FileName.Substring(0, Sfd.FileName.LastIndexOfAny({"\"c, "/"c}))
             FFrmWait(Me)
             If EvraVex.Open(True) Then
                 If QrusTxt.Text = "" Then

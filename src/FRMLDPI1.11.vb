@@ -125,7 +125,7 @@ Partial Public Class FRMLDPI1
             Do
                 Sfd.FileName = "pagamentos.rem"
                 If Sfd.ShowDialog <> DialogResult.OK Then Exit Sub
-                If Sfd.FileName.EndsWith("\pagamentos.rem") Then Exit Do
+                If Sfd.FileName.Replace("/", "\").EndsWith("\pagamentos.rem") Then Exit Do
                 FMsg("Não altere o nome do arquivo", MessageBoxIcon.Exclamation)
             Loop
             FFrmWait(Me)
@@ -677,7 +677,7 @@ select @Remessa[remessa]"
                 RemessaSw.WriteLine(wItem)
                 RemessaSw.Close()
                 ' The folder is remembered for the next save dialog.
-                PastaRemessas = Sfd.FileName.Substring(0, Sfd.FileName.LastIndexOf("\"))
+                PastaRemessas = Sfd.FileName.Substring(0, Sfd.FileName.LastIndexOfAny({"\"c, "/"c}))
             End If
         Catch ex As Exception
             FErro(ex, Me, "")

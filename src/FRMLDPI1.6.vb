@@ -51,11 +51,11 @@ Partial Public Class FRMLDPI1
                 aFI = {New System.IO.FileInfo(Ofd.FileName)}
             End If
             If Not System.IO.File.Exists(Ofd.FileName) Then
-                aFI = New DirectoryInfo(Ofd.FileName.Substring(0, Ofd.FileName.LastIndexOf("\"))).GetFiles("*.prn", System.IO.SearchOption.AllDirectories)
+                aFI = New DirectoryInfo(Ofd.FileName.Substring(0, Ofd.FileName.LastIndexOfAny({"\"c, "/"c}))).GetFiles("*.prn", System.IO.SearchOption.AllDirectories)
             End If
 
             ' Extrair nome do caminho
-            PastaDarfGps = Ofd.FileName.Substring(0, Ofd.FileName.LastIndexOf("\"))
+            PastaDarfGps = Ofd.FileName.Substring(0, Ofd.FileName.LastIndexOfAny({"\"c, "/"c}))
 
             wDarfGpsHtml = ""
             wNome = ""

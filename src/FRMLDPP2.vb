@@ -139,7 +139,7 @@ Public Class FRMLDPP2
                 ' The whole path is lowered so that the folder checks and the comparison with the
                 ' generated name, whose extension is lowercase, ignore case. wPastaRetorno comes
                 ' from this lowered path.
-                wArquivoAtual = Ofd.FileName.ToLower() : wPastaRetorno = wArquivoAtual.Substring(0, wArquivoAtual.LastIndexOf("\"))
+                wArquivoAtual = Ofd.FileName.ToLower().Replace("/", "\") : wPastaRetorno = wArquivoAtual.Substring(0, wArquivoAtual.LastIndexOf("\"))
 
                 ' Files already filed in the Outros, Processados or Transmitidos subfolders are
                 ' refused. The test is a substring match, so any folder whose name starts with one
