@@ -26,6 +26,15 @@ Public Class ReturnSignal
     End Sub
 End Class
 
+''' <summary>SQL Server's compile check (error 134): a variable is declared once in a batch or routine.</summary>
+Public Class DeclaredOnce
+    Inherits TSqlFragmentVisitor
+    Private ReadOnly Names As New HashSet(Of String)(StringComparer.OrdinalIgnoreCase)
+    Public Overrides Sub Visit(node As DeclareVariableElement)
+        If Not Names.Add(node.VariableName.Value) Then Throw New SqlError($"The variable name '{node.VariableName.Value}' has already been declared. Variable names must be unique within a query batch or stored procedure.", 134)
+    End Sub
+End Class
+
 Public Class LoopSignal
     Inherits Exception
     Public IsBreak As Boolean
@@ -288,6 +297,9 @@ Public Class Engine
 
     Public Function ExecuteBatch(sql As String, pars As Dictionary(Of String, Object), Optional decl As String = Nothing) As List(Of Object)
         Dim wScript = Parse(sql)
+        For Each b In wScript.Batches
+            b.Accept(New DeclaredOnce)
+        Next
         Frame = New Frame With {.Db = CurDb}
         If Not String.IsNullOrWhiteSpace(decl) Then
             Dim d = DirectCast(Parse("DECLARE " & decl).Batches(0).Statements(0), DeclareVariableStatement)

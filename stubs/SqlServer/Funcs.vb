@@ -64,6 +64,7 @@ Public Module Funcs
     Public Function ToDate(v As Object, fmt As String) As Date
         If TypeOf v Is Date Then Return CDate(v)
         If TypeOf v Is Long OrElse TypeOf v Is Double Then Return New Date(1900, 1, 1).AddDays(CDbl(v))
+        If TypeOf v Is String AndAlso CStr(v).Trim() = "" Then Return New Date(1900, 1, 1)
         Dim d = ParseDate(CStr(v), fmt)
         If d Is Nothing Then Throw New SqlError("Conversion failed when converting date and/or time from character string.", 241)
         Return d.Value
