@@ -678,7 +678,6 @@ Public Class FRMPGPI3
                                 "            @CtaConta     int=1,{0}" &
                                 "            @Liberado     tinyint=2,{0}" &
                                 "            @Pago         tinyint=7,{0}" &
-                                "            @Empresa      tinyint=1,{0}" &
                                 "            @AlteradoPor  varchar(50)={7}{0}" &
                                 "            @AlteradoEm   datetime=SysDateTime(){0}{0}" &
                                 "    if @IrrfPagar>0.00{0}" &
