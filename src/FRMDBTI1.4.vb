@@ -175,7 +175,7 @@ Partial Public Class FRMDBTI1
                                         wWhereParcerias,
                                         wWhere)
                 FTxtTextoCor(StatusTxt, "Pesquisando...", Color.Yellow)
-                If FDvwFill(DvwMotoristas, JalviRenSql.Connection, wSelect, "", True) Then
+                If FDvwFill(DvwMotoristas, JalviRenSql.Connection, wSelect, "", True, True) Then
 
                     For x As Integer = 0 To DvwMotoristas.Rows.Count - 1
                         ' Only rows whose "gerado" is exactly "N" count as still to generate.
@@ -307,13 +307,13 @@ Partial Public Class FRMDBTI1
 
         Try
             wExecutar = String.Format(wExecutar, vbCrLf,
-                                      FSqlNumeric(wMatricula),
-                                      FSqlNumeric(wHistorico),
-                                      FSqlNumeric(wDias),
-                                      FSqlNumeric(wParcela),
-                                      FSqlNumeric(wParcelas),
-                                      FSqlNumeric(wValor),
-                                      FSqlStr(wpLogin, True))
+                                      FSqlNumeric(wMatricula, ""),
+                                      FSqlNumeric(wHistorico, ""),
+                                      FSqlNumeric(wDias, ""),
+                                      FSqlNumeric(wParcela, ""),
+                                      FSqlNumeric(wParcelas, ""),
+                                      FSqlNumeric(wValor, ""),
+                                      FSqlStr(wpLogin, True, ""))
             Using wComando As New SqlCommand(wExecutar, JalviRenSql.Connection)
                 wComando.ExecuteNonQuery()
             End Using
