@@ -342,9 +342,8 @@ Partial Public Class FRMMTRI3
 
             UsarPixChk.Checked = cMTR.UsarPix
 
-            ' The stored type is shifted by one for the list. For example, -1 shows index 0, 2
-            ' shows 3 and 19 wraps to 0.
-            TipoPixCbx.SelectedIndex = (cMTR.TipoPix + 1) Mod 20
+            ' The stored type 20 to 24 shows index 1 to 5; no type (NULL, read as 0) shows index 0.
+            TipoPixCbx.SelectedIndex = If(cMTR.TipoPix = 0, 0, (cMTR.TipoPix + 1) Mod 20)
 
             ChavePixTxt.Text = cMTR.ChavePix
 
