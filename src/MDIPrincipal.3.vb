@@ -94,6 +94,9 @@ Partial Public Class MDIPrincipal
                 ' code can already read it.
                 wNewForm.Tag = (wTsmName & "_").Split("_"c)(1)
                 wNewForm.MdiParent = wForm
+                ' Its own BindingContext, as Windows gives every form: Mono's MDI child takes its
+                ' parent's, so two screens bound to one global array moved each other's selection.
+                wNewForm.BindingContext = New BindingContext
                 wNewForm.Show()
             Catch ex As Exception
 
