@@ -75,3 +75,20 @@ INSERT TB_OCR (OcrTabela, OcrChave, OcrDataHora, OcrUsuario, OcrOcorrencia) VALU
     ('DIVERSOS', 'aTsmCodigoNome', '2024-01-01T00:00:00', 'db', 'T01-Cadastros|T02-RDs|T03-Clientes|T04-QRUs|T05-Motoristas|T06-Faturamento|T07-Financeiro|T08-Diversos|T09-Contabilidade|T10-Compras|T11-Usuários|T12-Suporte'),
     ('DIVERSOS', 'Suporte Técnico', '2024-01-01T00:00:00', 'db', 'Suporte técnico: suporte@cooperativa.example')
 GO
+
+-- Bank-slip returns (FRMDBTB1): the occurrences that settle a title (06 paid, 08 paid at the notary's), the other
+-- ones it records (02 registered, 03 refused, protest 19/20/23/34/48/80) and the due date changed at the bank (14).
+INSERT TB_OCR (OcrTabela, OcrChave, OcrDataHora, OcrUsuario, OcrOcorrencia) VALUES
+    ('DIVERSOS', 'Cobrança Retorno Ocorrências recebimento', '2024-01-01T00:00:00', 'db', '06,08'),
+    ('DIVERSOS', 'Cobrança Retorno Ocorrências outros', '2024-01-01T00:00:00', 'db', '02,03,19,20,23,34,48,80'),
+    ('DIVERSOS', 'Cobrança Retorno Ocorrências vencimento alterado no banco', '2024-01-01T00:00:00', 'db', '14')
+GO
+
+-- Drivers' bank slips, 3 a page (FRMDBTC1): the page's heading, one slip, and the e-mail that carries them. {0} is a
+-- line break; [..] are the fields the screen fills; the e-mail ends in </table></body></html>, where it adds its link.
+-- The bar code is drawn with the hosting's 00.gif, 01.gif, 10.gif and 11.gif ([ImgSrc]).
+INSERT TB_OCR (OcrTabela, OcrChave, OcrDataHora, OcrUsuario, OcrOcorrencia) VALUES
+    ('HTML', 'Boleto 3 por página v001/header', '2024-01-01T00:00:00', 'db', '<!DOCTYPE html>{0}<html lang="pt-BR">{0}<head>{0}<meta charset="utf-8" />{0}<title>Boletos</title>{0}<style>{0}body {font-family: Arial; font-size: 9pt;}{0}table {width: 680px; border-collapse: collapse; margin-bottom: 24px;}{0}td {border: 1px solid black; padding: 2px 4px; vertical-align: top;}{0}div.img {float: left;}{0}div.img img {display: block; height: 50px;}{0}footer {page-break-after: always;}{0}</style>{0}</head>{0}<body>{0}'),
+    ('HTML', 'Boleto 3 por página v001/body', '2024-01-01T00:00:00', 'db', '<table>{0}<tr><td colspan="2"><b>[Banco]-[BancoDv]</b></td><td colspan="4"><b>[LinhaDigitavel]</b></td></tr>{0}<tr><td colspan="4">Local de pagamento<br />Pag&aacute;vel em qualquer banco at&eacute; o vencimento</td><td colspan="2">Vencimento<br /><b>[DataVcto]</b></td></tr>{0}<tr><td colspan="4">Benefici&aacute;rio<br />[NomeCedente]</td><td colspan="2">Ag&ecirc;ncia/c&oacute;digo do benefici&aacute;rio<br />[CodCedente]</td></tr>{0}<tr><td>Data do documento<br />[DataDoc]</td><td>N&ordm; do documento<br />[NumeroDoc]</td><td>Esp&eacute;cie doc.<br />[EspecieDoc]</td><td>Carteira<br />[Carteira]</td><td>Nosso n&uacute;mero<br />[NossoNumero]</td><td>Valor do documento<br /><b>[NomeMoeda] [Valor]</b></td></tr>{0}<tr><td colspan="6">Instru&ccedil;&otilde;es<br />[Instrucoes][Descricao]</td></tr>{0}<tr><td colspan="6">Pagador<br />[Nome] - [CpfCnpj]<br />[Endereco] - [Bairro] - [Cidade] - [Estado] - [Cep]</td></tr>{0}<tr><td colspan="6">[CodigoBarrasImpressao]</td></tr>{0}</table>{0}'),
+    ('HTML', 'Boleto 3 por página v001/e-mail', '2024-01-01T00:00:00', 'db', '<!DOCTYPE html>{0}<html lang="pt-BR">{0}<head><meta charset="utf-8" /></head>{0}<body>{0}<p><img src="[UrlLogo]" width="[ImgWidth]" /></p>{0}<p>[Nome] - prefixo [Prefixo] - placa [Placa]<br />[Endereco] - [Bairro] - [Cidade] - [Estado] - [Cep]</p>{0}<table>{0}<tr><td colspan=3>&nbsp;</td><td align="center"><b>Vencimento</b></td><td align="center"><b>N&uacute;mero</b></td><td align="center"><b>Valor</b></td></tr>{0}[Boletos]<tr><td colspan=6>[Obs]</td></tr>{0}</table></body></html>')
+GO

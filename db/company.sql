@@ -1517,6 +1517,7 @@ GO
 
 -- Settings rows read at start-up and by the screens (TB_OCR, table DIVERSOS unless shown).
 -- Lists are indexed by the code stored in the column they name.
+-- 'aMtrTabelaMensalidade N' and 'aMtrTipoUnidade N' read 'N-name': FRMDBTI1's fee grid shows them and takes N back with Val.
 INSERT TB_OCR (OcrTabela, OcrChave, OcrDataHora, OcrUsuario, OcrOcorrencia) VALUES
     ('DIVERSOS', 'aTsmCodigoNome', '2024-01-01T00:00:00', 'db', 'T01-Cadastros|T02-RDs|T03-Clientes|T04-QRUs|T05-Motoristas|T06-Faturamento|T07-Financeiro|T08-Diversos|T09-Contabilidade|T10-Compras|T11-Usuários|T12-Suporte'),
     ('DIVERSOS', 'Suporte Técnico', '2024-01-01T00:00:00', 'db', 'Suporte técnico: suporte@cooperativa.example'),
@@ -1535,14 +1536,14 @@ INSERT TB_OCR (OcrTabela, OcrChave, OcrDataHora, OcrUsuario, OcrOcorrencia) VALU
     ('DIVERSOS', 'aCldTributos', '2024-01-01T00:00:00', 'db', 'Selecione,Isento,IRRF,IRRF e INSS,PIS/COFINS/CSLL/IRRF,Sem IRRF,INSS'),
     ('DIVERSOS', 'aCldTributosOk', '2024-01-01T00:00:00', 'db', 'Selecione,Isento,IRRF,IRRF e INSS,PIS/COFINS/CSLL/IRRF,Sem IRRF,INSS'),
     ('DIVERSOS', 'aMtrTipoUnidade', '2024-01-01T00:00:00', 'db', 'Selecione,Comum,Comum 2º motorista,Coordenador,Sem faixa,Acessível,Acessível 2º motorista'),
-    ('DIVERSOS', 'aMtrTipoUnidade 1', '2024-01-01T00:00:00', 'db', 'Comum'),
-    ('DIVERSOS', 'aMtrTipoUnidade 2', '2024-01-01T00:00:00', 'db', 'Comum 2º motorista'),
-    ('DIVERSOS', 'aMtrTipoUnidade 3', '2024-01-01T00:00:00', 'db', 'Coordenador'),
-    ('DIVERSOS', 'aMtrTipoUnidade 4', '2024-01-01T00:00:00', 'db', 'Sem faixa'),
-    ('DIVERSOS', 'aMtrTipoUnidade 5', '2024-01-01T00:00:00', 'db', 'Acessível'),
-    ('DIVERSOS', 'aMtrTipoUnidade 6', '2024-01-01T00:00:00', 'db', 'Acessível 2º motorista'),
+    ('DIVERSOS', 'aMtrTipoUnidade 1', '2024-01-01T00:00:00', 'db', '1-Comum'),
+    ('DIVERSOS', 'aMtrTipoUnidade 2', '2024-01-01T00:00:00', 'db', '2-Comum 2º motorista'),
+    ('DIVERSOS', 'aMtrTipoUnidade 3', '2024-01-01T00:00:00', 'db', '3-Coordenador'),
+    ('DIVERSOS', 'aMtrTipoUnidade 4', '2024-01-01T00:00:00', 'db', '4-Sem faixa'),
+    ('DIVERSOS', 'aMtrTipoUnidade 5', '2024-01-01T00:00:00', 'db', '5-Acessível'),
+    ('DIVERSOS', 'aMtrTipoUnidade 6', '2024-01-01T00:00:00', 'db', '6-Acessível 2º motorista'),
     ('DIVERSOS', 'aMtrTabelaMensalidade', '2024-01-01T00:00:00', 'db', 'Selecione,Normal'),
-    ('DIVERSOS', 'aMtrTabelaMensalidade 1', '2024-01-01T00:00:00', 'db', 'Normal'),
+    ('DIVERSOS', 'aMtrTabelaMensalidade 1', '2024-01-01T00:00:00', 'db', '1-Normal'),
     ('DIVERSOS', 'aMtrCombustivel', '2024-01-01T00:00:00', 'db', 'Selecione,Gasolina,Etanol,Flex,Diesel,GNV,Elétrico,Híbrido'),
     ('DIVERSOS', 'aMtrEscolaridade', '2024-01-01T00:00:00', 'db', 'Selecione,Fundamental,Médio,Superior'),
     ('DIVERSOS', 'aMtrCnhCategoria', '2024-01-01T00:00:00', 'db', 'Selecione,A,B,C,D,E,AB,AC,AD,AE'),
@@ -1608,10 +1609,16 @@ INSERT TB_OCR (OcrTabela, OcrChave, OcrDataHora, OcrUsuario, OcrOcorrencia) VALU
     ('DIVERSOS', 'EvraVex/Conexão portal', '2024-01-01T00:00:00', 'db', '127.0.0.1,1433|Evravex|u|p|vwPortal|1|')
 GO
 
--- FRMCRFI7 (QRUs Wappa) reads both on opening: Wappa rates' start dates and profiles, and the first date of its rides.
+-- FRMCRFI7 (QRUs Wappa) reads these on opening: Wappa rates' start dates and profiles, the first date of its rides,
+-- the first date it imports, the QRU type of its rides and the Wappa contracts (5555 now, 55 before, as the screen
+-- names them).
 INSERT TB_OCR (OcrTabela, OcrChave, OcrDataHora, OcrUsuario, OcrOcorrencia) VALUES
     ('DIVERSOS', 'FRMCRFI7-Datas e perfis Wappa', '2024-01-01T00:00:00', 'db', '01/01/2024|1'),
-    ('DIVERSOS', 'FRMCRFI7-Data inicial', '2024-01-01T00:00:00', 'db', '01/01/2024')
+    ('DIVERSOS', 'FRMCRFI7-Data inicial', '2024-01-01T00:00:00', 'db', '01/01/2024'),
+    ('DIVERSOS', 'FRMCRFI7-importar corridas a partir de dd/mm/aaaa', '2024-01-01T00:00:00', 'db', '01/01/2024'),
+    ('DIVERSOS', 'FRMCRFI7-tipo de QRU', '2024-01-01T00:00:00', 'db', '7'),
+    ('DIVERSOS', 'FRMCRFI7-contrato atual', '2024-01-01T00:00:00', 'db', '5555'),
+    ('DIVERSOS', 'FRMCRFI7-contrato anterior', '2024-01-01T00:00:00', 'db', '55')
 GO
 
 -- Client contracts (FRMCLDI1): company of a new contract, fine and interest % of a new contract (multa|mora),
@@ -1622,7 +1629,76 @@ INSERT TB_OCR (OcrTabela, OcrChave, OcrDataHora, OcrUsuario, OcrOcorrencia) VALU
     ('DIVERSOS', 'PRAZO VENCIMENTO FATURAS', '2024-01-01T00:00:00', 'db', '60')
 GO
 
--- Vouchers for client companies (FRMBLTI1): the printer template of company 1 (FTextoImpressao fields).
+-- Vouchers for client companies (FRMBLTI1) and for drivers (FRMBLTI2): the printer templates of company 1
+-- (FTextoImpressao fields).
 INSERT TB_OCR (OcrTabela, OcrChave, OcrDataHora, OcrUsuario, OcrOcorrencia) VALUES
-    ('DIVERSOS', 'Voucher empresa padrão EPSON', '2024-01-01T00:00:00', 'db', '[Nome][L]Contrato [Contrato] C.custo [Cc][L]Voucher [Boleto][L][Obs][FF]')
+    ('DIVERSOS', 'Voucher empresa padrão EPSON', '2024-01-01T00:00:00', 'db', '[Nome][L]Contrato [Contrato] C.custo [Cc][L]Voucher [Boleto][L][Obs][FF]'),
+    ('DIVERSOS', 'Voucher motorista padrão EPSON', '2024-01-01T00:00:00', 'db', '[Nome][L]Prefixo [Prefixo] Placa [Placa][L]Voucher [Boleto][L][Obs][FF]')
+GO
+
+-- Types of people and companies (TB_TFJ): their numbers are PfjGrupo, and FRMPFJI2/FRMLDPI1 list them in this order,
+-- a type's position being its number. Group 1 holds the contracts (TB_CLD) and group 2 the drivers (TB_MTR), as
+-- FRMLDPI1 copies them; 4 and 5 are the menu's Fornecedores and Funcionários. TfjTipoCodigo 0 numeric, 1 automatic.
+INSERT TB_TFJ (TfjTipo, TfjNome, TfjFisica, TfjJuridica, TfjCpfCnpj, TfjTipoCodigo, TfjPagar, TfjReceber, TfjMultiplos, TfjInternacional) VALUES
+    (1, 'Empresas', 1, 1, 0, 0, 1, 1, 0, 0),
+    (2, 'Motoristas', 1, 1, 0, 0, 1, 1, 0, 0),
+    (3, 'Favorecidos', 1, 1, 0, 1, 1, 0, 0, 0),
+    (4, 'Fornecedores', 1, 1, 0, 1, 1, 0, 0, 0),
+    (5, 'Funcionários', 1, 1, 0, 1, 1, 0, 0, 0)
+GO
+
+-- Payables (FRMLDPI1, FRMPFJI2): the payees' default type (a TB_TFJ number), the controls the user Demo may use
+-- ('*' all), the DARF/GPS revenue codes and, at the same position, their types. A type is 12 fields: its guide's
+-- text, the revenue code, the history, then for a pasted DARF (one box a line after its heading: 1 name, 2 period,
+-- 3 CNPJ, 4 revenue code, 5 reference, 6 due date, 7 principal) the least line count and the lines of the guide's
+-- text (here the code's own line), code, name, period, assessment date, CNPJ, due date and principal.
+INSERT TB_OCR (OcrTabela, OcrChave, OcrDataHora, OcrUsuario, OcrOcorrencia) VALUES
+    ('DIVERSOS', 'FRMLDPI1-Grupo padrão pagamento favorecidos', '2024-01-01T00:00:00', 'db', '3'),
+    ('DIVERSOS', 'FRMLDPI1-Objetos habilitados para Demo', '2024-01-01T00:00:00', 'db', '*'),
+    ('DIVERSOS', 'FRMLDPI1-DARFs (códigos)', '2024-01-01T00:00:00', 'db', '3280,2100'),
+    ('DIVERSOS', 'FRMLDPI1-DARFs (tipos)', '2024-01-01T00:00:00', 'db', '3280,3280,1001,8,4,4,1,2,2,3,6,7|2100,2100,1002,8,4,4,1,2,2,3,6,7')
+GO
+
+-- The histories of those guides: HtrTipoPix 6 is a DARF (FRMLDPI3), 8 a GPS (FRMLDPI2); payments, so multiplier -1.
+INSERT TB_HTR (HtrHistorico, HtrNome, HtrDescricao, HtrMultiplicador, HtrTipoPix) VALUES
+    (1001, 'DARF IRRF cooperados', 'DARF IRRF cooperados', -1, 6),
+    (1002, 'GPS INSS', 'GPS INSS', -1, 8)
+GO
+
+-- Payment returns (FRMLDPP2): the occurrence codes of each bank it reads, the first never accepted (FEBRABAN 00
+-- paid, BD scheduled).
+INSERT TB_OCR (OcrTabela, OcrChave, OcrDataHora, OcrUsuario, OcrOcorrencia) VALUES
+    ('DIVERSOS', 'Pagamentos/Retorno/Ocorrências/Banco 1', '2024-01-01T00:00:00', 'db', 'Selecione,00,BD'),
+    ('DIVERSOS', 'Pagamentos/Retorno/Ocorrências/Banco 33', '2024-01-01T00:00:00', 'db', 'Selecione,00,BD'),
+    ('DIVERSOS', 'Pagamentos/Retorno/Ocorrências/Banco 104', '2024-01-01T00:00:00', 'db', 'Selecione,00,BD'),
+    ('DIVERSOS', 'Pagamentos/Retorno/Ocorrências/Banco 237', '2024-01-01T00:00:00', 'db', 'Selecione,00,BD'),
+    ('DIVERSOS', 'Pagamentos/Retorno/Ocorrências/Banco 341', '2024-01-01T00:00:00', 'db', 'Selecione,00,BD')
+GO
+
+-- EvraVex (FRMCRFI2): the incremental import's checkpoint (dtCadastro|dtFinal|minutes between imports); the payment
+-- forms as EvraVex's codes|the program's codes (aFormaPagto)|the list to pick from|, the first being the default;
+-- the portal's select (2: nrChamado as it is, with the conveniada's sigla).
+INSERT TB_OCR (OcrTabela, OcrChave, OcrDataHora, OcrUsuario, OcrOcorrencia) VALUES
+    ('DIVERSOS', 'EVRAVEX/IMPORTAÇÃO', '2024-01-01T00:00:00', 'db', '01/01/2024 00:00:00|01/01/2024 00:00:00|1'),
+    ('DIVERSOS', 'EvraVex/Forma Pagamento', '2024-01-01T00:00:00', 'db', '0,1,2,3,4,5,6,7,8|0,1,2,3,4,5,6,7,8|0-Todas,1-Dinheiro,2-Voucher,3-Voucher avulso,4-Cartão,5-Wappa,6-Transbordo,7-Enviar boleto,8-Boleto eletrônico|'),
+    ('DIVERSOS', 'FRMCRFI2-select a ser utilizada (portal)', '2024-01-01T00:00:00', 'db', '2')
+GO
+
+-- Rappi Pay (FRMCRFI8): its contract, the QRU type of its rides, the first date it imports, the profile of a purchase
+-- and of a campaign (by position 1, 2), the word a pasted purchase ends with and the heading of its CSV file (the
+-- columns the screen reads, in order).
+INSERT TB_CLD (CldContrato, CldEmpresa, CldNome, CldSituacao) VALUES (96061, 1, 'Rappi Pay', 1)
+GO
+INSERT TB_OCR (OcrTabela, OcrChave, OcrDataHora, OcrUsuario, OcrOcorrencia) VALUES
+    ('DIVERSOS', 'FRMCRFI8-contrato', '2024-01-01T00:00:00', 'db', '96061'),
+    ('DIVERSOS', 'FRMCRFI8-tipo de QRU', '2024-01-01T00:00:00', 'db', '8'),
+    ('DIVERSOS', 'FRMCRFI8-importar corridas a partir de dd/mm/aaaa', '2024-01-01T00:00:00', 'db', '01/01/2024'),
+    ('DIVERSOS', 'FRMCRFI8-perfil corridas/campanhas', '2024-01-01T00:00:00', 'db', '0,1,1'),
+    ('DIVERSOS', 'FRMCRFI8-palavras válidas para compras', '2024-01-01T00:00:00', 'db', 'Reembolso'),
+    ('DIVERSOS', 'FRMCRFI8-cabeçalho corridas no arquivo csv', '2024-01-01T00:00:00', 'db', 'id_loja,nome_loja,id,tipo,estado,data,moeda,detalhe,origem,total,pagador')
+GO
+
+-- RD receipt by e-mail (FRMDPTI1): template 1, the rides with date, time, QRU, prefix, value, discount, fee, company.
+INSERT TB_OCR (OcrTabela, OcrChave, OcrDataHora, OcrUsuario, OcrOcorrencia) VALUES
+    ('DIVERSOS', 'FRMDPTI1-modelo email/recibo', '2024-01-01T00:00:00', 'db', '1')
 GO
