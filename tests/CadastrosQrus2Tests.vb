@@ -6,7 +6,7 @@ Public Class CadastrosQrus2Tests
 
     Private Shared ReadOnly wSufixo As Integer = Environment.TickCount And &HFFFFF
 
-    Private Shared Sub SEvento(wControle As Control, wMetodo As String, wArgs As EventArgs)
+    Friend Shared Sub SEvento(wControle As Control, wMetodo As String, wArgs As EventArgs)
         wControle.GetType().GetMethod(wMetodo, BindingFlags.NonPublic Or BindingFlags.Instance, Nothing, {wArgs.GetType()}, Nothing).Invoke(wControle, {wArgs})
     End Sub
 
@@ -18,11 +18,11 @@ Public Class CadastrosQrus2Tests
         Return FInteiro(FEscalar(wSql, aPar))
     End Function
 
-    Private Shared Function J(lMsg As List(Of String)) As String
+    Friend Shared Function J(lMsg As List(Of String)) As String
         Return String.Join(" / ", lMsg)
     End Function
 
-    Private Shared Function FCpf(wBase As Long) As String
+    Friend Shared Function FCpf(wBase As Long) As String
         Dim wCpf = Format(wBase Mod 1000000000, "000000000")
         For iDv = 0 To 1
             Dim wSoma = Enumerable.Range(0, wCpf.Length).Sum(Function(i) Val(wCpf(i)) * (wCpf.Length + 1 - i))

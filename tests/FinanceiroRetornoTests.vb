@@ -5,7 +5,7 @@ Imports System.IO
 Public Class FinanceiroRetornoTests
 
     ''' <summary>As ProgramaFixture.FResponder, typing the next of lArquivos in each file dialog (cancelling it when none is left).</summary>
-    Private Shared Function FResponder(wAcao As Action, ParamArray lArquivos As String()) As List(Of String)
+    Friend Shared Function FResponder(wAcao As Action, ParamArray lArquivos As String()) As List(Of String)
         Dim lTextos As New List(Of String)
         Dim iArquivo = 0
         Dim wTimer As New Timer With {.Interval = 150}
@@ -36,7 +36,7 @@ Public Class FinanceiroRetornoTests
     End Function
 
     ''' <summary>A fresh folder for the bank files of one test.</summary>
-    Private Shared Function FPasta(wNome As String) As String
+    Friend Shared Function FPasta(wNome As String) As String
         Dim wPasta = Path.Combine(Path.GetTempPath(), $"solnolor-{wNome}-{Process.GetCurrentProcess.Id}")
         If Directory.Exists(wPasta) Then Directory.Delete(wPasta, True)
         Directory.CreateDirectory(wPasta)
@@ -44,7 +44,7 @@ Public Class FinanceiroRetornoTests
     End Function
 
     ''' <summary>A 400-column CNAB record: the fields (column from 1, text) laid over spaces, then the sequence.</summary>
-    Private Shared Function FRegistro(wSequencia As Integer, ParamArray aCampos As Object()) As String
+    Friend Shared Function FRegistro(wSequencia As Integer, ParamArray aCampos As Object()) As String
         Dim wRegistro As New Text.StringBuilder(Space(400))
         For i = 0 To aCampos.Length - 1 Step 2
             Dim wTexto = CStr(aCampos(i + 1))
@@ -105,7 +105,7 @@ Public Class FinanceiroRetornoTests
     End Sub
 
     ''' <summary>A 240-column FEBRABAN record from its fields in order, each padded to its width (numbers with zeros).</summary>
-    Private Shared Function FFebraban(ParamArray aCampos As Object()) As String
+    Friend Shared Function FFebraban(ParamArray aCampos As Object()) As String
         Dim wRegistro = ""
         For i = 0 To aCampos.Length - 1 Step 2
             Dim wTexto = CStr(aCampos(i + 1))

@@ -53,10 +53,6 @@ Public Class MotoristasTests
 			  "delete TB_HTR where HtrHistorico in (9341, 9381) insert TB_HTR (HtrHistorico, HtrNome, HtrTipo, HtrGrupo) values (9341, 'Seguro teste', 'D', 'M'), (9381, 'Crédito teste', 'C', 'F') " &
 			  "delete TB_PRM where PrmEmpresa=1 and PrmTabela=1 and PrmTipoUnidade=1 and PrmHistorico=101 insert TB_PRM (PrmEmpresa, PrmTabela, PrmTipoUnidade, PrmHistorico, PrmValor) values (1, 1, 1, 101, 100.00) " &
 			  "delete TB_CLD where CldContrato=93001 insert TB_CLD (CldContrato, CldNome, CldSituacao) values (93001, 'Cliente desconto', 1)")
-			For Each wParte In {"header", "body", "e-mail"}
-				E("delete JalviRen.dbo.TB_OCR where OcrTabela='HTML' and OcrChave=@p0 insert JalviRen.dbo.TB_OCR (OcrTabela, OcrChave, OcrDataHora, OcrUsuario, OcrOcorrencia) values ('HTML', @p0, sysdatetime(), 'teste', @p1)",
-				  $"Boleto 3 por página v001/{wParte}", If(wParte = "body", "<p>[Pagador] [NossoNumero] [Valor]</p>", $"<html>{wParte}"))
-			Next
 			ProgramaFixture.Configurar("FRMMTRI3-Históricos de débitos/créditos", "|9381|")
 		End Sub
 		Public Sub Dispose() Implements IDisposable.Dispose
@@ -119,7 +115,6 @@ Public Class MotoristasTests
 	<Fact>
 	Public Sub FRMBLTI2_ReservaEImprimeVouchers()
 		Dim wMatricula = FNovoMotorista(9031)
-		ProgramaFixture.Configurar("Voucher motorista padrão EPSON", "Voucher [Boleto] prefixo [Prefixo][L]")
 		Dim wImpressora = FSemArquivo(IO.Path.Combine(wSaida, "printer", "lpt2.prn"))
 		NaTela(Of FRMBLTI2)("TSMBLTI2", Sub(wFrm)
 			FResponder(Sub()
@@ -132,7 +127,7 @@ Public Class MotoristasTests
 					wFrm.BltBoletoFinalTxt.Text = (wInicial + 1).ToString : wFrm.ImprimirBtn.PerformClick()
 				End Sub)
 			Ok(Threading.SpinWait.SpinUntil(Function() IO.File.Exists(wImpressora) AndAlso New IO.FileInfo(wImpressora).Length > 0, 5000))
-			Assert.Contains($"Voucher {wInicial.ToString.PadLeft(5, "0"c)}-{FDcModulo11(CStr(wInicial))} prefixo 9031", IO.File.ReadAllText(wImpressora))
+			Assert.Contains($"Prefixo 9031 Placa{vbCrLf}Voucher {wInicial.ToString.PadLeft(5, "0"c)}-{FDcModulo11(CStr(wInicial))}", IO.File.ReadAllText(wImpressora))
 		End Sub)
 	End Sub
 

@@ -1,0 +1,293 @@
+Imports System.Reflection
+Imports SolnoLor.Tests.ProgramaFixture
+Imports SolnoLor.Tests.CadastrosQrus2Tests
+
+''' <summary>
+''' Issue 17: each job on the settings, layouts and hosted files that db/ and the hosting ship (no
+''' setting of the job written here), opened as its menu item opens it. The other systems' connections
+''' point at this run's stand-in, whose port differs from the shipped one.
+''' </summary>
+<Collection("Programa")>
+Public Class DadosIniciaisTests
+
+    Private Shared ReadOnly wSufixo As Integer = Environment.TickCount And &HFFFFF
+    Private Shared ReadOnly wSaida As String = Environment.GetEnvironmentVariable("SOLNOLOR_OUT")
+
+    ''' <summary>A new T shown as a screen of the main window, as FRMLDPI1's DarfBtn and GpsBtn show FRMLDPI3 and FRMLDPI2.</summary>
+    Private Shared Function FMostrar(Of T As {Form, New})() As T
+        Dim wFrm As New T With {.MdiParent = SolnoLor.My.MyProject.Forms.MDIPrincipal}
+        FResponder(Sub() wFrm.Show())
+        Return wFrm
+    End Function
+
+    Private Shared ReadOnly aConexoes As String() = {"EvraVex/Conexão", "EvraVex/Conexão PET/WPET", "EvraVex/Conexão portal"}
+
+    ''' <summary>Points EvraVex's connections at this run's stand-in (wAntes Nothing) or back to wAntes; returns what they held.</summary>
+    Private Shared Function FConexoesEvraVex(Optional wAntes As String() = Nothing) As String()
+        Return aConexoes.Select(Function(c, i) Configurar(c, If(wAntes?(i), {$"{Servidor}|EvraVex|sa|demo|vwChamados|1", $"{Servidor}|EvraVexPet|sa|demo|vwPet", $"{Servidor}|Evravex|sa|demo|vwPortal|1|"}(i)))).ToArray
+    End Function
+
+    <Fact>
+    Public Sub FRMPFJI1_FuncionarioNovoGravaNoTipo5()
+        Dim wNome = $"Funcionario Dados {wSufixo}"
+        Dim wFrm As FRMPFJI1 = CType(FAbrir("TSMPFJI1_5"), FRMPFJI1)
+        Try
+            Assert.Equal("FRMPFJI1 - Funcionários", wFrm.Text)
+            Assert.Equal("5-Funcionários", wFrm.GrupoCbx.SelectedItem)
+            SClicar(wFrm.NovoBtn)
+            wFrm.NomeTxt.Text = wNome : wFrm.PessoaCbx.SelectedIndex = 1 : wFrm.EmailTxt.Text = "funcionario@cooperativa.example"
+            Dim lMsg = FResponder(Sub() SClicar(wFrm.GravarBtn))
+            Assert.True(FInteiro(FEscalar("select count(1) from TB_PFJ join TB_RFJ on RfjCadastro=PfjCadastro and RfjTipo=5 where PfjNome=@p0 and PfjGrupo=5", wNome)) = 1, J(lMsg))
+        Finally
+            SFechar(wFrm)
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub FRMPFJI2_CpfNovoGravaNoGrupoPadraoDosFavorecidos()
+        Dim wCpf = FCpf(917000000 + wSufixo Mod 100000)
+        Dim wFrm As FRMPFJI2 = CType(FAbrir("TSMPFJI2"), FRMPFJI2)
+        Try
+            wFrm.CadastroTxt.Text = wCpf
+            Dim lMsg = FResponder(Sub() SClicar(wFrm.PesquisarBtn))
+            Assert.Equal("3-Favorecidos", wFrm.GrupoCbx.SelectedItem)
+            wFrm.NomeTxt.Text = $"Favorecido Dados {wSufixo}" : wFrm.TelefoneTxt.Text = "(11) 3333-4444"
+            lMsg.AddRange(FResponder(Sub() SClicar(wFrm.GravarBtn)))
+            Assert.True(FInteiro(FEscalar("select count(1) from TB_PFJ where PfjCpfCnpj=@p0 and PfjGrupo=3", CLng(wCpf))) = 1, J(lMsg))
+        Finally
+            SFechar(wFrm)
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub FRMCRFI2_PrimeiraImportacaoIncrementalDoEvraVex()
+        Dim wQru = 917000000 + wSufixo
+        FEscalar("insert EvraVex.dbo.vwChamados (nrChamado, dsNomePassageiro, dsLogradouroOrigem, dsCidadeOrigem, dsLogradouroDestino, vlChamado, dtCadastro, dtInicio, dtFinal, nrKm, nrContrato, dsSiglaMoto, dsStatus, cdFormaPagamento) values (@p0, 'Passageiro Dados', 'Rua A', 'Campinas', 'Rua B', 44, @p1, @p1, @p2, 5, '1', '101', 'Final', 2)",
+                 wQru.ToString, Today.AddDays(-2).AddHours(10), Today.AddDays(-2).AddHours(10.5))
+        Dim aAntes = FConexoesEvraVex()
+        Dim wFrm As FRMCRFI2 = Nothing
+        Try
+            Dim lMsg = FResponder(Sub() wFrm = CType(FAbrir("TSMCRFI2"), FRMCRFI2))
+            lMsg.AddRange(FResponder(Sub() SClicar(wFrm.ImportarAgoraBtn)))
+            Assert.True(FInteiro(FEscalar("select count(1) from TB_CRF where CrfPrestador=1 and CrfTipoQru=1 and CrfQru=@p0 and CrfFormaPagto=2 and CrfVrCorrida=44", wQru)) = 1, J(lMsg))
+            Assert.EndsWith("|1", FOcrSelect("EVRAVEX/IMPORTAÇÃO"))
+        Finally
+            If wFrm IsNot Nothing Then SFechar(wFrm)
+            FConexoesEvraVex(aAntes)
+        End Try
+    End Sub
+
+    ''' <summary>As ProgramaFixture.FResponder, typing aRespostas in turn in the InputBoxes and closing (cancelling) those after them.</summary>
+    Private Shared Function FResponderEmOrdem(wAcao As Action, ParamArray aRespostas As String()) As List(Of String)
+        Dim lTextos As New List(Of String), iResposta = 0
+        Dim wTimer As New Timer With {.Interval = 200}
+        AddHandler wTimer.Tick, Sub()
+                                    For Each wForm In Application.OpenForms.Cast(Of Form).Where(Function(f) f.Modal).ToList
+                                        lTextos.Add(String.Join(" ", wForm.Controls.Cast(Of Control).Select(Function(c) c.Text).Prepend(wForm.GetType.GetField("msgbox_text", BindingFlags.NonPublic Or BindingFlags.Instance)?.GetValue(wForm))))
+                                        Dim wTxt = wForm.Controls.OfType(Of TextBox).FirstOrDefault
+                                        If wTxt IsNot Nothing AndAlso iResposta >= aRespostas.Length Then wForm.Close() : Continue For
+                                        If wTxt IsNot Nothing Then wTxt.Text = aRespostas(iResposta) : iResposta += 1
+                                        If wForm.AcceptButton IsNot Nothing Then wForm.AcceptButton.PerformClick() Else wForm.Close()
+                                    Next
+                                End Sub
+        wTimer.Start()
+        Try
+            wAcao()
+        Finally
+            wTimer.Stop()
+        End Try
+        Return lTextos
+    End Function
+
+    <Fact>
+    Public Sub FRMCRFI2_ImportaDoPortalDoEvraVex()
+        Dim wQru = 917100000 + wSufixo
+        FEscalar("insert Evravex.dbo.vwPortal (nrChamado, dsNomeFantasia, dsNomePassageiro, dsLogradouroOrigem, dsCidadeOrigem, dsLogradouroDestino, vlChamado, dtCadastro, dtChamado, hrInicio, hrFim, nrKm, nrContrato, dsSiglaMoto, dsStatus, cdFormaPagamento) values (@p0, 'Conveniada Dados', 'Passageiro Portal', 'Rua C', 'Campinas', 'Rua D', 52, @p1, @p1, '09:00:00', '09:40:00', 8, '1', '77', 'Finalizado', 8)",
+                 wQru, Today.AddDays(-1))
+        FEscalar("delete TB_CLD where CldContrato=9175 insert TB_CLD (CldContrato, CldEmpresa, CldNome, CldSituacao, CldDsTransbordo, CldIdTransbordo, CldNomeFantasiaTransbordo) values (9175, 1, 'Conveniada Dados', 1, 'CDD', 75, 'Conveniada Dados')")
+        Dim aAntes = FConexoesEvraVex()
+        Dim wFrm As FRMCRFI2 = Nothing
+        Try
+            Dim lMsg = FResponder(Sub() wFrm = CType(FAbrir("TSMCRFI2"), FRMCRFI2))
+            lMsg.AddRange(FResponderEmOrdem(Sub() wFrm.PesquisarNoPortalChk.Checked = True, $"CDD {wQru}"))
+            Assert.True(FInteiro(FEscalar("select count(1) from TB_CRF where CrfPrestador=1 and CrfTipoQru=1 and CrfQru=@p0 and CrfPrefixoQru='CDD.77' and CrfFormaPagto=8", wQru)) = 1, J(lMsg))
+        Finally
+            If wFrm IsNot Nothing Then SFechar(wFrm)
+            FEscalar("delete TB_CLD where CldContrato=9175")
+            FConexoesEvraVex(aAntes)
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub FRMCRFI7_ExtratoWappaGravaACorridaNoContratoWappa()
+        Dim wQru = 917200000 + wSufixo
+        Dim wArquivo = IO.Path.Combine(IO.Path.GetTempPath(), $"wappa-dados{wSufixo}", "extrato.bmp")
+        IO.Directory.CreateDirectory(IO.Path.GetDirectoryName(wArquivo))
+        Dim wData = Today.AddDays(-3)
+        IO.File.WriteAllLines(wArquivo, {"DATA DA VENDA|Nº OP|Nº SOLICITACAO|NOME|VALOR(R$)|EMPRESA|TÁXI|ORIGEM:|DESTINO:|KM PERCORRIDO:|OBSERVAÇÃO:|RECEBIMENTO:|ESTORNO",
+                $"{wData:dd/MM/yyyy} 08:10|{wQru}|778|MARIA DA SILVA|31,70|ACME|99124|Rua A, 1|Rua B, 2|9||Recebido em {wData:dd/MM/yyyy} - Empresa pagadora: ACME|N"})
+        Dim wFrm As FRMCRFI7 = Nothing
+        Try
+            Dim lMsg = FResponder(Sub() wFrm = CType(FAbrir("TSMCRFI7"), FRMCRFI7))
+            lMsg.AddRange(FResponder(Sub() SClicar(wFrm.ExtratosBtn), wArquivo:=wArquivo))
+            Assert.True(wFrm.ProcessarBtn.Enabled, wFrm.ErrosTxt.Text & J(lMsg))
+            lMsg.AddRange(FResponder(Sub() SClicar(wFrm.ProcessarBtn)))
+            Assert.True(FInteiro(FEscalar("select count(1) from TB_CRF where CrfPrestador=1 and CrfTipoQru=7 and CrfQru=@p0 and CrfContrato=5555 and CrfVrCorrida=31.7 and CrfPerfil=1", wQru)) = 1, J(lMsg))
+        Finally
+            If wFrm IsNot Nothing Then SFechar(wFrm)
+            IO.Directory.Delete(IO.Path.GetDirectoryName(wArquivo), True)
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub FRMCRFI8_ArquivoCsvRappiPayViraCorridaACobrar()
+        Dim wId = 917300000 + wSufixo
+        Dim wArquivo = IO.Path.Combine(IO.Path.GetTempPath(), $"rappipay-dados{wSufixo}.csv")
+        IO.File.WriteAllLines(wArquivo, {"id_loja,nome_loja,id,tipo,estado,data,moeda,detalhe,origem,total,pagador",
+                                         $"1,""Loja"",{wId},""STORE_TRANSFER"",""APPROVED"",""{Today.AddDays(-1):yyyy-MM-dd} 11:00:00"",""BRL"",""x"",""Compra en caja: 4322"",27.40,""joao"""})
+        Dim wFrm As FRMCRFI8 = Nothing
+        Try
+            Dim lMsg = FResponder(Sub() wFrm = CType(FAbrir("TSMCRFI8"), FRMCRFI8))
+            lMsg.AddRange(FResponder(Sub() SClicar(wFrm.ArquivoCsvBtn), wArquivo:=wArquivo))
+            Assert.True(wFrm.ProcessarBtn.Enabled, wFrm.ErrosTxt.Text & J(lMsg))
+            lMsg.AddRange(FResponder(Sub() SClicar(wFrm.ProcessarBtn)))
+            Assert.DoesNotContain(lMsg, Function(m) m.Contains("Contrato inexistente"))
+            Assert.True(FInteiro(FEscalar("select count(1) from TB_CRF where CrfPrestador=1 and CrfTipoQru=8 and CrfQru=@p0 and CrfContrato=96061 and CrfVrCorrida=27.4 and CrfPerfil=1", wId)) = 1, J(lMsg))
+        Finally
+            If wFrm IsNot Nothing Then SFechar(wFrm)
+            IO.File.Delete(wArquivo)
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub FRMDPTI1_ReciboDoRdPorEmailListaAsCorridas()
+        Dim wEmail = $"rd{wSufixo}@cooperativa.example"
+        FEscalar("delete TB_MTR where MtrPrefixo=9174")
+        Dim wMatricula = FInteiro(FEscalar("insert TB_MTR (MtrPrefixo, MtrEmpresa, MtrNome, MtrEmail, MtrSituacao, MtrPessoa) values (9174, 1, 'Motorista 9174', @p0, 1, 1) select scope_identity()", wEmail))
+        Dim wRd = FInteiro(FEscalar("insert TB_DPT (DptTpDepositante, DptDtDeposito, DptDtVencimento, DptMatricula, DptPrefixo, DptSituacao, DptEmpresa, DptQtBoletos, DptVrBoletos, DptVrDeposito) values (1, @p0, @p0, @p1, 9174, 1, 1, 1, 60.00, 60.00) select scope_identity()", Today, wMatricula))
+        Dim wQru = 917400000 + wSufixo
+        FEscalar("insert TB_CRF (CrfPrestador, CrfTipoQru, CrfQru, CrfDeposito, CrfSituacao, CrfVrCorrida, CrfContrato, CrfPrefixo, CrfData, CrfInicio) values (1, 1, @p0, @p1, 3, 60.00, 1, 9174, @p2, '08:30')", wQru, wRd, Today)
+        Dim wFrm As FRMDPTI1 = Nothing
+        Try
+            Dim lMsg = FResponder(Sub()
+                                      wFrm = CType(FAbrir("TSMDPTI1"), FRMDPTI1)
+                                      wFrm.PrefixoConveniadaDataCbx.SelectedIndex = 1 : wFrm.PrefixoConveniadaTxt.Text = "9174"
+                                      SClicar(wFrm.DepositoPesquisarBtn)
+                                      wFrm.EnviarEmailAoClicarChk.Checked = True
+                                      SEvento(wFrm.DvwDepositos, "OnCellClick", New DataGridViewCellEventArgs(wFrm.DvwDepositos.Columns("depósito").Index, 0))
+                                  End Sub)
+            Dim wMensagem As String = Nothing
+            Assert.True(FEsperar(Function()
+                                     wMensagem = IO.Directory.GetFiles(IO.Path.Combine(wSaida, "mail", "new")).Select(Function(f) IO.File.ReadAllText(f)).FirstOrDefault(Function(t) t.Contains(wEmail))
+                                     Return wMensagem IsNot Nothing
+                                 End Function), J(lMsg))
+            Dim wCorpo = Text.Encoding.UTF8.GetString(Convert.FromBase64String(wMensagem.Split({vbLf & vbLf}, 2, StringSplitOptions.None)(1).Replace(vbLf, "")))
+            Assert.Contains($"<td class='d'>{wQru:#,##0}</td><td class='d'>9174</td>", wCorpo)
+        Finally
+            If wFrm IsNot Nothing Then SFechar(wFrm)
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub FRMLDPI1_BotoesDoDemoEDarfPeloCodigoDaReceita()
+        Dim wFrm As FRMLDPI1 = Nothing
+        FResponder(Sub() wFrm = CType(FAbrir("TSMLDPI1"), FRMLDPI1))
+        Dim wDarf As FRMLDPI3 = Nothing
+        Try
+            Assert.True({wFrm.PesquisarBtn, wFrm.NovoBtn, wFrm.DarfBtn, wFrm.GpsBtn}.All(Function(b) b.Enabled))
+            wDarf = FMostrar(Of FRMLDPI3)()
+            Assert.True(Not wDarf.IsDisposed AndAlso wDarf.DarfPbx.Image Is wDarf.BackgroundImage)
+            wDarf.CodigoReceitaTxt.Text = "3280"
+            SEvento(wDarf.CodigoReceitaTxt, "OnLostFocus", EventArgs.Empty)
+            Assert.Equal("", wDarf.StatusTxt.Text)
+            Assert.Equal("Darf Irrf Cooperados", wDarf.HtrNomeTxt.Text)
+        Finally
+            If wDarf IsNot Nothing Then SFechar(wDarf)
+            SFechar(wFrm)
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub FRMLDPI2_GpsAbreEAceitaOCodigoDaReceita()
+        Dim wFrm As FRMLDPI1 = Nothing
+        FResponder(Sub() wFrm = CType(FAbrir("TSMLDPI1"), FRMLDPI1))
+        Dim wGps As FRMLDPI2 = Nothing
+        Try
+            ' The CPF/CNPJ lookup that FRMLDPI1 is to hand the GPS screen (its GpsBtn does not yet; issue 19): without it
+            ' the screen's first box, left as it loads, ends in ERRO 91 and closes the screen.
+            FRMLDPI2.aCfjselect = CType(GetType(FRMLDPI1).GetField("aCfjSelect", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(wFrm), String())
+            wGps = FMostrar(Of FRMLDPI2)()
+            Assert.True(Not wGps.IsDisposed AndAlso wGps.GpsPbx.Image Is wGps.BackgroundImage)
+            wGps.CodigoReceitaTxt.Text = "2100"
+            SEvento(wGps.CodigoReceitaTxt, "OnLostFocus", EventArgs.Empty)
+            Assert.Equal("Gps Inss", wGps.HtrNomeTxt.Text)
+        Finally
+            If wGps IsNot Nothing Then SFechar(wGps)
+            SFechar(wFrm)
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub FRMLDPP2_RetornoDoBradescoTemSuasOcorrencias()
+        FEscalar("delete TB_CTA where CtaConta=9177 insert TB_CTA (CtaConta, CtaEmpresa, CtaBcoCodigo, CtaAgencia, CtaBcoConta, CtaBcoContaDC, CtaNome, CtaTipo) values (9177, 1, 237, 9177, 91770, '5', 'Pagamentos 9177', 2)")
+        Dim wPasta = FinanceiroRetornoTests.FPasta("ldpp2-bradesco")
+        ' A remittance's header: its occurrences are checked before it is set apart as no return.
+        IO.File.WriteAllLines(IO.Path.Combine(wPasta, "remessa.txt"), {FinanceiroRetornoTests.FFebraban(3, 237, 4, 0, 1, 0, 6, "", 3, "080", 1, 2, 14, 11222333000181L, 20, "", 5, 9177, 1, "", 12, 91770, 1, "", 1, "5",
+                30, "COOPERATIVA TESTE", 30, "BANCO BRADESCO", 10, "", 1, 1, 8, "05032026", 6, "101112", 6, 0, 3, 0, 5, 0, 20, "", 20, "", 19, "", 10, "")})
+        Dim wNome = "20260305.101112.237.9177.000000091770.1.001.rem"
+        Try
+            Dim lMsg = FinanceiroRetornoTests.FResponder(Sub() MDIPrincipal.AbrirForm(SolnoLor.My.MyProject.Forms.MDIPrincipal, "TSMLDPP2"), $"{wPasta}\remessa.txt", $"{wPasta}\{wNome}")
+            Assert.True(IO.File.Exists(IO.Path.Combine(wPasta, "Outros", wNome)), J(lMsg))
+        Finally
+            FEscalar("delete TB_CTA where CtaConta=9177")
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub FRMDBTB1_RetornoComEntradaConfirmadaRegistraOTitulo()
+        Dim wVencimento = Today.AddDays(10)
+        FEscalar("delete TB_DBT where DbtTipo=1 and DbtDocumento=917801 delete TB_FTR where FtrEmpresa=1 and FtrFatura=917801 delete TB_CLD where CldContrato=9178 delete TB_CTA where CtaConta=9178")
+        FEscalar("insert TB_CTA (CtaConta, CtaEmpresa, CtaBcoCodigo, CtaAgencia, CtaBcoConta, CtaBcoContaDC, CtaNome, CtaTipo, CtaRetornoCobranca) values (9178, 1, 341, 9178, 91780, '5', 'Cobrança 9178', 1, 3)")
+        FEscalar("insert TB_CLD (CldContrato, CldEmpresa, CldNome, CldNomeFantasia) values (9178, 1, 'Cliente 9178 Ltda', 'Cliente 9178')")
+        FEscalar("insert TB_FTR (FtrEmpresa, FtrFatura, FtrFaturamento, FtrContrato, FtrVrLiquido) values (1, 917801, @p0, 9178, 80)", Today)
+        FEscalar("insert TB_DBT (DbtEmpresa, DbtTipo, DbtDocumento, DbtVencimento, DbtVrDebito, DbtSituacao) values (1, 1, 917801, @p0, 80, 1)", wVencimento)
+        Dim wPasta = FinanceiroRetornoTests.FPasta("dbtb1-entrada")
+        Dim wArquivo = IO.Path.Combine(wPasta, $"341.9178.0091780.000004.{Today:yyyy.MM.dd}.ret")
+        Dim wData = Today.ToString("ddMMyy")
+        IO.File.WriteAllLines(wArquivo, {
+            FinanceiroRetornoTests.FRegistro(1, 1, "02RETORNO01COBRANCA", 27, "91780091780", 38, "5", 47, "COOPERATIVA TESTE", 77, "341BANCO ITAU S.A.", 95, wData, 101, "01600BPI00004", 114, wData),
+            FinanceiroRetornoTests.FRegistro(2, 1, "102", 4, "11222333000181", 18, "91780091780", 29, "5", 63, "00917801", 83, "10900917801", 94, "0", 108, "I02", 111, wData,
+                      127, "00917801", 147, wVencimento.ToString("ddMMyy"), 153, "0000000008000", 166, "341", 169, "91785", 174, "01", 176, New String("0"c, 13 + 26 + 13 * 3),
+                      254, "0000000000000", 267, New String("0"c, 26), 302, New String("0"c, 4 + 13 + 6), 325, "CLIENTE 9178"),
+            FinanceiroRetornoTests.FRegistro(3, 1, "9201341")})
+        Dim wFrm As FRMDBTB1 = Nothing
+        Try
+            Dim lMsg = FinanceiroRetornoTests.FResponder(Sub() wFrm = CType(FAbrir("TSMDBTB1"), FRMDBTB1), $"{wPasta}\{IO.Path.GetFileName(wArquivo)}")
+            Assert.True(wFrm.ProcessarBtn.Enabled, J(lMsg) & " / " & wFrm.BaixasTxt.Text)
+            lMsg.AddRange(FinanceiroRetornoTests.FResponder(Sub() wFrm.ProcessarBtn.PerformClick()))
+            Assert.True(FInteiro(FEscalar("select count(1) from TB_DBT where DbtTipo=1 and DbtDocumento=917801 and DbtRegistrado=1 and DbtOcorrencia=2 and DbtSituacao=1")) = 1, J(lMsg))
+        Finally
+            If wFrm IsNot Nothing AndAlso Not wFrm.IsDisposed Then FinanceiroRetornoTests.FResponder(Sub() wFrm.Close())
+            FEscalar("delete TB_CTA where CtaConta=9178")
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub FRMDBTI1_AlteraAMensalidadeDaTabelaETipoDeUnidade()
+        ' The screen opens on the company's account for the drivers' slips, which db/ does not hold.
+        FEscalar("delete TB_CTA where CtaConta=9176 insert TB_CTA (CtaConta, CtaEmpresa, CtaMensalidade, CtaNome, CtaBcoCodigo, CtaSituacao) values (9176, 1, 1, 'Mensalidades 9176', 341, 1)")
+        FEscalar("delete TB_PRM where PrmEmpresa=1 and PrmTabela=1 and PrmTipoUnidade=6 and PrmHistorico=101 insert TB_PRM (PrmEmpresa, PrmTabela, PrmTipoUnidade, PrmHistorico, PrmValor, PrmVigencia) values (1, 1, 6, 101, 150.00, @p0)", Today)
+        Dim wFrm As FRMDBTI1 = Nothing
+        Try
+            Dim lMsg = FResponder(Sub() wFrm = CType(FAbrir("TSMDBTI1"), FRMDBTI1))
+            Dim wLinha = wFrm.DvwMensalidade.Rows.Cast(Of DataGridViewRow).First(Function(r) FTexto(r.Cells("tp unid").Value, 0) = "6-Acessível 2º motorista")
+            Assert.Equal("1-Normal", wLinha.Cells("tabela").Value)
+            lMsg.AddRange(FResponder(Sub() SEvento(wFrm.DvwMensalidade, "OnCellDoubleClick", New DataGridViewCellEventArgs(wFrm.DvwMensalidade.Columns("mensal").Index, wLinha.Index)), "175"))
+            Assert.True(175D = Fdecimal(FEscalar("select PrmValor from TB_PRM where PrmEmpresa=1 and PrmTabela=1 and PrmTipoUnidade=6 and PrmHistorico=101")), J(lMsg))
+        Finally
+            If wFrm IsNot Nothing Then SFechar(wFrm)
+            FEscalar("delete TB_PRM where PrmEmpresa=1 and PrmTabela=1 and PrmTipoUnidade=6 delete TB_CTA where CtaConta=9176")
+        End Try
+    End Sub
+
+End Class
