@@ -128,10 +128,12 @@ Partial Public Class FRMLDPI1
     End Sub
 
     Private Sub DarfBtn_Click(sender As Object, e As EventArgs) Handles DarfBtn.Click
+        FRMLDPI3.aCfjselect = aCfjSelect : FRMLDPI3.wSelectGtr = wSelectGtr : FRMLDPI3.wInsertLdpGtr = wInsertLdpGtr
         Call New FRMLDPI3().Show()
     End Sub
 
     Private Sub GpsBtn_Click(sender As Object, e As EventArgs) Handles GpsBtn.Click
+        FRMLDPI2.aCfjselect = aCfjSelect : FRMLDPI2.wSelectGtr = wSelectGtr : FRMLDPI2.wInsertLdpGtr = wInsertLdpGtr
         Call New FRMLDPI2().Show()
     End Sub
 
