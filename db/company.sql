@@ -1580,6 +1580,15 @@ INSERT TB_EPR (EprEmpresa, EprNome, EprNomeFantasia, EprEndereco, EprNumero, Epr
             'ftp://127.0.0.1:2121/', 'solnolor', 'solnolor', 'db', '2024-01-01T00:00:00')
 GO
 
+-- Company 1's bank account for the drivers' monthly fees and slips: FRMDBTI1 and FRMCDBI1 offer the accounts with
+-- CtaMensalidade=1, FRMDBTC1 (and FRMDBTE1, FRMMTRI3 through it) prints on accounts numbered 10 or more. Itaú (341),
+-- branch 1500, current account (CtaTipo 1) 10010-0, wallet 109 (CtaCarteiras); no bank return read yet. The assignor
+-- is the company (TB_EPR), as CTA reads it when the account names none.
+INSERT TB_CTA (CtaConta, CtaEmpresa, CtaNome, CtaTipo, CtaBcoCodigo, CtaAgencia, CtaBcoConta, CtaBcoContaDC, CtaCarteiras,
+               CtaMensalidade, CtaSituacao, CtaRetornoCobranca, CtaUsuarioAlt, CtaDtHrAlt)
+    VALUES (10, 1, 'Mensalidades motoristas', 1, 341, 1500, 10010, '0', '109', 1, 1, 0, 'db', '2024-01-01T00:00:00')
+GO
+
 -- Numbers handed out so far (FRMDPTI3 only updates the TB_IBL row, so it must exist).
 INSERT TB_PROXIMO_CODIGO (NomeTabela, ProximoCodigo) VALUES ('TB_FTR', 0), ('TB_FTR/1', 0), ('TB_IBL', 0)
 GO

@@ -274,8 +274,6 @@ Public Class DadosIniciaisTests
 
     <Fact>
     Public Sub FRMDBTI1_AlteraAMensalidadeDaTabelaETipoDeUnidade()
-        ' The screen opens on the company's account for the drivers' slips, which db/ does not hold.
-        FEscalar("delete TB_CTA where CtaConta=9176 insert TB_CTA (CtaConta, CtaEmpresa, CtaMensalidade, CtaNome, CtaBcoCodigo, CtaSituacao) values (9176, 1, 1, 'Mensalidades 9176', 341, 1)")
         FEscalar("delete TB_PRM where PrmEmpresa=1 and PrmTabela=1 and PrmTipoUnidade=6 and PrmHistorico=101 insert TB_PRM (PrmEmpresa, PrmTabela, PrmTipoUnidade, PrmHistorico, PrmValor, PrmVigencia) values (1, 1, 6, 101, 150.00, @p0)", Today)
         Dim wFrm As FRMDBTI1 = Nothing
         Try
@@ -286,7 +284,7 @@ Public Class DadosIniciaisTests
             Assert.True(175D = Fdecimal(FEscalar("select PrmValor from TB_PRM where PrmEmpresa=1 and PrmTabela=1 and PrmTipoUnidade=6 and PrmHistorico=101")), J(lMsg))
         Finally
             If wFrm IsNot Nothing Then SFechar(wFrm)
-            FEscalar("delete TB_PRM where PrmEmpresa=1 and PrmTabela=1 and PrmTipoUnidade=6 delete TB_CTA where CtaConta=9176")
+            FEscalar("delete TB_PRM where PrmEmpresa=1 and PrmTabela=1 and PrmTipoUnidade=6")
         End Try
     End Sub
 
