@@ -446,6 +446,7 @@ Public Class FRMCRFI2
             ImportarDoPortal = ImportarQrusIndicadas And FBoolean(ImportarComEstesParametros.Split("|")(0))
             wDsTransbordo = ImportarComEstesParametros.Split("|")(1)
             wDsNomeFantasiaTransbordo = ImportarComEstesParametros.Split("|")(2)
+            wTipoQruPadrao = FInteiro(aEvraVex(5))
             If ImportarDoPortal Then
                 FImportarDoPortal()
                 ImportarEstasQrus = ""
@@ -458,7 +459,6 @@ Public Class FRMCRFI2
                 Close()
                 Exit Sub
             End If
-            wTipoQruPadrao = FInteiro(aEvraVex(5))
             If wTipoQruPadrao = Nothing Or wTipoQruPadrao > 99 Then
                 FMsg($"Tipo de QRU incorreto: {wTipoQruPadrao}", MessageBoxIcon.Warning)
                 Close()

@@ -345,7 +345,9 @@ Partial Public Class FRMDPTI3
             ' Example: "True|ABC|Name". FRMCRFI2 reads these fields.
             ImportarComEstesParametros = String.Format("{0}|{1}|{2}", PesquisarNoPortal, wDsTransbordo, wNomeFantasiaTransbordo)
             FFrmWait(Me)
-            FRMCRFI2.Show()
+            ' Opened as the menu opens it, a child of the main window before it shows: under Mono a form made a child in
+            ' its own Load loads again, and FRMCRFI2 closing itself there took the main window down.
+            MDIPrincipal.AbrirForm(MDIPrincipal, "TSMCRFI2")
             FFrmDefault(Me, False)
             ' Reads the ride again to see whether it was imported.
             cCRF = New CRF(wPrestador, wTipoQru, wQru) 'Atualizar para verificar se a importação foi executada pelo APP
