@@ -127,14 +127,19 @@ Partial Public Class FRMLDPI1
         CtaNomeTxt.Text = If(ContaCbx.SelectedIndex > 0, New CFJ(CInt(Val(ContaCbx.SelectedItem)), True).Nome, "")
     End Sub
 
+    ''' <summary>
+    ''' DARF and GPS open as screens of the main window before they show, as AbrirForm opens its
+    ''' screens: under Mono, one made a screen of it only in its Load (FFrmLoadWLS) still gets paint
+    ''' and mouse events once closed, whose errors end the program.
+    ''' </summary>
     Private Sub DarfBtn_Click(sender As Object, e As EventArgs) Handles DarfBtn.Click
         FRMLDPI3.aCfjselect = aCfjSelect : FRMLDPI3.wSelectGtr = wSelectGtr : FRMLDPI3.wInsertLdpGtr = wInsertLdpGtr
-        Call New FRMLDPI3().Show()
+        Call New FRMLDPI3 With {.MdiParent = MdiParent}.Show()
     End Sub
 
     Private Sub GpsBtn_Click(sender As Object, e As EventArgs) Handles GpsBtn.Click
         FRMLDPI2.aCfjselect = aCfjSelect : FRMLDPI2.wSelectGtr = wSelectGtr : FRMLDPI2.wInsertLdpGtr = wInsertLdpGtr
-        Call New FRMLDPI2().Show()
+        Call New FRMLDPI2 With {.MdiParent = MdiParent}.Show()
     End Sub
 
     ''' <summary>

@@ -53,8 +53,10 @@ Public Class FRMLDPI2
             Me.CancelButton = SairBtn
             FFrmLoadWLS(Me, True, True)
         Catch ex As Exception
-            ' Any failure while loading the code lists or setting up the fields closes the form.
-            Me.Close()
+            ' Any failure while loading the code lists or setting up the fields closes the form (under
+            ' Mono once shown, as AbrirForm closes its screens: a child disposed inside Show takes the
+            ' main window down).
+            If Type.GetType("Mono.Runtime") IsNot Nothing Then BeginInvoke(New MethodInvoker(AddressOf Close)) Else Me.Close()
         End Try
     End Sub
 

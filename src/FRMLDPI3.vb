@@ -42,8 +42,10 @@ Public Class FRMLDPI3
             Me.CancelButton = SairBtn
             FFrmLoadWLS(Me, True, True)
         Catch ex As Exception
-            ' If anything fails while loading, the form closes instead of opening half set up.
-            Me.Close()
+            ' If anything fails while loading, the form closes instead of opening half set up (under
+            ' Mono once shown, as AbrirForm closes its screens: a child disposed inside Show takes the
+            ' main window down).
+            If Type.GetType("Mono.Runtime") IsNot Nothing Then BeginInvoke(New MethodInvoker(AddressOf Close)) Else Me.Close()
         End Try
     End Sub
     Private Sub CpfCnpjTxt_LostFocus(sender As Object, e As EventArgs) Handles CpfCnpjTxt.LostFocus
