@@ -13,13 +13,6 @@ Public Class DadosIniciaisTests
     Private Shared ReadOnly wSufixo As Integer = Environment.TickCount And &HFFFFF
     Private Shared ReadOnly wSaida As String = Environment.GetEnvironmentVariable("SOLNOLOR_OUT")
 
-    ''' <summary>A new T shown as a screen of the main window, as FRMLDPI1's DarfBtn and GpsBtn show FRMLDPI3 and FRMLDPI2.</summary>
-    Private Shared Function FMostrar(Of T As {Form, New})() As T
-        Dim wFrm As New T With {.MdiParent = SolnoLor.My.MyProject.Forms.MDIPrincipal}
-        FResponder(Sub() wFrm.Show())
-        Return wFrm
-    End Function
-
     Private Shared ReadOnly aConexoes As String() = {"EvraVex/Conexão", "EvraVex/Conexão PET/WPET", "EvraVex/Conexão portal"}
 
     ''' <summary>Points EvraVex's connections at this run's stand-in (wAntes Nothing) or back to wAntes; returns what they held.</summary>
@@ -188,42 +181,95 @@ Public Class DadosIniciaisTests
         End Try
     End Sub
 
+    ''' <summary>A payee of wCadastro (a CPF) with its Bradesco account wCadastro, as the DARF and GPS screens take them; returns the CPF.</summary>
+    Private Shared Function FContribuinte(wCadastro As Integer) As String
+        Dim wCpf = FCpf(wCadastro * 1000L)
+        FEscalar("delete TB_PFJ where PfjCadastro=@p0 delete TB_CFJ where CfjContaId=@p0", wCadastro)
+        FEscalar("insert TB_PFJ (PfjCadastro, PfjGrupo, PfjNome, PfjPessoa, PfjCpfCnpj, PfjSituacao) values (@p0, 1, @p1, 1, @p2, 1)", wCadastro, $"Contribuinte {wCadastro}", CLng(wCpf))
+        FEscalar("insert TB_CFJ (CfjContaId, CfjCadastro, CfjBanco, CfjAgencia, CfjConta, CfjContaDv, CfjTipoConta, CfjContaMestre, CfjSituacao) values (@p0, @p0, 237, 1234, 56789, '1', 1, @p0, 1)", wCadastro)
+        Return wCpf
+    End Function
+
+    ''' <summary>Types wTexto in the box and leaves it, as the user does.</summary>
+    Private Shared Sub SDigitar(wTxt As TextBox, wTexto As String)
+        wTxt.Text = wTexto
+        SEvento(wTxt, "OnLostFocus", EventArgs.Empty)
+    End Sub
+
+    ''' <summary>
+    ''' FRMLDPI2/3's Gravar ends at HorarioEVersaoCorretos in a test: the entry and slip it then writes for what wTela holds
+    ''' (payee wCadastro, account, code, due date, principal, no fines), through the wInsertLdpGtr handed over by FRMLDPI1,
+    ''' formatted as Gravar formats it; returns the slip's GuiaId.
+    ''' </summary>
+    Private Shared Function FGravarGuia(wInsert As String, wTela As Form, wCadastro As Integer, wHistorico As Integer, wApuracao As Date, wCompetencia As Date) As Integer
+        Dim cPfj As New PFJ(wCadastro), cCfj As New CFJ(CInt(wTela.Controls("ContaIdTxt").Text), True), cHtr As New HTR(wHistorico)
+        Dim wVencimento = CDate(wTela.Controls("VencimentoTxt").Text), wTotal = Fdecimal(wTela.Controls("VrTotalTxt").Text)
+        Return FInteiro(FSqlExecuteScalar(String.Format(wInsert, vbCrLf, FSqlData(wVencimento), FSqlNumeric(wTotal), FSqlNumeric(cHtr.Historico), FSqlStr(cHtr.Descricao), FSqlNumeric(cCfj.ContaId),
+            FSqlStr(wpLogin), FSqlStr(wpLogin), FSqlStr(wpLogin), FSqlData(wVencimento), FSqlNumeric(3), FSqlNumeric(cCfj.Cadastro), FSqlNumeric(cPfj.Cadastro), FSqlNumeric(cHtr.TipoPix),
+            FSqlNumeric(cCfj.Cadastro), FSqlNumeric(cCfj.ContaId), FSqlNumeric(cHtr.TipoPix), FSqlStr(cHtr.Descricao), FSqlNumeric(CInt(wTela.Controls("CodigoReceitaTxt").Text)), FSqlNumeric(cHtr.Historico),
+            FSqlStr(cPfj.Nome), FSqlNumeric(cPfj.Pessoa), FSqlNumeric(cPfj.CpfCnpj), FSqlStr(cPfj.Endereco), FSqlNumeric(cPfj.Numero), FSqlStr(cPfj.Complemento), FSqlStr(cPfj.Bairro),
+            FSqlStr(cPfj.Cidade), FSqlStr(cPfj.Estado), FSqlStr(cPfj.Cep), FSqlStr(cPfj.Telefone), FSqlData(wApuracao), FSqlData(wCompetencia), FSqlData(wVencimento), FSqlStr(""),
+            FSqlNumeric(0), FSqlNumeric(0), FSqlNumeric(0), FSqlNumeric(Fdecimal(wTela.Controls("VrPrincipalTxt").Text)), FSqlNumeric(0), FSqlNumeric(0), FSqlNumeric(0), FSqlNumeric(0),
+            FSqlNumeric(wTotal), FSqlNumeric(1), FSqlStr(wpLogin))))
+    End Function
+
+    ''' <summary>Sair clears the screen being filled, a second Sair closes it; the main window, FRMLDPI1 and the connection stay.</summary>
+    Private Shared Sub SSair(wTela As Form, wFrm As FRMLDPI1)
+        FResponder(Sub() SClicar(wTela.Controls("SairBtn")))
+        Assert.Equal("", wTela.Controls("CpfCnpjTxt").Text)
+        FResponder(Sub() SClicar(wTela.Controls("SairBtn")))
+        For iAux = 1 To 20 : Application.DoEvents() : Threading.Thread.Sleep(50) : Next
+        Assert.True(wTela.IsDisposed AndAlso Not wFrm.IsDisposed AndAlso Not wFrm.MdiParent.IsDisposed AndAlso JalviRenSql.Connection.State = ConnectionState.Open)
+    End Sub
+
     <Fact>
     Public Sub FRMLDPI1_BotoesDoDemoEDarfPeloCodigoDaReceita()
-        Dim wFrm As FRMLDPI1 = Nothing
-        FResponder(Sub() wFrm = CType(FAbrir("TSMLDPI1"), FRMLDPI1))
-        Dim wDarf As FRMLDPI3 = Nothing
+        Dim wCpf = FContribuinte(917901)
+        Dim wFrm As FRMLDPI1 = Nothing, wDarf As FRMLDPI3 = Nothing
         Try
+            Dim lMsg = FResponder(Sub()
+                                      wFrm = CType(FAbrir("TSMLDPI1"), FRMLDPI1)
+                                      SClicar(wFrm.DarfBtn)
+                                      wDarf = wFrm.MdiParent.MdiChildren.OfType(Of FRMLDPI3).Single
+                                      SDigitar(wDarf.CpfCnpjTxt, wCpf) : SDigitar(wDarf.CodigoReceitaTxt, "3280") : SDigitar(wDarf.ContaIdTxt, wDarf.ContaIdTxt.Text)
+                                      SDigitar(wDarf.VencimentoTxt, Today.AddDays(10).ToString("dd/MM/yyyy")) : SDigitar(wDarf.VrPrincipalTxt, "150")
+                                  End Sub)
             Assert.True({wFrm.PesquisarBtn, wFrm.NovoBtn, wFrm.DarfBtn, wFrm.GpsBtn}.All(Function(b) b.Enabled))
-            wDarf = FMostrar(Of FRMLDPI3)()
-            Assert.True(Not wDarf.IsDisposed AndAlso wDarf.DarfPbx.Image Is wDarf.BackgroundImage)
-            wDarf.CodigoReceitaTxt.Text = "3280"
-            SEvento(wDarf.CodigoReceitaTxt, "OnLostFocus", EventArgs.Empty)
-            Assert.Equal("", wDarf.StatusTxt.Text)
-            Assert.Equal("Darf Irrf Cooperados", wDarf.HtrNomeTxt.Text)
+            Assert.True(wDarf.BackgroundImage IsNot Nothing AndAlso wDarf.DarfPbx.Image Is wDarf.BackgroundImage, J(lMsg))
+            Assert.Equal("Darf Irrf Cooperados|917901|150,00", $"{wDarf.HtrNomeTxt.Text}|{wDarf.ContaIdTxt.Text}|{wDarf.VrTotalTxt.Text}")
+            Assert.True(wDarf.StatusTxt.Text.StartsWith("Titular: Contribuinte 917901"), wDarf.StatusTxt.Text & " " & J(lMsg))
+            Dim wGuia = FGravarGuia(FRMLDPI3.wInsertLdpGtr, wDarf, 917901, 1001, wDarf.ApuracaoPkr.Value.Date, Nothing)
+            Assert.True(FInteiro(FEscalar("select count(1) from TB_GTR join TB_LDP on LdpLancamento=GtrLancamento where GtrGuiaId=@p0 and GtrCodigoReceita=3280 and GtrCpfCnpj=@p1 and GtrVrTotal=150 and GtrApuracao is not null and LdpHistorico=1001 and LdpCtaConta=917901 and LdpSituacao=3 and LdpTipoPix=6",
+                                          wGuia, CLng(wCpf))) = 1, $"guia {wGuia}")
+            SSair(wDarf, wFrm)
         Finally
             If wDarf IsNot Nothing Then SFechar(wDarf)
-            SFechar(wFrm)
+            If wFrm IsNot Nothing Then SFechar(wFrm)
         End Try
     End Sub
 
     <Fact>
     Public Sub FRMLDPI2_GpsAbreEAceitaOCodigoDaReceita()
-        Dim wFrm As FRMLDPI1 = Nothing
-        FResponder(Sub() wFrm = CType(FAbrir("TSMLDPI1"), FRMLDPI1))
-        Dim wGps As FRMLDPI2 = Nothing
+        Dim wCpf = FContribuinte(917902)
+        Dim wFrm As FRMLDPI1 = Nothing, wGps As FRMLDPI2 = Nothing
         Try
-            ' The CPF/CNPJ lookup that FRMLDPI1 is to hand the GPS screen (its GpsBtn does not yet; issue 19): without it
-            ' the screen's first box, left as it loads, ends in ERRO 91 and closes the screen.
-            FRMLDPI2.aCfjselect = CType(GetType(FRMLDPI1).GetField("aCfjSelect", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(wFrm), String())
-            wGps = FMostrar(Of FRMLDPI2)()
-            Assert.True(Not wGps.IsDisposed AndAlso wGps.GpsPbx.Image Is wGps.BackgroundImage)
-            wGps.CodigoReceitaTxt.Text = "2100"
-            SEvento(wGps.CodigoReceitaTxt, "OnLostFocus", EventArgs.Empty)
-            Assert.Equal("Gps Inss", wGps.HtrNomeTxt.Text)
+            Dim lMsg = FResponder(Sub()
+                                      wFrm = CType(FAbrir("TSMLDPI1"), FRMLDPI1)
+                                      SClicar(wFrm.GpsBtn)
+                                      wGps = wFrm.MdiParent.MdiChildren.OfType(Of FRMLDPI2).Single
+                                      SDigitar(wGps.CpfCnpjTxt, wCpf) : SDigitar(wGps.CodigoReceitaTxt, "2100") : SDigitar(wGps.ContaIdTxt, wGps.ContaIdTxt.Text)
+                                      SDigitar(wGps.VencimentoTxt, Today.AddDays(10).ToString("dd/MM/yyyy")) : SDigitar(wGps.VrPrincipalTxt, "80")
+                                  End Sub)
+            Assert.True(wGps.BackgroundImage IsNot Nothing AndAlso wGps.GpsPbx.Image Is wGps.BackgroundImage, J(lMsg))
+            Assert.Equal("Gps Inss|917902|80,00", $"{wGps.HtrNomeTxt.Text}|{wGps.ContaIdTxt.Text}|{wGps.VrTotalTxt.Text}")
+            Assert.True(wGps.StatusTxt.Text.StartsWith("Titular: Contribuinte 917902"), wGps.StatusTxt.Text & " " & J(lMsg))
+            Dim wGuia = FGravarGuia(FRMLDPI2.wInsertLdpGtr, wGps, 917902, 1002, Nothing, wGps.CompetenciaPkr.Value.Date)
+            Assert.True(FInteiro(FEscalar("select count(1) from TB_GTR join TB_LDP on LdpLancamento=GtrLancamento where GtrGuiaId=@p0 and GtrCodigoReceita=2100 and GtrCpfCnpj=@p1 and GtrVrTotal=80 and GtrCompetencia is not null and LdpHistorico=1002 and LdpCtaConta=917902 and LdpSituacao=3 and LdpTipoPix=8",
+                                          wGuia, CLng(wCpf))) = 1, $"guia {wGuia}")
+            SSair(wGps, wFrm)
         Finally
             If wGps IsNot Nothing Then SFechar(wGps)
-            SFechar(wFrm)
+            If wFrm IsNot Nothing Then SFechar(wFrm)
         End Try
     End Sub
 

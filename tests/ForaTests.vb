@@ -90,14 +90,19 @@ Public Class ForaTests
         Using wImagem As New Bitmap(321, 123)
             wImagem.Save(IO.Path.Combine(wPasta, "darf.jpg"), Imaging.ImageFormat.Jpeg)
         End Using
-        Dim wFrm As FRMLDPI3 = Nothing
+        Dim wFrm As FRMLDPI1 = Nothing, wDarf As FRMLDPI3 = Nothing
         Dim lMsg = ProgramaFixture.FResponder(Sub()
-                                                   wFrm = New FRMLDPI3 With {.MdiParent = SolnoLor.My.MyProject.Forms.MDIPrincipal}
-                                                   wFrm.Show()
+                                                   wFrm = CType(ProgramaFixture.FAbrir("TSMLDPI1"), FRMLDPI1)
+                                                   ProgramaFixture.SClicar(wFrm.DarfBtn)
+                                                   wDarf = wFrm.MdiParent.MdiChildren.OfType(Of FRMLDPI3).SingleOrDefault
                                                End Sub)
-        Assert.False(wFrm.IsDisposed, String.Join(" / ", lMsg))
-        Assert.Equal(New Size(321, 123), wFrm.DarfPbx.Image.Size)
-        Assert.Same(wFrm.DarfPbx.Image, wFrm.BackgroundImage)
-        wFrm.Close()
+        Try
+            Assert.True(wDarf IsNot Nothing, String.Join(" / ", lMsg))
+            Assert.Equal(New Size(321, 123), wDarf.DarfPbx.Image.Size)
+            Assert.Same(wDarf.DarfPbx.Image, wDarf.BackgroundImage)
+        Finally
+            If wDarf IsNot Nothing Then ProgramaFixture.SFechar(wDarf)
+            ProgramaFixture.SFechar(wFrm)
+        End Try
     End Sub
 End Class
