@@ -138,8 +138,7 @@ Partial Public Class FRMDPTI3
                     'CHamadoa pelo FRMDPTI3
                     ImportarComEstesParametros = ""
                     FFrmWait(Me)
-                    FRMCRFI2.Show()
-                    FRMCRFI2.Activate()
+                    MDIPrincipal.AbrirForm(MDIPrincipal, "TSMCRFI2")
                     FFrmDefault(Me)
                 End If
             End If
