@@ -1,15 +1,12 @@
 Imports System.Reflection
 Imports SolnoLor.Tests.ProgramaFixture
+Imports SolnoLor.Tests.CadastrosQrus2Tests
 
 ''' <summary>Issue 18, points 1-5: ride typing in FRMDPTI1, commissions, QRUs per RD and third-party prefix in FRMCRFC1, FRMPFJI2's print, FRMPFJI1's refused code.</summary>
 <Collection("Programa")>
 Public Class CadastrosUsoTests
     Const NI = BindingFlags.NonPublic Or BindingFlags.Instance
     Shared ReadOnly wData As Date = #2004-07-18#
-
-    Private Shared Sub SEvento(wControle As Control, wMetodo As String, wArgs As EventArgs)
-        wControle.GetType().GetMethod(wMetodo, NI, Nothing, {wArgs.GetType()}, Nothing).Invoke(wControle, {wArgs})
-    End Sub
 
     Private Shared Sub SCorrida(wQru As Integer, wContrato As Integer, wSituacao As Integer, wValor As Decimal, wDeposito As Object)
         FEscalar("insert TB_CRF (CrfPrestador, CrfTipoQru, CrfQru, CrfData, CrfVrCorrida, CrfContrato, CrfSituacao, CrfFormaPagto, CrfEmpresa, CrfDeposito) values (1, 1, @p0, @p1, @p2, @p3, @p4, 1, 1, @p5)",
