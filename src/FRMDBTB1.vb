@@ -485,7 +485,7 @@ Prosseguir:
                     If wTransacao.Ocorrencia = 14 Then DvwTitulos.Item("NovoVencimento", iTitulos).Value = Format(wTransacao.Vencimento, "dd/MM/yyyy")
                     '
                     'Calcular valores de multa e mora
-                    wVrMulta = 0 : wVrMora = 0 : wAtraso = 0 : wPcMulta = 0 : wPcMora = 0 : wVrPrevisto = 0
+                    wVrMulta = 0 : wVrMora = 0 : wAtraso = 0 : wVrPrevisto = 0
                     wVrRecebido = 0 : wVrDiferenca = 0 : wPcDiferenca = 0
                     ' Taken before the discount is added back below, so the expected value gains
                     ' the discount only through wVrMulta when the payment is late.

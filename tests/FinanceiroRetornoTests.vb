@@ -62,28 +62,30 @@ Public Class FinanceiroRetornoTests
     End Function
 
     <Fact>
-    Public Sub FRMDBTB1_RetornoItauLiquidaOTituloEAvancaONumeroDoRetorno()
-        Dim wVencimento = Today.AddDays(-3)
+    Public Sub FRMDBTB1_RetornoItauLiquidaOTituloComMultaEMoraEAvancaONumeroDoRetorno()
+        Dim wVencimento = Today.AddDays(-10)
         While Not FDiaUtil(wVencimento, aFeriadosFixos) : wVencimento = wVencimento.AddDays(-1) : End While
+        ' Paid 7 days late: 100,00 + 2 % multa + 7 x 0,03 mora (1 % a month) = 102,21.
+        Dim wPagamento = wVencimento.AddDays(7)
         ProgramaFixture.FEscalar("delete TB_DBT where DbtTipo=1 and DbtDocumento=913101")
         ProgramaFixture.FEscalar("delete TB_FTR where FtrEmpresa=1 and FtrFatura=913101")
         ProgramaFixture.FEscalar("delete TB_CLD where CldContrato=9131")
         ProgramaFixture.FEscalar("delete TB_CTA where CtaConta=9131")
         ProgramaFixture.FEscalar("insert TB_CTA (CtaConta, CtaEmpresa, CtaBcoCodigo, CtaAgencia, CtaBcoConta, CtaBcoContaDC, CtaNome, CtaTipo, CtaRetornoCobranca) values (9131, 1, 341, 9131, 91310, '5', 'Cobrança 9131', 1, 7)")
         ProgramaFixture.FEscalar("insert TB_CLD (CldContrato, CldEmpresa, CldNome, CldNomeFantasia) values (9131, 1, 'Cliente 9131 Ltda', 'Cliente 9131')")
-        ProgramaFixture.FEscalar("insert TB_FTR (FtrEmpresa, FtrFatura, FtrFaturamento, FtrContrato, FtrVrLiquido) values (1, 913101, @p0, 9131, 100)", wVencimento.AddDays(-10))
+        ProgramaFixture.FEscalar("insert TB_FTR (FtrEmpresa, FtrFatura, FtrFaturamento, FtrContrato, FtrVrLiquido, FtrPcMulta, FtrPcMora) values (1, 913101, @p0, 9131, 100, 2, 1)", wVencimento.AddDays(-10))
         ProgramaFixture.FEscalar("insert TB_DBT (DbtEmpresa, DbtTipo, DbtDocumento, DbtVencimento, DbtVrDebito, DbtSituacao) values (1, 1, 913101, @p0, 100, 1)", wVencimento)
         Dim wChave = "Cobrança Retorno Ocorrências recebimento"
         Dim wAntes = FConfigurar("JalviRen.dbo.", wChave, "06")
         ' Named as the screen renames a checked return.
         Dim wPasta = FPasta("dbtb1")
-        Dim wArquivo = Path.Combine(wPasta, $"341.9131.0091310.000008.{wVencimento:yyyy.MM.dd}.ret")
-        Dim wData = wVencimento.ToString("ddMMyy")
+        Dim wArquivo = Path.Combine(wPasta, $"341.9131.0091310.000008.{wPagamento:yyyy.MM.dd}.ret")
+        Dim wData = wPagamento.ToString("ddMMyy")
         File.WriteAllLines(wArquivo, {
             FRegistro(1, 1, "02RETORNO01COBRANCA", 27, "91310091310", 38, "5", 47, "COOPERATIVA TESTE", 77, "341BANCO ITAU S.A.", 95, wData, 101, "01600BPI00008", 114, wData),
             FRegistro(2, 1, "102", 4, "11222333000181", 18, "91310091310", 29, "5", 63, "00913101", 83, "10900913101", 94, "0", 108, "I06", 111, wData,
-                      127, "00913101", 147, wData, 153, "0000000010000", 166, "341", 169, "91315", 174, "01", 176, New String("0"c, 13 + 26 + 13 * 3),
-                      254, "0000000010000", 267, New String("0"c, 26), 296, wData, 302, New String("0"c, 4 + 13 + 6), 325, "CLIENTE 9131"),
+                      127, "00913101", 147, wVencimento.ToString("ddMMyy"), 153, "0000000010000", 166, "341", 169, "91315", 174, "01", 176, New String("0"c, 13 + 26 + 13 * 3),
+                      254, "0000000010221", 267, New String("0"c, 26), 296, wData, 302, New String("0"c, 4 + 13 + 6), 325, "CLIENTE 9131"),
             FRegistro(3, 1, "9201341")})
         Dim wFrm As FRMDBTB1 = Nothing
         Try
@@ -94,7 +96,8 @@ Public Class FinanceiroRetornoTests
             lMsg = FResponder(Sub() wFrm.ProcessarBtn.PerformClick())
             Assert.True(lMsg.Any(Function(m) m.Contains("processadas com sucesso")), String.Join(" / ", lMsg))
             Assert.Equal(2, CInt(ProgramaFixture.FEscalar("select DbtSituacao from TB_DBT where DbtTipo=1 and DbtDocumento=913101")))
-            Assert.Equal(100D, CDec(ProgramaFixture.FEscalar("select DbtVrPagamento from TB_DBT where DbtTipo=1 and DbtDocumento=913101")))
+            Assert.Equal(102.21D, CDec(ProgramaFixture.FEscalar("select DbtVrPagamento from TB_DBT where DbtTipo=1 and DbtDocumento=913101")))
+            Assert.Equal(0D, Fdecimal(ProgramaFixture.FEscalar("select DbtVrDiferenca from TB_DBT where DbtTipo=1 and DbtDocumento=913101")))
             Assert.Equal(8, CInt(ProgramaFixture.FEscalar("select CtaRetornoCobranca from TB_CTA where CtaConta=9131")))
             Assert.True(File.Exists(Path.Combine(wPasta, "Processados", Path.GetFileName(wArquivo))))
         Finally
