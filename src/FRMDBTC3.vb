@@ -323,7 +323,7 @@ Public Class FRMDBTC3
             ElseIf DvwTitulos.SelectedRows.Count = 0 Then
                 FMsg("Selecione um ou mais títulos", MessageBoxIcon.Exclamation)
                 Exit Sub
-            ElseIf DvwTitulos.RowCount = 1 AndAlso Not (FDataValida(PagamentoTxt, 0, 120, True, FData(DvwTitulos("prev.pagto", DvwTitulos.SelectedRows(0).Index).Value, False))) Then
+            ElseIf DvwTitulos.SelectedRows.Count = 1 AndAlso Not (FDataValida(PagamentoTxt, 0, 120, True, FData(DvwTitulos("prev.pagto", DvwTitulos.SelectedRows(0).Index).Value, False))) Then
                 Exit Sub
             ElseIf DvwTitulos.SelectedRows.Count > 1 And PagamentoTxt.Text <> "" Then
                 If Not FDataValida(PagamentoTxt, 0, 120, True, Nothing) Then

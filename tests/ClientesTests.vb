@@ -292,6 +292,9 @@ Public Class ClientesTests
     <Fact>
     Public Sub Inadimplentes_ListaDoContratoEContatoComNovaPrevisao()
         SDados(88301, 1)
+        ' A second title, not yet due, so one title is selected among two.
+        FSql("delete TB_FTR where FtrEmpresa=1 and FtrFatura=88399; delete TB_DBT where DbtEmpresa=1 and DbtTipo=1 and DbtDocumento=88399")
+        FSql("insert TB_FTR (FtrEmpresa, FtrFatura, FtrContrato, FtrFaturamento, FtrVrLiquido) values (1, 88399, 88301, @p0, 50); insert TB_DBT (DbtEmpresa, DbtTipo, DbtDocumento, DbtVencimento, DbtVrDebito, DbtSituacao) values (1, 1, 88399, @p1, 50, 1)", Today, Today.AddDays(20))
         Dim wFrm As FRMDBTC3 = Nothing
         FResponder(Sub() wFrm = CType(ProgramaFixture.FAbrir("TSMDBTC3_B"), FRMDBTC3))
         Try
@@ -302,6 +305,10 @@ Public Class ClientesTests
             Assert.StartsWith("Vencido R$ 150,00", wFrm.TotaisTxt.Text)
             ProgramaFixture.SClicar(wFrm.ContatoPnl)
             wFrm.OcorrenciaTxt.Text = "Prometeu pagar"
+            ' More than 120 days ahead is refused.
+            wFrm.PagamentoTxt.Text = Today.AddDays(200).ToString("dd/MM/yyyy")
+            FResponder(Sub() ProgramaFixture.SClicar(wFrm.GravarBtn))
+            Assert.IsType(Of DBNull)(FSql("select DbtPagamento from TB_DBT where DbtEmpresa=1 and DbtTipo=1 and DbtDocumento=88301"))
             wFrm.PagamentoTxt.Text = Today.AddDays(5).ToString("dd/MM/yyyy")
             FResponder(Sub() ProgramaFixture.SClicar(wFrm.GravarBtn))
             Assert.Equal(Today.AddDays(5), CDate(FSql("select DbtPagamento from TB_DBT where DbtEmpresa=1 and DbtTipo=1 and DbtDocumento=88301")))
