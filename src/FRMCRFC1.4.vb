@@ -80,7 +80,7 @@ Partial Public Class FRMCRFC1
             ' For contract 5555, an all-digit PrefixoQru on a ride with no prefix or unit is taken
             ' as the driver's MtrIdWappa. The driver's prefix and registration are then filled in,
             ' instead of asking for SIGLA.PREFIXO.
-            If wCRF.Contrato = 5555 And wCRF.PrefixoQru <> "" AndAlso
+            If wCRF.Contrato = 5555 And FSoAlgarismos(wCRF.PrefixoQru) <> "" AndAlso
                FSoAlgarismos(wCRF.PrefixoQru) = Val(wCRF.PrefixoQru) And
                wCRF.Prefixo = 0 And
                wCRF.Unidade = 0 Then

@@ -72,16 +72,19 @@ Public Class CadastrosUsoTests
     <Fact>
     Public Sub FRMCRFC1_PrefQruDeCorridaSemPrefixoDeTerceiroGravaASigla()
         FEscalar("insert TB_CLD (CldContrato, CldEmpresa, CldNome, CldSituacao, CldDsTransbordo, CldIdTransbordo) values (97184, 1, 'Conveniada Uso', 1, 'USO', 9718)")
-        SCorrida(718201, 1, 2, 30D, DBNull.Value)
+        SCorrida(718201, 1, 2, 30D, DBNull.Value) : SCorrida(718202, 5555, 2, 30D, DBNull.Value)
+        ' On the Wappa contract a pref qru with no digits is no driver id: it is asked for as SIGLA.PREFIXO too.
+        FEscalar("update TB_CRF set CrfPrefixoQru='XY' where CrfQru=718202")
         Dim wFrm = CType(FAbrir("TSMCRFC1"), FRMCRFC1)
         Try
             wFrm.DataDePkr.Value = wData : wFrm.DataAtePkr.Value = wData
-            wFrm.QrusTxt.Text = "718201"
+            wFrm.QrusTxt.Text = "718201 718202"
             Dim lMsg = FResponder(Sub() SClicar(wFrm.PesquisarBtn))
             Dim wColuna = wFrm.DvwQrus.Columns("pref qru").Index
             lMsg.AddRange(FResponder(Sub() SEvento(wFrm.DvwQrus, "OnCellDoubleClick", New DataGridViewCellEventArgs(wColuna, 0)), "uso.123"))
+            lMsg.AddRange(FResponder(Sub() SEvento(wFrm.DvwQrus, "OnCellDoubleClick", New DataGridViewCellEventArgs(wColuna, 1)), "uso.123"))
             Assert.False(wFrm.IsDisposed, String.Join(" / ", lMsg))
-            Assert.Equal("USO.123|123|9718", FTexto(FEscalar("select concat(CrfPrefixoQru, '|', CrfPrefixo, '|', CrfRtDestino) from TB_CRF where CrfQru=718201"), 0))
+            Assert.Equal(2, FInteiro(FEscalar("select count(1) from TB_CRF where CrfQru in (718201, 718202) and CrfPrefixoQru='USO.123' and CrfPrefixo=123 and CrfRtDestino=9718")))
             Assert.Equal("USO.123", wFrm.DvwQrus("pref qru", 0).Value)
         Finally
             SFechar(wFrm)
