@@ -174,6 +174,7 @@ Partial Public Class FRMDPTI1
         Try
             If Not FCrfVrCorridaValido(wOperacao) Then Exit Sub
             If Not FQruPrefixoValido() Then FSemErrosAlertas("Prefixo com erro", "") : Exit Sub
+            If Not IsDate(CrfDataTxt.Text) Then FSemErrosAlertas("Data com erro", "") : Exit Sub
             If Not FCrfContratoValido() Then Exit Sub
             If Not FCrfBoletoValido(wOperacao) Then Exit Sub
             Dim wSql As String = "begin try" & vbCrLf &
@@ -207,9 +208,9 @@ Partial Public Class FRMDPTI1
                     .AddWithValue("@Voucher", If(CrfVoucherTxt.Text = "", DBNull.Value, CObj(CLng(FSoAlgarismos(CrfVoucherTxt.Text)))))
                     .AddWithValue("@Contrato", FInteiro(CrfContratoTxt.Text)) : .AddWithValue("@VrCorrida", Fdecimal(CrfVrCorridaTxt.Text))
                     .AddWithValue("@PcTaxa", cDPT.PcBoletos) : .AddWithValue("@Prefixo", FInteiro(CrfPrefixoTxt.Text))
-                    .AddWithValue("@Data", If(IsDate(CrfDataTxt.Text), CObj(CDate(CrfDataTxt.Text)), DBNull.Value))
+                    .AddWithValue("@Data", CDate(CrfDataTxt.Text))
                     .AddWithValue("@Inicio", CrfInicioTxt.Text) : .AddWithValue("@Termino", CrfTerminoTxt.Text) : .AddWithValue("@KmTotal", FInteiro(CrfKmTotalTxt.Text))
-                    .AddWithValue("@Matricula", CrfMatriculaTxt.Text) : .AddWithValue("@Cc", CrfCcTxt.Text) : .AddWithValue("@Usuario", CrfUsuarioTxt.Text)
+                    .AddWithValue("@Matricula", CrfMatriculaTxt.Text) : .AddWithValue("@Cc", If(CrfCcTxt.Text = "", DBNull.Value, CObj(CrfCcTxt.Text))) : .AddWithValue("@Usuario", CrfUsuarioTxt.Text)
                     .AddWithValue("@Origem", CrfOrigemTxt.Text) : .AddWithValue("@Destino", CrfDestinoTxt.Text)
                     .AddWithValue("@Extra1", CrfExtra1Txt.Text) : .AddWithValue("@Extra2", CrfExtra2Txt.Text)
                     .AddWithValue("@Id", If(FInteiro(IdImagemTxt.Text) = 0, DBNull.Value, CObj(CLng(FInteiro(IdImagemTxt.Text))))) : .AddWithValue("@TpDepositante", cDPT.TpDepositante) : .AddWithValue("@Depositante", cDPT.Matricula) : .AddWithValue("@Usuario_", wpLogin)

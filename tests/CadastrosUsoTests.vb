@@ -28,7 +28,7 @@ Public Class CadastrosUsoTests
                                   End Sub)
             ' Each field is checked and formatted as its kind when it loses the focus.
             For Each wCampo In {(wFrm.CrfQruTxt, "718001"), (wFrm.CrfContratoTxt, "97181"), (wFrm.CrfVrCorridaTxt, "25"), (wFrm.CrfPrefixoTxt, "718"), (wFrm.CrfDataTxt, "05"),
-                                (wFrm.CrfInicioTxt, "930"), (wFrm.CrfTerminoTxt, "1015"), (wFrm.CrfKmTotalTxt, "012"), (wFrm.CrfMatriculaTxt, " M  12 "), (wFrm.CrfCcTxt, "Setor A")}
+                                (wFrm.CrfInicioTxt, "930"), (wFrm.CrfTerminoTxt, "1015"), (wFrm.CrfKmTotalTxt, "012"), (wFrm.CrfMatriculaTxt, " M  12 ")}
                 wCampo.Item1.Text = wCampo.Item2
                 lMsg.AddRange(FResponder(Sub() GetType(Control).GetMethod("OnLostFocus", NI).Invoke(wCampo.Item1, {EventArgs.Empty})))
             Next
@@ -37,10 +37,15 @@ Public Class CadastrosUsoTests
             wFrm.CrfInicioTxt.Text = "0930"
             GetType(Control).GetMethod("OnLostFocus", NI).Invoke(wFrm.CrfInicioTxt, {EventArgs.Empty})
             Assert.Equal("09:30", wFrm.CrfInicioTxt.Text)
-            ' What the save button does after its licence check.
+            ' What the save button does after its licence check: a date marked wrong refuses the ride.
+            wFrm.CrfDataTxt.Text = "31/02" : GetType(Control).GetMethod("OnLostFocus", NI).Invoke(wFrm.CrfDataTxt, {EventArgs.Empty})
+            Assert.Contains("Data com erro", String.Join(" / ", FResponder(Sub() GetType(FRMDPTI1).GetMethod("GravarCrf", NI).Invoke(wFrm, Nothing))))
+            Assert.Equal(0, FInteiro(FEscalar("select count(1) from TB_CRF where CrfPrestador=1 and CrfTipoQru=1 and CrfQru=718001")))
+            wFrm.CrfDataTxt.Text = $"05/{Today:MM/yyyy}"
             lMsg.AddRange(FResponder(Sub() GetType(FRMDPTI1).GetMethod("GravarCrf", NI).Invoke(wFrm, Nothing)))
-            Dim wGravada = FTexto(FEscalar("select concat(convert(varchar(10), CrfData, 103), '|', convert(varchar(5), CrfInicio, 108), '|', convert(varchar(5), CrfTermino, 108), '|', CrfKmTotal, '|', CrfDeposito) from TB_CRF where CrfPrestador=1 and CrfTipoQru=1 and CrfQru=718001"), 0)
-            Assert.True(wGravada = $"05/{Today:MM/yyyy}|09:30|10:15|12|{wRd}", $"{wGravada} / {String.Join(" / ", lMsg)}")
+            ' Typed without CC, the ride keeps no CC (NULL), as invoicing by CC takes it.
+            Dim wGravada = FTexto(FEscalar("select concat(convert(varchar(10), CrfData, 103), '|', convert(varchar(5), CrfInicio, 108), '|', convert(varchar(5), CrfTermino, 108), '|', CrfKmTotal, '|', CrfDeposito, '|', isnull(CrfCc, 'NULL')) from TB_CRF where CrfPrestador=1 and CrfTipoQru=1 and CrfQru=718001"), 0)
+            Assert.True(wGravada = $"05/{Today:MM/yyyy}|09:30|10:15|12|{wRd}|NULL", $"{wGravada} / {String.Join(" / ", lMsg)}")
             ' The RD reloaded shows the ride's times as typed (hours:minutes), so they pass the same check.
             Assert.Equal("09:30|10:15", $"{wFrm.CrfInicioTxt.Text}|{wFrm.CrfTerminoTxt.Text}")
         Finally
