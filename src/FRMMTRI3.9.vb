@@ -37,7 +37,7 @@ Partial Public Class FRMMTRI3
             PrefixoTxt.Text = "" : PrefixoQruTxt.Text = "" : MatriculaTxt.Text = "" : BarraMatriculaTxt.Text = "" : BarraPrefixo1o2oTxt.Text = ""
             FTxtTextoCor(SituacaoTxt, "", SystemColors.Window, True)
             FTxtTextoCor(StatusTxt, "", SystemColors.Window, True)
-            wOperacao = EOperacao.Selecione
+            wOperacao = EOperacao.Selecione : wComplementoParaVerificarCep = ""
             lMTR = New List(Of MTR)
             DadosDoMotoristaCorretos = False : DadosDaContaCorretos = False : DadosDiversosCorretos = False
             ExibindoFoto = False : FotoBrw.Visible = False : FotoBrw.Tag = False

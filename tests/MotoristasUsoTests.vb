@@ -38,10 +38,14 @@ Public Class MotoristasUsoTests
     <Fact>
     Public Sub FRMMTRI3_MotoristaSemPixReabreSemTipoEGrava()
         Dim wMatricula = FNovoMotorista(9194)
+        FNovoMotorista(9198)
         Dim wFrm As FRMMTRI3 = Nothing
         Try
             Dim lMsg = ProgramaFixture.FResponder(Sub()
                     wFrm = CType(ProgramaFixture.FAbrir("TSMMTRI3"), FRMMTRI3)
+                    ' First another driver's CEP lookup, whose number rule (de 612 a 1510 lado par) is not 9194's.
+                    wFrm.PrefixoTxt.Text = "9198" : ProgramaFixture.SClicar(wFrm.PesquisarBtn)
+                    wFrm.CepTxt.Text = "01310100" : ProgramaFixture.SClicar(wFrm.PesquisarCepBtn) : ProgramaFixture.SClicar(wFrm.SairBtn)
                     wFrm.PrefixoTxt.Text = "9194" : ProgramaFixture.SClicar(wFrm.PesquisarBtn)
                 End Sub)
             Assert.Equal("Motorista 9194|0", $"{wFrm.NomeTxt.Text}|{wFrm.TipoPixCbx.SelectedIndex}")
