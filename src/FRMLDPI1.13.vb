@@ -306,20 +306,22 @@ Partial Public Class FRMLDPI1
     End Sub
 
     ''' <summary>
-    ''' Pays the released entries listed from LancamentosTxt on the date of "Pagar em", as Pagar
-    ''' does without a remittance, and marks each row with its result.
+    ''' Pays the released entries listed from LancamentosTxt from the account chosen on the date of
+    ''' "Pagar em", as Pagar does without a remittance, and marks each row with its result.
     ''' </summary>
     Private Sub ProcessarBtn_Click(sender As Object, e As EventArgs) Handles ProcessarBtn.Click
         Dim wPagos As Integer = 0
         Try
             If DvwLancamentos.Rows.Count = 0 Then Exit Sub
+            If ContaCbx.SelectedIndex = 0 Then FMsg("Selecione a conta a ser debitada", MessageBoxIcon.Exclamation) : Exit Sub
             If FYesNo($"Confirma o pagamento de {DvwLancamentos.Rows.Count} lançamento(s) em {PagarEmPkr.Value.ToShortDateString}?", MessageBoxDefaultButton.Button2) = DialogResult.No Then Exit Sub
             If Not DvwLancamentos.Columns.Contains("status") Then DvwLancamentos.Columns.Add("status", "status")
-            Using wCommand As New SqlClient.SqlCommand("update TB_LDP set LdpSituacao=@SituacaoPago, LdpPagamento=@Pagamento, LdpPagoPor=@PagoPor, LdpPagoEm=SysDateTime()" & vbCrLf &
+            Using wCommand As New SqlClient.SqlCommand("update TB_LDP set LdpSituacao=@SituacaoPago, LdpCtaConta=@CtaConta, LdpPagamento=@Pagamento, LdpPagoPor=@PagoPor, LdpPagoEm=SysDateTime()" & vbCrLf &
                                                        "       where LdpLancamento=@Lancamento and LdpSituacao=@SituacaoLiberado", JalviRenSql.Connection)
                 wCommand.Parameters.AddWithValue("@SituacaoPago", CInt(LDP.ELdpSituacao.Pago))
                 wCommand.Parameters.AddWithValue("@SituacaoLiberado", CInt(LDP.ELdpSituacao.Liberado))
                 wCommand.Parameters.AddWithValue("@Pagamento", PagarEmPkr.Value.Date)
+                wCommand.Parameters.AddWithValue("@CtaConta", FInteiro(ContaCbx.SelectedItem))
                 wCommand.Parameters.AddWithValue("@PagoPor", wpLogin)
                 wCommand.Parameters.Add("@Lancamento", SqlDbType.Int)
                 For Each Row As DataGridViewRow In DvwLancamentos.Rows

@@ -42,14 +42,16 @@ Public Class LancamentosUsoTests
     <Fact>
     Public Sub FRMLDPI1_ProcessarPagaOsLancamentosLiberadosColados()
         SCadastroConta(91902, 11222333000181, 23, "x")
-        Dim wLiberado = CInt(ProgramaFixture.FEscalar("insert TB_LDP (LdpData, LdpValor, LdpHistorico, LdpCtaConta, LdpEmpresa, LdpSituacao) values (@p0, 10, 1991, 91902, 1, 2); select scope_identity()", Today))
+        ' Released as Liberar leaves it: no paying account.
+        Dim wLiberado = CInt(ProgramaFixture.FEscalar("insert TB_LDP (LdpData, LdpValor, LdpHistorico, LdpCadastro, LdpEmpresa, LdpSituacao) values (@p0, 10, 1991, 91902, 1, 2); select scope_identity()", Today))
         Dim wPendente = CInt(ProgramaFixture.FEscalar("insert TB_LDP (LdpData, LdpValor, LdpHistorico, LdpCtaConta, LdpEmpresa, LdpSituacao) values (@p0, 20, 1991, 91902, 1, 1); select scope_identity()", Today))
         Dim wFrm = FAbrir()
         Try
             wFrm.LancamentosTxt.Text = $"{wLiberado}{vbCrLf}{wPendente}"
-            wFrm.PagarEmPkr.Value = Today.AddDays(-1)
+            wFrm.PagarEmPkr.Value = Today.AddDays(-1) : wFrm.ContaCbx.SelectedItem = "91902"
             ProgramaFixture.FResponder(Sub() ProgramaFixture.SClicar(wFrm.ProcessarBtn), wBotao:=DialogResult.Yes)
-            Assert.Equal({"7", Today.AddDays(-1).ToShortDateString, "Demo"}, {ProgramaFixture.FEscalar("select LdpSituacao from TB_LDP where LdpLancamento=@p0", wLiberado).ToString,
+            Assert.Equal({"7", "91902", Today.AddDays(-1).ToShortDateString, "Demo"}, {ProgramaFixture.FEscalar("select LdpSituacao from TB_LDP where LdpLancamento=@p0", wLiberado).ToString,
+                                                                          ProgramaFixture.FEscalar("select LdpCtaConta from TB_LDP where LdpLancamento=@p0", wLiberado).ToString,
                                                                           CDate(ProgramaFixture.FEscalar("select LdpPagamento from TB_LDP where LdpLancamento=@p0", wLiberado)).ToShortDateString,
                                                                           ProgramaFixture.FEscalar("select LdpPagoPor from TB_LDP where LdpLancamento=@p0", wLiberado).ToString})
             Assert.Equal(1, CInt(ProgramaFixture.FEscalar("select LdpSituacao from TB_LDP where LdpLancamento=@p0", wPendente)))
