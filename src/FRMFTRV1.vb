@@ -1,7 +1,7 @@
 ''' <summary>
 ''' An invoice's retentions, deductions and additions (TB_DFT lines by history). A line is written,
 ''' or removed with value 0, only while the invoice is open, and FTR.FFtrVerificarTributos then
-''' recomputes the invoice's taxes and net value.
+''' rewrites the invoice's fixed lines (fees, taxes and discounts) and its FtrTributosOk.
 ''' </summary>
 Public Class FRMFTRV1
     Dim wSelect As String = "select DftHistorico[histórico], HtrNome[nome], DftDescricao[descrição], DftValor[valor], DftAlteradoPor[alterado por], DftAlteradoEm[alterado em] from TB_DFT{0}" &
