@@ -1692,11 +1692,12 @@ GO
 
 -- EvraVex (FRMCRFI2): the incremental import's checkpoint (dtCadastro|dtFinal|minutes between imports); the payment
 -- forms as EvraVex's codes|the program's codes (aFormaPagto)|the list to pick from|, the first being the default;
--- the portal's select (2: nrChamado as it is, with the conveniada's sigla).
+-- the portal's select (3: nrChamado with the conveniada's sigla before it, so that the ride goes under the sigla's
+-- QRU type, CldIdTransbordo, where FRMDPTI3 reads it).
 INSERT TB_OCR (OcrTabela, OcrChave, OcrDataHora, OcrUsuario, OcrOcorrencia) VALUES
     ('DIVERSOS', 'EVRAVEX/IMPORTAÇÃO', '2024-01-01T00:00:00', 'db', '01/01/2024 00:00:00|01/01/2024 00:00:00|1'),
     ('DIVERSOS', 'EvraVex/Forma Pagamento', '2024-01-01T00:00:00', 'db', '0,1,2,3,4,5,6,7,8|0,1,2,3,4,5,6,7,8|0-Todas,1-Dinheiro,2-Voucher,3-Voucher avulso,4-Cartão,5-Wappa,6-Transbordo,7-Enviar boleto,8-Boleto eletrônico|'),
-    ('DIVERSOS', 'FRMCRFI2-select a ser utilizada (portal)', '2024-01-01T00:00:00', 'db', '2')
+    ('DIVERSOS', 'FRMCRFI2-select a ser utilizada (portal)', '2024-01-01T00:00:00', 'db', '3')
 GO
 
 -- Rappi Pay (FRMCRFI8): its contract, the QRU type of its rides, the first date it imports, the profile of a purchase
