@@ -9,6 +9,7 @@ Imports SolnoLor.Tests.CadastrosQrus2Tests
 Public Class ContaEImportacaoTests
 
     Private Shared ReadOnly wSufixo As Integer = Environment.TickCount And &HFFFF
+    Const NI = Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance
 
     ''' <summary>No account added here: FRMDBTI1 opens on the shipped account, and FRMDBTC1 prints a driver's slip on it (Itaú, branch 1500, account 10010-0).</summary>
     <Fact>
@@ -35,9 +36,9 @@ Public Class ContaEImportacaoTests
         End Try
     End Sub
 
-    ''' <summary>FRMDPTI3's "SIGLA QRU P" (Pesquisar, through ImportarEvraVex) imports the portal's ride in FRMCRFI2 under the default QRU type.</summary>
+    ''' <summary>FRMDPTI3's search "SIGLA QRU P" imports the portal's ride in FRMCRFI2 under the sigla's QRU type (CldIdTransbordo) and shows it.</summary>
     <Fact>
-    Public Sub FRMDPTI3_ImportaDoPortalPeloFRMCRFI2()
+    Public Sub FRMDPTI3_PesquisaNoPortalExibeACorrida()
         Dim wQru = 921600000 + wSufixo
         FEscalar("insert Evravex.dbo.vwPortal (nrChamado, dsNomeFantasia, dsNomePassageiro, dsLogradouroOrigem, dsCidadeOrigem, dsLogradouroDestino, vlChamado, dtCadastro, dtChamado, hrInicio, hrFim, nrKm, nrContrato, dsSiglaMoto, dsStatus, cdFormaPagamento) values (@p0, 'Conveniada 9216', 'Passageiro 9216', 'Rua E', 'Campinas', 'Rua F', 61, @p1, @p1, '10:00:00', '10:30:00', 6, '1', '78', 'Finalizado', 8)",
                  wQru, Today.AddDays(-1))
@@ -45,11 +46,14 @@ Public Class ContaEImportacaoTests
         Dim wPortal = Configurar("EvraVex/Conexão portal", $"{Servidor}|Evravex|sa|demo|vwPortal|1|")
         Dim wFrm As FRMDPTI3 = Nothing
         Try
-            Dim lMsg = FResponder(Sub()
-                                      wFrm = CType(FAbrir("TSMDPTI3"), FRMDPTI3)
-                                      GetType(FRMDPTI3).GetMethod("ImportarEvraVex", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(wFrm, {"CNV", 1, CShort(76), wQru, True, "Conveniada 9216"})
-                                  End Sub)
-            Assert.True(FInteiro(FEscalar("select count(1) from TB_CRF where CrfPrestador=1 and CrfTipoQru=1 and CrfQru=@p0 and CrfPrefixoQru='CNV.78' and CrfVrCorrida=61", wQru)) = 1, J(lMsg))
+            Dim lMsg = FResponder(Sub() wFrm = CType(FAbrir("TSMDPTI3"), FRMDPTI3))
+            wFrm.TpDepositanteCbx.SelectedIndex = 2 : wFrm.DepositanteTxt.Text = "9216" : wFrm.PerfilCbx.SelectedIndex = 4
+            GetType(Control).GetMethod("OnLostFocus", NI).Invoke(wFrm.DepositanteTxt, {EventArgs.Empty})
+            ' What SemImagemBtn (IndicarCorridas) does after its HorarioEVersaoCorretos: one empty row, then Pesquisar.
+            FDvwCreate(wFrm.DvwCorridas, GetType(FRMDPTI3).GetField("aDvwCorridas", NI).GetValue(wFrm), True, "UpLoad de imagens")
+            GetType(FRMDPTI3).GetMethod("PreencherDvwCorridas", NI).Invoke(wFrm, {New String() {""}})
+            lMsg.AddRange(DadosIniciaisTests.FResponderEmOrdem(Sub() GetType(FRMDPTI3).GetMethod("Pesquisar", NI).Invoke(wFrm, Nothing), $"CNV {wQru} P"))
+            Assert.True(FInteiro(wFrm.DvwCorridas("tipo qru", 0).Value) = 76 AndAlso FInteiro(wFrm.DvwCorridas("qru", 0).Value) = wQru AndAlso wFrm.CrfVrCorridaTxt.Text.StartsWith("61"), J(lMsg))
         Finally
             If wFrm IsNot Nothing Then SFechar(wFrm)
             Configurar("EvraVex/Conexão portal", wPortal)

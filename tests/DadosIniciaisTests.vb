@@ -71,7 +71,7 @@ Public Class DadosIniciaisTests
     End Sub
 
     ''' <summary>As ProgramaFixture.FResponder, typing aRespostas in turn in the InputBoxes and closing (cancelling) those after them.</summary>
-    Private Shared Function FResponderEmOrdem(wAcao As Action, ParamArray aRespostas As String()) As List(Of String)
+    Friend Shared Function FResponderEmOrdem(wAcao As Action, ParamArray aRespostas As String()) As List(Of String)
         Dim lTextos As New List(Of String), iResposta = 0
         Dim wTimer As New Timer With {.Interval = 200}
         AddHandler wTimer.Tick, Sub()
@@ -103,7 +103,7 @@ Public Class DadosIniciaisTests
         Try
             Dim lMsg = FResponder(Sub() wFrm = CType(FAbrir("TSMCRFI2"), FRMCRFI2))
             lMsg.AddRange(FResponderEmOrdem(Sub() wFrm.PesquisarNoPortalChk.Checked = True, $"CDD {wQru}"))
-            Assert.True(FInteiro(FEscalar("select count(1) from TB_CRF where CrfPrestador=1 and CrfTipoQru=1 and CrfQru=@p0 and CrfPrefixoQru='CDD.77' and CrfFormaPagto=8", wQru)) = 1, J(lMsg))
+            Assert.True(FInteiro(FEscalar("select count(1) from TB_CRF where CrfPrestador=1 and CrfTipoQru=75 and CrfQru=@p0 and CrfPrefixoQru='CDD.77' and CrfFormaPagto=8", wQru)) = 1, J(lMsg))
         Finally
             If wFrm IsNot Nothing Then SFechar(wFrm)
             FEscalar("delete TB_CLD where CldContrato=9175")
