@@ -1681,13 +1681,15 @@ INSERT TB_HTR (HtrHistorico, HtrNome, HtrDescricao, HtrMultiplicador, HtrTipoPix
 GO
 
 -- Payment returns (FRMLDPP2): the occurrence codes of each bank it reads, the first never accepted (FEBRABAN 00
--- paid, BD scheduled).
+-- paid, BD scheduled, then the rejections it settles), and the rejections it foresees (the launch goes back to 5,
+-- rejected, to be released again).
 INSERT TB_OCR (OcrTabela, OcrChave, OcrDataHora, OcrUsuario, OcrOcorrencia) VALUES
-    ('DIVERSOS', 'Pagamentos/Retorno/Ocorrências/Banco 1', '2024-01-01T00:00:00', 'db', 'Selecione,00,BD'),
-    ('DIVERSOS', 'Pagamentos/Retorno/Ocorrências/Banco 33', '2024-01-01T00:00:00', 'db', 'Selecione,00,BD'),
-    ('DIVERSOS', 'Pagamentos/Retorno/Ocorrências/Banco 104', '2024-01-01T00:00:00', 'db', 'Selecione,00,BD'),
-    ('DIVERSOS', 'Pagamentos/Retorno/Ocorrências/Banco 237', '2024-01-01T00:00:00', 'db', 'Selecione,00,BD'),
-    ('DIVERSOS', 'Pagamentos/Retorno/Ocorrências/Banco 341', '2024-01-01T00:00:00', 'db', 'Selecione,00,BD')
+    ('DIVERSOS', 'Pagamentos/Retorno/Ocorrências/Banco 1', '2024-01-01T00:00:00', 'db', 'Selecione,00,BD,5THF,AE,AF,AL,AM,AP,AR,AT,BB,CC,CD,DV,H4,HF,NA,RJALIN,RJAMBINR,RJAMNR,RJAN,RJAP,RJBI,RJCI,RJCN,RJDB,RJIB,RJII,RJIN,RJNR,RJNRAM,RJNRAMBI,RJRJ,SS,YA,ZE,ZI,ZK'),
+    ('DIVERSOS', 'Pagamentos/Retorno/Ocorrências/Banco 33', '2024-01-01T00:00:00', 'db', 'Selecione,00,BD,5THF,AE,AF,AL,AM,AP,AR,AT,BB,CC,CD,DV,H4,HF,NA,RJALIN,RJAMBINR,RJAMNR,RJAN,RJAP,RJBI,RJCI,RJCN,RJDB,RJIB,RJII,RJIN,RJNR,RJNRAM,RJNRAMBI,RJRJ,SS,YA,ZE,ZI,ZK'),
+    ('DIVERSOS', 'Pagamentos/Retorno/Ocorrências/Banco 104', '2024-01-01T00:00:00', 'db', 'Selecione,00,BD,5THF,AE,AF,AL,AM,AP,AR,AT,BB,CC,CD,DV,H4,HF,NA,RJALIN,RJAMBINR,RJAMNR,RJAN,RJAP,RJBI,RJCI,RJCN,RJDB,RJIB,RJII,RJIN,RJNR,RJNRAM,RJNRAMBI,RJRJ,SS,YA,ZE,ZI,ZK'),
+    ('DIVERSOS', 'Pagamentos/Retorno/Ocorrências/Banco 237', '2024-01-01T00:00:00', 'db', 'Selecione,00,BD,5THF,AE,AF,AL,AM,AP,AR,AT,BB,CC,CD,DV,H4,HF,NA,RJALIN,RJAMBINR,RJAMNR,RJAN,RJAP,RJBI,RJCI,RJCN,RJDB,RJIB,RJII,RJIN,RJNR,RJNRAM,RJNRAMBI,RJRJ,SS,YA,ZE,ZI,ZK'),
+    ('DIVERSOS', 'Pagamentos/Retorno/Ocorrências/Banco 341', '2024-01-01T00:00:00', 'db', 'Selecione,00,BD,5THF,AE,AF,AL,AM,AP,AR,AT,BB,CC,CD,DV,H4,HF,NA,RJALIN,RJAMBINR,RJAMNR,RJAN,RJAP,RJBI,RJCI,RJCN,RJDB,RJIB,RJII,RJIN,RJNR,RJNRAM,RJNRAMBI,RJRJ,SS,YA,ZE,ZI,ZK'),
+    ('DIVERSOS', 'Pagamentos/Retorno/Ocorrências/Rejeições previstas', '2024-01-01T00:00:00', 'db', '5THF,AE,AF,AL,AM,AP,AR,AT,BB,CC,CD,DV,H4,HF,NA,RJALIN,RJAMBINR,RJAMNR,RJAN,RJAP,RJBI,RJCI,RJCN,RJDB,RJIB,RJII,RJIN,RJNR,RJNRAM,RJNRAMBI,RJRJ,SS,YA,ZE,ZI,ZK')
 GO
 
 -- EvraVex (FRMCRFI2): the incremental import's checkpoint (dtCadastro|dtFinal|minutes between imports); the payment
