@@ -158,4 +158,33 @@ Public Class FinanceiroRetornoTests
         Assert.Equal(New Date(2026, 3, 5), wSegmentoA.Efetivacao)
         Assert.Equal("00", wSegmentoA.Ocorrencias)
     End Sub
+
+    ''' <summary>
+    ''' A return holding an AE rejection, as VerificarArquivos holds it once read after its clock/version check (Itaú's
+    ''' codes and the foreseen rejections that db/ ships, a segment A "RD n LC launch" with AE), then VerificarPagamentos:
+    ''' the launch awaiting the return goes back to 5 (rejected, to be released) and the file to Processados.
+    ''' </summary>
+    <Fact>
+    Public Sub FRMLDPP2_RetornoComRejeicaoAELiberaOLancamento()
+        Dim wLancamento = CInt(ProgramaFixture.FEscalar("insert TB_LDP (LdpDeposito, LdpData, LdpValor, LdpHistorico, LdpSituacao, LdpEmpresa, LdpPrefixo) values (914201, @p0, 123.45, 201, 4, 1, 742); select scope_identity()", Today))
+        Dim wPasta = FPasta("ldpp2-ae"), wNome = "20260304.102030.341.9141.000000091410.2.001.ret"
+        File.WriteAllText(Path.Combine(wPasta, wNome), "")
+        Dim wFrm As New FRMLDPP2
+        Dim S = Sub(wCampo As String, wValor As Object) GetType(FRMLDPP2).GetField(wCampo, Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).SetValue(wFrm, wValor)
+        Dim lOcorrencias = FOcrSelect("Pagamentos/Retorno/Ocorrências/Banco 341").Split(","c).ToList
+        S("aRejeicoesPrevistas", FOcrSelect("Pagamentos/Retorno/Ocorrências/Rejeições previstas").Split(","c))
+        S("lOcorrencias", lOcorrencias)
+        S("lLancamentos", lOcorrencias.Select(Function(o, i) If(o = "AE" And i > 0, CStr(wLancamento), "")).ToList)
+        S("lSegmentoPagamento", New List(Of Pagamentos.Febraban.SegmentoPagamento) From {
+          New Pagamentos.Febraban.SegmentoPagamento($"RD 914201 LC {wLancamento}") With {.Pagamento = Today, .Efetivacao = Today, .VrPagamento = 123.45D, .VrEfetivacao = 123.45D, .Ocorrencias = "AE"}})
+        S("wQtRd", 1) : S("wHeaderArquivo", New Pagamentos.Febraban.HeaderArquivo With {.TipoArquivo = 2})
+        S("wPastaRetorno", wPasta) : S("wArquivoRetorno", $"{wPasta}\{wNome}") : S("wArquivoProcessado", $"{wPasta}\Processados\{wNome}")
+        Try
+            Dim lMsg = ProgramaFixture.FResponder(Sub() GetType(FRMLDPP2).GetMethod("VerificarPagamentos", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(wFrm, Nothing), wBotao:=DialogResult.Yes)
+            Assert.True("5|AE" = FTexto(ProgramaFixture.FEscalar("select ltrim(str(LdpSituacao))+'|'+isnull(LdpMotivoRejeicao, '') from TB_LDP where LdpLancamento=@p0", wLancamento), 0), String.Join(" / ", lMsg))
+            Assert.True(File.Exists(Path.Combine(wPasta, "Processados", wNome)))
+        Finally
+            wFrm.Dispose()
+        End Try
+    End Sub
 End Class
