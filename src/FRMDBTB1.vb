@@ -895,7 +895,8 @@ ProximoRegistro:
                         cDFJ.Imagem = qrCode.GetGraphic(4)          'Gerar a imagem
                         '
                         'Arquivo de imagens QRCode
-                        Dim wPastaWebSite As String = $"{wpPastaDocumentos}\QrCodeBoletoJalviRen.jpg"
+                        ' Image.Save is native code, which MONO_IOMAP does not reach, so the name takes the system's separator.
+                        Dim wPastaWebSite As String = $"{wpPastaDocumentos}\QrCodeBoletoJalviRen.jpg".Replace("\"c, Path.DirectorySeparatorChar)
                         Dim wPastaFtp As String = FPastaWeb("V", cDFJ.Id)
                         JalviRenFuncoes.FFtpCreateDirectory(lEmpresaDados(1), wPastaFtp.Remove(wPastaFtp.TrimEnd("/"c).LastIndexOf("/") + 1)) : JalviRenFuncoes.FFtpCreateDirectory(lEmpresaDados(1), wPastaFtp)
                         Dim wArquivoFtp As String = FArquivoWeb("b", cDFJ.Id, wPastaWebSite, True, 0L)

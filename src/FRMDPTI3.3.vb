@@ -111,7 +111,9 @@ Partial Public Class FRMDPTI3
                             ' The name follows the qru_<qru>_<type> pattern that
                             ' PreencherDvwCorridas splits on "_", so IdTransbordo is read back as
                             ' the QRU type there.
-                            wArquivoLocal = $"{wPastaImagens}\qru_{wContrato}{wDsContratante}.jpeg"
+                            ' Image.Save is native code, which MONO_IOMAP does not reach, so the
+                            ' name takes the system's separator.
+                            wArquivoLocal = $"{wPastaImagens}\qru_{wContrato}{wDsContratante}.jpeg".Replace("\"c, Path.DirectorySeparatorChar)
                             ' The bytes are decoded a second time and re-encoded as JPEG on save,
                             ' whatever their original format.
                             Image.FromStream(New MemoryStream(aImagem)).Save(wArquivoLocal, System.Drawing.Imaging.ImageFormat.Jpeg)

@@ -62,13 +62,14 @@ Public Class FinanceiroRetornoTests
     End Function
 
     <Fact>
-    Public Sub FRMDBTB1_RetornoItauLiquidaOTituloEAvancaONumeroDoRetorno()
+    Public Sub FRMDBTB1_RetornoItauLiquidaOTituloAvancaONumeroDoRetornoEEnviaOQrCodePendente()
         Dim wVencimento = Today.AddDays(-3)
         While Not FDiaUtil(wVencimento, aFeriadosFixos) : wVencimento = wVencimento.AddDays(-1) : End While
         ProgramaFixture.FEscalar("delete TB_DBT where DbtTipo=1 and DbtDocumento=913101")
         ProgramaFixture.FEscalar("delete TB_FTR where FtrEmpresa=1 and FtrFatura=913101")
         ProgramaFixture.FEscalar("delete TB_CLD where CldContrato=9131")
         ProgramaFixture.FEscalar("delete TB_CTA where CtaConta=9131")
+        ProgramaFixture.FEscalar("delete TB_DFJ where DfjId=9131 insert TB_DFJ (DfjId, DfjCadastro, DfjTipo, DfjDocumento, DfjUrlQrCode) values (9131, 1, 1, 913102, 'pix.example/913102')")
         ProgramaFixture.FEscalar("insert TB_CTA (CtaConta, CtaEmpresa, CtaBcoCodigo, CtaAgencia, CtaBcoConta, CtaBcoContaDC, CtaNome, CtaTipo, CtaRetornoCobranca) values (9131, 1, 341, 9131, 91310, '5', 'Cobrança 9131', 1, 7)")
         ProgramaFixture.FEscalar("insert TB_CLD (CldContrato, CldEmpresa, CldNome, CldNomeFantasia) values (9131, 1, 'Cliente 9131 Ltda', 'Cliente 9131')")
         ProgramaFixture.FEscalar("insert TB_FTR (FtrEmpresa, FtrFatura, FtrFaturamento, FtrContrato, FtrVrLiquido) values (1, 913101, @p0, 9131, 100)", wVencimento.AddDays(-10))
@@ -97,6 +98,8 @@ Public Class FinanceiroRetornoTests
             Assert.Equal(100D, CDec(ProgramaFixture.FEscalar("select DbtVrPagamento from TB_DBT where DbtTipo=1 and DbtDocumento=913101")))
             Assert.Equal(8, CInt(ProgramaFixture.FEscalar("select CtaRetornoCobranca from TB_CTA where CtaConta=9131")))
             Assert.True(File.Exists(Path.Combine(wPasta, "Processados", Path.GetFileName(wArquivo))))
+            ' The screen closes after the return, uploading the image of the pending QR code and keeping its URL.
+            Assert.True(File.Exists(Path.Combine(Environment.GetEnvironmentVariable("SOLNOLOR_HOST"), FTexto(ProgramaFixture.FEscalar("select DfjUrl from TB_DFJ where DfjId=9131"), 0))), String.Join(" / ", lMsg))
         Finally
             If wFrm IsNot Nothing AndAlso Not wFrm.IsDisposed Then FResponder(Sub() wFrm.Close())
             FConfigurar("JalviRen.dbo.", wChave, wAntes)
