@@ -365,7 +365,8 @@ Public Class FRMDBTC1
                     wSmtp.Port = lEmpresaDados(Val(wEmpCodigo)).EmailSmtpPorta
                     wSmtp.EnableSsl = lEmpresaDados(Val(wEmpCodigo)).EmailSmtpSsl
                     wSmtp.Credentials = New Net.NetworkCredential(lEmpresaDados(Val(wEmpCodigo)).EmailUsuario, lEmpresaDados(Val(wEmpCodigo)).EmailPassword)
-                    Using wMessage As New Net.Mail.MailMessage
+                    ' Mono's MailMessage.Dispose leaves the attachments open; disposing them closes their files.
+                    Using wMessage As New Net.Mail.MailMessage, wAnexos As Net.Mail.AttachmentCollection = wMessage.Attachments
                         wMessage.From = New Net.Mail.MailAddress(lEmpresaDados(Val(wEmpCodigo)).EmailEndereco, lEmpresaDados(Val(wEmpCodigo)).EmailNome)
                         wMessage.HeadersEncoding = New System.Text.UTF8Encoding
                         wMessage.SubjectEncoding = New System.Text.UTF8Encoding

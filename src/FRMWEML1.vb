@@ -47,7 +47,8 @@ Public Class FRMWEML1
                     wSmtp.Port = cEPR.EmailSmtpPorta
                     wSmtp.EnableSsl = cEPR.EmailSmtpSsl
                     wSmtp.Credentials = New Net.NetworkCredential(cEPR.EmailUsuario, cEPR.EmailPassword)
-                    Using wMessage As New Net.Mail.MailMessage
+                    ' Mono's MailMessage.Dispose leaves the attachments open; disposing them closes their files.
+                    Using wMessage As New Net.Mail.MailMessage, wAnexos As Net.Mail.AttachmentCollection = wMessage.Attachments
                         wMessage.From = New Net.Mail.MailAddress(cEPR.EmailEndereco, cEPR.EmailNome)
                         If cEPR.EmailReplyEndereco <> "" Then wMessage.ReplyToList.Add(New Net.Mail.MailAddress(cEPR.EmailReplyEndereco, cEPR.EmailReplyNome))
                         For Each wEmail As String In FTrim(ParaTxt.Text).Replace(";", ",").Split(","c)

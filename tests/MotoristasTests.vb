@@ -241,18 +241,19 @@ Public Class MotoristasTests
 	End Sub
 
 	<Fact>
-	Public Sub FRMDBTE1_EnviaOsBoletosPorEmail()
-		FNovoBoleto(9131, 9113101)
+	Public Sub FRMDBTE1_EnviaOsBoletosDeDoisMotoristasPorEmail()
+		FNovoBoleto(9131, 9113101) : FNovoBoleto(9132, 9113201)
 		Dim wAntes = FEmails()
 		NaTela(Of FRMDBTE1)("TSMDBTE1", Sub(wFrm)
 			FResponder(Sub()
 					wFrm.VencimentoDePkr.Value = Today : wFrm.VencimentoAtePkr.Value = Today.AddDays(30) : wFrm.PesquisarBtn.PerformClick()
 				End Sub)
-			Dim wLinha = wFrm.DvwResumo.Rows.Cast(Of DataGridViewRow).FirstOrDefault(Function(r) r.Cells.Cast(Of DataGridViewCell).Any(Function(c) FTexto(c.Value, 0) = "9131"))
-			Ok(wLinha IsNot Nothing)
-			wFrm.DvwResumo.ClearSelection() : wLinha.Selected = True
+			Dim lLinhas = wFrm.DvwResumo.Rows.Cast(Of DataGridViewRow).Where(Function(r) r.Cells.Cast(Of DataGridViewCell).Any(Function(c) {"9131", "9132"}.Contains(FTexto(c.Value, 0)))).ToList
+			Ok(lLinhas.Count = 2)
+			wFrm.DvwResumo.ClearSelection() : lLinhas.ForEach(Sub(r) r.Selected = True)
 			FResponder(Sub() wFrm.EnviarBtn.PerformClick(), "", True)
-			Ok(FEmails() > wAntes)
+			' One after the other: the second writes the slips' file that the first attached.
+			Ok(lLinhas.All(Function(r) FTexto(r.Cells("envio").Value, 0) = "S") And ProgramaFixture.FEsperar(Function() FEmails() >= wAntes + 2))
 		End Sub)
 	End Sub
 
