@@ -85,8 +85,9 @@ Public Class ClientesFaturamentoUsoTests
     End Sub
 
     <Fact>
-    Public Sub FRMFTRC1_GerarPdfCriaAPastaDaFaturaNaHospedagem()
+    Public Sub FRMFTRC1_GerarPdfSemEmailCriaAPastaDaFaturaNaHospedagem()
         SFatura(86183)
+        FSql("update TB_CLD set CldTipoEnvio=1 where CldContrato=86183")
         ' A pasta da fatura (faturas/f0/56/) não existe na hospedagem.
         Dim wHospedagem = Environment.GetEnvironmentVariable("SOLNOLOR_HOST")
         Dim wPasta = IO.Path.Combine(wHospedagem, FPastaWeb("faturas/f", 86183))
@@ -95,7 +96,9 @@ Public Class ClientesFaturamentoUsoTests
         Try
             wFrm.DvwFaturas.Rows(0).Selected = True
             wFrm.GerarPdfChk.Checked = True
+            ' O cliente recebe a fatura por e-mail: a tela pergunta se a envia, e o Não gera o PDF sem enviá-la.
             Dim lMsg = FResponder(Sub() ProgramaFixture.SClicar(wFrm.ImprimirGerarPdfBtn), DialogResult.No)
+            Assert.True(lMsg.Any(Function(m) m.StartsWith("Quer enviar por e-mail?")) And Not wFrm.EnviarEmailChk.Checked, String.Join(" / ", lMsg))
             Dim wUrl = FTexto(FSql("select FtrUrlFatura from TB_FTR where FtrEmpresa=1 and FtrFatura=86183"), 0)
             Assert.True(wUrl.StartsWith(FPastaWeb("faturas/f", 86183)), String.Join(" / ", lMsg))
             Assert.Contains("Cliente Uso 86183", IO.File.ReadAllText(IO.Path.Combine(wHospedagem, wUrl)))

@@ -27,7 +27,7 @@ Public Class ClientesTests
                                         If wCampo IsNot Nothing Then
                                             lTextos.Add(CStr(wCampo.GetValue(wForm)))
                                             Dim lBotoes = wForm.Controls.OfType(Of Button)
-                                            Call If(lBotoes.FirstOrDefault(Function(b) b.DialogResult = If(wResposta = "N", DialogResult.No, DialogResult.Yes)), lBotoes.First).PerformClick()
+                                            Call If(ProgramaFixture.FBotao(wForm, If(wResposta = "N", DialogResult.No, DialogResult.Yes)), lBotoes.First).PerformClick()
                                         ElseIf wTxt IsNot Nothing Then
                                             lTextos.Add(String.Join(" ", wForm.Controls.Cast(Of Control).Select(Function(c) c.Text)))
                                             wTxt.Text = wResposta : wForm.AcceptButton.PerformClick()

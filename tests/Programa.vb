@@ -100,7 +100,7 @@ Public Class ProgramaFixture
                                             ' O diálogo de arquivo do Mono: o nome do arquivo é o seu ComboBox editável.
                                             If wArquivo IsNot Nothing AndAlso wForm.GetType.FullName.EndsWith("CommonDialog+DialogForm") Then wTxt = FControles(wForm).OfType(Of ComboBox).Last(Function(c) c.GetType Is GetType(ComboBox) AndAlso c.DropDownStyle = ComboBoxStyle.DropDown) : wTexto = wArquivo
                                             If wTxt IsNot Nothing Then wTxt.Text = wTexto
-                                            Dim wBtn As IButtonControl = wForm.Controls.OfType(Of Button).FirstOrDefault(Function(b) wBotao <> DialogResult.None AndAlso b.DialogResult = wBotao)
+                                            Dim wBtn As IButtonControl = If(wBotao = DialogResult.None, Nothing, FBotao(wForm, wBotao))
                                             wBtn = If(wBtn, wForm.AcceptButton)
                                             If wBtn IsNot Nothing Then wBtn.PerformClick() Else wForm.Close()
                                         End If
@@ -113,6 +113,11 @@ Public Class ProgramaFixture
             wTimer.Stop()
         End Try
         Return lTextos
+    End Function
+
+    ''' <summary>O botão wBotao da mensagem: pelo seu DialogResult, ou pelo texto, que no Mono é o nome do resultado ("Yes", "No", "Cancel"...) e o botão não tem DialogResult.</summary>
+    Public Shared Function FBotao(wForm As Form, wBotao As DialogResult) As Button
+        Return wForm.Controls.OfType(Of Button).FirstOrDefault(Function(b) b.DialogResult = wBotao OrElse b.Text = wBotao.ToString)
     End Function
 
     ''' <summary>O clique no controle, como Click o dispara (as telas abertas pelo menu ficam ocultas com o MDIPrincipal, e PerformClick não age nelas; age também com o botão desabilitado).</summary>
