@@ -235,6 +235,28 @@ Public Class FaturamentoTests
         End Try
     End Sub
 
+    ''' <summary>A registered invoice on the shipped account (Itaú): its slip, one a page, goes to the hosting with its fields filled.</summary>
+    <Fact>
+    Public Sub FRMFTRC1_BoletoDaFaturaRegistradaTemSeusCampos()
+        SCriar(94817)
+        FSql("update TB_DBT set DbtRegistrado=1, DbtConta=10 where DbtDocumento=94817")
+        Dim wFrm = FPesquisarFatura(94817)
+        Try
+            wFrm.DvwFaturas.Rows(0).Selected = True
+            Dim lMsg = ProgramaFixture.FResponder(Sub() ProgramaFixture.SClicar(wFrm.ImprimirGerarPdfBtn), wBotao:=DialogResult.No)
+            Dim wUrl = FTexto(FFtr("FtrUrlBoleto", 94817), 0)
+            Assert.True(wUrl <> "", String.Join(" / ", lMsg))
+            Dim wBoleto = IO.File.ReadAllText(IO.Path.Combine(Environment.GetEnvironmentVariable("SOLNOLOR_HOST"), wUrl))
+            Assert.Contains("<title>b94817_94817</title>", wBoleto)
+            Assert.Contains("<b>341-7</b>", wBoleto)
+            Assert.Contains("Cliente Faturamento 94817 (94817) - 11.222.333/0001-81", wBoleto)
+            Assert.Contains("<img src=""http://127.0.0.1:8088/", wBoleto)
+            Assert.DoesNotContain("[", wBoleto)
+        Finally
+            wFrm.Close()
+        End Try
+    End Sub
+
     Private Shared Sub SHistorico(wHistorico As Integer, wTitulo As String)
         FSql("delete TB_HTR where HtrHistorico=@p0", wHistorico)
         FSql("insert TB_HTR (HtrHistorico, HtrNome, HtrTitulo, HtrTipo, HtrSituacao) values (@p0, @p1, @p1, 'C', 1)", wHistorico, wTitulo)
