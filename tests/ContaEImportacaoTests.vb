@@ -10,7 +10,7 @@ Public Class ContaEImportacaoTests
 
     Private Shared ReadOnly wSufixo As Integer = Environment.TickCount And &HFFFF
 
-    ''' <summary>No account added here: FRMDBTI1 opens on the shipped account, and FRMDBTC1 prints a driver's slip on it (Itaú, branch 1500, account 10010-0).</summary>
+    ''' <summary>No account added here: FRMDBTI1 opens on the shipped account, and FRMDBTC1 prints a driver's slip on it (Itaú 341-7, branch 1500, account 10010-0).</summary>
     <Fact>
     Public Sub FRMDBTI1_EFRMDBTC1_UsamAContaDaEmpresa()
         Dim wMatricula = FInteiro(FEscalar("delete TB_MTR where MtrPrefixo=9215 insert TB_MTR (MtrNome, MtrPrefixo, MtrSituacao, MtrEmpresa, MtrPessoa, MtrCpfCnpj) values ('Motorista 9215', 9215, 1, 1, 1, 52998224725) select scope_identity()"))
@@ -29,6 +29,7 @@ Public Class ContaEImportacaoTests
                                          wDbtc1.PrefixosTxt.Text = "9215" : SClicar(wDbtc1.PesquisarBtn) : SClicar(wDbtc1.ImprimirBtn)
                                      End Sub))
             Assert.True(IO.File.Exists(wArquivo) AndAlso IO.File.ReadAllText(wArquivo).Contains("1500 / 10010-0"), J(lMsg))
+            Assert.Contains("<b>341-7</b>", IO.File.ReadAllText(wArquivo))
         Finally
             If wDbti1 IsNot Nothing Then SFechar(wDbti1)
             If wDbtc1 IsNot Nothing Then SFechar(wDbtc1)
