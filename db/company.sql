@@ -1699,10 +1699,10 @@ INSERT TB_OCR (OcrTabela, OcrChave, OcrDataHora, OcrUsuario, OcrOcorrencia) VALU
     ('DIVERSOS', 'FRMCRFI2-select a ser utilizada (portal)', '2024-01-01T00:00:00', 'db', '2')
 GO
 
--- Rappi Pay (FRMCRFI8): its contract, the QRU type of its rides, the first date it imports, the profile of a purchase
--- and of a campaign (by position 1, 2), the word a pasted purchase ends with and the heading of its CSV file (the
--- columns the screen reads, in order).
-INSERT TB_CLD (CldContrato, CldEmpresa, CldNome, CldSituacao) VALUES (96061, 1, 'Rappi Pay', 1)
+-- Rappi Pay (FRMCRFI8): its contract (with the CNPJ that FRMCLDI1 requires and FRMCRFI5 lists), the QRU type of its
+-- rides, the first date it imports, the profile of a purchase and of a campaign (by position 1, 2), the word a pasted
+-- purchase ends with and the heading of its CSV file (the columns the screen reads, in order).
+INSERT TB_CLD (CldContrato, CldEmpresa, CldNome, CldSituacao, CldPessoa, CldCpfCnpj) VALUES (96061, 1, 'Rappi Pay', 1, 2, 96061000000170)
 GO
 INSERT TB_OCR (OcrTabela, OcrChave, OcrDataHora, OcrUsuario, OcrOcorrencia) VALUES
     ('DIVERSOS', 'FRMCRFI8-contrato', '2024-01-01T00:00:00', 'db', '96061'),

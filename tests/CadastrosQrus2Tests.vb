@@ -198,14 +198,19 @@ Public Class CadastrosQrus2Tests
     <Fact>
     Public Sub FRMCRFI5_TaxistasEEmpresasDoTaxiMachineViramMotoristasEConveniadas()
         FEscalar("delete TB_MTR where MtrIdPrefixo in (501, 502) and MtrPrefixo in (101, 102) delete TB_CLD where CldContrato in (7001, 7002) and CldIdContrato in (901, 902)")
+        ' Contracts that other tests write straight into TB_CLD lack the CNPJ that FRMCLDI1 requires: they take one, marked negative, while Empresas lists the contracts.
+        FEscalar("update TB_CLD set CldCpfCnpj=-CldContrato where CldCpfCnpj is null and CldContrato<>96061")
         Dim wFrm = CType(FAbrir("TSMCRFI5"), FRMCRFI5)
         Try
             Dim lMsg = FResponder(Sub() ProgramaFixture.SClicar(wFrm.TaxistasBtn))
             Assert.True(N("select count(1) from TB_MTR where MtrIdPrefixo=501 and MtrPrefixo=101 and MtrCpfCnpj=12345678909 and MtrPlaca='FKT2B45'") = 1, J(lMsg))
             lMsg = FResponder(Sub() ProgramaFixture.SClicar(wFrm.EmpresasBtn))
             Assert.True(N("select count(1) from TB_CLD where CldContrato=7001 and CldIdContrato=901 and CldNome='Alfa Engenharia Ltda' and CldCpfCnpj=44555666000181") = 1, J(lMsg))
+            Assert.False(wFrm.IsDisposed, J(lMsg))
+            Assert.Equal("96.061.000/0001-70", wFrm.DvwDiversos.Rows.Cast(Of DataGridViewRow).Single(Function(r) FInteiro(r.Cells("contrato").Value) = 96061).Cells("cnpj").Value)
         Finally
             wFrm.Close()
+            FEscalar("update TB_CLD set CldCpfCnpj=null where CldCpfCnpj<0")
         End Try
     End Sub
 
