@@ -1580,6 +1580,14 @@ INSERT TB_EPR (EprEmpresa, EprNome, EprNomeFantasia, EprEndereco, EprNumero, Epr
             'ftp://127.0.0.1:2121/', 'solnolor', 'solnolor', 'db', '2024-01-01T00:00:00')
 GO
 
+-- Company 1 as register 1 of TB_PFJ, with what TB_EPR holds: FRMPFJI2, FRMLDPI1 and FRMLDPI4 name an entry's company
+-- (LdpEmpresa) from the register of that number. No type (PfjGrupo) nor code: it is no entry of the TB_TFJ types.
+INSERT TB_PFJ (PfjCadastro, PfjPessoa, PfjCpfCnpj, PfjRgInscr, PfjCcm, PfjNome, PfjNomeFantasia, PfjEndereco, PfjNumero, PfjComplemento,
+               PfjBairro, PfjCidade, PfjEstado, PfjCep, PfjPais, PfjTelefone, PfjEmail, PfjContato, PfjSituacao, PfjAlteradoPor, PfjAlteradoEm)
+    VALUES (1, 2, 11222333000181, '111.111.111.111', '1.234.567-8', 'Cooperativa de Táxi Demonstração', 'Coop Demo', 'Rua das Flores', 100, 'Sala 1',
+            'Centro', 'São Paulo', 'SP', '01001-000', 'Brasil', '(11) 3333-4444', 'contato@cooperativa.example', 'Atendimento', 1, 'db', '2024-01-01T00:00:00')
+GO
+
 -- Company 1's bank account for the drivers' monthly fees and slips: FRMDBTI1 and FRMCDBI1 offer the accounts with
 -- CtaMensalidade=1, FRMDBTC1 (and FRMDBTE1, FRMMTRI3 through it) prints on accounts numbered 10 or more. Itaú (341),
 -- branch 1500, current account (CtaTipo 1) 10010-0, wallet 109 (CtaCarteiras); no bank return read yet. The assignor

@@ -47,6 +47,12 @@ Public Class DadosIniciaisTests
             wFrm.NomeTxt.Text = $"Favorecido Dados {wSufixo}" : wFrm.TelefoneTxt.Text = "(11) 3333-4444"
             lMsg.AddRange(FResponder(Sub() SClicar(wFrm.GravarBtn)))
             Assert.True(FInteiro(FEscalar("select count(1) from TB_PFJ where PfjCpfCnpj=@p0 and PfjGrupo=3", CLng(wCpf))) = 1, J(lMsg))
+            ' Its entries in company 1 are summed under the company's own name (register 1), not a person's.
+            Dim wCadastro = FInteiro(FEscalar("select PfjCadastro from TB_PFJ where PfjCpfCnpj=@p0", CLng(wCpf)))
+            FEscalar("insert TB_LDP (LdpData, LdpValor, LdpHistorico, LdpCadastro, LdpEmpresa, LdpSituacao) values (@p0, 10, 1001, @p1, 1, 1)", Today, wCadastro)
+            wFrm.CadastroTxt.Text = wCadastro.ToString
+            lMsg.AddRange(FResponder(Sub() wFrm.ValoresChk.Checked = True))
+            Assert.True("Cooperativa de Táxi Demonstração" = FTexto(wFrm.DvwResumo("nome", 0).Value, 0), J(lMsg))
         Finally
             SFechar(wFrm)
         End Try
