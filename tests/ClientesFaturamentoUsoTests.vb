@@ -85,7 +85,7 @@ Public Class ClientesFaturamentoUsoTests
     End Sub
 
     <Fact>
-    Public Sub FRMFTRC1_GerarPdfSemEmailCriaAPastaDaFaturaNaHospedagem()
+    Public Sub FRMFTRC1_GerarPdfCriaAPastaDaFaturaNaHospedagemEEnviaPorEmail()
         SFatura(86183)
         FSql("update TB_CLD set CldTipoEnvio=1 where CldContrato=86183")
         ' A pasta da fatura (faturas/f0/56/) não existe na hospedagem.
@@ -102,6 +102,11 @@ Public Class ClientesFaturamentoUsoTests
             Dim wUrl = FTexto(FSql("select FtrUrlFatura from TB_FTR where FtrEmpresa=1 and FtrFatura=86183"), 0)
             Assert.True(wUrl.StartsWith(FPastaWeb("faturas/f", 86183)), String.Join(" / ", lMsg))
             Assert.Contains("Cliente Uso 86183", IO.File.ReadAllText(IO.Path.Combine(wHospedagem, wUrl)))
+            ' Com o e-mail de faturamento do cliente, o Sim envia o resumo da fatura.
+            FSql("update TB_CLD set CldEmailFaturamento=@p1 where CldContrato=@p0", 86183, "fatura86183@cliente.example")
+            Dim wCaixa = IO.Path.Combine(Environment.GetEnvironmentVariable("SOLNOLOR_OUT"), "mail", "new"), aAntes = IO.Directory.GetFiles(wCaixa)
+            lMsg = FResponder(Sub() ProgramaFixture.SClicar(wFrm.ImprimirGerarPdfBtn), DialogResult.Yes)
+            Assert.True(FTexto(wFrm.DvwFaturas.Item("obs", 0).Value, 0) = "1-Envio OK" And IO.Directory.GetFiles(wCaixa).Except(aAntes).Select(Function(f) IO.File.ReadAllText(f)).Any(Function(t) t.Contains("To: fatura86183@cliente.example") And t.Contains("/ fatura 86183")), String.Join(" / ", lMsg))
         Finally
             ProgramaFixture.SFechar(wFrm)
         End Try
