@@ -106,6 +106,7 @@ Partial Public Class MDIPrincipal
                                                                       e.Cancel = True
                                                                   End Sub
                 If Type.GetType("Mono.Runtime") IsNot Nothing Then AddHandler wNewForm.FormClosing, wAdiarFechamento
+                If Type.GetType("Mono.Runtime") IsNot Nothing Then SCabecalhosDvwMono(wNewForm)
                 wNewForm.Show()
                 RemoveHandler wNewForm.FormClosing, wAdiarFechamento
                 If wFecharAposShow Then wNewForm.Close()
@@ -138,6 +139,24 @@ Partial Public Class MDIPrincipal
         wForm.Cursor = Cursors.Default
         wForm.Enabled = True
 
+    End Sub
+
+    ''' <summary>
+    ''' Under Mono a click or double-click on a grid's top-left, column-header or row-header cell
+    ''' raises no CellClick/CellDoubleClick, which Windows raises with -1 for the header's index;
+    ''' Mono's OnCellClick/OnCellDoubleClick fail for -1, so the grid's handlers are called.
+    ''' </summary>
+    Private Shared Sub SCabecalhosDvwMono(wControle As Control)
+        For Each wFilho As Control In wControle.Controls : SCabecalhosDvwMono(wFilho) : Next
+        Dim wDvw = TryCast(wControle, DataGridView) : If wDvw Is Nothing Then Exit Sub
+        Dim wEvento = Sub(wChave As String, e As MouseEventArgs)
+                          Dim wHit = wDvw.HitTest(e.X, e.Y)
+                          If wHit.Type <> DataGridViewHitTestType.TopLeftHeader And wHit.Type <> DataGridViewHitTestType.ColumnHeader And wHit.Type <> DataGridViewHitTestType.RowHeader Then Exit Sub
+                          Dim lEventos = CType(GetType(ComponentModel.Component).GetProperty("Events", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(wDvw), ComponentModel.EventHandlerList)
+                          CType(lEventos(GetType(DataGridView).GetField(wChave, Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Static).GetValue(Nothing)), DataGridViewCellEventHandler)?.Invoke(wDvw, New DataGridViewCellEventArgs(wHit.ColumnIndex, wHit.RowIndex))
+                      End Sub
+        AddHandler wDvw.MouseClick, Sub(s, e) wEvento("CellClickEvent", e)
+        AddHandler wDvw.MouseDoubleClick, Sub(s, e) wEvento("CellDoubleClickEvent", e)
     End Sub
 
 #End Region
