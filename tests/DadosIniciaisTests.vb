@@ -16,7 +16,7 @@ Public Class DadosIniciaisTests
     Private Shared ReadOnly aConexoes As String() = {"EvraVex/Conexão", "EvraVex/Conexão PET/WPET", "EvraVex/Conexão portal"}
 
     ''' <summary>Points EvraVex's connections at this run's stand-in (wAntes Nothing) or back to wAntes; returns what they held.</summary>
-    Private Shared Function FConexoesEvraVex(Optional wAntes As String() = Nothing) As String()
+    Friend Shared Function FConexoesEvraVex(Optional wAntes As String() = Nothing) As String()
         Return aConexoes.Select(Function(c, i) Configurar(c, If(wAntes?(i), {$"{Servidor}|EvraVex|sa|demo|vwChamados|1", $"{Servidor}|EvraVexPet|sa|demo|vwPet", $"{Servidor}|Evravex|sa|demo|vwPortal|1|"}(i)))).ToArray
     End Function
 

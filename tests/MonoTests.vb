@@ -1,7 +1,7 @@
 Imports System.IO
 
 ''' <summary>
-''' Jobs that failed here only because Mono's Windows Forms differs from Windows (issue 16), each
+''' Jobs that failed here only because Mono's Windows Forms differs from Windows (issues 16 and 24), each
 ''' through the screen's own code as the menu opens it (contracts, QRUs, accounts 916xxx).
 ''' </summary>
 <Collection("Programa")>
@@ -114,6 +114,54 @@ Public Class MonoTests
         Finally
             ProgramaFixture.SFechar(wFrm)
             Directory.Delete(wPasta, True)
+        End Try
+    End Sub
+
+    ' ---- 6. Header cells raise CellClick/CellDoubleClick, as on Windows (issue 24) ----
+
+    ''' <summary>The left button pressed and released at wX, wY of the grid as X hands it to Mono, twice for a double click.</summary>
+    Private Shared Sub SClicarDvw(wDvw As DataGridView, wX As Integer, wY As Integer)
+        For Each wMsg In {&H201, &H202, &H203, &H202}
+            GetType(Control).GetMethod("WndProc", BF).Invoke(wDvw, {Message.Create(wDvw.Handle, wMsg, New IntPtr(If(wMsg = &H202, 0, 1)), New IntPtr(wY << 16 Or wX))})
+        Next
+    End Sub
+
+    <Fact>
+    Public Sub FRMCRFI7_DuploCliqueNoCantoDosPendentesImprimeALista()
+        ProgramaFixture.FEscalar("insert TB_CRF (CrfPrestador, CrfTipoQru, CrfQru, CrfData, CrfVrCorrida, CrfContrato, CrfSituacao, CrfCc, CrfPrefixo) values (1, 7, 916061001, @p0, 41, 5555, 3, @p1, 716)", Today, $"{Today:dd/MM/yyyy} (previsão)")
+        Dim wFrm As FRMCRFI7 = Nothing
+        ProgramaFixture.FResponder(Sub() wFrm = CType(ProgramaFixture.FAbrir("TSMCRFI7"), FRMCRFI7))
+        Try
+            For Each wVelho In Directory.GetFiles(wpPastaDocumentos, "Wappa-Pagamentos_pendentes*.html") : File.Delete(wVelho) : Next
+            Dim lMsg = ProgramaFixture.FResponder(Sub()
+                                                      ProgramaFixture.SClicar(wFrm.PendentesBtn)
+                                                      SClicarDvw(wFrm.DvwPendentes, 5, 5)
+                                                  End Sub)
+            Dim aArquivos = Directory.GetFiles(wpPastaDocumentos, "Wappa-Pagamentos_pendentes*.html")
+            Assert.True(aArquivos.Length = 1, String.Join(" / ", lMsg))
+            Assert.Contains("916.061.001", File.ReadAllText(aArquivos(0)))
+        Finally
+            ProgramaFixture.SFechar(wFrm)
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub FRMCRFI2_DuploCliqueNoCabecalhoListaTodosOsContratos()
+        ProgramaFixture.FEscalar("insert EvraVexPet.dbo.vwPet (nrChamado, nrContrato, dsCliente, cdStatus, dsSiglaMoto, dtInicio, vlChamado, cdFormaPagamento) values (916071001, '916071', 'Cliente A', 1, '701', '1999-06-10', 20, 1), (916071002, '916072', 'Cliente B', 1, '702', '1999-06-11', 30, 1)")
+        Dim aAntes = DadosIniciaisTests.FConexoesEvraVex()
+        Dim wFrm As FRMCRFI2 = Nothing
+        Try
+            Dim lMsg = ProgramaFixture.FResponder(Sub() wFrm = CType(ProgramaFixture.FAbrir("TSMCRFI2"), FRMCRFI2))
+            lMsg.AddRange(ProgramaFixture.FResponder(Sub()
+                                                         wFrm.PeriodoDePkr.Value = #6/1/1999# : wFrm.PeriodoAtePkr.Value = #6/30/1999#
+                                                         ProgramaFixture.SClicar(wFrm.PesquisarBtn)
+                                                         SClicarDvw(wFrm.DvwContratos, wFrm.DvwContratos.GetColumnDisplayRectangle(0, False).X + 10, 5)
+                                                     End Sub))
+            Assert.False(wFrm.IsDisposed, String.Join(" / ", lMsg))
+            Assert.Equal({"701", "702"}, wFrm.DvwUnidades.Rows.Cast(Of DataGridViewRow).Select(Function(r) FTexto(r.Cells("unidade").Value, 0)).ToArray)
+        Finally
+            If wFrm IsNot Nothing Then ProgramaFixture.SFechar(wFrm)
+            DadosIniciaisTests.FConexoesEvraVex(aAntes)
         End Try
     End Sub
 
