@@ -283,8 +283,8 @@ Public Class ClientesTests
             FResponder(Sub() ProgramaFixture.SClicar(wFrm.SaldoMotoristasBtn))
             Dim wLinha = wFrm.DvwQRT.Rows.Cast(Of DataGridViewRow).Single(Function(r) FInteiro(r.Cells("matr").Value) = wMatricula)
             Assert.Equal("QRT", wLinha.Cells("QRT").Value)
-            ' O canto do grid (o Mono não o entrega por OnCellDoubleClick)
-            Assert.Empty(FResponder(Sub() GetType(FRMDBTC2).GetMethod("DvwQRT_CellDoubleClick", wPrivado).Invoke(wFrm, {wFrm.DvwQRT, New DataGridViewCellEventArgs(-1, -1)})))
+            ' O duplo clique no canto do grid
+            Assert.Empty(FResponder(Sub() MonoTests.SClicarDvw(wFrm.DvwQRT, 5, 5)))
         Finally
             ProgramaFixture.SFechar(wFrm)
         End Try

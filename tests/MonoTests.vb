@@ -120,7 +120,7 @@ Public Class MonoTests
     ' ---- 6. Header cells raise CellClick/CellDoubleClick, as on Windows (issue 24) ----
 
     ''' <summary>The left button pressed and released at wX, wY of the grid as X hands it to Mono, twice for a double click.</summary>
-    Private Shared Sub SClicarDvw(wDvw As DataGridView, wX As Integer, wY As Integer)
+    Friend Shared Sub SClicarDvw(wDvw As DataGridView, wX As Integer, wY As Integer)
         For Each wMsg In {&H201, &H202, &H203, &H202}
             GetType(Control).GetMethod("WndProc", BF).Invoke(wDvw, {Message.Create(wDvw.Handle, wMsg, New IntPtr(If(wMsg = &H202, 0, 1)), New IntPtr(wY << 16 Or wX))})
         Next
