@@ -858,6 +858,8 @@ Public Class FRMCRFI2
     Private Function DvwImportadoComSucesso() As Boolean
         DvwImportadoComSucesso = False
         Dim iQru As Integer
+        ' A portal import by either route: the check box, or FRMDPTI3's (ImportarDoPortal).
+        Dim wDoPortal As Boolean = PesquisarNoPortalChk.Checked Or ImportarDoPortal
         Try
             wQrusImportadas = Nothing
 
@@ -920,7 +922,7 @@ Public Class FRMCRFI2
                     wQruDestino = 0
                     If Not iDsTransbordoPrefixo < 0 Then
                         If nrChamado.StartsWith(wDsTransbordoPrefixo) Then
-                            If Not (PesquisarNoPortalChk.Checked Or ImportarDoPortal) Then
+                            If Not wDoPortal Then
                                 nrContrato = lDsTransbordoContrato(iDsTransbordoPrefixo)
                             End If
                             wRtOrigem = lDsTransbordoTipoQru(iDsTransbordoPrefixo)
@@ -1083,7 +1085,7 @@ Public Class FRMCRFI2
                     wRtDestino = If({PrefixoDeTerceirosNaRegiao, PrefixoDeTerceirosForaDaRegiao}.Contains(wPrefixo), If(iDsTransbordoPrefixoMotorista < 0, 99, lDsTransbordoTipoQru(iDsTransbordoPrefixoMotorista)), 0) 'Se for terceiro, atualizar tipoQru com tipoQru do Motorista
                     wQruDestino = If(wRtDestino = 0, 0, If(wRtDestino = 99, 0, nrChamado))
 
-                    If PesquisarNoPortalChk.Checked Or ImportarDoPortal Then
+                    If wDoPortal Then
                         If ViewPortalPossuiColunaDtUltimaAlteracao Then
                             dtUltimaAlteracaoF = FStringDefault(DvwQrus("dtUltimaAlteracao", iQru).Value.ToString, dtUltimaAlteracaoF)
                         End If
@@ -1101,7 +1103,7 @@ Public Class FRMCRFI2
                                 aDeleteCrf(1) = String.Format(aDeleteCrf(0), cCRF.Prestador, cCRF.TipoQru, cCRF.Qru)
                                 wStatus = FTexto(FSqlExecuteScalar(aDeleteCrf(1)), 0)
                                 If FSemErrosAlertas(wStatus, "") Then
-                                    If Not (PesquisarNoPortalChk.Checked Or ImportarDoPortal) Then
+                                    If Not wDoPortal Then
                                         wQrusExcluidas += 1
                                     End If
                                 End If
@@ -1118,7 +1120,7 @@ Public Class FRMCRFI2
                                 End If
                             End If
                         End If
-                        If Not (PesquisarNoPortalChk.Checked Or ImportarDoPortal) Then
+                        If Not wDoPortal Then
                             Continue For
                         End If
                     End If
@@ -1180,7 +1182,7 @@ Public Class FRMCRFI2
                         wCrfPerfil = FSqlNumeric(wPerfilDestaCorrida, ",", True)
                     End If
 
-                    If wRtOrigem = 0 Or PesquisarNoPortalChk.Checked Or ImportarDoPortal Or (wRtDestino = 0 And Not dsSiglaMoto.Contains(".")) Or (wRtDestino = 0 And dsSiglaMoto.StartsWith($"{dsTransbordoPrefixoMotorista}.")) Then
+                    If wRtOrigem = 0 Or wDoPortal Or (wRtDestino = 0 And Not dsSiglaMoto.Contains(".")) Or (wRtDestino = 0 And dsSiglaMoto.StartsWith($"{dsTransbordoPrefixoMotorista}.")) Then
                         wInsertUpdate = String.Format(CrfInsertUpdate,
                                                        vbCrLf,
                                                        wCrfPrestador, wCrfTipoQru, wCrfQru, wCrfQruId, wCrfData, wCrfInicio, wCrfTermino, wCrfVrCorrida, wCrfKmTotal, wCrfPrefixo, wCrfContrato, wCrfMatricula, wCrfCc,

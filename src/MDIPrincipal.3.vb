@@ -105,8 +105,7 @@ Partial Public Class MDIPrincipal
                                                                       wFecharAposShow = Not e.Cancel
                                                                       e.Cancel = True
                                                                   End Sub
-                If Type.GetType("Mono.Runtime") IsNot Nothing Then AddHandler wNewForm.FormClosing, wAdiarFechamento
-                If Type.GetType("Mono.Runtime") IsNot Nothing Then SCabecalhosDvwMono(wNewForm)
+                If Type.GetType("Mono.Runtime") IsNot Nothing Then AddHandler wNewForm.FormClosing, wAdiarFechamento : SCabecalhosDvwMono(wNewForm)
                 wNewForm.Show()
                 RemoveHandler wNewForm.FormClosing, wAdiarFechamento
                 If wFecharAposShow Then wNewForm.Close()
