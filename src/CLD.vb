@@ -516,7 +516,10 @@ Public Class CLD
         ' list and the values list are matched by position and must stay in step.
         wComando = "{1}" &
             "        if exists (select CldContrato from TB_CLD where CldContrato=@Contrato){0}" &
-            "           select 'Contrato já cadastrado'[status]{0}" &
+            "           begin{0}" &
+            "             commit tran{0}" &
+            "             select 'Contrato já cadastrado'[status]{0}" &
+            "           end{0}" &
             "        else{0}" &
             "           begin{0}" &
             "             insert TB_CLD (CldEmpresa, CldContrato, CldNome, CldNomeFantasia, CldEndereco, CldNumero, CldCompl, CldBairro, CldCidade, CldEstado, CldCep, CldContato, CldTelefone, CldEmail,{0}" &
