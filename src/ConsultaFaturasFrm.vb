@@ -144,9 +144,9 @@ Public Class ConsultaFaturasFrm
 			' When this returns False, the invoice grid is not filled and the total boxes keep
 			' their previous text.
 			If Not FDvwFill(DvwResumo, JalviRenSql.Connection, String.Format(wSelectResumo, wWhere), "Nenhuma fatura encontrada", True, False, True, "") Then
-				DvwResumo.Tag = "Resumo.do.faturamento.por.cliente.xls"
 				Return
 			End If
+			DvwResumo.Tag = "Resumo.do.faturamento.por.cliente.xls"
 			Call FDvwFill(DvwFaturas, JalviRenSql.Connection, String.Format(wSelectFaturas, wWhere), "Nenhuma fatura encontrada", True, False, True, "")
 			DvwFaturas.Tag = "Relação.de.faturas.xls"
 
@@ -196,7 +196,9 @@ Public Class ConsultaFaturasFrm
 				Round(DvwResumo, "juros", x)
 			Next
 			For x As Integer = 0 To DvwFaturas.RowCount - 1
-				DvwFaturas.Item("média", x).Value = FRound(CDec(Valor(DvwFaturas, "bruto", x) / Valor(DvwFaturas, "boletos", x)), 2)
+				If Valor(DvwFaturas, "boletos", x) > 0 Then
+					DvwFaturas.Item("média", x).Value = FRound(CDec(Valor(DvwFaturas, "bruto", x) / Valor(DvwFaturas, "boletos", x)), 2)
+				End If
 			Next
 			FaturasTxt.Text = Format(wFaturas, "###,###,###,##0")
 			BoletosTxt.Text = Format(wBoletos, "###,###,###,##0")
