@@ -202,9 +202,7 @@ Public Class ContaMotorista
 		If NTipoConta = -1 Then NErros &= "Tipo de conta incorreto "
 		If NConta <= 0 Then NErros &= "Conta incorreta "
 
-		If NPessoaTitular = -1 Then
-			NErros &= "Tipo de titular não indicado "
-		ElseIf NPessoaTitular = -1 And Not (NCpfCnpjTitular = 0 And NNomeTitular = "") Then
+		If NPessoaTitular = -1 And Not (NCpfCnpjTitular = 0 And NNomeTitular = "") Then
 			NErros &= "Tipo de titular não indicado "
 		ElseIf NPessoaTitular = 1 And Not Funções.FCpfValido(NCpfCnpjTitular) Then
 			NErros &= "CPF do titular incorreto "
