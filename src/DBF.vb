@@ -30,7 +30,7 @@ Public Class DBF
             Try
                 ' Shared read/write access lets other programs keep the table open while it is
                 ' read.
-                Me.Fs = File.Open(Me.Arquivo, FileMode.Open, FileAccess.ReadWrite, FileShare.ReadWrite)
+                Me.Fs = File.Open(Me.Arquivo, FileMode.Open, FileAccess.Read, FileShare.ReadWrite)
 
                 Me._ABuffer2 = BufferBytes(32)
                 Me._WBytesLidos1 = Fs.Read(ABuffer2, 0, 32)
@@ -39,7 +39,7 @@ Public Class DBF
                 ' file. Any other value, or a header under 32 bytes, gives StatusArquivo 3.
                 If WBytesLidos1 = 32 And (ABuffer2(0) = &H3 Or ABuffer2(0) = &H83) Then
                     Me.ComDbt = ABuffer2(0) = &H83
-                    Me.QtRegistros = (CLng(ABuffer2(7)) * 1048576) + (CLng(ABuffer2(6)) * 65536) + (CLng(ABuffer2(5)) * 256) + CLng(ABuffer2(4))
+                    Me.QtRegistros = (CLng(ABuffer2(7)) * 16777216) + (CLng(ABuffer2(6)) * 65536) + (CLng(ABuffer2(5)) * 256) + CLng(ABuffer2(4))
                     ' Little-endian 16-bit value. For example, bytes 8 and 9 of 0x41 and 0x01 give
                     ' 1 × 256 + 65 = 321.
                     Me.TamanhoHeader = (ABuffer2(9) * 256) + ABuffer2(8)
@@ -92,7 +92,7 @@ Public Class DBF
     End Function
 
     Shared Function ToTXT(ByVal wDBF As String, Optional ByVal wTXT As String = "") As String
-        Dim cDBF As New DBF(wDBF), wSW As StreamWriter
+        Dim cDBF As New DBF(wDBF), wSW As StreamWriter = Nothing
 
         If cDBF.Status = "" Then
             Try
@@ -116,6 +116,9 @@ Public Class DBF
                 cDBF.Fs.Close()
             Catch ex As Exception
                 Return $"Não foi possível gerar o arquivo {wTXT}{L}{L}ERRO: {Err.Description}"
+            Finally
+                If wSW IsNot Nothing Then wSW.Dispose()
+                cDBF.Fs.Close()
             End Try
         End If
 
