@@ -77,7 +77,7 @@ Public Class DBT
     Public Sub New(wEmpresa As Integer, wTipo As Integer, wDocumento As Integer, Optional wParcela As Integer = 0)
         Dim wCommand As String
 
-        wCommand = String.Format("select * from TB_DBT where DbtEmpresa={0} and DbtTipo={1} and DbtDocumento={2}", wEmpresa, wTipo, wDocumento, wParcela)
+        wCommand = String.Format("select * from TB_DBT where DbtEmpresa={0} and DbtTipo={1} and DbtDocumento={2} and (DbtParcela={3} or {3}=0)", wEmpresa, wTipo, wDocumento, wParcela)
         Using JalviRenCmd As New SqlClient.SqlCommand(wCommand, JalviRenSql.Connection)
             Using JalviRenDtr As SqlClient.SqlDataReader = JalviRenCmd.ExecuteReader
                 ' Only the first row the reader returns is used. Any further rows for the same
@@ -97,10 +97,10 @@ Public Class DBT
                     CtaConta = FInteiro(JalviRenDtr("DbtCtaConta"))
                     NumBoleto = FInteiro(JalviRenDtr("DbtNumBoleto"))
                     NumRemessa = FInteiro(JalviRenDtr("DbtNumRemessa"))
-                    NossoNumero = FInteiro(JalviRenDtr("DbtNossoNumero"))
+                    NossoNumero = FTexto(JalviRenDtr("DbtNossoNumero"), 0)
                     Situacao = FInteiro(JalviRenDtr("DbtSituacao"))
                     Acordo = FInteiro(JalviRenDtr("DbtAcordo"))
-                    VrAcordo = FInteiro(JalviRenDtr("DbtVrAcordo"))
+                    VrAcordo = Fdecimal(JalviRenDtr("DbtVrAcordo"))
                     DtHrAlt = FData(JalviRenDtr("DbtDtHrAlt"))
                     UsuarioAlt = FTexto(JalviRenDtr("DbtUsuarioAlt"), 0)
                     StatusEnvioEmail = FTexto(JalviRenDtr("DbtStatusEnvioEmail"), 0)
