@@ -34,7 +34,7 @@ Public Class DFT
                     Valor = Fdecimal(Leitor("DftValor"))
                     Descricao = FTexto(Leitor("DftDescricao"), 0)
                     AlteradoPor = FTexto(Leitor("DftAlteradoPor"), 0)
-                    AlteradoEm = FTexto(Leitor("DftAlteradoEm"), 0)
+                    AlteradoEm = If(IsDBNull(Leitor("DftAlteradoEm")), DateTime.MinValue, CDate(Leitor("DftAlteradoEm")))
                     StatusLeitura = 1
                 End While
             End Using
