@@ -96,8 +96,8 @@ Public Class FRMBLTI1
                 BltObsTxt.Text = cCLD.ObsBoleto
                 ' The grid is sorted newest first, so row 0 holds the most recent requester and
                 ' obs. When present, they replace the contract defaults.
-                If Dvw.Rows.Count > 0 Then BltSolicitanteTxt.Text = Dvw.Item("solicitante", 0).Value
-                If Dvw.Rows.Count > 0 Then BltObsTxt.Text = Dvw.Item("obs", 0).Value.ToString
+                If Dvw.Rows.Count > 0 AndAlso FInteiro(Dvw.Item("núm.inicial", 0).Value) \ 1000000 = cCLD.Contrato Then BltSolicitanteTxt.Text = Dvw.Item("solicitante", 0).Value.ToString
+                If Dvw.Rows.Count > 0 AndAlso FInteiro(Dvw.Item("núm.inicial", 0).Value) \ 1000000 = cCLD.Contrato Then BltObsTxt.Text = Dvw.Item("obs", 0).Value.ToString
                 ' Any situation other than Normal is reported using the text after the first "-"
                 ' of its description. That description must contain a "-".
                 FContratoValido = If(cCLD.Situacao = ECldSituacao.Normal, "", "Contrato " & aCldSituacao(cCLD.Situacao).Split("-")(1))
@@ -162,7 +162,7 @@ Public Class FRMBLTI1
     End Sub
     Private Sub Dvw_CellDoubleClick(sender As Object, e As DataGridViewCellEventArgs) Handles Dvw.CellDoubleClick
         Try
-            If Gestor And e.RowIndex >= 0 And Dvw.Columns(e.ColumnIndex).HeaderText = "impresso em" Then
+            If Gestor AndAlso e.RowIndex >= 0 AndAlso e.ColumnIndex >= 0 AndAlso Dvw.Columns(e.ColumnIndex).HeaderText = "impresso em" Then
                 Dim wBoleto As Long = FInteiro(Dvw.Item("núm.inicial", e.RowIndex).Value)
                 Dim wValor As DateTime = FDataHora(Dvw.Item("impresso em", e.RowIndex).Value, True)
                 ' This applies only to Gestor and only on the "impresso em" column. Ranges stored
@@ -305,7 +305,7 @@ Public Class FRMBLTI1
             ' PadRight before Substring keeps Substring from throwing on short text, so the result
             ' is always exactly the configured width. Obs is not trimmed, so its printed field
             ' keeps a fixed width.
-            cCLD.Nome = FSemAcentos(CldNomeTxt.Text.PadRight(wTamanhoDoNome).Substring(0, wTamanhoDoNome).Trim, 0, False)
+            Dim wBltNome As String = FSemAcentos(CldNomeTxt.Text.PadRight(wTamanhoDoNome).Substring(0, wTamanhoDoNome).Trim, 0, False)
             wBltObs = FSemAcentos(Dvw.Item("obs", DvwCell.RowIndex).Value.ToString.PadRight(wTamanhoDaObs).Substring(0, wTamanhoDaObs), 0, False)
             wBltCc = FSemAcentos(Dvw.Item("c.custo", DvwCell.RowIndex).Value.ToString.PadRight(wTamanhoDoCc).Substring(0, wTamanhoDoCc).Trim, 0, False)
             wBoletoTeste = ""
@@ -322,7 +322,7 @@ Public Class FRMBLTI1
                 ' Numbers up to 99 are zero-padded to 3 digits. Larger ones get the current
                 ' culture's group separator, as in 1,234.
                 wBltBoleto = If(wBoleto <= 99, wBoleto.ToString.PadLeft(3, "0"), Format(wBoleto, "###,##0")) & "-" & FDcModulo11(wNumero.ToString.PadLeft(12, "0"))
-                wBoletos += FTextoImpressao(wTextoImpressao, "Boleto,Contrato,Nome,Cc,Obs", {wBltBoleto, wBltContrato, cCLD.Nome, wBltCc, wBltObs})
+                wBoletos += FTextoImpressao(wTextoImpressao, "Boleto,Contrato,Nome,Cc,Obs", {wBltBoleto, wBltContrato, wBltNome, wBltCc, wBltObs})
             Next
             ' Accents are stripped before writing the text the printer receives.
             File.WriteAllText(wArquivoImpressao, FSemAcentos(wBoletos, 0, False))
