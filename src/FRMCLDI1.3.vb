@@ -241,7 +241,7 @@ Partial Public Class FRMCLDI1
   Private Sub EmailBtn_Click(sender As Object, e As EventArgs) Handles EmailBtn.Click
     Dim txtbat As String
     Dim txt As String = ""
-    Dim arquivo As StreamWriter
+    Dim arquivo As StreamWriter = Nothing
     Dim Lista As New List(Of String)
     Dim erro As String
     Try
@@ -290,6 +290,7 @@ Partial Public Class FRMCLDI1
     Catch ex As Exception
       ' Any failure in the export, including the query or the launch, is reported with the
       ' spreadsheet path only.
+      If arquivo IsNot Nothing Then arquivo.Dispose()
       FMsg(String.Format("Não foi possível criar o arquivo:{0}{0}{1}", vbCrLf, txt), MessageBoxIcon.Exclamation)
     End Try
   End Sub
