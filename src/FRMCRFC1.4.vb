@@ -61,6 +61,7 @@ Partial Public Class FRMCRFC1
                                      "    commit tran{0}" +
                                      "end try{0}" +
                                      "begin catch{0}" +
+                                     "  rollback tran{0}" +
                                      "  select 'Não foi possível alterar a corrida'{0}" +
                                      "end catch", "---"}
         Try
@@ -232,10 +233,12 @@ Partial Public Class FRMCRFC1
                         ' and no invoice. It also requires CrfVrQruOrigem to still hold the value
                         ' just written.
                         wUpdate = String.Format("update TB_CRF set CrfVrCorrida=CrfVrQruOrigem where CrfPrestador={1} and CrfTipoQru={2} and{0}" +
-                                                "       CrfQru={3} and CrfVrQruOrigem={4} and isnull(CrfDeposito,0)=0 and isnull(CrfFatura,0)=0",
+                                                "       CrfQru={3} and CrfVrQruOrigem={4} and isnull(CrfDeposito,0)=0 and isnull(CrfFatura,0)=0{0}" +
+                                                "select @@RowCount",
                                                 vbCrLf, wPrestador, wTipoQru, wQru, FSqlNumeric(wVrQru, "", True))
-                        FSqlExecuteScalar(wUpdate)
-                        DvwQrus("valor", wQruExibidaRowIndex).Value = wVrQru
+                        If FInteiro(FSqlExecuteScalar(wUpdate)) > 0 Then
+                            DvwQrus("valor", wQruExibidaRowIndex).Value = wVrQru
+                        End If
                     End If
                     DvwQrus("vr.qru", wQruExibidaRowIndex).Value = wVrQru
                 End If
@@ -310,7 +313,7 @@ Partial Public Class FRMCRFC1
                         DepositanteTxt.Text = If(cMtrDepositante.Matricula = 0,
                                                  cCldDepositante.Contrato,
                                                  String.Format("{0} ({1})", Format(Math.Max(cMtrDepositante.Prefixo, cMtrDepositante.ExPrefixo), "#000"), cMtrDepositante.Matricula))
-                        NomeDepositanteTxt.Text = If(cMtrDepositante.Matricula = 0, If(cCldDepositante.NomeFantasia = "", cCldDepositante.Nome, cCldDepositante.Nome), cMtrDepositante.Nome)
+                        NomeDepositanteTxt.Text = If(cMtrDepositante.Matricula = 0, If(cCldDepositante.NomeFantasia = "", cCldDepositante.Nome, cCldDepositante.NomeFantasia), cMtrDepositante.Nome)
                         DepositoTxt.Text = FInteiroMask(cCRF.Deposito, 0, True)
                         Call ExibirOuOcultarCampos()
                         NovoPrefixoTxt.Text = cCRF.Prefixo
@@ -390,10 +393,9 @@ Partial Public Class FRMCRFC1
                                 cCRF.EmpresaFtr = 0
                                 wStatus = CRF.InsertUpdate(cCRF)
                                 ' The original ride is aligned and its image row copied only when
-                                ' the save returns no error and the entry has a positive Id. A
-                                ' ride without an image Id (wIdDebitar 0) ends with just the
-                                ' adjustment entry.
-                                If FSemErrosAlertas(wStatus, "") And cCRF.Id > 0 Then
+                                ' the save returns no error. A ride without an image Id
+                                ' (wIdDebitar 0) is aligned but has no image row to copy.
+                                If FSemErrosAlertas(wStatus, "") Then
                                     DvwQrus("valor", wQruExibidaRowIndex).Value = DvwQrus("vr.qru", wQruExibidaRowIndex).Value
                                     wStatus = FTexto(FSqlExecuteScalar(wUpdate), 0)
                                     FSemErrosAlertas(wStatus, "")
