@@ -151,11 +151,11 @@ Partial Public Class FRMCRFC1
             If cCRF.Fatura > 0 And cCRF.Contrato <> wNovoContrato Then wErros &= "Não é permitido alterar o contrato de corrida faturada{0}"
 
             If FSemErrosAlertas(wErros, "") Then
-                If Not NovoVoucherTxt.Visible Then NovoVoucherTxt.Text = ""
-                If Not NovaMatriculaTxt.Visible Then NovaMatriculaTxt.Text = ""
-                If Not NovoCcTxt.Visible Then NovoCcTxt.Text = ""
-                If Not NovoExtra1Txt.Visible Then NovoExtra1Txt.Text = ""
-                If Not NovoExtra2Txt.Visible Then NovoExtra2Txt.Text = ""
+                If Not NovoVoucherTxt.Visible Then NovoVoucherTxt.Text = "" : wNovoVoucher = Funções.FInteiro(NovoVoucherTxt.Text)
+                If Not NovaMatriculaTxt.Visible Then NovaMatriculaTxt.Text = "" : wNovaMatricula = NovaMatriculaTxt.Text
+                If Not NovoCcTxt.Visible Then NovoCcTxt.Text = "" : wNovoCc = NovoCcTxt.Text
+                If Not NovoExtra1Txt.Visible Then NovoExtra1Txt.Text = "" : wNovoExtra1 = NovoExtra1Txt.Text
+                If Not NovoExtra2Txt.Visible Then NovoExtra2Txt.Text = "" : wNovoExtra2 = NovoExtra2Txt.Text
                 wAlteracoes = ""
                 wAlteracoes &= If(wNovoPrefixo = cCRF.Prefixo, "", String.Format("Prefixo alterado de {1} para {2}{0}", vbNewLine, cCRF.Prefixo, wNovoPrefixo))
                 wAlteracoes &= If(wNovaUnidade = cCRF.Unidade, "", String.Format("Matrícula unidade alterado de {1} para {2}{0}", vbNewLine, cCRF.Unidade, wNovaUnidade))
