@@ -155,6 +155,7 @@ Public Class FRMCRFI1
             ImportarTmr.Enabled = True
             ImportarTmr.Start()
         Catch ex As Exception
+            If AutoCabDb IsNot Nothing Then AutoCabDb.Close()
             FErro(ex, Me, "")
         End Try
     End Sub
