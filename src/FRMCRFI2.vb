@@ -536,7 +536,11 @@ Public Class FRMCRFI2
                         ImportarEstasQrus = wQrus
                     End If
                     wDsTransbordo = aInputLine(0)
-                    Dim iContrato As Integer = 1
+                    Dim iContrato As Integer
+                    Using Cmd As New SqlClient.SqlCommand("select top 1 CldContrato from TB_CLD where CldDsTransbordo=@DsTransbordo", JalviRenSql.Connection)
+                        Cmd.Parameters.AddWithValue("@DsTransbordo", wDsTransbordo)
+                        iContrato = FInteiro(Cmd.ExecuteScalar())
+                    End Using
                     Dim iTipoQru As Short = FInteiro(FSqlExecuteScalar($"select top 1 CldIdTransbordo from TB_CLD where CldDsTransbordo={FSqlStr(wDsTransbordo, True, "")}"))
                     If iContrato = Nothing Then
                         FMsg("Sigla de transbordo não atribuída à nenhum contrato", MessageBoxIcon.Warning)
@@ -711,7 +715,7 @@ Public Class FRMCRFI2
         If ImportarEstasQrus.Contains(",") Then
             wWhere = $"dsNomeFantasia={FSqlStr(wDsNomeFantasiaTransbordo, True, "")} and nrChamado in ({FListaDeQrusSql(ImportarEstasQrus)})"
         Else
-            wWhere = $"dsNomeFantasia={FSqlStr(wDsNomeFantasiaTransbordo, True, "")} and nrChamado={FSqlStr(ImportarEstasQrus, False, "")}"
+            wWhere = $"dsNomeFantasia={FSqlStr(wDsNomeFantasiaTransbordo, True, "")} and nrChamado={FListaDeQrusSql(ImportarEstasQrus)}"
         End If
         wSelect = String.Format(aSelectEvraVexPortal(wSelectEvraVexPortal), vbCrLf, FSqlStr(wDsTransbordo, True, ""), aEvraVexPortal(4), wWhere)
         Try
@@ -722,6 +726,7 @@ Public Class FRMCRFI2
             FFrmDefault(Me, False)
             FMsg("Não foi possível acessar o Portal do EvraVex", MessageBoxIcon.Warning)
         End Try
+        EvraVexPortal.Connection.Close()
         FFrmDefault(Me, False)
     End Sub
 
@@ -1169,7 +1174,7 @@ Public Class FRMCRFI2
                     wCrfDestino = FSqlStr(dsDestino, True, ",")
                     wCrfFormaPagto = FSqlNumeric(FormaPagamentoJalviRen(iFormaPagamento), ",", True)
                     wCrfSituacao = FSqlNumeric(dsStatus, ",", False)
-                    wCrfVoucher = FSqlNumeric(dsBoleto, ",", True)
+                    wCrfVoucher = FSqlNumeric(If(ImportarNumeroVoucher, dsBoleto, ""), ",", True)
                     wCrfPrefixoQru = FSqlStr(dsSiglaMoto, True, ",")
                     wCrfNomeMotorista = FSqlStr(dsNomeMoto, True, ",")
                     wCrfRtOrigem = FSqlNumeric(wRtOrigem, ",", True)
