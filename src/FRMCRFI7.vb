@@ -434,6 +434,7 @@ Public Class FRMCRFI7
                         End If
                         wCorridaAtual += "|" & wCorridaMemorizada
                     Loop
+                    EncontrouSeparador = LinhaQuebrada
                     aCorridaAtual = wCorridaAtual.Split("|")
                 End If
 
@@ -590,6 +591,7 @@ Public Class FRMCRFI7
             DiferencasBtn.Enabled = False
 
         Catch ex As Exception
+            If sr IsNot Nothing Then sr.Dispose()
             FErro(ex, Me, "")
         End Try
     End Sub
@@ -1019,6 +1021,7 @@ Public Class FRMCRFI7
                         End If
                         wCorridaAtual += "|" & wCorridaMemorizada
                     Loop
+                    EncontrouSeparador = LinhaQuebrada
                     aCorridaAtual = wCorridaAtual.Split("|")
                 End If
 
@@ -1153,6 +1156,7 @@ Public Class FRMCRFI7
             ProcessarBtn.Enabled = ProcessarCorridas And PodeImportarCorridasWappa
             DiferencasBtn.Enabled = False
         Catch ex As Exception
+            If sr IsNot Nothing Then sr.Dispose()
             FErro(ex, Me, "")
         End Try
     End Sub
@@ -1175,7 +1179,7 @@ Public Class FRMCRFI7
     ''' </summary>
     Private Sub ProcessarBtn_Click(sender As Object, e As EventArgs) Handles ProcessarBtn.Click
         'inicia o processamento dos dados
-        If DvwCorridas.Visible And DvwCorridas.Rows.Count > 0 And (New String() {cCorridasTagTotais, cCorridasTagExtratos}).Contains(DvwCorridas.Tag.ToString) Then ProcessarAtualizacaoDeCorridas()
+        If DvwCorridas.Visible And DvwCorridas.Rows.Count > 0 And (New String() {cCorridasTagTotais, cCorridasTagExtratos}).Contains(Convert.ToString(DvwCorridas.Tag)) Then ProcessarAtualizacaoDeCorridas()
     End Sub
 
     Private Sub ProcessarAtualizacaoDeCorridas()
@@ -1374,7 +1378,7 @@ Public Class FRMCRFI7
             ProcessarBtn.Visible = True
             DiferencasBtn.Visible = True
             Exit Sub
-        ElseIf DvwCorridas.Visible And DvwCorridas.Tag.ToString = cCorridasTagDiferencas Then
+        ElseIf DvwCorridas.Visible And Convert.ToString(DvwCorridas.Tag) = cCorridasTagDiferencas Then
             DvwCorridas.Visible = False
             DvwCorridas.Tag = Nothing
             FExibirDiferencas()
