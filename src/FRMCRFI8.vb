@@ -415,6 +415,7 @@ Proxima:
          ProcessarBtn.Enabled = (wQtErros + wQtNaoProcessar = Nothing And PodeImportarCorridasRappiPay)
          sr.Close() : sr.Dispose()
       Catch ex As Exception
+         If sr IsNot Nothing Then sr.Dispose()
          FErro(ex, Me, "")
       End Try
    End Sub
@@ -484,7 +485,6 @@ Proxima:
                Catch ex As Exception
                   Erro(String.Format("Linha com erro: {0} (indefinido)", wLinha))
                End Try
-Proxima:
                If iProcessando = cProcessando And wErros = "" And (wTipoOrigem = ERappiPayOrigem.Compra Or (wTipoOrigem = ERappiPayOrigem.Campanha And ConsiderarCreditosDeCampanha)) Then  'v3.54
 
                   wQru = wID
@@ -519,6 +519,7 @@ Proxima:
                   End If
                   If wErros <> "" Then DvwCorridas("erro", iDvwCorridas).Value = wErros : wQtNaoProcessar += 1
                End If
+Proxima:
             Next
             If iProcessando = cVerificando Then
                FDvwCreate(DvwCorridas, aDvwCorridas, True, "")
