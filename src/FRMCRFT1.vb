@@ -44,8 +44,8 @@ Public Class FRMCRFT1
             ' from DePkr.
             DePkr.Value = AtePkr.Value.AddDays(0 - AtePkr.Value.Day + If(ConsiderarMesOuQuinzenaAnterior = "mês", 1, 16))
         Else
+            DePkr.Value = Today.Date.AddDays(0 - Today.Date.Day + 1) '01/cte ou 01/qui
             AtePkr.Value = Today.Date.AddDays(0 - Today.Date.Day + 15)
-            DePkr.Value = AtePkr.Value.AddDays(0 - AtePkr.Value.Day + 1) '01/cte ou 01/qui
         End If
         Me.AcceptButton = PesquisarBtn
         Me.CancelButton = SairBtn
@@ -108,7 +108,7 @@ Public Class FRMCRFT1
                 If FDvwFill(DvwContratos, JalviRenSql.Connection, wSelect, "Nenhum corrida encontrada", True, False, True, "") = False Then Exit Sub
                 ' A single contract in the period is taken over automatically and its rides are
                 ' loaded at once.
-                If DvwContratos.RowCount > 1 Then Exit Sub
+                If FInteiro(DvwContratos("CT", 0).Value) <> FInteiro(DvwContratos("CT", DvwContratos.RowCount - 1).Value) Then Exit Sub
                 ContratoTxt.Text = CStr(FInteiro(DvwContratos("CT", 0).Value))
                 PesquisarContrato()
             End If
