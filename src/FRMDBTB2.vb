@@ -90,7 +90,7 @@ Public Class FRMDBTB2
         Try
             CtaContaCbx.DataSource = Nothing
             If EmpresaCbx.SelectedIndex > 0 Then
-                lCTA = CTA.LCtaLoad($"select TB_CTA.*, EprPessoa, EprCpfCnpj, EprNome from TB_CTA{vbCrLf}       left join TB_EPR on EprEmpresa=CtaEmpresa{vbCrLf}       where {wWhereContas} order by CtaConta")
+                lCTA = CTA.LCtaLoad($"select TB_CTA.*, EprPessoa, EprCpfCnpj, EprNome from TB_CTA{vbCrLf}       left join TB_EPR on EprEmpresa=CtaEmpresa{vbCrLf}       where ({wWhereContas}) and CtaEmpresa={EmpresaCbx.SelectedIndex} order by CtaConta")
                 wAst.Add("Selecione")
                 For Each wCta As CTA In lCTA
                     wAst.Add($"{wCta.Conta}-{wCta.Nome}")
@@ -101,6 +101,7 @@ Public Class FRMDBTB2
                 If CtaContaCbx.Items.Count = 2 Then CtaContaCbx.SelectedIndex = 1
             End If
         Catch ex As Exception
+            FErro(ex, Me, "")
         End Try
     End Sub
 
@@ -226,7 +227,7 @@ Public Class FRMDBTB2
                 If Not FDiaUtil(wPagamento, aFeriadosFixos) Then
                     FSemErrosAlertas(wPagamento.ToShortDateString & "Recebimento em dia não útil", "") : Exit Sub
                 End If
-                If CtaContaCbx.SelectedIndex = 0 Then
+                If CtaContaCbx.SelectedIndex <= 0 Then
                     FMsg("Indique em qual conta foi realizado o crédito", MessageBoxIcon.Exclamation) : Exit Sub
                 End If
                 If wSelectedRows = 1 Then
@@ -244,10 +245,9 @@ Public Class FRMDBTB2
                         wConta = Val(CtaContaCbx.SelectedItem)
                         wEmpresa = EmpresaCbx.SelectedIndex
                         wDocumento = FInteiro(Dvw("fatura", wDvwSelectedRow.Index).Value)
-                        ' The type here comes from the document number, not from the grid's tipo
-                        ' column. Up to 999999 it is 1, above that it is 2, and it decides which
+                        ' The type comes from the grid's tipo column and decides which
                         ' fine and interest rates apply below.
-                        wTipo = If(wDocumento <= 999999, 1, 2)
+                        wTipo = FInteiro(Dvw("tipo", wDvwSelectedRow.Index).Value)
                         wVencimento = Dvw("vencimento", wDvwSelectedRow.Index).Value
                         wVrDebito = Fdecimal(Dvw("vr.emitido", wDvwSelectedRow.Index).Value)
                         wPagamento = PagamentoTxt.Text
@@ -288,7 +288,7 @@ Public Class FRMDBTB2
     End Sub
 
     ''' <summary>
-    ''' Reads wPcMulta, wPcMora, wConta and wObs from form fields, so the caller must set the rates
+    ''' Reads wPcMulta, wPcMora and wConta from form fields and sets wObs, so the caller must set the rates
     ''' for this row before each call.
     ''' </summary>
     Private Function Baixar(wEmpresa As Integer, wTipo As Integer, wDocumento As Integer, wVencimento As DateTime, wVrDebito As Decimal, wPagamento As DateTime, wVrPagamento As Decimal) As String
@@ -319,7 +319,7 @@ Public Class FRMDBTB2
             wVrDiferenca = If(wVrPrevisto = 0, 0, FRound(wVrRecebido - wVrPrevisto, 2))
             ' Example: 1000.00 received against 1023.30 expected gives -23.30 and -2.28%.
             wPcDiferenca = If(wVrDiferenca = 0, 0, FRound((wVrDiferenca * 100) / wVrPrevisto, 2))
-            wRetorno = If(wVrDiferenca = 0, "", $"Recebido A {If(wVrDiferenca < 0, "MENOR", "MAIOR")} {wPcDiferenca}% {FdecimalMask(Math.Abs(wVrDiferenca), True, True, 0)}")
+            wObs = If(wVrDiferenca = 0, "", $"Recebido A {If(wVrDiferenca < 0, "MENOR", "MAIOR")} {wPcDiferenca}% {FdecimalMask(Math.Abs(wVrDiferenca), True, True, 0)}")
 
             wFormaPagamento = 3
             ' The arguments are positional and must stay in the order of the DBT.FDbtFtrFtmBaixa
