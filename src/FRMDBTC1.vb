@@ -325,7 +325,7 @@ Public Class FRMDBTC1
 
 
             ' start hands the HTML file to the program Windows associates with it.
-            wImpressaoBat = String.Format("cmd.exe /c start {1}{0}", vbCrLf, BoletosArquivoHtml)
+            wImpressaoBat = String.Format("cmd.exe /c start """" ""{1}""{0}", vbCrLf, BoletosArquivoHtml)
 
             File.WriteAllText(ImporessaoBat, wImpressaoBat)
 
@@ -452,7 +452,7 @@ Public Class FRMDBTC1
 
             ' This is reached when not sending by e-mail, or when the recipient prompt was
             ' cancelled.
-            Shell(ImporessaoBat, AppWinStyle.Hide)
+            Shell("""" & ImporessaoBat & """", AppWinStyle.Hide)
 
         Catch ex As Exception
             FErro(ex, Me)
