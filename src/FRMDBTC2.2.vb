@@ -315,7 +315,7 @@ Partial Public Class FRMDBTC2
             "         select ''{0}" &
             "       end{0}" &
             "    else{0}" &
-            "       select 'Fatura inexistente ou alterada'{0}" &
+            "       begin rollback tran; select 'Fatura inexistente ou alterada' end{0}" &
             "end try{0}" &
             "begin catch{0}" &
             "  rollback tran{0}" &
@@ -356,7 +356,7 @@ Partial Public Class FRMDBTC2
             "         select ''{0}" &
             "       end{0}" &
             "    else{0}" &
-            "       select 'Fatura inexistente ou alterada'{0}" &
+            "       begin rollback tran; select 'Fatura inexistente ou alterada' end{0}" &
             "end try{0}" &
             "begin catch{0}" &
             "  rollback tran{0}" &
