@@ -228,7 +228,7 @@ Partial Public Class FRMDBTC2
                                        If(EmpresaCbx.SelectedIndex = 0, "", String.Format("Empresa {0} - ",
                                                                                           Val(EmpresaCbx.SelectedItem))),
                                        FStrPeriodo("Relação de títulos recebidos", PagamentoCreditoDePkr, PagamentoCreditoAtePkr)) &
-                    String.Format("{0}", If(ResumirPorCbx.SelectedIndex = 2, " (crédito)", " (pagamento)"))
+                    String.Format("{0}", If(ResumirPorCbx.SelectedIndex = 2 Or PagamentoCreditoDeLbl.Text.StartsWith(cCredito), " (crédito)", " (pagamento)"))
                 If FDvwFill(Me, DvwTitulos, aOk) Then
                     FDvwImpressao(Me, DvwTitulos, aOk, {"vr.emitido", "vr.recebido"}, 1024, 0, "R", False)
                 End If
