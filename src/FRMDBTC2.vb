@@ -124,7 +124,7 @@ Partial Public Class FRMDBTC2
       "(select [pref], [matr], dbo.fDbtMtrValorVencido([matr])[vr.débitos], dbo.fSaldoMotorista([matr], @Data)[créd/déb] from{0}" &
       "(select [pref], [matr] from{0}" &
       "(select MtrPrefixo[pref], MtrMatricula[matr], count(1)[qt.débitos] from TB_DBT{0}" &
-      "        left join TB_FTM on FtmNumero=DbtDocumento{0}" &
+      "        left join TB_FTM on DbtTipo=2 and FtmNumero=DbtDocumento{0}" &
       "        left join TB_MTR on MtrMatricula=FtmMatricula{0}" &
       "        where MtrSituacao=1 and DbtSituacao=1 and DbtVrDebito>0.00 and DbtVencimento<@Data{0}" &
       "        group by MtrPrefixo, MtrMatricula) [T1]) [T2]) [T3]{0}" &
