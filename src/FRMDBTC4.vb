@@ -122,10 +122,10 @@ Public Class FRMDBTC4
 
     Private Sub AjustarPeriodo()
 
-        ' DataAtePkr is held on day 1, so this gives the last day of the month 11 months earlier.
-        ' Example: 1 Apr 2025 gives 1 May 2024, then 31 May 2024.
+        ' DataAtePkr is held on day 1, so this gives the first day of the month 11 months earlier.
+        ' Example: 1 Apr 2025 gives 1 May 2024.
         DataDePkr.Value = DataAtePkr.Value.AddMonths(-11)
-        DataDePkr.Value = DataDePkr.Value.AddDays(-1 + Date.DaysInMonth(DataDePkr.Value.Year, DataDePkr.Value.Month))
+        DataDePkr.Value = DataDePkr.Value.AddDays(-DataDePkr.Value.Day + 1)
 
     End Sub
 
