@@ -26,7 +26,7 @@ Partial Public Class FRMDBTI1
         "        @Vigencia    date,{0}" &
         "        @Mensalidade smallint=101,{0}" &
         "        @Desconto    smallint=421{0}{0}" &
-        "select  top 1 @Vigencia=PrmVigencia from TB_PRM order by PrmVigencia{0}" &
+        "select  top 1 @Vigencia=PrmVigencia from TB_PRM order by PrmVigencia desc{0}" &
         "select  ltrim(str(PrmEmpresa))[empresa], ltrim(str(PrmTipoUnidade))[tipo],{0}" &
         "        PrmValor[valor], ltrim(str(PrmHistorico))+'-'+HtrNome[histórico], IsNull(HtrGrupo,'')[grupo]{0}" &
         "        from tb_prm right join TB_HTR on HtrHistorico=PrmHistorico{0}" &
@@ -56,7 +56,7 @@ Partial Public Class FRMDBTI1
         "        ML.CdbValor[vr.mensal L], DL.CdbValor[vr.desc L] from TB_MTR{0}" &
         "        left join TB_PRM[M]  on M.PrmEmpresa=MtrEmpresa and M.PrmTabela=MtrTabelaMensalidade and M.PrmHistorico=@Mensalidade and M.PrmTipoUnidade=MtrTipoUnidade{0}" &
         "        left join TB_PRM[D]  on D.PrmEmpresa=MtrEmpresa and D.PrmTabela=MtrTabelaMensalidade and D.PrmHistorico=@Desconto    and D.PrmTipoUnidade=MtrTipoUnidade{0}" &
-        "        left join TB_FTM     on FtmNumero=dbo.fFtmNumero(MtrPrefixo, MtrPeriodoMensalidade, case when @Gerar=@GerarDebitosAvulsos then @Vencimento else @Competencia end){0}" &
+        "        left join TB_FTM     on FtmNumero=dbo.fFtmNumero(MtrPrefixo, case when @Gerar=@GerarDebitosAvulsos then 0 else MtrPeriodoMensalidade end, case when @Gerar=@GerarDebitosAvulsos then @Vencimento else @Competencia end){0}" &
         "        left join TB_CDB[ML] on ML.CdbMatricula=MtrMatricula and ML.CdbHistorico=@Mensalidade{0}" &
         "        left join TB_CDB[DL] on DL.CdbMatricula=MtrMatricula and DL.CdbHistorico=@Desconto{0}" &
         "        where MtrSituacao=1 and isnull(MtrDescMensalidade,0.00)<100.00{4}{5}{0}" &
