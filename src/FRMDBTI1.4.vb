@@ -6,6 +6,8 @@ Imports JalviRenComponentes
 Partial Public Class FRMDBTI1
     Inherits Form
 
+    Private wErroCdb As Boolean
+
     'wPesquisado - Onde está sendo usado
     '1=Lançar mensalidade
     '2=Gerar débitos avulsos
@@ -35,6 +37,7 @@ Partial Public Class FRMDBTI1
             If PrefixosTxt.Text <> "" Then
                 aPrefixos = PrefixosTxt.Text.Split(",")
                 For x As Integer = 0 To aPrefixos.Length - 1
+                    aPrefixos(x) = aPrefixos(x).Trim
                     If aPrefixos(x).Contains("-") Then
                         aPrefixosIF = aPrefixos(x).Split("-")
 
@@ -266,10 +269,11 @@ Partial Public Class FRMDBTI1
 
                     ' Code 101 receives the monthly fee and code 421 the early-payment value, both
                     ' with 30 days and no installments.
+                    wErroCdb = False
                     FAtualizarCdb(wMatricula, 101, 30, 0, 0, wVrMensalidade)
                     FAtualizarCdb(wMatricula, 421, 30, 0, 0, wVrPgtoEmDia)
 
-                    wQtTotal += 1
+                    If Not wErroCdb Then wQtTotal += 1
                 End If
             Next
 
@@ -319,6 +323,7 @@ Partial Public Class FRMDBTI1
             End Using
         Catch ex As Exception
             ' Errors are handled here, so the caller's loop goes on with the next driver.
+            wErroCdb = True
             FErro(ex, Me)
         End Try
     End Sub
