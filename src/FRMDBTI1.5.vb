@@ -46,7 +46,7 @@ Partial Public Class FRMDBTI1
             If Not FTxtCorretos(New TextBox() {DiasAvulsosTxt, ValorAvulsoTxt, ParcelaAvulsaTxt, CompetenciaAvulsaTxt, DescricaoAvulsaTxt}, True) Then
                 Exit Sub
             End If
-            If wVencimento < Today.Date.AddDays(-13) Then
+            If wVencimento < Today.Date.AddDays(-180) Then
                 wMsg &= "Vencido há mais de 180 dias{0}"
             End If
             If wVencimento > Today.Date.AddDays(1130) Then
@@ -249,6 +249,10 @@ Partial Public Class FRMDBTI1
             Next
         Catch xErr As Exception
             FErro(xErr, Me, "")
+            FFrmDefault(Me, False)
+            Pgb.Visible = False
+            StatusTxt.Visible = True
+            DvwMotoristas.Visible = True
             Exit Sub
         End Try
 
@@ -263,7 +267,7 @@ Partial Public Class FRMDBTI1
             Else
                 ErrosTxt.Text &= $"{vbCrLf}{wQtErros} lançamento(s) com erro{vbCrLf}"
             End If
-            FTxtTextoCor(StatusTxt, String.Format("{0} boleto(s) gerado(s) / R$ {1}{2}", wQtTotal, Format(wVrTotal, "###,###,##0.00"), If(ErrosTxt.Text <> "", " (com erro)", "")), If(ErrosTxt.Text <> "", Color.Yellow, Color.LightGreen), True)
+            FTxtTextoCor(StatusTxt, String.Format("{0} boleto(s) gerado(s) / R$ {1}{2}", DvwLancamentos.RowCount - wQtErros, Format(wVrTotal, "###,###,##0.00"), If(ErrosTxt.Text <> "", " (com erro)", "")), If(ErrosTxt.Text <> "", Color.Yellow, Color.LightGreen), True)
             If BoletosGeradosQt = 0 Then
                 FSemErrosAlertas("Não foi gerado nenhum boleto", "")
             Else
@@ -337,6 +341,7 @@ Partial Public Class FRMDBTI1
                 File.Delete(BoletosGeradosArquivo)
             Catch xErr As Exception
                 FMsg($"Não foi possível acessar o arquivo{L}{L}{BoletosGeradosArquivo}", MessageBoxIcon.Exclamation)
+                BoletosGeradosSw_Append()
                 Exit Sub
             End Try
             If Not BoletosGeradosSw_Append() Then
