@@ -303,7 +303,7 @@ Partial Public Class FRMDBTI1
                 Else
                     ErrosTxt.Text &= String.Format("{0}{1} lançamento(s) com erro{0}", vbCrLf, wQtErros)
                 End If
-                FTxtTextoCor(StatusTxt, String.Format("{0} boleto(s) gerado(s) / R$ {1}{2}", wQtTotal, Format(wVrTotal, "###,###,##0.00"), If(ErrosTxt.Text = "", "", " (com erro)")), If(ErrosTxt.Text = "", Color.LightGreen, Color.Yellow), True)
+                FTxtTextoCor(StatusTxt, String.Format("{0} boleto(s) gerado(s) / R$ {1}{2}", wBoleto.Count, Format(wVrTotal, "###,###,##0.00"), If(ErrosTxt.Text = "", "", " (com erro)")), If(ErrosTxt.Text = "", Color.LightGreen, Color.Yellow), True)
                 ' The count is never reset here, so printing stays enabled once any invoice has
                 ' been generated while the form is open.
                 ImprimirBoletosBtn.Enabled = BoletosGeradosQt > 0
@@ -316,6 +316,9 @@ Partial Public Class FRMDBTI1
             End Try
         Catch ex As Exception
             FErro(ex, Me, "")
+            Pgb.Visible = False
+            StatusTxt.Visible = True
+            DvwMotoristas.Visible = True
             Exit Try
         End Try
         FFrmDefault(Me, False)
