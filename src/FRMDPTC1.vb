@@ -153,9 +153,14 @@ Public Class FRMDPTC1
                     ' this query.
                     wWhere += String.Format("          and DptDtDeposito={1}{0}", vbCrLf, FSqlDtHr(DvwResumo("data", e.RowIndex).Value, False, ""))
                 Else
-                    ' Narrows by depositor type and matrícula only, although prefixo is also part
-                    ' of the grouping.
-                    wWhere += String.Format("          and DptTpDepositante={1} and DptMatricula={2}{0}", vbCrLf, FInteiro(DvwResumo("tipo dep", e.RowIndex).Value), FInteiro(DvwResumo("matrícula", e.RowIndex).Value))
+                    ' Narrows by depositor type, prefixo and matrícula, within the search's period.
+                    wWhere += String.Format("          and DptTpDepositante={1} and isnull(DptPrefixo,0)={3} and DptMatricula={2}{0}", vbCrLf, FInteiro(DvwResumo("tipo dep", e.RowIndex).Value), FInteiro(DvwResumo("matrícula", e.RowIndex).Value), FInteiro(DvwResumo("prefixo", e.RowIndex).Value))
+                    If DtDepositoDeVisible Then
+                        wWhere += String.Format("          and DptDtDeposito>={1}{0}", vbCrLf, FSqlDtHr(wDtDepositoDe, False, ""))
+                    End If
+                    If DtDepositoAteVisible Then
+                        wWhere += String.Format("          and DptDtDeposito<={1}{0}", vbCrLf, FSqlDtHr(wDtDepositoAte, False, ""))
+                    End If
                 End If
                 DvwLancamentos.Visible = False
                 VrSaldoRdTxt.Visible = False
