@@ -36,10 +36,10 @@ Partial Public Class FRMDPTI1
                 wPerfilDiferenciado = FInteiro(wRdComPerfilDiferenciado.Split("|")(0))
                 ' The field must hold at least five "|"-separated parts or the indexes below
                 ' throw, and the outer Catch then skips the rest of the form setup. The contract
-                ' and payment-form lists are split on commas.
+                ' and payment-form lists are split on semicolons.
                 PerfilDiferenciadoChk.Text = wRdComPerfilDiferenciado.Split("|")(1)
-                aContratosDiferenciados = wRdComPerfilDiferenciado.Split("|")(2).Split(",")
-                aFormaPagtoDiferenciados = wRdComPerfilDiferenciado.Split("|")(3).Split(",")
+                aContratosDiferenciados = wRdComPerfilDiferenciado.Split("|")(2).Split(";")
+                aFormaPagtoDiferenciados = wRdComPerfilDiferenciado.Split("|")(3).Split(";")
                 PodeInformarValorDiferenciado = FBoolean(wRdComPerfilDiferenciado.Split("|")(4))
             End If
 
