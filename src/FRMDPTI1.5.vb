@@ -28,7 +28,7 @@ Partial Public Class FRMDPTI1
 
             If FDataValida(DtDepositoTxt, 730, 0, False, Date.MinValue) = False Then wErro += "Data de depósito com erro{0}"
 
-            If FDepositanteValido() = False Then wErro += {"", "Prefixo com erro{0}", "Contrato com erro{0}"}(TpDepositanteCbx.SelectedIndex)
+            If FDepositanteValido() = False Then wErro += {"", "Prefixo com erro{0}", "Contrato com erro{0}"}(Math.Max(0, TpDepositanteCbx.SelectedIndex))
 
             If FValorValido(QtBoletosInfTxt, 4, 0, "", TpDepositanteCbx.SelectedIndex = 1 Or RdComImagens, False, "", 0D) = False Then wErro += "Quant. vouchers com erro{0}"
             If FValorValido(VrBoletosInfTxt, 6, 2, "", TpDepositanteCbx.SelectedIndex = 1 Or RdComImagens, False, "", 0D) = False Then wErro += "Valor vouchers com erro{0}"
@@ -121,6 +121,7 @@ Partial Public Class FRMDPTI1
                     Exit Try
                 Else
                     DepositanteTxt.Text = DvwDepositantes("contrato", 0).Value.ToString
+                    UInt64.TryParse(DepositanteTxt.Text, wDepositante)
                 End If
             End If
             wOk = FDptContratoValido(wDepositante)
