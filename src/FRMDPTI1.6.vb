@@ -126,7 +126,7 @@ Partial Public Class FRMDPTI1
         ' code on the form may read afterwards.
         If CRFcorrida.StatusLeitura = 0 Then
             cMtrCorrida = New MTR(wPrefixo.ToString)
-            Return cMtrDepositante.AceitarBoletosTerceiros Or wPrefixo = cDPT.Prefixo Or wPrefixo = cMtrCorrida.PrefixoOutro
+            Return cMtrDepositante.AceitarBoletosTerceiros Or wPrefixo = cDPT.Prefixo Or wPrefixo = cMtrDepositante.PrefixoOutro
         Else
             ' With a ride read, the typed prefix must match the ride's own prefix before any
             ' ownership rule is tried.
