@@ -303,7 +303,7 @@ NaoPassou:
 
                 wTextoHtml = wTextoHtml.Replace("[QtBoletos]", FInteiroMask(QtBoletosTxt.Text, 0, False))
                 wTextoHtml = wTextoHtml.Replace("[VrBoletos]", FdecimalMask(VrBoletosTxt.Text, True, False, 0))
-                wTextoHtml = wTextoHtml.Replace("[TxBoletos]", FdecimalMask(QtWappaTxt.Text, True, False, 0))
+                wTextoHtml = wTextoHtml.Replace("[TxBoletos]", FdecimalMask(cDPT.TxBoletos, True, False, 0))
                 wTextoHtml = wTextoHtml.Replace("[VrDeposito]", FdecimalMask(VrDepositoTxt.Text, True, False, 0))
 
                 ' A zero bank code prints empty. For example, 1 gives "001", while 0 gives "000"
@@ -314,7 +314,7 @@ NaoPassou:
                 wTextoHtml = wTextoHtml.Replace("[Agencia]", $"{cMtrDepositante.Agencia}{If(cMtrDepositante.Agencia = 0, "", "-" & cMtrDepositante.AgenciaDv)}")
                 wTextoHtml = wTextoHtml.Replace("[Conta]", $"{cMtrDepositante.Conta}{If(cMtrDepositante.Conta = 0 Or cMtrDepositante.ContaDv = "", "", $"-{cMtrDepositante.ContaDv}")}")
                 wTextoHtml = wTextoHtml.Replace("[PessoaTitular]", If(cMtrDepositante.PessoaTitular = 1, "CPF", If(cMtrDepositante.PessoaTitular = 2, "CNPJ", "")))
-                wTextoHtml = wTextoHtml.Replace("[CpfCnpjTitular]", FCpfCnpj(cMtrDepositante.Pessoa, cMtrDepositante.CpfCnpj, False))
+                wTextoHtml = wTextoHtml.Replace("[CpfCnpjTitular]", If(cMtrDepositante.CpfCnpjTitular = 0, FCpfCnpj(cMtrDepositante.Pessoa, cMtrDepositante.CpfCnpj, False), FCpfCnpj(cMtrDepositante.PessoaTitular, cMtrDepositante.CpfCnpjTitular, False)))
                 wTextoHtml = wTextoHtml.Replace("[NomeTitular]", cMtrDepositante.NomeTitular)
                 IO.File.WriteAllText(wNomeArquivoHtml, wTextoHtml)
 
