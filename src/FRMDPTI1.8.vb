@@ -217,7 +217,7 @@ Partial Public Class FRMDPTI1
         Try
             wFaturarContrato = FInteiro(DvwResumo("contrato", RowIndex).Value)
             If BloquearGeracaoDeFaturasParaContratosSemPrestador Then
-                wSelect = $"select 'True' from TB_DMC where DmcPrestador=0 and DmcContrato={FSqlNumeric(-wFaturarContrato, "", True)}"
+                wSelect = $"select 'True' from TB_DMC where DmcPrestador=0 and DmcContrato={FSqlNumeric(FInteiro(wFaturarContrato), "", True)}"
                 ContratoBloqueado = FBoolean(FSqlExecuteScalar(wSelect))
                 ' The blocked state disables generation even when the message is suppressed.
                 If ContratoBloqueado And ExibirMensagemVencimentoDiferenciado Then FMsg($"Este contrato não pode ser faturado{vbCrLf}Cobrar apenas taxas administrativas da cooperativa", MessageBoxIcon.Exclamation)
