@@ -89,6 +89,7 @@ Partial Public Class FRMDPTI1
             ' The buttons act only on tab 1. From any other tab the first click just switches to
             ' it.
             If DepositoTbc.SelectedIndex = 1 Then
+                If DvwResumoBoletos.RowCount = 0 Then Exit Sub
                 With FRMDPTI2
                     .aConferirTxt.Text = ""
                     For iRowIndex As Integer = 0 To DvwResumoBoletos.RowCount - 1
