@@ -91,7 +91,7 @@ Partial Public Class FRMDPTI3
                                               "    select  @Data=CrfData, @Contrato=CrfContrato, @Deposito=CrfDeposito, @Fatura=CrfFatura, @FormaPagto=CrfFormaPagto, @Situacao=CrfSituacao, @VrCorrida=CrfVrCorrida,{0}" +
                                               "            @Status=case when isnull(CrfFormaPagto,0)=@eBoletoEletronico and (isnull(CrfDeposito,0)>0 or isnull(CrfFatura,0)>0) then '' else 'Alteração não permitida: forma pagto/situação' end{0}" +
                                               "            from TB_CRF where CrfPrestador=@Prestador and CrfTipoQru=@TipoQru and CrfQru=@Qru{0}{0}" +
-                                              "    select  @Inicio=DmcInicio, @DescVoucher=DmcDescVoucher, @DescEletronico=DmcDescEletronico, @CliVoucher=DmcCliVoucher, @CliEletronico=DmcCliEletronico from TB_DMC{0}" +
+                                              "    select  top 1 @Inicio=DmcInicio, @DescVoucher=DmcDescVoucher, @DescEletronico=DmcDescEletronico, @CliVoucher=DmcCliVoucher, @CliEletronico=DmcCliEletronico from TB_DMC{0}" +
                                               "            where DmcPrestador=0 and DmcContrato=@Contrato and DmcInicio<=@Data order by DmcInicio desc{0}{0}" +
                                               "    select  @Status='Esta corrida já tem imagem associada' from TB_IBL where IblPrestador=@Prestador and IblTipoQru=@TipoQru and IblQru=@Qru and @Status=''{0}{0}" +
                                               "    if @Status='' and isnull(@Deposito,0)>0 and isnull(@DescVoucher,0.00)<>isnull(@DescEletronico,0.00) set @Status='Alteração não permitida: implica em alteração no valor pago ao motorista'{0}" +
@@ -122,8 +122,8 @@ Partial Public Class FRMDPTI3
                                                           "            @Id          bigint={4}{0}" +
                                                           "            @eVoucher    tinyint=2,{0}" +
                                                           "            @eEletronico tinyint=8{0}{0}" +
-                                                          "    update  TB_CRF set CrfFormaPagto=@eEletronico, CrfId=null where CrfPrestador=1 and CrfTipoQru=@TipoQru and CrfQru=@Qru and CrfFormaPagto=@eVoucher{0}" +
-                                                          "    delete  TB_IBL where IblPrestador=1 and IblTipoQru=@TipoQru and IblQru=@Qru and IblId=@Id{0}" +
+                                                          "    update  TB_CRF set CrfFormaPagto=@eEletronico, CrfId=null where CrfPrestador=@Prestador and CrfTipoQru=@TipoQru and CrfQru=@Qru and CrfFormaPagto=@eVoucher{0}" +
+                                                          "    delete  TB_IBL where IblPrestador=@Prestador and IblTipoQru=@TipoQru and IblQru=@Qru and IblId=@Id{0}" +
                                                           "    select ''[status]{0}" +
                                                           "    commit tran{0}" +
                                                           "end try{0}" +
@@ -205,9 +205,10 @@ Partial Public Class FRMDPTI3
                                                          "            @TipoQru     tinyint={2}{0}" +
                                                          "            @Qru         int={3}{0}" +
                                                          "            @Id          bigint={4}{0}" +
-                                                         "            @eFinalizada tinyint=2{0}{0}" +
-                                                         "    update  TB_CRF set CrfDeposito=null, CrfId=null, CrfUsuarioDep=null, CrfDtHrDeposito=null, CrfSituacao=@eFinalizada where CrfPrestador=1 and CrfTipoQru=@TipoQru and CrfQru=@Qru{0}" +
-                                                         "    delete  TB_IBL where IblPrestador=1 and IblTipoQru=@TipoQru and IblQru=@Qru and IblId=@Id{0}" +
+                                                         "            @eFinalizada tinyint=2,{0}" +
+                                                         "            @eDepositada tinyint=3{0}{0}" +
+                                                         "    update  TB_CRF set CrfDeposito=null, CrfId=null, CrfUsuarioDep=null, CrfDtHrDeposito=null, CrfSituacao=case when CrfSituacao=@eDepositada then @eFinalizada else CrfSituacao end where CrfPrestador=@Prestador and CrfTipoQru=@TipoQru and CrfQru=@Qru{0}" +
+                                                         "    delete  TB_IBL where IblPrestador=@Prestador and IblTipoQru=@TipoQru and IblQru=@Qru and IblId=@Id{0}" +
                                                          "    select ''[status]{0}" +
                                                          "    commit tran{0}" +
                                                          "end try{0}" +
@@ -328,7 +329,7 @@ Partial Public Class FRMDPTI3
                                                    "       sum(case when DbtSituacao=2 and isnull(CrfDeposito,0)<=0 then CrfVrCorrida else 0.00 end)[disponível],{0}" +
                                                    "       sum(case when DbtSituacao=1 and DbtVencimento<convert(date, sysdatetime()) then CrfVrCorrida else 0.00 end)[em atraso],{0}" +
                                                    "       sum(case when DbtSituacao=1 and DbtVencimento between convert(date, sysdatetime()) and dateadd(d, 15, sysdatetime()) then CrfVrCorrida else 0.00 end)[até 15 dias],{0}" +
-                                                   "       sum(case when DbtSituacao=1 and DbtVencimento between dateadd(d, 16, sysdatetime()) and dateadd(d, 30, sysdatetime()) then CrfVrCorrida else 0.00 end)[até 30 dias],{0}" +
+                                                   "       sum(case when DbtSituacao=1 and DbtVencimento between dateadd(d, 16, convert(date, sysdatetime())) and dateadd(d, 30, sysdatetime()) then CrfVrCorrida else 0.00 end)[até 30 dias],{0}" +
                                                    "       sum(case when DbtSituacao=1 and DbtVencimento>dateadd(d, 30, sysdatetime()) then CrfVrCorrida else 0.00 end)[+30 dias],{0}" +
                                                    "       sum(case when CrfFatura is null then CrfVrCorrida else 0.00 end)[a faturar], sum(CrfVrCorrida)[total] from TB_CRF{0}" +
                                                    "       left join TB_DPT on DptDeposito=CrfDeposito{0}" +
