@@ -106,6 +106,7 @@ Partial Public Class FRMDPTI3
                                         wDsContratante = $"_{cCldAtual.IdTransbordo}"
                                 End Select
                             End If
+                            If BoletoPbx.Image IsNot Nothing Then BoletoPbx.Image.Dispose()
                             BoletoPbx.Image = Image.FromStream(New MemoryStream(aImagem))
                             BoletoPbx.Visible = True
                             ' The name follows the qru_<qru>_<type> pattern that
@@ -116,7 +117,9 @@ Partial Public Class FRMDPTI3
                             wArquivoLocal = $"{wPastaImagens}\qru_{wContrato}{wDsContratante}.jpeg".Replace("\"c, Path.DirectorySeparatorChar)
                             ' The bytes are decoded a second time and re-encoded as JPEG on save,
                             ' whatever their original format.
-                            Image.FromStream(New MemoryStream(aImagem)).Save(wArquivoLocal, System.Drawing.Imaging.ImageFormat.Jpeg)
+                            Using wImagemSalva As Image = Image.FromStream(New MemoryStream(aImagem))
+                                wImagemSalva.Save(wArquivoLocal, System.Drawing.Imaging.ImageFormat.Jpeg)
+                            End Using
                             ' This keeps the full nrChamado, prefix included, as a comma-separated
                             ' list for FRMCRFI2.
                             wQrusImagens &= $"{If(wQrusImagens = "", "", ",")}{wCliente}"
@@ -378,6 +381,9 @@ Partial Public Class FRMDPTI3
                             Catch ex As Exception
                                 FTxtTextoCor(StatusTxt, Err.Description, Color.Yellow)
                             End Try
+                            BoletoPbx.BringToFront()
+                            BoletoPbx.Visible = True
+                            ExibirDadosDaCorrida(If(wQru = 0, EAcao.Inicializar, EAcao.Habilitar))
                         Else
                             FTxtTextoCor(StatusTxt, wStatus, Color.Yellow)
                         End If
