@@ -84,7 +84,7 @@ Partial Public Class FRMDPTI3
             End If
 
             If wImagemNecessaria Then
-                If Not {".png", ".jpg", ".jpeg"}.Contains(wFileInfo.Extension) Then
+                If Not {".png", ".jpg", ".jpeg"}.Contains(wFileInfo.Extension.ToLowerInvariant()) Then
                     wErros &= $"Só são permitidos arquivos nos formatos: png jpg jpeg{vbNewLine}"
                 End If
             End If
@@ -288,8 +288,7 @@ Partial Public Class FRMDPTI3
             BoletoPbx.Visible = False
             BoletoPbx.Load(cEPR.UrlLogo)
             ' A file that no longer exists counts as already moved and returns True. Only a failed
-            ' delete or move returns False. Errors reported through FErro still fall through to
-            ' True.
+            ' delete or move returns False. Errors reported through FErro also return False.
             If File.Exists(wArquivoLocal) Then
                 wFileInfo = New FileInfo(wArquivoLocal)
                 ' The trash folder sits next to the image and is named "lixeira." plus today's
@@ -309,6 +308,7 @@ Partial Public Class FRMDPTI3
             End If
         Catch ex As Exception
             FErro(ex, Me, "")
+            Return False
         End Try
         Return True
     End Function
