@@ -280,7 +280,7 @@ Partial Public Class FRMDPTI3
                     If wCell.RowIndex >= 0 Then
                         wRD = FInteiro(DvwRecibos("RD", wCell.RowIndex).Value)
                         If FYesNo($"Quer realmente desconsiderar o RD {wRD} ?") = DialogResult.No Then Exit Sub
-                        FMsg($"RD {DvwRecibos.SelectedRows("depósito")}", MessageBoxIcon.Exclamation)
+                        FMsg($"RD {wRD}", MessageBoxIcon.Exclamation)
                     End If
                 End If
             End If
