@@ -79,7 +79,7 @@ Partial Public Class FRMFTRC1
         Dim L1 As String = ""
         wLinkNfFatura = ""
         If (cFTR.Nf > 0) And (cFTR.UrlXml <> "") Then
-            L1 = String.Format("<a href='{0}{1}'", lEmpresaDados(cFTR.Empresa).ImgSrc, cFTR.UrlXml) & String.Format(" download='{0}_nf_{1}_fatura_{2}.xml'>&nbsp;XML</a></td>{3}", lEmpresaDados(cFTR.Empresa).NomeFantasia.Replace(" ", ""), cFTR.Nf, cFTR.Fatura, L)
+            L1 = String.Format("<a href='{0}{1}'", lEmpresaDados(cFTR.Empresa).ImgSrc, cFTR.UrlXml) & String.Format(" download='{0}_nf_{1}_fatura_{2}.xml'>&nbsp;XML</a>{3}", lEmpresaDados(cFTR.Empresa).NomeFantasia.Replace(" ", ""), cFTR.Nf, cFTR.Fatura, L)
         End If
         Dim Titulo2 As String
         If cFTR.CodigoVerificacao = "" Then
@@ -89,10 +89,10 @@ Partial Public Class FRMFTRC1
         Else
             Titulo2 = "/NF:"
             If PadraoLinkNfe = "NF São Paulo" Then
-                wLinkNfFatura = String.Format("<a href='https://nfe.prefeitura.sp.gov.br/contribuinte/notaprint.aspx?inscricao={0}&", lEmpresaDados(cFTR.Empresa).Ccm) & String.Format("nf={0}&verificacao={1}'", cFTR.Nf, cFTR.CodigoVerificacao) & String.Format(" target='_blank'>NF {0}{1}</a>", cFTR.Nf, L1)
+                wLinkNfFatura = String.Format("<a href='https://nfe.prefeitura.sp.gov.br/contribuinte/notaprint.aspx?inscricao={0}&", lEmpresaDados(cFTR.Empresa).Ccm) & String.Format("nf={0}&verificacao={1}'", cFTR.Nf, cFTR.CodigoVerificacao) & String.Format(" target='_blank'>NF {0}</a>{1}", cFTR.Nf, L1)
                 LinkNfFatura = String.Format("&nbsp&nbsp&nbsp/&nbsp&nbsp&nbsp{0}", wLinkNfFatura)
             ElseIf PadraoLinkNfe = "GINFES/4" Then
-                wLinkNfFatura = String.Format("<a href='http://visualizar.ginfes.com.br/report/consultarNota?__report=nfs_ver4&cdVerificacao={0}", cFTR.CodigoVerificacao) & String.Format("&numNota={0}&cnpjPrestador={1}' target='_blank'>{2}{3}</a>", cFTR.Nf, lEmpresaDados(cFTR.Empresa).CpfCnpjMask, cFTR.Nf, L1)
+                wLinkNfFatura = String.Format("<a href='http://visualizar.ginfes.com.br/report/consultarNota?__report=nfs_ver4&cdVerificacao={0}", cFTR.CodigoVerificacao) & String.Format("&numNota={0}&cnpjPrestador={1}' target='_blank'>{2}</a>{3}", cFTR.Nf, lEmpresaDados(cFTR.Empresa).CpfCnpjMask, cFTR.Nf, L1)
                 LinkNfFatura = String.Format("&nbsp&nbsp&nbsp/&nbsp&nbsp&nbsp{0}", wLinkNfFatura)
             Else
                 wLinkNfFatura = ""
@@ -153,7 +153,7 @@ Partial Public Class FRMFTRC1
                     Replace("[CldCpfCnpj]", (cCLD.CpfCnpjMask & " ").Split(" ")(1)).
                     Replace("[CldRgInscr]", cCLD.RgInscr).
                     Replace("[FtrVencimento]", wFtrVencimento).
-                    Replace("[FtrVrLiquido]", FdecimalMask(cFTR.VrLiquido - cFTR.TarifaBoleto, True, True, 0)).
+                    Replace("[FtrVrLiquido]", FdecimalMask(cFTR.VrLiquido - EmitirNF, True, True, 0)).
                     Replace("[CcCab]", CcCab).
                     Replace("[CldCcTitulo]", cCLD.CcTitulo).
                     Replace("[CrLf]", vbCrLf).
