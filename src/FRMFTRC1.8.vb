@@ -138,8 +138,8 @@ Partial Public Class FRMFTRC1
         Dim wPcMora As Decimal = FRound(wFtrVrLiquido * wFtrPcMora, 2)
         ' Late charge is the fine plus the daily interest times the days from due date to payment
         ' date. Example: net 1000.00, fine 0.02 and interest 0.00033 give 20.00 + 0.33 × 10 days =
-        ' 23.30. With no payment date there is no charge.
-        Dim wValorPagamentoReal As Decimal = If(PagamentoTxt.Text = "", 0, FRound(wPcMulta + wPcMora * (CDate(PagamentoTxt.Text) - CDate(wFtrVencimento)).Days, 2))
+        ' 23.30. With no payment date, or one not after the due date, there is no charge.
+        Dim wValorPagamentoReal As Decimal = If(PagamentoTxt.Text = "" OrElse CDate(PagamentoTxt.Text) <= CDate(wFtrVencimento), 0, FRound(wPcMulta + wPcMora * (CDate(PagamentoTxt.Text) - CDate(wFtrVencimento)).Days, 2))
         Dim wValor As Decimal = FRound(wFtrVrLiquido + wValorPagamentoReal, 2)
         ' With a payment date, that date replaces the due date on the slip and in the barcode. The
         ' instructions then say not to accept payment after it.
@@ -208,10 +208,11 @@ Partial Public Class FRMFTRC1
 
     ''' <summary>
     ''' Converts an .html file into a .pdf next to it and returns a message string. On success it
-    ''' returns wStatus as it stands; only the failure path sets it here.
+    ''' returns wStatus cleared to ""; only the failure path puts a message in it here.
     ''' </summary>
     Private Function FDinkToPdf(Optional wHtmlFile_UTF8 As String = "") As String
         Dim wDateBegin As Date = Now
+        wStatus = ""
         Try
             If wHtmlFile_UTF8 = "" Then Return "Não foi informado o nome do arquivo"
             ' The check ignores case and accepts only ".html", not ".htm".
