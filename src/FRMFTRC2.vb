@@ -69,7 +69,7 @@ Public Class FRMFTRC2
             wWhere &= If(Me.DbtSituacaoCbx.SelectedIndex = 0, "", If(wWhere = "", "", " and ") & $"DbtSituacao={Me.DbtSituacaoCbx.SelectedIndex}")
             ' A date clause always follows, so wWhere is never empty and "where {1}" stays valid.
             wWhere &= If(wWhere = "", "", " and ")
-            If {EDbtSituacao.Todas, EDbtSituacao.EmAberto}.Contains(CType(Me.DbtSituacaoCbx.SelectedIndex, EDbtSituacao)) Then
+            If Me.DbtSituacaoCbx.SelectedIndex = 0 Then
                 wWhere &= $"FtrFaturamento between {FSqlData(Me.DePkr.Value.Date, "")} and {FSqlData(Me.AtePkr.Value.Date, "")}"
             ElseIf Me.DbtSituacaoCbx.SelectedIndex = 2 Then
                 wWhere &= $"DbtPagamento between {FSqlData(Me.DePkr.Value.Date, "")} and {FSqlData(Me.AtePkr.Value.Date, "")}"
