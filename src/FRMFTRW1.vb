@@ -105,6 +105,8 @@ Public Class FRMFTRW1
 
             wSelect = String.Format(wSelectResumo, vbCrLf, wWhere)
 
+            StatusTxt.Visible = False
+
             If Not FDvwFill(DvwResumo, Publico.JalviRenSql.Connection, wSelect, "", True, False, True, "") Then FTxtTextoCor(StatusTxt, "Nenhuma fatura encontrada", Color.Tomato, True)
 
             ' When exactly one contract is found, it is selected and shown at once, and publishing
@@ -118,8 +120,6 @@ Public Class FRMFTRW1
                     Postar()
                 End If
             End If
-
-            StatusTxt.Visible = False
 
             ' After a search that found several contracts, the field is cleared and the url column
             ' widened to show the published addresses.
@@ -165,7 +165,7 @@ Public Class FRMFTRW1
     Private Sub Postar()
         Dim lLinhas As New List(Of Integer)
         Dim wArquivo As String, wLinha As String
-        Dim wArquivoCld, wArquivoXls As StreamWriter
+        Dim wArquivoCld As StreamWriter = Nothing, wArquivoXls As StreamWriter = Nothing
 
         Dim wEmpresa As Integer, wContrato As Integer, wFatura As Integer
         Dim wPreNf As String, wNf As Integer, wCodVer As String, wBoleto As Integer, wFaturamento As Date, wVencimento As Date, wVrDebito As Decimal, wPagamento As Date, wVrPagamento As Decimal
@@ -407,7 +407,7 @@ Public Class FRMFTRW1
                                          .Replace("[VrDebito]", FdecimalMask(wVrDebito, True, False, 0)) _
                                          .Replace("[Pagamento]", If(wSituacao = 2, Format(wPagamento, "dd/MM"), "<font color=""red"">em aberto</font>")) _
                                          .Replace("[VrPagamento]", If(wVrPagamento = 0, "&nbsp;", FdecimalMask(wVrPagamento, True, False, 0))) _
-                                         .Replace("[Vouchers]", If(wUrlVch = "&nbsp;", "", wUrlVch)) _
+                                         .Replace("[Vouchers]", wVchLinha) _
                                          .Replace("[Xls]", wXlsLinha)
 
                         wArquivoCld.Write(wLinha)
@@ -431,12 +431,14 @@ Public Class FRMFTRW1
                         ' This keeps it apart from the invoice rows, which are keyed by empresa
                         ' and fatura.
                         wInsertUpdate = String.Format(wInsertUpdatePst, vbCrLf, FSqlNumeric(0, ",", False), FSqlNumeric(1, ",", True), FSqlNumeric(wContrato, ",", True), FSqlStr("CLD", True, ","), FSqlStr(wArquivoWeb, True, ","), FSqlStr(Publico.wpLogin, True, ","))
-                        FSqlExecuteScalar(wInsertUpdate, Publico.JalviRenSql.Connection)
+                        wLinha = FSqlExecuteScalar(wInsertUpdate, Publico.JalviRenSql.Connection)
+                        If FSemErrosAlertas(wLinha, "") Then
+                            DvwResumo.Item("url", lLinhas.Item(wLin)).Value = Publico.lEmpresaDados(0).ImgSrc + wArquivoWeb
+                            ' Example: contract 123 shows as "sim 000123".
+                            DvwResumo.Item("postado", lLinhas.Item(wLin)).Value = "sim " + DvwResumo.Item("contrato", lLinhas.Item(wLin)).Value.ToString.PadLeft(6, "0")
+                        End If
                     End If
 
-                    DvwResumo.Item("url", lLinhas.Item(wLin)).Value = Publico.lEmpresaDados(0).ImgSrc + wArquivoWeb
-                    ' Example: contract 123 shows as "sim 000123".
-                    DvwResumo.Item("postado", lLinhas.Item(wLin)).Value = "sim " + DvwResumo.Item("contrato", lLinhas.Item(wLin)).Value.ToString.PadLeft(6, "0")
                     DvwResumo.CurrentCell = DvwResumo.Item("postado", lLinhas.Item(wLin))
                     DvwResumo.Refresh()
                 End If
@@ -454,6 +456,8 @@ Public Class FRMFTRW1
 
         Catch ex As Exception
             FErro(ex, Me, "")
+            If wArquivoCld IsNot Nothing Then wArquivoCld.Close()
+            If wArquivoXls IsNot Nothing Then wArquivoXls.Close()
         End Try
 
         ' FErro catches every exception, so the cursor and the form are restored after a failure
