@@ -353,7 +353,7 @@ Public Class FRMLDPC1
                                        " select DbtConta[conta], DbtCredito[data], DbtDocumento[lançto], 002[hist], 'rec.motoristas'[descrição],{0}" +
                                        "        DbtDocumento[nr doc/nf], isnull(MtrPrefixo, MtrExPrefixo)[ct/pref], JalviRen.dbo.fCpfCnnpj(MtrPessoa, MtrCpfCnpj)[cpf/cnpj], MtrNome[nome/empresa],{0}" +
                                        "        DbtVrPagamento[crédito], 0.00[débito], 0.00[saldo], DbtSituacao[sit], null[seq] from TB_DBT{0}" +
-                                       "        left join TB_FTM on FtmNumero=DbtDocumento{0}" +
+                                       "        left join TB_FTM on FtmEmpresa=DbtEmpresa and FtmNumero=DbtDocumento{0}" +
                                        "        left join TB_MTR on MtrMatricula=FtmMatricula{0}" +
                                        "        where DbtEmpresa=@Empresa and DbtCredito between @DataDe and @DataAte and DbtTipo=2 and DbtSituacao=2 union all{0}" +
                                        " select LdpCtaConta[conta], isnull(LdpPagamento, LdpData)[data], LdpLancamento[lançto], 003[hist], 'pag.motoristas'[descrição],{0}" +
@@ -373,7 +373,7 @@ Public Class FRMLDPC1
                                        "        case when HtrTipo in ('C', 'D') then LdpValor else 0.00 end[débito], 0.00[saldo], LdpSituacao[sit], null[seq] from TB_LDP{0}" +
                                        "        left join TB_CTA on CtaConta=LdpCtaConta{0}" +
                                        "        left join TB_PFJ on PfjCadastro=LdpCadastro{0}" +
-                                       "        left join TB_DBT on DbtDocumento=LdpDocumento{0}" +
+                                       "        left join TB_DBT on DbtEmpresa=LdpEmpresa and DbtDocumento=LdpDocumento{0}" +
                                        "        left join TB_FTM on FtmNumero=DbtDocumento{0}" +
                                        "        left join TB_MTR on MtrMatricula=isnull(FtmMatricula, LdpMatricula){0}" +
                                        "        left join TB_HTR on HtrHistorico=LdpHistorico{0}" +
