@@ -161,16 +161,19 @@ if @QuantLdp>0
             end try
             begin catch
                 rollback transaction
+                set @Remessa=0
             end catch
     end
 
 select @Remessa[remessa]"
             Dim wRemessa As Integer = FInteiro(FSqlExecuteScalar(wUpdate))
-            ' A non-positive number means no remittance was reserved. Exit Try then skips the file
-            ' writing.
+            ' A non-positive number means no remittance was reserved. The sub then ends without
+            ' writing a file.
             If wRemessa <= 0 Then
+                Me.Enabled = True
+                Cursor = Cursors.Default
                 FMsg("Não foi possível gerar a remessa", MessageBoxIcon.Exclamation)
-                Exit Try
+                Exit Sub
             End If
             FavorecidoGbx.Visible = False
             DvwResumo.Visible = False
