@@ -119,15 +119,17 @@ Partial Public Class FRMLDPI1
             FTxtTextoCor(TotalTxt, "Atualizando CTA", Color.Yellow, True)
             aAtualizarCTA(1) = String.Format(aAtualizarCTA(0), vbCrLf) : wAtualizacoesCTA = FInteiro(FSqlExecuteScalar(aAtualizarCTA(1)))
 
-            wForm = Me : FFrmDefault(wForm, False)
             ' For example, 2 + 0 + 1 gives 3, shown as "3 atualizações realizadas". A total of 0
             ' clears the box.
             wAtualizacoes = wAtualizacoesCLD + wAtualizacoesMTR + wAtualizacoesCTA
             If wAtualizacoes = 0 Then FTxtTextoCor(TotalTxt, "", SystemColors.Window, True)
             If wAtualizacoes > 0 Then FTxtTextoCor(TotalTxt, If(wAtualizacoes = 1, $"1 atualização realizada", $"{wAtualizacoes} atualizações realizadas"), Color.LightGreen, True)
         Catch ex As Exception
+            FTxtTextoCor(TotalTxt, "", SystemColors.Window, True)
             FErro(ex, Me, "")
         End Try
+        ' This sits outside the Try so the form is restored even after an error.
+        wForm = Me : FFrmDefault(wForm, False)
     End Sub
 
     Private Sub RelatConfBtn_Click(sender As Object, e As EventArgs) Handles RelatConfBtn.Click
