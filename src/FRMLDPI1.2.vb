@@ -996,7 +996,8 @@ end catch{0}", "---"}
                set @Status='creditado|'+ltrim(str(@Saldo,12,2))+'|'+ltrim(str(@CredContaV,12,2)){0}
              end{0}
           else{0}
-             set @Status='Débito não realizado'{0}
+             if @Status=''{0}
+                set @Status='Débito não realizado'{0}
        end{0}
     else{0}
        set @Status='Lançamento alterado ou inexistente'{0}
