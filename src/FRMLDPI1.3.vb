@@ -221,7 +221,7 @@ Partial Public Class FRMLDPI1
     End Sub
 
     Private Sub PesquisarRejeitados()
-        If Not UtilizarOcorrenciasPadronizadas Then wOcorrencias = FTexto(FOcrSelect("Pagamentos/Retorno/Ocorrências"), 0)
+        If Not UtilizarOcorrenciasPadronizadas Then wOcorrencias = "," & FTexto(FOcrSelect("Pagamentos/Retorno/Ocorrências"), 0)
         ' A code matches only as a whole list entry with a comma before it. For example,
         ' 'Selecione,02,05,' like '%,05,%' is true, but a motive of '5' gives '%,5,%' and is
         ' false. A motive that is not in the list is not counted.
