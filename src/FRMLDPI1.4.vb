@@ -195,7 +195,7 @@ Partial Public Class FRMLDPI1
             Else
                 ' Index 0 means no payee type was chosen, and the search needs a group.
                 If FavorecidoCbx.SelectedIndex = 0 Then
-                    JalviRenFuncoes.FTxtTextoCor(TotalTxt, "Selecione o tipo de favorecido", Color.Yellow)
+                    JalviRenFuncoes.FTxtTextoCor(CtaNomeTxt, "Selecione o tipo de favorecido", Color.Yellow)
                     Exit Sub
                 Else
                     If Me.FRealizarPesquisa(Me, FavorecidoTxt, FavorecidoNomeTxt, DvwPesquisa, aFavorecidosDvw, wCodigo, wId, wCpfCnpj, wNome, PesquisarTodos, aWhere, aImpressaoDvw, "cód", "ID", "nome") Then
