@@ -324,7 +324,8 @@ Partial Public Class FRMLDPI1
 
         Dim wCorrreto = wLinhaDigitavel.Length = 12
         If wCorrreto Then
-            If CStr(Funções.FDcModulo10(wLinhaDigitavel.Substring(0, 11))) <> wLinhaDigitavel.Substring(11, 1) Then
+            If CStr(Funções.FDcModulo10(wLinhaDigitavel.Substring(0, 11))) <> wLinhaDigitavel.Substring(11, 1) And
+               CStr(Funções.FDcModulo11(wLinhaDigitavel.Substring(0, 11))) <> wLinhaDigitavel.Substring(11, 1) Then
                 wCorrreto = False
             End If
         End If
@@ -382,6 +383,7 @@ Partial Public Class FRMLDPI1
 
                 Dim wNumeroReceita As Integer
                 wHistorico = 0
+                wPrimeira_DVW_Vazio = False
                 wErros = ""
                 For wTipos = 0 To aDarfGpsTipos.Count - 1
 
@@ -413,6 +415,10 @@ Partial Public Class FRMLDPI1
                 ' earlier documents stay in the grid.
                 If wPrimeira_DVW_Vazio = False Then
                     JalviRenFuncoes.FMsg("Tipo de DARF não configurado", MessageBoxIcon.Exclamation)
+                    If wQtdErros > 0 Then
+                        JalviRenFuncoes.FTxtTextoCor(ErrosTxt, "Existe(m) DARF com erro", Color.Yellow, True)
+                        GravarBtn.Enabled = False
+                    End If
                     DarfTxt.Text = ""
                     Exit Sub
                 End If
@@ -433,11 +439,11 @@ Partial Public Class FRMLDPI1
                 Dim wValorJuros As String = ""
                 Dim wValorTotal As String = ""
 
-                If wDataApuracao = Nothing Then wErros += "Data de apuração incorreta{0}"
-                If Not Funções.FCpfCnpjValido(wTipoDoc, wNumeroDoc, True) Then wErros += "CNPJ incorreto{0}"
-                If wNumeroReceita = 0 Then wErros += "Código de receita incorreto{0}"
-                If wDataVencimento = Nothing Then wErros += "Data de vencimento incorreta{0}"
-                If wValorPrincipal = 0 Then wErros += "Valor principal incorreto{0}"
+                If wDataApuracao = Nothing Then wErros += $"Data de apuração incorreta{vbCrLf}"
+                If Not Funções.FCpfCnpjValido(wTipoDoc, wNumeroDoc, True) Then wErros += $"CNPJ incorreto{vbCrLf}"
+                If wNumeroReceita = 0 Then wErros += $"Código de receita incorreto{vbCrLf}"
+                If wDataVencimento = Nothing Then wErros += $"Data de vencimento incorreta{vbCrLf}"
+                If wValorPrincipal = 0 Then wErros += $"Valor principal incorreto{vbCrLf}"
 
                 If wVrMinimoDarf > 0 And wValorPrincipal < wVrMinimoDarf Then
                     wErros += $"DARF com valor abaixo de {Funções.FdecimalMask(wVrMinimoDarf, True, True, 0)}"
