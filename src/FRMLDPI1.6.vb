@@ -411,6 +411,7 @@ Partial Public Class FRMLDPI1
                 GravarBtn.Enabled = DvwPesquisa.Rows.Count > 0 And wQtdErros = 0
             End If
         Catch ex As Exception
+            If sr IsNot Nothing Then sr.Close()
             JalviRenFuncoes.FErro(ex, Me, "")
         End Try
     End Sub
