@@ -245,11 +245,12 @@ Partial Public Class FRMLDPI1
                         ' This marker makes later runs skip the row in both passes.
                         DvwPesquisa("Erro", RecolhimentoDvr.Index).Value = "1-ok"
                         FDvwCellStyle(DvwPesquisa, RecolhimentoDvr.Index, DvwCellLightGreen)
+                        wContGravados = wContGravados + 1
                     Else
                         DvwPesquisa("Erro", RecolhimentoDvr.Index).Value = "2-Erro (lançamento não gravado)"
                         FDvwCellStyle(DvwPesquisa, RecolhimentoDvr.Index, DvwCellYellow)
+                        wContComErro = wContComErro + 1
                     End If
-                    wContGravados = wContGravados + 1
                 End If
             Next
             ' Clearing the selection means a second click has no selected rows to process until
