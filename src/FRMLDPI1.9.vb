@@ -46,7 +46,7 @@ Partial Public Class FRMLDPI1
             End If
 
             'periodo maior que 31 dias para. Pendentes e pagos dá erro negado pela prefeitura
-            If {LDP.ELdpSituacao.Selecione, LDP.ELdpSituacao.Pago}.contains(SituacaoCbx.SelectedIndex) And ExibirTodosChk.Checked Then
+            If {LDP.ELdpSituacao.Pendente, LDP.ELdpSituacao.Pago}.contains(SituacaoCbx.SelectedIndex) And ExibirTodosChk.Checked Then
                 ' Example: 1 Jan to 31 Jan is 30 days and keeps the box checked; 1 Jan to 2 Feb is
                 ' 32 days and unchecks it. Hidden pickers always uncheck it.
                 If Not (DePkr.Visible And AtePkr.Visible) Or (AtePkr.Value.Date - DePkr.Value.Date).Days > 31 Then ExibirTodosChk.Checked = False
