@@ -87,7 +87,7 @@ Partial Public Class FRMLDPI1
         If {"", "s/conta", "s/celular", "s/nascimento"}.Contains(FTexto(DvwPagamentos("obs", iRowIndex).Value, 0)) Then
           wQuantLiberados += 1
           wValorLiberados += wValor
-        ElseIf {"pago", "7-pago"}.Contains(FTexto(DvwPagamentos("obs", iRowIndex).Value, 0)) Then
+        ElseIf Not (wSituacao = LDP.ELdpSituacao.Liberado) Then
           wQuantOutros += 1
           wValorOutros += wValor
         End If
