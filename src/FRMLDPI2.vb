@@ -83,6 +83,7 @@ Public Class FRMLDPI2
             If FInteiro(aCpfCnpjContaId(1)) > 0 And cCFJ.StatusLeitura = 0 Then ContaIdTxt.Text = aCpfCnpjContaId(1)
         Catch ex As Exception
             FErro(ex, Me, "")
+            Return False
         End Try
         Return True
     End Function
@@ -151,6 +152,7 @@ Public Class FRMLDPI2
             wVrEncontrado = Fdecimal(FSqlExecuteScalar(wSelect))
         Catch ex As Exception
             FErro(ex, Me, "")
+            Return False
         End Try
         Return True
     End Function
@@ -204,6 +206,7 @@ Public Class FRMLDPI2
             End If
         Catch ex As Exception
             FErro(ex, Me, "")
+            Return False
         End Try
         Return True
     End Function
