@@ -77,6 +77,7 @@ Public Class FRMLDPI3
            cCFJ.StatusLeitura = 0 Then ContaIdTxt.Text = aCpfCnpjContaId(1)
         Catch ex As Exception
             FErro(ex, Me, "")
+            Return False
         End Try
         Return True
     End Function
@@ -153,6 +154,7 @@ Public Class FRMLDPI3
             wVrEncontrado = Fdecimal(FSqlExecuteScalar(wSelect))
         Catch ex As Exception
             FErro(ex, Me, "")
+            Return False
         End Try
         Return True
     End Function
@@ -213,6 +215,7 @@ Public Class FRMLDPI3
             FTxtTextoCor(StatusTxt, $"Titular: {FAjustarNome(cPfjDebito.Nome, True)} {FCpfCnpj(CStr(cPfjDebito.Pessoa), CStr(cPfjDebito.CpfCnpj), False)}", SystemColors.Window, True)
         Catch ex As Exception
             FErro(ex, Me, "")
+            Return False
         End Try
         Return True
     End Function
