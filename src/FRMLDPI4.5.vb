@@ -161,6 +161,8 @@ Partial Public Class FRMLDPI4
                                 Replace("[TotalAnterior]", FdecimalMask(wTotalAnterior, True).PadLeft(16)).
                                 Replace("[TotalAcumulado]", FdecimalMask(wTotalAcumulado, True).PadLeft(16))
                         End If
+                    Else
+                        aAdministracao(1) = "---"
                     End If
                 End If
                 wTituloRelatorio = If(wTituloRelatoriosEmpresa = "", "BALANCETE ANALÍTICO", wTituloRelatoriosEmpresa)
