@@ -69,9 +69,9 @@ Partial Public Class FRMLDPI4
                 wGrupo = Funções.FInteiro(DvwAnalitico.Item("grupo", wIndice).Value) Mod 100
                 wNivel = Funções.FInteiro(DvwAnalitico.Item("classif", wIndice).Value) Mod 100000
                 ' With no group in the row, the group is taken from the thousands of classif. The
-                ' division yields a decimal that is rounded when stored, so 12345 gives 12.345,
-                ' stored as 12.
-                If wGrupo = 0 Then wGrupo = wNivel / 1000
+                ' integer division drops the remainder, so 12345 and 12600 both give
+                ' 12.
+                If wGrupo = 0 Then wGrupo = wNivel \ 1000
                 ' The last three digits of classif, printed zero-padded after the group. Group 12
                 ' with 345 prints as "12.345-Descrição".
                 wGrupoContabil = wNivel Mod 1000
