@@ -219,9 +219,9 @@ Partial Public Class FRMLDPI4
             JalviRenFuncoes.FMsg("Alteração não permitida (situação)", MessageBoxIcon.Exclamation)
             Exit Sub
           End If
-          ' The window binds only entries outside the latest closing; entries already in it may be
-          ' edited at any date. Entries in older closings were refused above.
-          If wNrFechamento <> wUltFechamento And (wData < wDDEPSini Or wData > wDDEPSfim) Then
+          ' The window binds entries with no closing and entries outside the latest closing; entries
+          ' already in it may be edited at any date. Entries in older closings were refused above.
+          If (wNrFechamento = 0 Or wNrFechamento <> wUltFechamento) And (wData < wDDEPSini Or wData > wDDEPSfim) Then
             JalviRenFuncoes.FMsg($"Período permitido: {wDDEPSini.ToShortDateString()} a {wDDEPSfim.ToShortDateString()}", MessageBoxIcon.Exclamation)
             Exit Sub
           End If
