@@ -368,7 +368,7 @@ Partial Public Class FRMLDPI4
 
                     wLDP.Data = String.Format("{0}/{1}/{2}", wDat.Substring(6, 2), wDat.Substring(4, 2), wDat.Substring(0, 4))
                     wLDP.Valor = Val(wDeb) + Val(wCre)
-                    wLDP.Historico = If(wDeb <> 0, 1101, 2201)
+                    wLDP.Historico = If(Val(wDeb) <> 0, 1101, 2201)
                     wLDP.Descricao = (wHis + " " + wChi).Trim + If(wPed = "0", "", String.Format(" pedido {0}", wPed))
                     wLDP.CtaConta = wCFJ.ContaId
                     wLDP.Pagamento = String.Format("{0}/{1}/{2}", wDat.Substring(6, 2), wDat.Substring(4, 2), wDat.Substring(0, 4))
