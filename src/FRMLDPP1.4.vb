@@ -175,7 +175,7 @@ Partial Public Class FRMLDPP1
             PesquisarBtn.Enabled = False
             SituacaoCbx.Enabled = False
 
-            If DvwResumo.RowCount > 0 Then
+            If wPrefixo = 0 And DvwResumo.RowCount > 0 Then
                 ' New Date means no single-day filter, so payments for the whole search are
                 ' loaded.
                 If ExibirTodosChk.Checked Or SituacaoCbx.SelectedIndex = 3 Then ExibirPagamentos(New Date, 0)
@@ -373,7 +373,7 @@ Partial Public Class FRMLDPP1
                 ' Same precedence as the Liberado branch: Master alone is enough.
                 PagarGerarRemessaBtn.Enabled = Master Or PodeCreditarEmConta And Not MDIPrincipal.AmbienteTeste And wObservacao = ""
                 LiberarBtn.Enabled = PodeLiberarIndicacaoDePagamentoMotorista
-            ElseIf {LDP.ELdpSituacao.Pendente, LDP.ELdpSituacao.RejeitadoLiberar, LDP.ELdpSituacao.Pago}.Contains(SituacaoCbx.SelectedIndex) Then
+            ElseIf {LDP.ELdpSituacao.Pendente, LDP.ELdpSituacao.RejeitadoLiberar, LDP.ELdpSituacao.Pago}.Contains(wSituacao) Then
                 LiberarBtn.Enabled = PodeLiberarIndicacaoDePagamentoMotorista
             End If
         Catch ex As Exception
