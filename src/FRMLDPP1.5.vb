@@ -118,9 +118,11 @@ Partial Public Class FRMLDPP1
         ' cINTERROMPER means an exception was already shown.
         wStatus = RejeitarConfirmarPagamentos(wDvwCell.RowIndex, "R")
         If wStatus = cINTERROMPER Then Exit Sub
-        DvwPagamentos.Item("obs", wDvwCell.RowIndex).Value = "rejeitado"
-        DvwPagamentos.Item("situação", wDvwCell.RowIndex).Value = LDP.ELdpSituacao.RejeitadoLiberar
-        DvwPagamentos.Item("rejeição", wDvwCell.RowIndex).Value = "RJ"
+        If wStatus = "" Then
+          DvwPagamentos.Item("obs", wDvwCell.RowIndex).Value = "rejeitado"
+          DvwPagamentos.Item("situação", wDvwCell.RowIndex).Value = LDP.ELdpSituacao.RejeitadoLiberar
+          DvwPagamentos.Item("rejeição", wDvwCell.RowIndex).Value = "RJ"
+        End If
         ' Red marks a database rejection. Black on yellow marks a row whose database update
         ' returned a message.
         FDvwRowColor(DvwPagamentos, wDvwCell.RowIndex, If(wStatus = "", Color.Red, Color.Black), If(wStatus = "", SystemColors.Window, DvwCellYellow.BackColor))
@@ -151,12 +153,14 @@ Partial Public Class FRMLDPP1
         wSituacao = CInt(FInteiro(DvwPagamentos.Item("situação", wDvw.Index).Value))
         If wObs = "" And wSituacao = LDP.ELdpSituacao.AguardandoRetorno Then
           wStatus = RejeitarConfirmarPagamentos(wDvw.Index, "C")
-          If wStatus = cINTERROMPER Then Exit Sub
-          DvwPagamentos.Item("obs", wDvw.Index).Value = "pago"
-          DvwPagamentos.Item("situação", wDvw.Index).Value = LDP.ELdpSituacao.Pago
-          DvwPagamentos.Item("rejeição", wDvw.Index).Value = ""
+          If wStatus = cINTERROMPER Then Exit For
+          If wStatus = "" Then
+            DvwPagamentos.Item("obs", wDvw.Index).Value = "pago"
+            DvwPagamentos.Item("situação", wDvw.Index).Value = LDP.ELdpSituacao.Pago
+            DvwPagamentos.Item("rejeição", wDvw.Index).Value = ""
+          End If
           FDvwRowColor(DvwPagamentos, wDvw.Index, If(wStatus = "", Color.Blue, Color.Black), If(wStatus = "", SystemColors.Window, DvwCellYellow.BackColor))
-          wQtdConfirmado += 1
+          If wStatus = "" Then wQtdConfirmado += 1 Else wQtdDesconsiderado += 1
         Else
           wQtdDesconsiderado += 1
         End If
