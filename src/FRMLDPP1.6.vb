@@ -87,6 +87,7 @@ Partial Public Class FRMLDPP1
         wPix = FBoolean(DvwPagamentos.Item("usar PIX", iRowIndex).Value)
         wTipoPix = FInteiro(DvwPagamentos.Item("tipo PIX", iRowIndex).Value)
         wPixChave = FTexto(DvwPagamentos.Item("chave PIX", iRowIndex).Value, 0)
+        DvwPagamentos.Item("Obs", iRowIndex).Value = ""
         ' Bank data is checked unless the row pays by PIX with type 20.
         If Not wPix Or Not wTipoPix = 20 Then
           ' With the flag set and both the debit and the payee bank being 237, the agency must
@@ -233,7 +234,7 @@ Partial Public Class FRMLDPP1
         If wStatus = "" Then
           DvwPagamentos.Item("situação", iRowIndex).Value = LDP.ELdpSituacao.Pago
           DvwPagamentos.Item("cta.pagto", iRowIndex).Value = lCtaConta(ContaCbx.SelectedIndex)
-          DvwPagamentos.Item("pago em", iRowIndex).Value = CDate(PagamentoTxt.Text)
+          DvwPagamentos.Item("pago em", iRowIndex).Value = If(BaixarSemRemessaChk.Checked, CDate(PagamentoTxt.Text), Now)
           DvwPagamentos.Item("pago por", iRowIndex).Value = wpLogin
         End If
       Next
