@@ -39,21 +39,23 @@ Partial Public Class FRMLDPP1
                                        "begin catch{0}    rollback tran{0}    select 'Não foi possível fazer a liberação'{0}end catch{0}"
         ' Returns a generation-pending entry to released. Its fee entry (history 113) on the same
         ' deposit is deleted and its value added to the payment. For example, 100.00 plus a 2.50
-        ' fee gives 102.50. With no deposit nothing changes and '' is still returned.
+        ' fee gives 102.50. With no deposit nothing changes and a refusal text is returned.
         Dim wScriptRemessa As String = "begin try{0}    begin tran{0}        declare @Lancamento           int={1}{0}" &
                                        "                @Deposito             int,{0}" &
                                        "                @HistPagto            smallint=201,{0}" &
                                        "                @HistTarifa           smallint=113,{0}" &
                                        "                @SituacaoLiberado     tinyint=2,{0}" &
                                        "                @SituacaoGerarRemessa tinyint=3,{0}" &
-                                       "                @ValorLancado         numeric(12,2)=0.0{0}{0}" &
+                                       "                @ValorLancado         numeric(12,2)=0.0,{0}" &
+                                       "                @Status               varchar(max)=''{0}{0}" &
                                        "        select @Deposito=LdpDeposito from TB_LDP where LdpLancamento=@Lancamento and LdpHistorico=@HistPagto and LdpSituacao=@SituacaoGerarRemessa{0}{0}" &
                                        "        if @Deposito>0{0}            begin{0}" &
                                        "                select @ValorLancado=LdpValor from TB_LDP where LdpDeposito=@Deposito and LdpHistorico=@HistTarifa{0}" &
                                        "                if @ValorLancado>0 delete from TB_LDP where LdpDeposito=@Deposito and LdpHistorico=@HistTarifa{0}" &
                                        "                update TB_LDP set LdpValor+=IsNull(@ValorLancado,0.00), LdpCtaConta=NULL, LdpSituacao=@SituacaoLiberado where LdpLancamento=@Lancamento{0}" &
-                                       "            end{0}{0}" &
-                                       "        commit tran{0}        select ''{0}end try{0}{0}" &
+                                       "            end{0}        else{0}" &
+                                       "            set @Status='Liberação não realizada: lançamento sem depósito'{0}{0}" &
+                                       "        commit tran{0}        select @Status{0}end try{0}{0}" &
                                        "begin catch{0}    rollback tran{0}    select 'Não foi possível fazer a liberação'{0}end catch{0}"
 
         Try
