@@ -162,18 +162,18 @@ Public Class FRMLDPP2
                 wRegistro = sr.ReadLine() : trs = New Pagamentos.Febraban.TipoDeRegistroSegmento(wRegistro)
 
                 If trs.StatusRegistro = 0 Then
-                    FMsg("Arquivo com problemas (header com erro)", MessageBoxIcon.Exclamation) : Continue While
+                    sr.Close() : FMsg("Arquivo com problemas (header com erro)", MessageBoxIcon.Exclamation) : Continue While
                 End If
                 ' The bank code from the first line must be one of these five; otherwise the file
                 ' is left where it is.
                 If Not {Publico.EBancoNumero.DoBrasil, Publico.EBancoNumero.Santander, Publico.EBancoNumero.Cef, Publico.EBancoNumero.Bradesco, Publico.EBancoNumero.Itau}.Contains(CType(trs.Banco, Publico.EBancoNumero)) Then
-                    FMsg("Banco não configurado: " & FValorZ(trs.Banco, 3, 0), MessageBoxIcon.Exclamation) : Continue While
+                    sr.Close() : FMsg("Banco não configurado: " & FValorZ(trs.Banco, 3, 0), MessageBoxIcon.Exclamation) : Continue While
                 End If
 
                 wHeaderArquivo = New Pagamentos.Febraban.HeaderArquivo(wRegistro)
 
                 If wHeaderArquivo.StatusRegistro = 0 Then
-                    FMsg("Este arquivo não é de PAGAMENTOS ou está danificado", MessageBoxIcon.Exclamation) : Continue While
+                    sr.Close() : FMsg("Este arquivo não é de PAGAMENTOS ou está danificado", MessageBoxIcon.Exclamation) : Continue While
                 End If
 
                 ' The account is looked up by number first, then by bank, agency and account
@@ -182,7 +182,7 @@ Public Class FRMLDPP2
                 If cCFJ.StatusLeitura = 0 Then
                     wSelect = String.Format("select top 1 * from TB_CTA left join TB_EPR on EprEmpresa=CtaEmpresa where CtaBcoCodigo={0} and CtaAgencia={1} and CtaBcoConta={2}", wHeaderArquivo.Banco, wHeaderArquivo.Agencia, wHeaderArquivo.Conta)
                     cCTA = New CTA(wSelect)
-                    If cCTA.StatusLeitura = 0 Then FMsg(String.Format("Banco {0} Agência {1} Conta {2}: Inexistente", wHeaderArquivo.Banco, wHeaderArquivo.Agencia, wHeaderArquivo.Conta), MessageBoxIcon.Exclamation) : Continue While
+                    If cCTA.StatusLeitura = 0 Then sr.Close() : FMsg(String.Format("Banco {0} Agência {1} Conta {2}: Inexistente", wHeaderArquivo.Banco, wHeaderArquivo.Agencia, wHeaderArquivo.Conta), MessageBoxIcon.Exclamation) : Continue While
                     cCFJ = New CFJ(cCTA)
                 End If
 
@@ -190,7 +190,7 @@ Public Class FRMLDPP2
                     aOcorrencias = FOcrSelect(String.Format("Pagamentos/Retorno/Ocorrências/Banco {0}", cCFJ.Banco)).Split(","c)
                     ' Split always returns at least one element, so a setting that is empty or
                     ' holds a single code counts as not configured.
-                    If aOcorrencias.Length = 1 Then FMsg(String.Format("Falta configurar os códigos de ocorrências para o banco {0}", cCFJ.Banco), MessageBoxIcon.Exclamation) : Continue While
+                    If aOcorrencias.Length = 1 Then sr.Close() : FMsg(String.Format("Falta configurar os códigos de ocorrências para o banco {0}", cCFJ.Banco), MessageBoxIcon.Exclamation) : Continue While
                     lOcorrencias.Clear()
                     lOcorrencias.AddRange(aOcorrencias)
                 End If
@@ -925,7 +925,7 @@ Public Class FRMLDPP2
                                     ' passed as the default.
                                     wRejeicoesPrevistas += 1
 
-                                ElseIf {"AP", "RJAP", "RJBI", "RJCI", "RJIB", "RJII", "RJIN", "RJRJ", "ZI", "ZK"}.Contains(wOcorrencias) And wSituacao = 4 Then
+                                ElseIf {"AP", "RJAP", "RJBI", "RJCI", "RJIB", "RJII", "RJIN", "RJRJ", "SS", "ZI", "ZK"}.Contains(wOcorrencias) And wSituacao = 4 Then
                                     wNovaSituacao = 5
                                     wRejeicoesPrevistas += 1
 
