@@ -119,7 +119,7 @@ Partial Public Class FRMMTRI3
         "    if @Situacao=@Pago        set @Status='Débito já foi pago'{0}" &
         "    if @Situacao=@EmAberto and (@VrPagamento>@VrSaldo or @VrPagamento>@VrSaldoHoje) set @Status='Saldo insuficiente'{0}" &
         "{0}" &
-        "    if @Situacao=@EmAberto and (@VrPagamento<=@VrSaldo or @BaixarSemSaldo='S'){0}" &
+        "    if @Situacao=@EmAberto and ((@VrPagamento<=@VrSaldo and @VrPagamento<=@VrSaldoHoje) or @BaixarSemSaldo='S'){0}" &
         "       begin{0}" &
         "         insert TB_LDP (LdpDeposito, LdpData, LdpValor, LdpHistorico, LdpDescricao, LdpTipo, LdpDocumento, LdpCtaConta, LdpMatricula, LdpPrefixo,{0}" &
         "                        LdpLancadoPor, LdpLancadoEm, LdpSituacao, LdpEmpresa){0}" &
