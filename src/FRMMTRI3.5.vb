@@ -266,10 +266,10 @@ Partial Public Class FRMMTRI3
             End If
         End If
         ' And binds tighter than Or, so this reads (Pessoa 1 And controle) Or (Pessoa 2 And not
-        ' one of the two). The second part needs the whole lowercased item to equal "parceria" or
+        ' one of the two). The second part needs the lowercased item to contain "parceria" or
         ' "controle".
         If PessoaCbx.SelectedIndex = 1 And TipoUnidadeCbx.SelectedItem.ToString.ToLower.Contains("controle") Or
-           PessoaCbx.SelectedIndex = 2 And Not New String() {"parceria", "controle"}.Contains(TipoUnidadeCbx.SelectedItem.ToString.ToLower) Then
+           PessoaCbx.SelectedIndex = 2 And Not (TipoUnidadeCbx.SelectedItem.ToString.ToLower.Contains("parceria") Or TipoUnidadeCbx.SelectedItem.ToString.ToLower.Contains("controle")) Then
             TipoUnidadeCbx.Tag = TipoUnidadeCbx.Tag.ToString & "|ERRO"
         End If
 
