@@ -73,7 +73,7 @@ Partial Public Class FRMMTRI3
             End If
 
             If wBanco = 237 And wAgenciaDv.Trim = "" And BradescoObrigarDvAgencia Then
-                wErros += "Obrigatório informar DV da agência"
+                wErros += "Obrigatório informar DV da agência{0}"
             End If
 
             ' The company-account lookup runs only when the bank check returned no message. A
@@ -177,8 +177,6 @@ Partial Public Class FRMMTRI3
 
     Private Function FDadosDiversosCorretos() As Boolean
         DadosDiversosCorretos = JalviRen.FObjCorretos(aDadosDiversos, True)
-
-        If BancoCbx.SelectedIndex = 0 Then Return True
 
         If DadosDiversosCorretos Then
             wAlertas = ""
