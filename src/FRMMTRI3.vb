@@ -53,7 +53,7 @@ Partial Public Class FRMMTRI3
 			' For bank 237 a missing agency DV is an error only when BradescoObrigarDvAgencia is
 			' set.
 			If wBanco = 237 And wAgenciaDv.Trim = "" And BradescoObrigarDvAgencia Then
-				wErros += "Obrigatório informar DV da agência"
+				wErros += "Obrigatório informar DV da agência{0}"
 			End If
 			'
 			'...Trata resultado da validação
