@@ -368,7 +368,8 @@ Public Class FRMPFJI2
         If CurrentCell.RowIndex < 0 Then Exit Sub
         ' Moving between cells of the same row does not reload the record.
         If iRowIndexExibido = CurrentCell.RowIndex Then Exit Sub
-        ExibirDados(New PFJ(FInteiro(DvwPesquisa.Item("ID", CurrentCell.RowIndex).Value)))
+        cPFJ = New PFJ(FInteiro(DvwPesquisa.Item("ID", CurrentCell.RowIndex).Value))
+        ExibirDados(cPFJ)
         iRowIndexExibido = CurrentCell.RowIndex
     End Sub
     ''' <summary>
@@ -515,8 +516,8 @@ Public Class FRMPFJI2
                 Dim wHtmlArquivoNome = String.Format("{0}\impressao.html", fi.DirectoryName)
                 ' Reports are read as code page 850 and written as UTF-8; impressao.html in the
                 ' source folder is overwritten each time.
-                Dim reader As New StreamReader(Ofd.FileName, Encoding.GetEncoding(850))
-                Dim writer = New StreamWriter(wHtmlArquivoNome, False, Encoding.UTF8)
+                Using reader As New StreamReader(Ofd.FileName, Encoding.GetEncoding(850))
+                Using writer = New StreamWriter(wHtmlArquivoNome, False, Encoding.UTF8)
                 writer.WriteLine("<!doctype=html>")
                 writer.WriteLine("<html lang='pt-BR'>")
                 writer.WriteLine("  <head>")
@@ -555,6 +556,8 @@ Public Class FRMPFJI2
                 writer.Flush()
                 writer.Close()
                 reader.Close()
+                End Using
+                End Using
                 ' A batch file next to the HTML opens it in Chrome; Shell starts it hidden and
                 ' does not wait.
                 Dim wCmd = String.Format("{0}\impressao.bat", fi.DirectoryName)
