@@ -251,9 +251,10 @@ Public Class FRMWENC1
             End If
 
             wph = aphTamanhos(0)
-            ' A line shorter than the widths is skipped without adding a row, but the error count
+            ' A line shorter than the widths gets a row holding only the error, and the error count
             ' rises and blocks saving.
             If wRegistroSemDelimitador.Length < wph Then
+              iDvwRegistros = DvwRegistros.Rows.Add
               DvwRegistros("erro", iDvwRegistros).Value = "2-registro menor que o esperado"
               wErros += 1
               Continue Do
@@ -294,7 +295,7 @@ Public Class FRMWENC1
             ' With an empty "até", "de" is a comma list of accepted values matched exactly;
             ' otherwise both bounds form a text range.
             If wfiltroi2 = "" Then
-              If Not wfiltroi1.split(",").contains(wfiltrof1) Then Continue Do
+              If Not CStr(wfiltroi1).Split(",").Contains(CStr(wfiltrof1)) Then Continue Do
             End If
             If wfiltroi2 <> "" Then
               If wfiltrof1 < wfiltroi1 Or wfiltrof1 > wfiltroi2 Then Continue Do
@@ -429,12 +430,16 @@ Public Class FRMWENC1
       SelecionarArquivoBtn.Enabled = False
       ' Saving is allowed only when the read found no errors.
       GravarRegistrosBtn.Enabled = wErros = 0
+      ' The grid already holds only the chosen range; saving numbers its rows afresh.
+      RegistroDeTxt.Text = ""
+      RegistroAteTxt.Text = ""
       If AjustarColunasChk.Checked = True Then DvwRegistros.AutoResizeColumns()
       If AjustarColunasChk.Checked = True Then DvwRegistros.Refresh()
       sr.Close()
       FFrmDefault(Me, False)
 
     Catch ex As Exception
+      If sr IsNot Nothing Then sr.Close()
       FErro(ex, Me, "")
     End Try
 
