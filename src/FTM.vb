@@ -83,10 +83,10 @@ Public Class FTM
         ' not from DtHrAlt.
         Dim vSql As String = ("insert TB_FTM (FtmNumero, FtmMatricula, FtmEmpresa, FtmPrefixo, FtmTipoUnidade, FtmAdmissao, FtmDesligamento, FtmBarraMatricula,{0}      " &
                            " FtmVenctoMensalidade, FtmDescMensalidade, FtmDescPagtoEmDia, FtmVrDebito, FtmVrPagamento, FtmVrReceber, FtmVrMultaMora,{0}      " &
-                           " FtmSituacao, FtmPeriodoMensalidade, FtmUsuarioAlt, FtmDtHrAlt) values ({1} {2} {3} {4} {5} {6} {7} {8}{0}" &
-                           "       {9} {10} {11} {12} {13} {14} {15} {16} {17} {18} SysDateTime()){0}")
+                           " FtmSituacao, FtmPeriodoMensalidade, FtmUsuarioAlt, FtmNumeroOrigem, FtmDtHrAlt) values ({1} {2} {3} {4} {5} {6} {7} {8}{0}" &
+                           "       {9} {10} {11} {12} {13} {14} {15} {16} {17} {18} {19} SysDateTime()){0}")
 
-        Dim vComando As String = String.Format(vSql, vbCrLf, FSqlNumeric(Numero, ",", True), FSqlNumeric(Matricula, ",", True), FSqlNumeric(Empresa, ",", True), FSqlNumeric(Prefixo, ",", True), FSqlNumeric(TipoUnidade, ",", True), FSqlDtHr(Admissao, False, ","), FSqlDtHr(Desligamento, False, ","), FSqlNumeric(BarraMatricula, ",", True), FSqlNumeric(VenctoMensalidade, ",", True), FSqlNumeric(DescMensalidade, ",", True), FSqlNumeric(DescPagtoEmDia, ",", False), FSqlNumeric(VrDebito, ",", False), FSqlNumeric(VrPagamento, ",", False), FSqlNumeric(VrReceber, ",", False), FSqlNumeric(VrMultaMora, ",", False), FSqlNumeric(Situacao, ",", True), FSqlNumeric(PeriodoMensalidade, ",", True), JalviRenFuncoes.FSqlStr(UsuarioAlt, True, ","))
+        Dim vComando As String = String.Format(vSql, vbCrLf, FSqlNumeric(Numero, ",", True), FSqlNumeric(Matricula, ",", True), FSqlNumeric(Empresa, ",", True), FSqlNumeric(Prefixo, ",", True), FSqlNumeric(TipoUnidade, ",", True), FSqlDtHr(Admissao, False, ","), FSqlDtHr(Desligamento, False, ","), FSqlNumeric(BarraMatricula, ",", True), FSqlNumeric(VenctoMensalidade, ",", True), FSqlNumeric(DescMensalidade, ",", True), FSqlNumeric(DescPagtoEmDia, ",", False), FSqlNumeric(VrDebito, ",", False), FSqlNumeric(VrPagamento, ",", False), FSqlNumeric(VrReceber, ",", False), FSqlNumeric(VrMultaMora, ",", False), FSqlNumeric(Situacao, ",", True), FSqlNumeric(PeriodoMensalidade, ",", True), JalviRenFuncoes.FSqlStr(UsuarioAlt, True, ","), FSqlNumeric(NumeroOrigem, ",", True))
 
         Using vCommand As New SqlClient.SqlCommand(vComando, JalviRenSql.Connection)
 
