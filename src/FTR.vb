@@ -234,7 +234,7 @@ Public Class FTR
 "                @PcAdm         numeric(6,4),{0}" &
 "                @PcDesc        numeric(6,4),{0}" &
 "                @Tributos      tinyint,{0}" &
-"                @PcConveniadas numeric(5,2),{0}" &
+"                @PcConveniadas numeric(6,4),{0}" &
 "                @TarifaEnvio   numeric(11,2),{0}" &
 "                @TarifaBoleto  numeric(11,2),{0}" &
 "                @Encontrada    tinyint,{0}" &
