@@ -43,8 +43,8 @@ Partial Module Funções
                            Optional Separador As String = ",") As String
         'Retorna: '9999/99/99 99:99:99.mmm',
         FSqlDtHr = "NULL" & Separador
-        If wDataHora = Nothing Then Exit Function
         If IsDBNull(wDataHora) Then Exit Function
+        If wDataHora = Nothing Then Exit Function
         Dim wDtHsMl As String = CStr(wDataHora)
         ' Milliseconds are appended to the text so that the CDate calls below still see them.
         If TypeOf wDataHora Is Date Then
@@ -64,21 +64,21 @@ Partial Module Funções
                        , F_StrZero(CDate(wDtHsMl).Millisecond, 3)) & Separador
     End Function
     Public Function FSqlDataHora(ByVal wDataHora As Object, Optional ByVal Separador As String = ",", Optional ByVal ComMilesimos As Boolean = True) As String
-        If wDataHora = Nothing Then Return "NULL" & Separador
         If IsDBNull(wDataHora) Then Return "NULL" & Separador
+        If wDataHora = Nothing Then Return "NULL" & Separador
         ' Milliseconds are written only for a DateTime with ComMilesimos set; a date given as text
         ' keeps whole seconds.
         Return FSqlStr(Format(CDate(wDataHora), "yyyy-MM-dd HH:mm:ss" & If(TypeOf (wDataHora) Is DateTime And ComMilesimos, ".fff", "")), True, Separador)
     End Function
 
     Public Function FSqlData(ByVal wDataHora As Object, Optional ByVal Separador As String = ",") As String
-        If wDataHora = Nothing Then Return "NULL" & Separador
         If IsDBNull(wDataHora) Then Return "NULL" & Separador
+        If wDataHora = Nothing Then Return "NULL" & Separador
         Return FSqlStr(Format(CDate(wDataHora), "yyyy-MM-dd"), True, Separador)
     End Function
     Public Function FSqlHora(ByVal wDataHora As Object, Optional ByVal Separador As String = ",") As String
-        If wDataHora = Nothing Then Return "NULL" & Separador
         If IsDBNull(wDataHora) Then Return "NULL" & Separador
+        If wDataHora = Nothing Then Return "NULL" & Separador
         Return FSqlStr(Format(CDate(wDataHora), "HH:mm:ss" & If(TypeOf (wDataHora) Is DateTime, ".fff", "")), True, Separador)
     End Function
 
@@ -96,7 +96,7 @@ Partial Module Funções
             If IsDate(Wf_data) Then
                 wSql = "'" & CStr(CDate(Wf_data).Year) & "/" & CStr(CDate(Wf_data).Month) & "/" & CStr(CDate(Wf_data).Day) & Space(1) & Format(CDate(Wf_data).Hour, "00") & ":" & Format(CDate(Wf_data).Minute, "00") & "'"
             ElseIf IsDate(Microsoft.VisualBasic.Left(Wf_data, 10)) Then
-                wSql = "'" & CStr(CDate(Microsoft.VisualBasic.Left(Wf_data, 10)).Day) & "/" & CStr(CDate(Microsoft.VisualBasic.Left(Wf_data, 10)).Month) & "/" & CStr(CDate(Microsoft.VisualBasic.Left(Wf_data, 10)).Year) & "'"
+                wSql = "'" & CStr(CDate(Microsoft.VisualBasic.Left(Wf_data, 10)).Year) & "/" & CStr(CDate(Microsoft.VisualBasic.Left(Wf_data, 10)).Month) & "/" & CStr(CDate(Microsoft.VisualBasic.Left(Wf_data, 10)).Day) & "'"
             Else
                 wSql = "NULL"
             End If
@@ -179,7 +179,7 @@ Partial Module Funções
         If aRetirarDoFinal(0) <> "" Then
             For x As Integer = 0 To aRetirarDoFinal.Count - 1
                 If wString.EndsWith(aRetirarDoFinal(x)) Then
-                    wString = wString.Remove(wString.IndexOf(aRetirarDoFinal(x)), aRetirarDoFinal(x).Length)
+                    wString = wString.Remove(wString.Length - aRetirarDoFinal(x).Length, aRetirarDoFinal(x).Length)
                 End If
             Next
         End If
@@ -378,7 +378,7 @@ Partial Module Funções
     End Function
     Public Function F_Dow(ByVal Wf_data As Date) As Integer
         Dim R = New DateTime(599265216000000000)
-        F_Dow = (Wf_data.Year - R.Year + 2) Mod 7
+        F_Dow = ((Wf_data.Date - R).Days Mod 7 + 8) Mod 7
         F_Dow = IIf(F_Dow = 0, 7, F_Dow)
     End Function
 
