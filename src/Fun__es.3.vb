@@ -127,7 +127,7 @@ Partial Module Funções
             If (AceitarZero Or (RetNum <> 0)) And (AceitarNegativo Or (RetNum >= 0)) Then
                 ' The digit counts split on ",", so they assume a comma decimal separator in the
                 ' current culture.
-                If (RetNum & ",").Split(",")(0).Length <= wInteiros And (RetNum & ",").Split(",")(1).Length <= wDecimais Then
+                If (Math.Abs(RetNum) & ",").Split(",")(0).Length <= wInteiros And (RetNum & ",").Split(",")(1).Length <= wDecimais Then
                     ' With wDecimais=2 the default mask ends in "0.00". A zero value is shown as
                     ' an empty box.
                     If wMascara = "" Then wMascara = "###,###,###,###,###,##0" & If(wDecimais = 0, "", ".".PadRight(wDecimais + 1, "0"))
@@ -236,11 +236,11 @@ Partial Module Funções
             Valor = Valor.Remove(Posicao, 1)
         Loop
         Valor &= If(wDecimais > 0 And Not Valor.Contains(","), ",", "")
-        Do While Valor.Contains(",") And Valor.Substring(Valor.Length - 1) = "0"
+        Do While Valor.Contains(",") AndAlso Valor.Substring(Valor.Length - 1) = "0"
             Valor = Valor.Remove(Valor.Length - 1, 1)
         Loop
         ' Puts back a single "0" before a bare comma, so ",5" becomes "0,5".
-        Valor = Valor.Insert(Posicao, If(Valor(Posicao) = ",", "0", ""))
+        Valor = Valor.Insert(Posicao, If((Valor & ",")(Posicao) = ",", "0", ""))
         Valor = Valor.Remove(Valor.Length - 1, If(Valor(Valor.Length - 1) = ",", 1, 0))
         Dim T = True
         T = If(Not AceitarNegativo And Valor.Contains("-"), False, T)
@@ -420,7 +420,7 @@ Partial Module Funções
 
     Public Function SqlIsNull(wCampo As String) As String
         ' Zero or non-numeric text becomes NULL.
-        Return IIf(Val(wCampo) = 0, "NULL", Val(wCampo))
+        Return IIf(Val(Replace(wCampo, ",", ".")) = 0, "NULL", Str(Val(Replace(wCampo, ",", "."))).Trim)
     End Function
 
     Public Sub F_Inkey(wSegundos As Double)
