@@ -55,6 +55,7 @@ Partial Module Funções
             Else
                 ' When the connection is neither SqlConnection nor OdbcConnection, the function
                 ' returns False and the grid stays hidden.
+                Dvw.Parent.Cursor = Cursors.Default
                 MessageBox.Show(wMensagem, wpProjeto, MessageBoxButtons.OK, MessageBoxIcon.Error)
                 Exit Function
             End If
@@ -290,12 +291,13 @@ Partial Module Funções
         If Dvw.Visible Then Dvw.BringToFront()
 
         ' Focusing on hover lets the grid take keyboard input without a click.
-        AddHandler Dvw.MouseHover, AddressOf SDvwMouseHover
+        RemoveHandler Dvw.MouseHover, AddressOf SDvwMouseHoverEvento
+        AddHandler Dvw.MouseHover, AddressOf SDvwMouseHoverEvento
 
     End Sub
     Sub FDvwCreate(ByRef Dvw As DataGridView, ByVal aDvwColunas As String(), ByVal wArquivo As String,
                           Optional ByVal wEncoding As Integer = 850, Optional ByVal wVisible As Boolean = False)
-        Dim Sr As StreamReader
+        Dim Sr As StreamReader = Nothing
         ' The offsets list starts at 0 and holds the running start position of each field. For
         ' example, widths 5, 10 and 3 give offsets 0, 5, 15 and 18, and a record length of 18.
         Dim wDvwLarguraColunas As New List(Of Integer) From {0}, wDvwTamanhoColunas As New List(Of Integer)
@@ -371,6 +373,7 @@ Partial Module Funções
             Sr = Nothing
 
         Catch ex As Exception
+            If Sr IsNot Nothing Then Sr.Close()
             wErro = "Não foi possível extrair as informações do arquivo indicado"
         End Try
 Sair:
@@ -414,7 +417,7 @@ Sair:
             Dim wFormato As String = If(wTipo = "L", "", (aColunas(wCont) & "║").Split("║")(1))
             ' A numeric format part is a width, not a format, and the format is cleared, except
             ' for "F" types, which keep it as a format too. When parsing fails, the width is 0.
-            If UInteger.TryParse(wFormato, wTamanho) And Not wTipo.StartsWith("F") Then wFormato = ""
+            If UInteger.TryParse((aColunas(wCont) & "║").Split("║")(1), wTamanho) And Not wTipo.StartsWith("F") Then wFormato = ""
             ' Letters after D add parts: H adds " HH:mm", S adds ":ss" and M adds ".fff". For
             ' example, "DHSM" gives "dd/MM/yyyy HH:mm:ss.fff".
             If wTipo.StartsWith("D") Then Dvw.Columns(wCont).DefaultCellStyle.Format = "dd/MM/yyyy" & If(wTipo.Contains("H"), " HH:mm", "") & If(wTipo.Contains("S"), ":ss", "") & If(wTipo.Contains("M"), ".fff", "")
@@ -449,6 +452,9 @@ Sair:
     End Sub
     Sub SDvwMouseHover(Dvw As DataGridView, e As EventArgs)
         Dvw.Focus()
+    End Sub
+    Private Sub SDvwMouseHoverEvento(sender As Object, e As EventArgs)
+        SDvwMouseHover(CType(sender, DataGridView), e)
     End Sub
     Sub FDvwContentCopy(ByRef Form As Form, ByRef Dvw As DataGridView, Optional FileName As String = Nothing)
         '---------------------------------------------------------------------------------------------------------------------------------
@@ -642,9 +648,8 @@ Sair:
         '   FDvwFind    - Índices das linhas encontradas, separados por vírgula. Vazio quando nenhuma linha for encontrada
         '================================================================
         For wLinha As Integer = 0 To Dvw.RowCount - 1
-            ' The comparison is exact and case-sensitive. A cell with no value makes ToString
-            ' fail.
-            If Dvw(Coluna, wLinha).Value.ToString = Conteudo Then
+            ' The comparison is exact and case-sensitive. A cell with no value is skipped.
+            If Dvw(Coluna, wLinha).Value IsNot Nothing AndAlso Dvw(Coluna, wLinha).Value.ToString = Conteudo Then
                 ' The result is the matching row indexes, such as "0,3,7", or empty when nothing
                 ' matches.
                 FDvwFind &= (If(FDvwFind = "", "", ",") & wLinha)
