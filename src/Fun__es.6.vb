@@ -14,7 +14,7 @@ Partial Module Funções
                 If CampoComparar = "" Then
                     Lista = Lista & If(Lista = "", "", ",") & FInteiro(Dvw(Campo, LinhaSel.Index).Value)
                 Else
-                    If Dvw(CampoComparar, LinhaSel.Index).Value.ToString = Conteudo Then
+                    If Dvw(CampoComparar, LinhaSel.Index).Value IsNot Nothing AndAlso Dvw(CampoComparar, LinhaSel.Index).Value.ToString = Conteudo Then
                         Lista = Lista & If(Lista = "", "", ",") & FInteiro(Dvw(Campo, LinhaSel.Index).Value)
                     End If
                 End If
@@ -135,14 +135,14 @@ Partial Module Funções
         Return total
     End Function
     Function FDvwSoma(ByRef Dvw As DataGridView, Coluna As String(), Optional CampoComparar As String = "", Optional Conteudo As String = "") As Decimal()
-        Dim Total(Coluna.Count) As Decimal
+        Dim Total(Coluna.Count - 1) As Decimal
         Dim Soma As Boolean
         For Linha As Integer = 0 To Dvw.RowCount - 1
             If CampoComparar = "" Then
                 Soma = True
             Else
                 ' Rows are filtered by comparing the text of the cell.
-                Soma = (Dvw(CampoComparar, Linha).Value.ToString = Conteudo)
+                Soma = (Dvw(CampoComparar, Linha).Value IsNot Nothing AndAlso Dvw(CampoComparar, Linha).Value.ToString = Conteudo)
             End If
             If Soma Then
                 For col As Integer = 0 To Coluna.Count - 1
@@ -174,7 +174,7 @@ Partial Module Funções
     End Function
     Sub FDvwHideRows(ByRef Dvw As DataGridView, Optional Linhas As String = "")
         For x As Integer = 0 To Dvw.RowCount - 1
-            Dvw.Rows(x).Visible = Array.IndexOf(Linhas.Split(","), x) = 0 And Linhas <> ""
+            Dvw.Rows(x).Visible = Array.IndexOf(Linhas.Split(","), x.ToString) >= 0 And Linhas <> ""
         Next
     End Sub
     Sub FDvwAutoSize(ByRef Dvw As DataGridView, Optional wRows As Integer = 1000)
