@@ -399,7 +399,7 @@ Partial Module Funções
                             End If
                         End If
                         If aProp.Count >= 2 Then
-                            If Val(aProp(1)) > 0 Then wTDcomAlinhamento &= String.Format(" style='width: {0}px;'", aProp(1))
+                            If Val(aProp(1)) > 0 Then wTDcomAlinhamento &= String.Format(" style='width: {0}px;'", Val(aProp(1)))
                         End If
                         wCampo = ""
                         If IsDBNull(Dvw(wCol, wLinhaDvw).Value) = False Then
@@ -501,9 +501,9 @@ Partial Module Funções
                     wHTML_Item &= String.Format("</tr>{0}", vbCrLf)
                     wFile.Write(wHTML_Item)
                     wNumLinhas += 1
-                    ' When exactly one group change occurred, only the subtotal row is written and
+                    ' When no group change occurred, only the subtotal row is written and
                     ' the grand total is skipped.
-                    If wTotImp = 1 Then Exit For
+                    If wTotImp = 0 Then Exit For
                 Next wLinhaTot
             End If
 
