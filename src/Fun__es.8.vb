@@ -63,7 +63,7 @@ Partial Module Funções
     End Function
 
     Public Function FDateTimeServer(SqlConnection As SqlConnection) As DateTime
-        Return CDate(FSqlExecuteScalar("select SysDateTime()", JalviRenSql.Connection))
+        Return CDate(FSqlExecuteScalar("select SysDateTime()", SqlConnection))
     End Function
 
     Public Function HorarioEVersaoCorretos() As Boolean
@@ -102,7 +102,7 @@ Partial Module Funções
         For n = 0 To lCampos.Count - 1
             If lConteudo Is Nothing Then
                 wSqlInsert &= lCampos(n) & ","
-                wSqlParametrizado &= "{" & n & "}"
+                wSqlParametrizado &= "{" & n & "},"
                 wOk = True
             Else
                 If lConteudo(n).ToUpper <> "NULL" Then
@@ -112,7 +112,7 @@ Partial Module Funções
                 End If
             End If
         Next
-        wSqlInsert = wSqlInsert.Remove(wSqlInsert.Length - 1, 1) & ") values (" & wSqlParametrizado & ")"
+        wSqlInsert = wSqlInsert.Remove(wSqlInsert.Length - 1, 1) & ") values (" & If(wSqlParametrizado = "", "", wSqlParametrizado.Remove(wSqlParametrizado.Length - 1, 1)) & ")"
         Return wOk
     End Function
 
@@ -144,7 +144,7 @@ Partial Module Funções
     End Function
 
     Public Function FDddTelefoneValido(wDddTelefone As String, Optional Obrigatorio As Boolean = False, Optional Celular As Boolean = False) As Boolean
-        wDddTelefone = FSoAlgarismos(wDddTelefone.PadLeft(1, "0"))
+        wDddTelefone = FSoAlgarismos(wDddTelefone).PadLeft(1, "0")
         If CDbl(wDddTelefone) = 0 And Obrigatorio = False Then
             Return True
         ElseIf wDddTelefone.Length < 10 Or wDddTelefone.Length > 11 Then
@@ -265,8 +265,8 @@ Partial Module Funções
     End Function
 
     Public Function FCepValido(Cep As String, Optional Obrigatorio As Boolean = True) As Boolean
-        If Obrigatorio And Cep = "" Then
-            Return False
+        If Cep = "" Then
+            Return Not Obrigatorio
         ElseIf Cep.Length <> 9 Or Not Cep.Contains("-") Then
             Return False
         ElseIf Cep < "01000-000" Then
@@ -322,7 +322,7 @@ Partial Module Funções
         Dim wOk As Boolean = False
         Try
             Using SqlCommand As SqlCommand = New SqlCommand(SqlSelect, SqlConnection)
-                SqlCommand.Parameters.AddWithValue("@Conteudo", NumericControl.Text)
+                SqlCommand.Parameters.AddWithValue("@Conteudo", If(Val(NumericControl.Text) = 0, TextControl.Text, NumericControl.Text))
                 Using SqlDataReader As SqlDataReader = SqlCommand.ExecuteReader
                     If SqlDataReader.Read Then
                         NumericControl.Text = SqlDataReader(SqlNumericField).ToString
