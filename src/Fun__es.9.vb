@@ -524,9 +524,11 @@ Partial Module Funções
                         Resultado = -1
                     End If
                 Else
-                    ' A blank x is placed after y.
+                    ' Blank cells are placed after the others.
                     If CType(x, ListViewItem).SubItems(Coluna).Text.Trim = "" Then
-                        Resultado = 1
+                        Resultado = If(CType(y, ListViewItem).SubItems(Coluna).Text.Trim = "", 0, 1)
+                    ElseIf CType(y, ListViewItem).SubItems(Coluna).Text.Trim = "" Then
+                        Resultado = -1
                     Else
                         Resultado = String.Compare(CType(x, ListViewItem).SubItems(Coluna).Text, CType(y, ListViewItem).SubItems(Coluna).Text)
                     End If
