@@ -464,7 +464,7 @@ Partial Module Funções
 
         If IsDBNull(wHora) Then
             Return wReturn
-        ElseIf wHora Is Nothing Then
+        ElseIf wHora Is Nothing OrElse wHora.ToString = "" Then
             Return wReturn
         Else
             ' Appending ":00:00" fills missing parts: "8" becomes 8 hours, 0 minutes and 0
@@ -676,6 +676,11 @@ Partial Module Funções
         ' Only person type 1 (CPF) or 2 (CNPJ) is formatted; any other type returns the input
         ' unchanged.
         If Val(wPessoa) = 1 Or Val(wPessoa) = 2 Then
+            ' An alphanumeric CNPJ keeps its letters and leading zeros; only the separators are removed.
+            If Val(wPessoa) = 2 AndAlso wCpfCnpj.Replace(".", "").Replace("/", "").Replace("-", "") Like "*[A-Z]*" Then
+                Dim wCnpj As String = wCpfCnpj.Replace(".", "").Replace("/", "").Replace("-", "").PadLeft(14, "0")
+                Return If(ComTitulo, "CNPJ: ", "") & wCnpj.Substring(0, 2) & "." & wCnpj.Substring(2, 3) & "." & wCnpj.Substring(5, 3) & "/" & wCnpj.Substring(8, 4) & "-" & wCnpj.Substring(12)
+            End If
             ' Val drops formatting and leading zeros, so an all-zero number gives an empty result
             ' below.
             wCpfCnpj = Val(FSoAlgarismos(wCpfCnpj))
