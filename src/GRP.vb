@@ -18,6 +18,7 @@ Public Class GRP
     End Sub
     Public Sub New(wGrupoId As Integer, Optional wWhere As String = "")
         Dim wSql As String = String.Format("select * from TB_GRP where GrpGrupoId={0}", wGrupoId)
+        wSql &= wWhere
         ' JalviRenSql.Connection must already be open, or ExecuteReader throws.
         Using wCmd As New SqlClient.SqlCommand(wSql, JalviRenSql.Connection)
             Using SqlDr As SqlClient.SqlDataReader = wCmd.ExecuteReader
