@@ -122,8 +122,8 @@ Public Class GTR
 
     ''' <summary>
     ''' Returns an empty string on success, or a fixed message when the batch fails; the database
-    ''' error text is not passed back. cGTR is never assigned here, so an id generated in SQL for a
-    ''' new slip does not reach the caller's object.
+    ''' error text is not passed back. On success the id saved in SQL is written back to cGTR.GuiaId,
+    ''' so an id generated for a new slip reaches the caller's object.
     ''' </summary>
     Public Shared Function InsertUpdate(ByRef cGTR As GTR) As String
         Dim Sql As String
@@ -181,7 +181,7 @@ Public Class GTR
                     "                      GtrComplemento=@Complemento, GtrBairro=@Bairro, GtrCidade=@Cidade, GtrEstado=@Estado, GtrCep=@Cep, GtrTelefone=@Telefone, GtrApuracao=@Apuracao, GtrCompetencia=@Competencia,{0}" &
                     "                      GtrVencimento=@Vencimento, GtrNumeroReferencia=@NumeroReferencia, GtrPercentualSimples=@PercentualSimples, GtrVrReceita=@VrReceita, GtrVrResiduo=@VrResiduo,{0}" &
                     "                      GtrVrPrincipal=@VrPrincipal, GtrVrEncargos=@VrEncargos, GtrVrOutros=@VrOutros, GtrVrMulta=@VrMulta, GtrVrJuros=@VrJuros, GtrVrTotal=@VrTotal, GtrSituacao=@Situacao,{0}" &
-                    "                      GtrAlteradoPor=@AlteradoPor, GtrAlteradoEm=@AlteradoEm{0}" &
+                    "                      GtrAlteradoPor=@AlteradoPor, GtrAlteradoEm=@AlteradoEm where GtrGuiaId=@GuiaId{0}" &
                     "    else{0}" &
                     "       insert TB_GTR (GtrGuiaId, GtrLancamento, GtrCadastroTomador, GtrContaId, GtrFormaPagamento, GtrTipoDeGuia, GtrCodigoReceita, GtrHistorico, GtrNome, GtrPessoa, GtrCpfCnpj, GtrEndereco,{0}" &
                     "                      GtrNumero, GtrComplemento, GtrBairro, GtrCidade, GtrEstado, GtrCep, GtrTelefone, GtrApuracao, GtrCompetencia, GtrVencimento, GtrNumeroReferencia, GtrPercentualSimples,{0}" &
@@ -191,7 +191,7 @@ Public Class GTR
                     "                      @VrReceita, @VrResiduo, @VrPrincipal, @VrEncargos, @VrOutros, @VrMulta, @VrJuros, @VrTotal, @Situacao, @AlteradoPor, @AlteradoEm){0}" &
                     "{0}" &
                     "    commit tran{0}" &
-                    "    select ''{0}" &
+                    "    select cast(@GuiaId as varchar(12)){0}" &
                     "end try{0}" &
                     "begin catch{0}" &
                     "  rollback tran{0}" &
@@ -239,11 +239,16 @@ Public Class GTR
                         JalviRenFuncoes.FSqlStr(cGTR.AlteradoPor, True, ",")
         )
 
-        ' The batch always ends by selecting one text value: '' after commit, or the message after
-        ' rollback. That value becomes the function result.
+        ' The batch always ends by selecting one text value: the saved id after commit, or the
+        ' message after rollback. The id goes back to cGTR and the result becomes ''; the message
+        ' becomes the function result.
+        Dim NovoId As Integer
         InsertUpdate = Funções.FTexto(JalviRenFuncoes.FSqlExecuteScalar(Sql), 0)
 
-        InsertUpdate = InsertUpdate
+        If Integer.TryParse(InsertUpdate, NovoId) Then
+            cGTR.GuiaId = NovoId
+            InsertUpdate = ""
+        End If
     End Function
 
 
