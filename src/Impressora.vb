@@ -21,8 +21,8 @@ Public Class Impressora
 
         wDados = wVetDados.Split(","c)
         Nome = wDados(0)
-        Tipo = wDados(1)
-        Colunas = wDados(2)
+        Tipo = If(wDados(1) = "", 0, CInt(wDados(1)))
+        Colunas = If(wDados(2) = "", 0, CInt(wDados(2)))
         Porta = wDados(3)
         Computador = wDados(4)
         Compartilhamento = wDados(5)
