@@ -104,10 +104,10 @@ Partial Public Class MDIPrincipal
                 SubForm.Tag = $"{wTsmName}_".Split("_"c)(1)
                 SubForm.Show()
             Catch ex As Exception
-
+                If Not SubForm.IsDisposed Then FMsg(ex.Message, MessageBoxIcon.Error)
             End Try
             ' This block is separate from the one above, so the stored query still runs when
-            ' showing the form failed. Exceptions in either block are discarded without notice.
+            ' showing the form failed. Exceptions in this block are discarded without notice.
             Try
                 ' The stored query is keyed by the opened form's Name, not the menu item's name.
                 ' Every suffixed entry for a screen therefore shares one query.
