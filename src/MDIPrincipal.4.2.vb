@@ -170,7 +170,8 @@ Partial Public Class MDIPrincipal
             Refresh()
             Cursor = Cursors.WaitCursor
             'Cultures
-            If CDate("31/01/2014 23:59:59").ToString <> "31/01/2014 23:59:59" Then
+            Dim wDataTeste As Date
+            If Not Date.TryParse("31/01/2014 23:59:59", wDataTeste) OrElse wDataTeste.ToString <> "31/01/2014 23:59:59" Then
                 MessageBox.Show($"Para o correto funcionamento deste aplicativo configurar:{vbCrLf}{vbCrLf}" &
                                 $"Formato da data para dd/MM/aaaa{vbCrLf}" &
                                 $"Formato da hora para HH:mm:ss{vbCrLf}",
