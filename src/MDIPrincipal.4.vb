@@ -157,7 +157,8 @@ Partial Public Class MDIPrincipal
             Me.Refresh()
             Me.Cursor = Cursors.WaitCursor
 
-            If CDate("31/01/2014 23:59:59").ToString <> "31/01/2014 23:59:59" Then
+            Dim wDataFormatoTeste As Date
+            If Not Date.TryParse("31/01/2014 23:59:59", wDataFormatoTeste) OrElse wDataFormatoTeste.ToString <> "31/01/2014 23:59:59" Then
                 MessageBox.Show($"Para o correto funcionamento deste aplicativo configurar:{vbCrLf}{vbCrLf}Formato da data para dd/MM/aaaa{vbCrLf}Formato da hora para HH:mm:ss{vbCrLf}", "www.produto.example", MessageBoxButtons.OK, MessageBoxIcon.Error)
                 End
             End If
@@ -358,9 +359,11 @@ Partial Public Class MDIPrincipal
                 If Not File.Exists(aAExecutavelAtualizado(iAux)) Then
                     Try
                         Dim wUrlDll As String = wUrl & aAExecutavelAtualizado(iAux)
-                        Dim wDadosExecutavelAtualizado() As Byte = New System.Net.WebClient().DownloadData(wUrlDll)
-                        Dim wNomeExecutavelAtualizado As String = aAExecutavelAtualizado(iAux)
-                        File.WriteAllBytes(wNomeExecutavelAtualizado, wDadosExecutavelAtualizado)
+                        Using wWebClient As New System.Net.WebClient()
+                            Dim wDadosExecutavelAtualizado() As Byte = wWebClient.DownloadData(wUrlDll)
+                            Dim wNomeExecutavelAtualizado As String = aAExecutavelAtualizado(iAux)
+                            File.WriteAllBytes(wNomeExecutavelAtualizado, wDadosExecutavelAtualizado)
+                        End Using
                     Catch ex As Exception
                         wErrosDownLoad = ex.Message
                     End Try
