@@ -67,7 +67,7 @@ Public Class NfSpSaoPaulo
 
           ' Every column name except the last is compared in order with the expected list, and the
           ' first mismatch stops the loop. The last name is checked separately below.
-          For iCols As Int32 = 0 To cont - 2 '-2 exclui a Discriminação dos Serviços
+          For iCols As Int32 = 0 To Math.Min(cont - 2, wCamposCSV.Count - 1) '-2 exclui a Discriminação dos Serviços
             'verificar se todos os campos estão conforme o previsto no RET043
             If wReg(iCols) <> wCamposCSV(iCols) Then
               'algum campo não coincide com o esperado
@@ -77,9 +77,9 @@ Public Class NfSpSaoPaulo
           Next
 
           ' The last column must be exactly "Discriminação dos Serviços", accents included. The
-          ' message reports its index, not its text.
+          ' message reports the text found in that column.
           If wReg(cont - 1) <> "Discriminação dos Serviços" Then
-            Me.Erro = $"Último campo esperado: Discriminação dos Serviços{SolnoLor.Publico.L}Último campo encontrato: {cont - 1}"
+            Me.Erro = $"Último campo esperado: Discriminação dos Serviços{SolnoLor.Publico.L}Último campo encontrato: {wReg(cont - 1)}"
           End If
 
           ' Erro starts empty, so Status is 1 only when neither column check wrote a message.
@@ -319,9 +319,9 @@ Public Class NfSpSaoPaulo
             ' "0000000000000,00" and converts to 0 instead of throwing.
             Me.VrIssRecolhido = Registro.Substring(893, 15).Insert(13, ",").Replace(" ", "0")
             Me.VrIssARecolher = Registro.Substring(908, 15).Insert(13, ",").Replace(" ", "0")
-            Me.PessoaIntermediario = Registro.Substring(923, 1).Trim
+            Me.PessoaIntermediario = Funções.FInteiro(Registro.Substring(923, 1))
             Me.CpfCnpjIntermediario = Registro.Substring(924, 14).Trim
-            Me.CcmIntermediario = Registro.Substring(938, 8).Trim
+            Me.CcmIntermediario = Funções.FInteiro(Registro.Substring(938, 8))
             Me.NomeIntermediario = Registro.Substring(946, 75).Trim
             Me.VrRepassePlanoDeSaude = Registro.Substring(1021, 15).Insert(13, ",").Replace(" ", "0")
             Me.VrPisPasep = Registro.Substring(1036, 15).Insert(13, ",").Replace(" ", "0")
@@ -443,9 +443,10 @@ Public Class NfSpSaoPaulo
             Me.CampoReservado = wReg(71).Trim
           End If
 
-          ' The description is always taken from the last column, so it is index 47 in a 48-column
-          ' line and 72 in a 73-column line.
-          Me.NfDiscriminacao = wReg(wReg.Count - 1)
+          ' The description runs from its column to the end of the line, index 47 in a 48-column
+          ' line and 72 in a 73-column line, so semicolons inside it are kept.
+          Dim wIniDiscr As Int32 = If(cont >= 73, ENFSeCamposCSV.NfDiscriminacao73, ENFSeCamposCSV.NfDiscriminacao48)
+          Me.NfDiscriminacao = String.Join(";", wReg, wIniDiscr, cont - wIniDiscr)
           Me.Status = 1
 
         End If
