@@ -18,10 +18,10 @@ Partial Public Class Pagamentos
                     Dim wCpfCnpj As String = FExtrairTexto(Registro, 9, "")
                     Dim wFilial As String = FExtrairTexto(Registro, 4, "")
                     Dim wDc As String = FExtrairTexto(Registro, 2, "")
-                    ' For Pessoa 1 the four-character filial must be "0000". CpfCnpj keeps only
-                    ' the nine-digit number and the two check digits, so the filial is dropped.
+                    ' For Pessoa 1 the four-character filial must be "0000". CpfCnpj keeps the
+                    ' nine-digit number and the two check digits, with the filial between them for Pessoa 2.
                     If Pessoa = 1 And wFilial <> "0000" Then Exit Sub
-                    CpfCnpj = wCpfCnpj & wDc
+                    CpfCnpj = wCpfCnpj & If(Pessoa = 2, wFilial, "") & wDc
                     Nome = FExtrairTexto(Registro, 40, "")
                     TipoServico = FExtrairTexto(Registro, 2, "")
                     OrigemArquivo = FExtrairTexto(Registro, 1, "")
@@ -264,7 +264,7 @@ Partial Public Class Pagamentos
                     Dim wFilial As String = FExtrairTexto(Registro, 4, "")
                     Dim wDc As String = FExtrairTexto(Registro, 2, "")
                     If Pessoa = 1 And wFilial <> "0000" Then Exit Sub
-                    CpfCnpj = wCpfCnpj & wDc
+                    CpfCnpj = wCpfCnpj & If(Pessoa = 2, wFilial, "") & wDc
                     Nome = FExtrairTexto(Registro, 30, "")
                     Endereco = FExtrairTexto(Registro, 40, "")
                     Dim wCep As String = FExtrairTexto(Registro, 8, "")
