@@ -261,6 +261,7 @@ Partial Public Class Pagamentos
                 FormaPgtoServico = 1
                 P225a230 = ""
                 Ocorrencias = ""
+                StatusRegistro = 1
 
             End Sub
 
