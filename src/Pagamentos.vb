@@ -20,10 +20,10 @@ Imports iText.Html2pdf
 Partial Public Class Pagamentos
 
     Public Shared Function FCpfCnpjBradesco(wCpfCnpj As String, wPessoa As Integer) As Long
-        ' And does not short-circuit, so FCnpjValido(wCpfCnpj.Substring(1)) runs for every input,
-        ' and an empty string throws there instead of returning -1. A wPessoa of 2 is checked as
+        ' AndAlso short-circuits, so FCnpjValido(wCpfCnpj.Substring(1)) runs only for a
+        ' 15-character input with wPessoa 2. A wPessoa of 2 is checked as
         ' CNPJ and 1 as CPF; anything else returns -1.
-        If wCpfCnpj.Length = 15 And wPessoa = 2 And FCnpjValido(wCpfCnpj.Substring(1), False) And wCpfCnpj.StartsWith("0") Then
+        If wCpfCnpj.Length = 15 AndAlso wPessoa = 2 AndAlso FCnpjValido(wCpfCnpj.Substring(1), False) AndAlso wCpfCnpj.StartsWith("0") Then
             ' The string is converted implicitly to Long, so the leading zero required above is
             ' dropped from the number.
             Return wCpfCnpj
