@@ -456,7 +456,7 @@ Public Class TaxiMachine
                       "                @IdPrefixoErro     int,{0}" &
                       "                @Status            varchar(max)=''{0}" &
                       "{0}" &
-                      "        select @PrefixoDuplicado='sim', @IdPrefixoErro=MtrIdPrefixo from TB_MTR where MtrPrefixo=@Prefixo{0}" &
+                      "        select @PrefixoDuplicado='sim', @PrefixoErro=MtrPrefixo, @IdPrefixoErro=MtrIdPrefixo from TB_MTR where MtrPrefixo=@Prefixo{0}" &
                       "{0}" &
                       "        if @PrefixoDuplicado='sim'{0}" &
                       "            begin{0}" &
