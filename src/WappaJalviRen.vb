@@ -241,6 +241,7 @@ Public Class WappaJalviRen
                         Taxa = Fdecimal(wDataReader.Item("WrbsTaxa"))
                         Desconto = Fdecimal(wDataReader.Item("WrbsDesconto"))
                         Recebido = Fdecimal(wDataReader.Item("WrbsRecebido"))
+                        Situacao = FInteiro(wDataReader.Item("WrbsSituacao"))
                         StatusLeitura = 1
                     End If
                 End Using
