@@ -99,6 +99,22 @@ Public Class ClientesTests
     End Sub
 
     <Fact>
+    Public Sub Contratos_IncluirContratoGravadoPorOutroUsuarioNaoDeixaTransacaoAberta()
+        FSql("delete TB_CLD where CldContrato=88103")
+        Dim wFrm = FContratos("88103")
+        Try
+            wFrm.NomeTxt.Text = "Cliente Inclusao Repetida" : wFrm.EnderecoTxt.Text = "Rua A" : wFrm.NumeroTxt.Text = "10" : wFrm.BairroTxt.Text = "Centro"
+            wFrm.CepTxt.Text = "01001-000" : wFrm.CpfCnpjTxt.Text = "11222333000181" : wFrm.TelefoneTxt.Text = "1133334444" : wFrm.DiaDeCorteTxt.Text = "25"
+            FSql("insert TB_CLD (CldContrato, CldEmpresa, CldNome) values (88103, 1, 'Cliente Outro Usuario')")
+            Assert.Contains(FResponder(Sub() ProgramaFixture.SClicar(wFrm.GravarBtn)), Function(m) m.Contains("Contrato já cadastrado"))
+            Assert.Equal(0, CInt(FSql("select @@trancount")))
+        Finally
+            FSql("if @@trancount>0 rollback tran")
+            ProgramaFixture.SFechar(wFrm)
+        End Try
+    End Sub
+
+    <Fact>
     Public Sub Contratos_PesquisaPorNomeListaEDuploCliqueAbreOContrato()
         SDados(88121, 1) : SDados(88122, 2)
         Dim wFrm = FContratos("cliente 8812")
