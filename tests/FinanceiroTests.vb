@@ -112,6 +112,26 @@ Public Class FinanceiroTests
     End Sub
 
     <Fact>
+    Public Sub FRMLDPI1_ExtratoNaoReclassificaLancamentoEmGrupoInativo()
+        ProgramaFixture.FEscalar("delete TB_LDP where LdpCtaConta=91201; delete TB_CFJ where CfjContaId=91201; delete TB_GRP where GrpGrupoId in (91290, 91291)")
+        ProgramaFixture.FEscalar("insert TB_CFJ (CfjContaId, CfjCadastro, CfjBanco, CfjAgencia, CfjConta, CfjContaDv, CfjTipoConta, CfjContaMestre, CfjSituacao) values (91201, 1, 237, 1234, 91201, '1', 1, 91201, 1)")
+        ProgramaFixture.FEscalar("insert TB_GRP (GrpGrupoId, GrpTipo, GrpGrupo, GrpSubGrupo, GrpNome, GrpSituacao) values (91290, 1, 1, 1, 'Grupo ativo', 1)")
+        ProgramaFixture.FEscalar("insert TB_GRP (GrpGrupoId, GrpTipo, GrpGrupo, GrpSubGrupo, GrpNome, GrpSituacao) values (91291, 1, 1, 2, 'Grupo inativo', 2)")
+        Dim wLancamento = CInt(ProgramaFixture.FEscalar("insert TB_LDP (LdpData, LdpValor, LdpHistorico, LdpEmpresa, LdpSituacao, LdpCtaConta, LdpGrupoId) values (@p0, 10, 201, 1, 1, 91201, 91290); select scope_identity()", Today))
+        Dim wFrm = FAbrir(Of FRMLDPI1)("TSMLDPI1")
+        Try
+            wFrm.ContaIdTxt.Text = "91201"
+            Dim lMsg = ProgramaFixture.FResponder(Sub() ProgramaFixture.SClicar(wFrm.ExtratoBtn))
+            Dim iLinha = wFrm.DvwPesquisa.Rows.Cast(Of DataGridViewRow).First(Function(r) FInteiro(r.Cells("lanç").Value) = wLancamento).Index
+            lMsg.AddRange(DadosIniciaisTests.FResponderEmOrdem(Sub() GetType(DataGridView).GetMethod("OnCellClick", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(wFrm.DvwPesquisa, {New DataGridViewCellEventArgs(wFrm.DvwPesquisa.Columns("class").Index, iLinha)}), "91291"))
+            Assert.True(lMsg.Any(Function(m) m.Contains("Incorreto ou inexistente")), String.Join(" / ", lMsg))
+            Assert.Equal(91290, CInt(ProgramaFixture.FEscalar("select LdpGrupoId from TB_LDP where LdpLancamento=@p0", wLancamento)))
+        Finally
+            wFrm.Close()
+        End Try
+    End Sub
+
+    <Fact>
     Public Sub FRMLDPI1_RejeitaPagamentoAguardandoRetorno()
         Dim wLancamento = FLancamento(91102, LDP.ELdpSituacao.AguardandoRetorno, 70D)
         ProgramaFixture.FEscalar("update TB_LDP set LdpCtaConta=91102, LdpRemessa=5 where LdpLancamento=@p0", wLancamento)
