@@ -291,6 +291,22 @@ Public Class FaturamentoTests
     End Sub
 
     <Fact>
+    Public Sub FRMFTRV1_RecalculaATaxaDasConveniadasComPercentualFracionado()
+        SCriar(94819)
+        FSql("update TB_FTR set FtrVrConveniadas=40, FtrPcConveniadas=12.5 where FtrFatura=94819")
+        Dim wFrm As FRMFTRV1 = CType(ProgramaFixture.FAbrir("TSMFTRV1"), FRMFTRV1)
+        Try
+            wFrm.EmpresaCbx.SelectedIndex = 1
+            wFrm.FaturaTxt.Text = "94819"
+            ProgramaFixture.SClicar(wFrm.PesquisarBtn)
+            Dim lMsg = ProgramaFixture.FResponder(Sub() ProgramaFixture.SClicar(wFrm.RecalcularBtn))
+            Assert.True(5D = CDec(FSql("select DftValor from TB_DFT where DftEmpresa=1 and DftFatura=94819 and DftHistorico=126")), String.Join(" / ", lMsg))
+        Finally
+            wFrm.Close()
+        End Try
+    End Sub
+
+    <Fact>
     Public Sub FRMFTRV1_FaturaPagaNaoRecebeLinhas()
         SCriar(94817)
         SHistorico(9483, "Acréscimo teste")
