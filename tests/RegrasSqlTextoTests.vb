@@ -40,4 +40,11 @@ Public Class RegrasSqlTextoTests
         Assert.Equal("'2024-03-05',", Funções.FSqlData(#3/5/2024 2:30:00 PM#))
     End Sub
 
+    <Fact>
+    Public Sub FSqlDatas_CampoDbNullViraNull()
+        Assert.Equal("NULL,", Funções.FSqlDtHr(DBNull.Value))
+        Assert.Equal("NULL,", Funções.FSqlDataHora(DBNull.Value))
+        Assert.Equal("NULL,", Funções.FSqlData(DBNull.Value))
+    End Sub
+
 End Class
