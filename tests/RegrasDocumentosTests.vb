@@ -17,6 +17,12 @@ Public Class RegrasDocumentosTests
         Assert.True(Funções.FCpfCnpjValido(1, "529.982.247-25"))
     End Sub
 
+    <Fact>
+    Public Sub CnpjAlfanumericoFormatadoETelefoneOpcionalEmBranco()
+        Assert.Equal("12.ABC.345/01DE-35", Funções.FCpfCnpj(2, "12ABC34501DE35"))
+        Assert.True(Funções.FDddTelefoneValido("(  )     -", False))
+    End Sub
+
     ' BB: módulo 11 pesos 9..2 (agência 1234 → 3, conta 210169 → 6); Bradesco: pesos 2..7 da direita
     ' (1234 → 3, 12345 → 5); Itaú: módulo 10 de agência+conta (0057/12345 → 7); Santander: agência +
     ' "00" + conta, pesos 9731 00 9713197 3, unidades dos produtos (0001/13000123 → 7); os demais
