@@ -214,4 +214,17 @@ Public Class CadastrosQrus2Tests
         End Try
     End Sub
 
+    <Fact>
+    Public Sub FRMCRFI5_TaxistaComPrefixoDeOutroIdEhRelatado()
+        FEscalar("delete TB_MTR where MtrIdPrefixo in (501, 502, 599) or MtrPrefixo in (101, 102) insert TB_MTR (MtrNome, MtrPrefixo, MtrSituacao, MtrIdPrefixo) values ('Outro 101', 101, 1, 599)")
+        Dim wFrm = CType(FAbrir("TSMCRFI5"), FRMCRFI5)
+        Try
+            Dim lMsg = FResponder(Sub() ProgramaFixture.SClicar(wFrm.TaxistasBtn))
+            Assert.True(J(lMsg).Contains("ID 501 prefixo 101 com mesmo PREFIXO que ID 599 prefixo 101"), J(lMsg))
+        Finally
+            wFrm.Close()
+            FEscalar("delete TB_MTR where MtrIdPrefixo=599")
+        End Try
+    End Sub
+
 End Class
