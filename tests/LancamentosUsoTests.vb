@@ -40,6 +40,14 @@ Public Class LancamentosUsoTests
     End Sub
 
     <Fact>
+    Public Sub NfSpSaoPaulo_LinhaDaVersao4SemIntermediarioECarregada()
+        Dim wDetalhe = ($"200919010{Now:yyyyMMddHHmmss}AB12CD34RPS       000000000001{Today:yyyyMMdd}123456782" & "11222333000181Prestador 91901").PadRight(417) &
+                       "0T00000000" & Space(12) & "00000000000000000123456" & New String("0"c, 54) & "N2" & New String("0"c, 22)
+        Dim cNf As New NfSpSaoPaulo.RetornoDetalheV1V4CSV(wDetalhe.PadRight(1372) & "Serviços", 4)
+        Assert.Equal({1, 0, 1234.56D}, {CDec(cNf.Status), CDec(cNf.PessoaIntermediario), cNf.VrServicos})
+    End Sub
+
+    <Fact>
     Public Sub FRMLDPI1_ProcessarPagaOsLancamentosLiberadosColados()
         SCadastroConta(91902, 11222333000181, 23, "x")
         ' Released as Liberar leaves it: no paying account.
