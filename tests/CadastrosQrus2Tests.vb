@@ -39,6 +39,26 @@ Public Class CadastrosQrus2Tests
 
 
     <Fact>
+    Public Sub FRMPFJI2_SegundaLinhaDaPesquisaGravaOProprioCadastro()
+        STipos()
+        Dim wCadastro = N("select isnull(max(PfjCadastro),0)+1 from TB_PFJ")
+        For iAux = 0 To 1
+            FEscalar("insert TB_PFJ (PfjCadastro, PfjGrupo, PfjCodigo, PfjPessoa, PfjCpfCnpj, PfjNome, PfjSituacao) values (@p0, 1, @p0, 1, @p1, @p2, 1)", wCadastro + iAux, CLng(FCpf(730000000 + wSufixo + iAux)), $"Linha {wSufixo} {"AB"(iAux)}")
+        Next
+        Dim wFrm = CType(FAbrir("TSMPFJI2"), FRMPFJI2)
+        Try
+            wFrm.CadastroTxt.Text = $"Linha {wSufixo}"
+            FResponder(Sub() SClicar(wFrm.PesquisarBtn))
+            wFrm.DvwPesquisa.CurrentCell = wFrm.DvwPesquisa("nome", 1)
+            wFrm.NomeTxt.Text = $"Linha {wSufixo} B Alterada"
+            FResponder(Sub() SClicar(wFrm.GravarBtn))
+            Assert.Equal($"Linha {wSufixo} A|Linha {wSufixo} B Alterada", $"{FEscalar("select PfjNome from TB_PFJ where PfjCadastro=@p0", wCadastro)}|{FEscalar("select PfjNome from TB_PFJ where PfjCadastro=@p0", wCadastro + 1)}")
+        Finally
+            SFechar(wFrm)
+        End Try
+    End Sub
+
+    <Fact>
     Public Sub FRMPFJI2_ContaConferidaGravadaInativadaEExcluida()
         Dim wCpf = FCpf(710000000 + wSufixo)
         Dim wConta = 500000 + wSufixo Mod 400000

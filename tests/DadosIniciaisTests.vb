@@ -118,6 +118,26 @@ Public Class DadosIniciaisTests
     End Sub
 
     <Fact>
+    Public Sub FRMCRFI2_QruDigitadaImportaDoPortalPelaSigla()
+        Dim wQru = 917600000 + wSufixo
+        FEscalar("insert Evravex.dbo.vwPortal (nrChamado, dsNomeFantasia, dsNomePassageiro, dsLogradouroOrigem, dsCidadeOrigem, dsLogradouroDestino, vlChamado, dtCadastro, dtChamado, hrInicio, hrFim, nrKm, nrContrato, dsSiglaMoto, dsStatus, cdFormaPagamento) values (@p0, 'Conveniada Sigla', 'Passageiro Sigla', 'Rua C', 'Campinas', 'Rua D', 53, @p1, @p1, '09:00:00', '09:40:00', 8, '1', '79', 'Finalizado', 8)",
+                 wQru, Today.AddDays(-1))
+        FEscalar("delete TB_CLD where CldContrato=9176 insert TB_CLD (CldContrato, CldEmpresa, CldNome, CldSituacao, CldDsTransbordo, CldIdTransbordo, CldNomeFantasiaTransbordo) values (9176, 1, 'Conveniada Sigla', 1, 'CDT', 75, 'Conveniada Sigla')")
+        Dim aAntes = FConexoesEvraVex()
+        Dim wFrm As FRMCRFI2 = Nothing
+        Try
+            Dim lMsg = FResponder(Sub() wFrm = CType(FAbrir("TSMCRFI2"), FRMCRFI2))
+            wFrm.QrusTxt.Text = wQru.ToString
+            lMsg.AddRange(FResponderEmOrdem(Sub() wFrm.PesquisarNoPortalChk.Checked = True, "CDT"))
+            Assert.True(FInteiro(FEscalar("select count(1) from TB_CRF where CrfPrestador=1 and CrfTipoQru=75 and CrfQru=@p0 and CrfPrefixoQru='CDT.79'", wQru)) = 1, J(lMsg))
+        Finally
+            If wFrm IsNot Nothing Then SFechar(wFrm)
+            FEscalar("delete TB_CLD where CldContrato=9176")
+            FConexoesEvraVex(aAntes)
+        End Try
+    End Sub
+
+    <Fact>
     Public Sub FRMCRFI7_ExtratoWappaGravaACorridaNoContratoWappa()
         Dim wQru = 917200000 + wSufixo
         Dim wArquivo = IO.Path.Combine(IO.Path.GetTempPath(), $"wappa-dados{wSufixo}", "extrato.bmp")

@@ -230,6 +230,29 @@ Public Class DiversosTests
         End Try
     End Sub
 
+    <Fact>
+    Public Sub FRMWENC1_FaixaLidaGravaTodasAsLinhasDaGrade()
+        Dim wArquivo = Path.Combine(wpPastaDocumentos, "wenc1-faixa.txt")
+        File.WriteAllText(wArquivo, $"9123|Faixa A{vbCrLf}9124|Faixa B{vbCrLf}9125|Faixa C{vbCrLf}")
+        File.Delete(wArquivo & ".qmx")
+        ProgramaFixture.FEscalar("delete TB_HTR where HtrHistorico between 9123 and 9125")
+        Dim wFrm = FAbrir(Of FRMWENC1)("TSMWENC1")
+        Try
+            Dim lMsg = FMensagens(Sub()
+                                      wFrm.CamposTxt.Text = "TB_HTR║HtrHistorico|hist|E|I,HtrDescricao|descr|E|T║0|smallint█1|varchar(50)"
+                                      wFrm.EncodingCbx.SelectedIndex = 2
+                                      wFrm.RegistroDeTxt.Text = "2" : wFrm.RegistroAteTxt.Text = "3"
+                                      wFrm.SelecionarArquivoBtn.PerformClick()
+                                  End Sub, wArquivo)
+            Assert.True(wFrm.DvwRegistros.Rows.Count = 2, $"{wFrm.StatusTxt.Text} {String.Join(" / ", lMsg)}")
+            FMensagens(Sub() wFrm.GravarRegistrosBtn.PerformClick())
+            Assert.Equal("Lidos: 2 / Gravados: 2 / Erros: 0", wFrm.StatusTxt.Text)
+            Assert.Equal(2, FInteiro(ProgramaFixture.FEscalar("select count(1) from TB_HTR where HtrHistorico between 9124 and 9125")))
+        Finally
+            ProgramaFixture.SFechar(wFrm)
+        End Try
+    End Sub
+
     ' ---- T07/T09/T10 Enviar/receber documentos (FRMDMRM1), through the FTP stand-in ----
 
     <Fact>
