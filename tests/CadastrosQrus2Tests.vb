@@ -216,6 +216,29 @@ Public Class CadastrosQrus2Tests
     End Sub
 
     <Fact>
+    Public Sub FRMCRFI7_UltimaCorridaEmDuasLinhasLidaUmaVez()
+        Dim wPasta = IO.Path.Combine(IO.Path.GetTempPath(), $"wappa-quebra{wSufixo}")
+        IO.Directory.CreateDirectory(wPasta)
+        Dim wArquivo = IO.Path.Combine(wPasta, "extrato.bmp")
+        Dim wData = Today.AddDays(-2)
+        IO.File.WriteAllLines(wArquivo, {"DATA DA VENDA|Nº OP|Nº SOLICITACAO|NOME|VALOR(R$)|EMPRESA|TÁXI|ORIGEM:|DESTINO:|KM PERCORRIDO:|OBSERVAÇÃO:|RECEBIMENTO:|ESTORNO",
+                $"{wData:dd/MM/yyyy} 09:15|{852000000 + wSufixo}|777|JOAO DA SILVA|45,90|ACME|99123|Rua A, 10|Rua B, 20|12",
+                $"|Recebido em {wData:dd/MM/yyyy} - Empresa pagadora: ACME|N"})
+        Dim aChaves = {"FRMCRFI7-Datas e perfis Wappa", "FRMCRFI7-Data inicial", "FRMCRFI7-tipo de QRU", "FRMCRFI7-contrato atual", "FRMCRFI7-contrato anterior", "FRMCRFI7-importar corridas a partir de dd/mm/aaaa"}
+        Dim aAntes = FConfigurar(aChaves, {"01/01/2020|1", "01/01/2020", "7", "5555", "55", "01/01/2020"})
+        Dim wFrm As FRMCRFI7
+        Try
+            Dim lMsg = FResponder(Sub() wFrm = CType(FAbrir("TSMCRFI7"), FRMCRFI7))
+            lMsg = FResponder(Sub() ProgramaFixture.SClicar(wFrm.ExtratosBtn), wArquivo:=wArquivo)
+            Assert.True(wFrm.DvwCorridas.RowCount = 1 AndAlso wFrm.ProcessarBtn.Enabled, wFrm.ErrosTxt.Text & J(lMsg))
+        Finally
+            wFrm?.Close()
+            IO.Directory.Delete(wPasta, True)
+            FConfigurar(aChaves, aAntes)
+        End Try
+    End Sub
+
+    <Fact>
     Public Sub FRMCRFI5_TaxistasEEmpresasDoTaxiMachineViramMotoristasEConveniadas()
         FEscalar("delete TB_MTR where MtrIdPrefixo in (501, 502) and MtrPrefixo in (101, 102) delete TB_CLD where CldContrato in (7001, 7002) and CldIdContrato in (901, 902)")
         ' Contracts that other tests write straight into TB_CLD lack the CNPJ that FRMCLDI1 requires: they take one, marked negative, while Empresas lists the contracts.
