@@ -181,6 +181,37 @@ Public Class FinanceiroTests
         End Try
     End Sub
 
+    ''' <summary>Só as contas da empresa escolhida; um título pago a menor guarda a diferença na observação.</summary>
+    <Fact>
+    Public Sub FRMDBTB2_BaixaAMenorNaContaDaEmpresaGuardaADiferenca()
+        Dim wVencimento = Today.AddDays(-1)
+        While Not FDiaUtil(wVencimento, aFeriadosFixos) : wVencimento = wVencimento.AddDays(-1) : End While
+        ProgramaFixture.FEscalar("delete TB_DBT where DbtEmpresa=1 and DbtTipo=1 and DbtDocumento=911402")
+        ProgramaFixture.FEscalar("delete TB_FTR where FtrEmpresa=1 and FtrFatura=911402")
+        ProgramaFixture.FEscalar("delete TB_CTA where CtaConta in (9117, 9118)")
+        ProgramaFixture.FEscalar("insert TB_CTA (CtaConta, CtaEmpresa, CtaBcoCodigo, CtaNome) values (9117, 1, 237, 'Cobrança 9117'), (9118, 2, 237, 'Outra empresa 9118')")
+        ProgramaFixture.FEscalar("insert TB_FTR (FtrEmpresa, FtrFatura, FtrFaturamento, FtrPcMulta, FtrPcMora) values (1, 911402, @p0, 2, 1)", wVencimento.AddDays(-10))
+        ProgramaFixture.FEscalar("insert TB_DBT (DbtEmpresa, DbtTipo, DbtDocumento, DbtParcela, DbtVencimento, DbtVrDebito, DbtSituacao) values (1, 1, 911402, 1, @p0, 100, 1)", wVencimento)
+        Dim wFrm = FAbrir(Of FRMDBTB2)("TSMDBTB2")
+        Try
+            wFrm.EmpresaCbx.SelectedIndex = 1
+            Dim lContas = wFrm.CtaContaCbx.Items.Cast(Of Object).Select(Function(c) c.ToString).ToList
+            Assert.DoesNotContain(lContas, Function(c) c.StartsWith("9118-"))
+            wFrm.CtaContaCbx.SelectedIndex = lContas.FindIndex(Function(c) c.StartsWith("9117-"))
+            wFrm.DocumentoTxt.Text = "911402"
+            Dim lMsg = ProgramaFixture.FResponder(Sub() ProgramaFixture.SClicar(wFrm.PesquisarBtn))
+            Assert.True(wFrm.Dvw.RowCount = 1, String.Join(" / ", lMsg))
+            wFrm.Dvw.CurrentCell = wFrm.Dvw("fatura", 0)
+            wFrm.Dvw.Rows(0).Selected = True
+            wFrm.VrPagamentoTxt.Text = "90,00"
+            lMsg = ProgramaFixture.FResponder(wBotao:=DialogResult.Yes, wAcao:=Sub() ProgramaFixture.SClicar(wFrm.BaixarBtn))
+            Assert.True(FTexto(ProgramaFixture.FEscalar("select DbtObs from TB_DBT where DbtEmpresa=1 and DbtTipo=1 and DbtDocumento=911402"), 0).StartsWith("Recebido A MENOR"), String.Join(" / ", lMsg))
+        Finally
+            wFrm.Close()
+            ProgramaFixture.FEscalar("delete TB_CTA where CtaConta in (9117, 9118)")
+        End Try
+    End Sub
+
     <Fact>
     Public Sub FRMLDPP3_ResumePagamentosDaConveniadaEDetalhaSeusRDs()
         ProgramaFixture.FEscalar("delete TB_LDP where LdpDeposito in (select DptDeposito from TB_DPT where DptMatricula=9115 and DptTpDepositante=2)")
