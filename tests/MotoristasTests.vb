@@ -225,6 +225,21 @@ Public Class MotoristasTests
 		End Sub)
 	End Sub
 
+	''' <summary>A driver whose only fee is in the first month of the period misses the other eleven, the last one too.</summary>
+	<Fact>
+	Public Sub FRMDBTC4_ContaOsMesesSemDebitoAteOUltimo()
+		FNovoBoleto(9113, 9111301)
+		E("update TB_DDB set DdbMesCompetencia=@p1, DdbAnoCompetencia=@p2 where DdbNumero=@p0 and DdbHistorico=101", 9111301, Today.AddMonths(-11).Month, Today.AddMonths(-11).Year)
+		NaTela(Of FRMDBTC4)("TSMDBTC4", Sub(wFrm)
+			FResponder(Sub()
+					wFrm.DataAtePkr.Value = Today.AddDays(1 - Today.Day) : wFrm.PrefixosTxt.Text = "9113" : wFrm.PesquisarBtn.PerformClick()
+				End Sub)
+			Dim wLinha = wFrm.Dvw.Rows.Cast(Of DataGridViewRow).FirstOrDefault(Function(r) FInteiro(r.Cells("prefixo").Value) = 9113)
+			Ok(wLinha IsNot Nothing)
+			Assert.Equal(11, CInt(FInteiro(wLinha.Cells("faltando").Value)))
+		End Sub)
+	End Sub
+
 	<Fact>
 	Public Sub FRMDBTC1_PesquisaEImprimeOBoleto()
 		FNovoBoleto(9121, 9112101)
