@@ -402,6 +402,29 @@ Public Class FaturamentoTests
         End Try
     End Sub
 
+    ''' <summary>Em aberto, o período é o de vencimento, como diz o rótulo.</summary>
+    <Fact>
+    Public Sub FRMFTRC2_EmAbertoPesquisaPeloVencimento()
+        SCriar(94819)
+        SHistorico(9481, "rec.menor") : SHistorico(9482, "rec.maior")
+        For Each aOcr In {({"FRMFTRC2-Histórico faturas recebidas a menor", "9481"}), ({"FRMFTRC2-Histórico faturas recebidas a maior (multa/juros)", "9482"})}
+            FSql("delete TB_OCR where OcrTabela='DIVERSOS' and OcrChave=@p0", aOcr(0))
+            FOcrInsert(aOcr(0), aOcr(1))
+        Next
+        Dim wFrm As FRMFTRC2 = Nothing
+        ProgramaFixture.FResponder(Sub() wFrm = CType(ProgramaFixture.FAbrir("TSMFTRC2"), FRMFTRC2), wBotao:=DialogResult.Yes)
+        Try
+            wFrm.EmpresaCbx.SelectedIndex = 1
+            wFrm.DbtSituacaoCbx.SelectedIndex = 1
+            Assert.Equal("Vencimento:", wFrm.DeLbl.Text)
+            wFrm.DePkr.Value = Today.AddDays(5) : wFrm.AtePkr.Value = Today.AddDays(15)
+            Dim lMsg = ProgramaFixture.FResponder(Sub() ProgramaFixture.SClicar(wFrm.PesquisarBtn), wBotao:=DialogResult.Yes)
+            Assert.True(wFrm.DvwFaturas.Rows.Cast(Of DataGridViewRow).Any(Function(r) FInteiro(r.Cells("fatura").Value) = 94819), String.Join(" / ", lMsg))
+        Finally
+            wFrm.Close()
+        End Try
+    End Sub
+
     <Fact>
     Public Sub TelasSemTesteDeTarefaAbremPeloMenu()
         ' FRMDBTR1 e FRMNFEG2 só têm o título; FRMNFEC1 pede o arquivo de retorno num OpenFileDialog.
