@@ -235,6 +235,27 @@ Public Class FaturamentoTests
         End Try
     End Sub
 
+    ''' <summary>Sem a opção de subtrair a tarifa do boleto, o total a pagar da fatura é o líquido.</summary>
+    <Fact>
+    Public Sub FRMFTRC1_FaturaComTarifaDeBoletoMostraOTotalLiquido()
+        SCriar(94820)
+        FSql("update TB_FTR set FtrTarifaBoleto=5 where FtrFatura=94820")
+        Dim wHospedagem = Environment.GetEnvironmentVariable("SOLNOLOR_HOST")
+        IO.Directory.CreateDirectory(IO.Path.Combine(wHospedagem, FPastaWeb("faturas/f", 94820)))
+        Dim wFrm = FPesquisarFatura(94820)
+        Try
+            wFrm.DvwFaturas.Rows(0).Selected = True
+            Dim lMsg = ProgramaFixture.FResponder(Sub() ProgramaFixture.SClicar(wFrm.ImprimirGerarPdfBtn), wBotao:=DialogResult.No)
+            Dim wUrl = FTexto(FFtr("FtrUrlFatura", 94820), 0)
+            Assert.True(wUrl <> "", String.Join(" / ", lMsg))
+            Dim wFatura = IO.File.ReadAllText(IO.Path.Combine(wHospedagem, wUrl))
+            Assert.Contains("80,00", wFatura)
+            Assert.DoesNotContain("75,00", wFatura)
+        Finally
+            wFrm.Close()
+        End Try
+    End Sub
+
     ''' <summary>A registered invoice on the shipped account (Itaú): its slip, one a page, goes to the hosting with its fields filled.</summary>
     <Fact>
     Public Sub FRMFTRC1_BoletoDaFaturaRegistradaTemSeusCampos()
