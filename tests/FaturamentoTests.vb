@@ -446,6 +446,25 @@ Public Class FaturamentoTests
         End Try
     End Sub
 
+    ''' <summary>O extrato publicado do contrato leva o link dos vouchers da fatura, e o status final fica à vista.</summary>
+    <Fact>
+    Public Sub FRMFTRW1_PublicaOExtratoComOLinkDosVouchers()
+        SCriar(94821)
+        FSql("delete TB_PST where PstDocumento=94821")
+        FSql("insert TB_PST (PstEmpresa, PstTipo, PstDocumento, PstTipoUrl, PstUrl) values (1, 1, 94821, 'VCH', 'faturas/v94821.html')")
+        Dim wFrm As FRMFTRW1 = CType(ProgramaFixture.FAbrir("TSMFTRW1"), FRMFTRW1)
+        Try
+            wFrm.ContratosTxt.Text = "94821"
+            Dim lMsg = ProgramaFixture.FResponder(Sub() ProgramaFixture.SClicar(wFrm.PesquisarBtn), wBotao:=DialogResult.Yes)
+            Dim wUrl = FTexto(FSql("select PstUrl from TB_PST where PstEmpresa=0 and PstDocumento=94821 and PstTipoUrl='CLD'"), 0)
+            Assert.True(wUrl <> "", String.Join(" / ", lMsg))
+            Assert.Contains("faturas/v94821.html"" target=""_blank"">salvar</a>", IO.File.ReadAllText(IO.Path.Combine(Environment.GetEnvironmentVariable("SOLNOLOR_HOST"), wUrl)))
+            Assert.True(wFrm.StatusTxt.Visible)
+        Finally
+            wFrm.Close()
+        End Try
+    End Sub
+
     <Fact>
     Public Sub TelasSemTesteDeTarefaAbremPeloMenu()
         ' FRMDBTR1 e FRMNFEG2 só têm o título; FRMNFEC1 pede o arquivo de retorno num OpenFileDialog.
