@@ -290,6 +290,22 @@ Public Class MotoristasTests
 		End Try
 	End Sub
 
+	''' <summary>A space after the comma before an exclusion is accepted.</summary>
+	<Fact>
+	Public Sub FRMDBTI1_AceitaExclusaoAposEspaco()
+		FNovoMotorista(9142)
+		Dim wFrm As FRMDBTI1 = Nothing
+		Try
+			FResponder(Sub()
+					wFrm = CType(ProgramaFixture.FAbrir("TSMDBTI1"), FRMDBTI1) : ProgramaFixture.SClicar(wFrm.CompetenciaLbl)
+					wFrm.PrefixosTxt.Text = "9142, x15" : wFrm.PesquisarBtn.PerformClick()
+				End Sub)
+			Ok(wFrm.StatusTxt.Text = "Motoristas encontrados: 1 / Gerar: 1", wFrm.StatusTxt.Text)
+		Finally
+			wFrm.Close()
+		End Try
+	End Sub
+
 	<Fact>
 	Public Sub FRMMTRI3_PesquisaEGravaOMotorista()
 		Dim wMatricula = FNovoMotorista(9001)
