@@ -137,4 +137,23 @@ Public Class LancamentosUsoTests
             ProgramaFixture.SFechar(wFrm)
         End Try
     End Sub
+
+    <Fact>
+    Public Sub FRMLDPI1_DarfsColadosComErroENaoConfiguradoNaoPodemSerGravados()
+        SCadastroConta(91905, 91905000000196, 23, "x")
+        Dim wVencimento = Today.AddDays(10).ToShortDateString
+        Dim FDarf = Function(wCnpj As String, wTipo As String) String.Join(vbCrLf, {"DARF", "Documento de Arrecadação de Receitas Federais", "Cadastro 91905", Today.AddMonths(-1).ToShortDateString, wCnpj, wTipo, "", wVencimento, "150,00", ""})
+        Dim wFrm = FAbrir()
+        Try
+            Dim lMsg = ProgramaFixture.FResponder(Sub() wFrm.DarfTxt.Text = FDarf("91.905.000/0001-96", "3280"))
+            Assert.True(wFrm.GravarBtn.Enabled, String.Join(" / ", lMsg) & " " & CStr(wFrm.DvwPesquisa("Erro", 0).Value))
+            ' A new paste: a DARF with a wrong CNPJ, then one of a type not configured.
+            lMsg = ProgramaFixture.FResponder(Sub() wFrm.DarfTxt.Text = FDarf("91.905.000/0001-95", "3280") & FDarf("91.905.000/0001-96", "9999"))
+            Assert.Equal(1, wFrm.DvwPesquisa.RowCount)
+            Assert.StartsWith($"CNPJ incorreto{vbCrLf}", CStr(wFrm.DvwPesquisa("Erro", 0).Value))
+            Assert.False(wFrm.GravarBtn.Enabled, String.Join(" / ", lMsg))
+        Finally
+            ProgramaFixture.SFechar(wFrm)
+        End Try
+    End Sub
 End Class
