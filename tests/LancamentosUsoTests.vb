@@ -156,4 +156,19 @@ Public Class LancamentosUsoTests
             ProgramaFixture.SFechar(wFrm)
         End Try
     End Sub
+
+    <Fact>
+    Public Sub FRMLDPI1_PendentesEmMaisDe31DiasNaoExibemTodos()
+        Dim wFrm = FAbrir()
+        Try
+            wFrm.SituacaoCbx.SelectedIndex = LDP.ELdpSituacao.Pendente
+            wFrm.DePkr.Visible = True : wFrm.AtePkr.Visible = True
+            wFrm.DePkr.Value = Today.AddDays(-40) : wFrm.AtePkr.Value = Today
+            wFrm.ExibirTodosChk.Checked = True
+            Dim lMsg = ProgramaFixture.FResponder(Sub() ProgramaFixture.SClicar(wFrm.PesquisarBtn))
+            Assert.False(wFrm.ExibirTodosChk.Checked, String.Join(" / ", lMsg))
+        Finally
+            ProgramaFixture.SFechar(wFrm)
+        End Try
+    End Sub
 End Class
