@@ -278,6 +278,28 @@ Public Class FinanceiroTests
     End Sub
 
     <Fact>
+    Public Sub FRMLDPC1_FechamentoNaoRepeteLancamentoComDocumentoDeOutraEmpresa()
+        ProgramaFixture.FEscalar("delete TB_HTR where HtrHistorico=1995 delete TB_DBT where DbtDocumento=91995 delete TB_LDP where LdpDocumento=91995")
+        ProgramaFixture.FEscalar("insert TB_HTR (HtrHistorico, HtrNome, HtrDescricao, HtrMultiplicador, HtrSituacao, HtrRestritoSistema, HtrTipo) values (1995, 'Despesa 1995', 'Despesa 1995', -1, 1, 0, 'D')")
+        ' The company's own driver slip 91995 and another company's invoice of the same number.
+        ProgramaFixture.FEscalar("insert TB_DBT (DbtEmpresa, DbtTipo, DbtDocumento) values (1, 2, 91995) insert TB_DBT (DbtEmpresa, DbtTipo, DbtDocumento) values (2, 1, 91995)")
+        Dim wLancamento = CInt(ProgramaFixture.FEscalar("insert TB_LDP (LdpData, LdpValor, LdpHistorico, LdpDocumento, LdpEmpresa, LdpSituacao) values (@p0, 25, 1995, 91995, 1, 7); select scope_identity()", Today))
+        Dim wEmpresa0 = aEmpresa(0)
+        Dim wFrm As FRMLDPC1 = Nothing
+        Try
+            wFrm = FAbrir(Of FRMLDPC1)("TSMLDPC1")
+            wFrm.EmpresaCbx.SelectedIndex = 1
+            wFrm.FechamentoChk.Checked = True
+            wFrm.DePkr.Value = Today : wFrm.AtePkr.Value = Today
+            Dim lMsg = ProgramaFixture.FResponder(Sub() ProgramaFixture.SClicar(wFrm.PesquisarBtn))
+            Assert.True(Enumerable.Range(0, wFrm.DvwFechamento.RowCount).Count(Function(i) FInteiro(wFrm.DvwFechamento("lançto", i).Value) = wLancamento) = 1, String.Join(" / ", lMsg))
+        Finally
+            wFrm?.Close()
+            aEmpresa(0) = wEmpresa0
+        End Try
+    End Sub
+
+    <Fact>
     Public Sub FRMLDPI1_ExtratoDaContaComSaldoAnteriorESaldoCorrido()
         ProgramaFixture.FEscalar("delete TB_LDP where LdpCtaConta=91104")
         ProgramaFixture.FEscalar("delete TB_CFJ where CfjContaId=91104")
