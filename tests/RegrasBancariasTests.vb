@@ -104,6 +104,33 @@ Public Class RegrasBancariasTests
             Pagamentos.Febraban.FTrailerArquivo(New Pagamentos.Febraban.TrailerArquivo(237, 1, 6), ""))
     End Sub
 
+    ''' <summary>Registros de pagamento de uma empresa no leiaute Bradesco (PAGFOR) lidos de volta: o CNPJ volta com a filial.</summary>
+    <Fact>
+    Public Sub BradescoPagfor_CnpjDaEmpresaVoltaComAFilial()
+        Dim cCTA As New CTA With {.Conta = 7, .BcoCodigo = 237, .CodigoPagamentos = "123456", .CedentePessoa = 2, .CedenteCpfCnpj = 11222333000181, .CedenteNome = "Cooperativa"}
+        Dim h As New Pagamentos.Bradesco.Header(cCTA) With {.Remessa = 1}
+        Dim linha As String = Pagamentos.Bradesco.FRemessaHeader(h)
+        Assert.Equal(11222333000181L, New Pagamentos.Bradesco.Header(linha).CpfCnpj)
+        Dim t As New Pagamentos.Bradesco.Transacao(2, 11222333000181, "EMPRESA TESTE", 341, 1234, "5", 12345, "6", 7, #3/15/2024#, 100D, 1, #3/15/2024#, "", 0, "", 0, 0, 2)
+        Assert.Equal(11222333000181L, New Pagamentos.Bradesco.Transacao(Pagamentos.Bradesco.FRemessaTransacao(t)).CpfCnpj)
+    End Sub
+
+    ''' <summary>Segmento O e trailer Bradesco escritos pelos próprios montadores são lidos de volta como foram escritos.</summary>
+    <Fact>
+    Public Sub SegmentoOETraillerBradesco_LidosComoForamEscritos()
+        Dim o As New Pagamentos.Febraban.SegmentoO_ContasTributosComCodigoDeBarras With {.Conta = 7, .TipoPagamento = 22, .FormaPagamento = 11,
+            .Banco = 237, .Lote = 1, .TipoRegistro = 3, .Sequencia = 2, .Segmento = "O", .CodigoBarras = New String("8"c, 44),
+            .NomeConcessionariaOrgao = "SANEAMENTO", .Vencimento = #3/15/2024#, .Pagamento = #3/15/2024#, .VrPagamento = 1234.56D,
+            .SeuNumero = "PFJ 0015 LC 0123", .NossoNumero = "", .P163a230 = "", .Ocorrencias = "00"}
+        Dim lido As New Pagamentos.Febraban.SegmentoO_ContasTributosComCodigoDeBarras(Pagamentos.Febraban.FSegmentoO(o).Substring(13))
+        Assert.Equal(1, lido.StatusRegistro)
+        Assert.Equal(1234.56D, lido.VrPagamento)
+        Assert.Equal("PFJ 0015 LC 0123", lido.SeuNumero)
+        Dim trailler As New Pagamentos.Bradesco.Trailler(Pagamentos.Bradesco.FRemessaTrailler(New Pagamentos.Bradesco.Trailler(3, 1234.56D)))
+        Assert.Equal(1, trailler.StatusRegistro)
+        Assert.Equal(1234.56D, trailler.VrPagamentos)
+    End Sub
+
     <Fact>
     Public Sub RetornoCobranca_Itau_HeaderEDetalhe()
         Dim h As New Cobranca.RetornoHeader(Montar(400, 1, "0", 2, "2", 3, "RETORNO", 10, "01", 12, "COBRANCA",
