@@ -93,6 +93,25 @@ Public Class FinanceiroTests
         End Try
     End Sub
 
+    ''' <summary>A prefix search after a summary search of all situations with "todos" lists only that prefix's credits.</summary>
+    <Fact>
+    Public Sub FRMLDPP1_PesquisaPorPrefixoDepoisDoResumoSoMostraOPrefixo()
+        FCreditoMotorista(9115, 911501, LDP.ELdpSituacao.Pendente, 40D)
+        FCreditoMotorista(9116, 911601, LDP.ELdpSituacao.Pendente, 60D)
+        Dim wFrm = FAbrir(Of FRMLDPP1)("TSMLDPP1")
+        Try
+            wFrm.EmpresaCbx.SelectedIndex = 1
+            wFrm.SituacaoCbx.SelectedIndex = 0
+            wFrm.ExibirTodosChk.Checked = True
+            Dim lMsg = ProgramaFixture.FResponder(Sub() ProgramaFixture.SClicar(wFrm.PesquisarBtn))
+            Assert.True(wFrm.DvwResumo.RowCount > 0, String.Join(" / ", lMsg))
+            ProgramaFixture.FResponder(Sub() ProgramaFixture.SClicar(wFrm.SairBtn))
+            SPesquisarPrefixo(wFrm, 9115, 0)
+        Finally
+            wFrm.Close()
+        End Try
+    End Sub
+
     <Fact>
     Public Sub FRMCRFC5_ListaCorridasFaturadasSemRD()
         ProgramaFixture.FEscalar("delete TB_CRF where CrfPrestador=9113")
