@@ -193,4 +193,29 @@ Public Class FinanceiroRetornoTests
             wFrm.Dispose()
         End Try
     End Sub
+
+    ''' <summary>As the AE return above, with SS (cancelled for lack of balance), which the grid check foresees for a launch awaiting the return.</summary>
+    <Fact>
+    Public Sub FRMLDPP2_RetornoComCanceladoPorSaldoSSLiberaOLancamento()
+        Dim wLancamento = CInt(ProgramaFixture.FEscalar("insert TB_LDP (LdpDeposito, LdpData, LdpValor, LdpHistorico, LdpSituacao, LdpEmpresa, LdpPrefixo) values (914202, @p0, 123.45, 201, 4, 1, 742); select scope_identity()", Today))
+        Dim wPasta = FPasta("ldpp2-ss"), wNome = "20260304.102030.341.9141.000000091410.2.001.ret"
+        File.WriteAllText(Path.Combine(wPasta, wNome), "")
+        Dim wFrm As New FRMLDPP2
+        Dim S = Sub(wCampo As String, wValor As Object) GetType(FRMLDPP2).GetField(wCampo, Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).SetValue(wFrm, wValor)
+        Dim lOcorrencias = FOcrSelect("Pagamentos/Retorno/Ocorrências/Banco 341").Split(","c).ToList
+        S("aRejeicoesPrevistas", FOcrSelect("Pagamentos/Retorno/Ocorrências/Rejeições previstas").Split(","c))
+        S("lOcorrencias", lOcorrencias)
+        S("lLancamentos", lOcorrencias.Select(Function(o, i) If(o = "SS" And i > 0, CStr(wLancamento), "")).ToList)
+        S("lSegmentoPagamento", New List(Of Pagamentos.Febraban.SegmentoPagamento) From {
+          New Pagamentos.Febraban.SegmentoPagamento($"RD 914202 LC {wLancamento}") With {.Pagamento = Today, .Efetivacao = Today, .VrPagamento = 123.45D, .VrEfetivacao = 123.45D, .Ocorrencias = "SS"}})
+        S("wQtRd", 1) : S("wHeaderArquivo", New Pagamentos.Febraban.HeaderArquivo With {.TipoArquivo = 2})
+        S("wPastaRetorno", wPasta) : S("wArquivoRetorno", $"{wPasta}\{wNome}") : S("wArquivoProcessado", $"{wPasta}\Processados\{wNome}")
+        Try
+            Dim lMsg = ProgramaFixture.FResponder(Sub() GetType(FRMLDPP2).GetMethod("VerificarPagamentos", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(wFrm, Nothing), wBotao:=DialogResult.Yes)
+            Assert.True("5|SS" = FTexto(ProgramaFixture.FEscalar("select ltrim(str(LdpSituacao))+'|'+isnull(LdpMotivoRejeicao, '') from TB_LDP where LdpLancamento=@p0", wLancamento), 0), String.Join(" / ", lMsg))
+            Assert.True(File.Exists(Path.Combine(wPasta, "Processados", wNome)))
+        Finally
+            wFrm.Dispose()
+        End Try
+    End Sub
 End Class
