@@ -112,6 +112,24 @@ Public Class FinanceiroTests
         End Try
     End Sub
 
+    ''' <summary>A confirmation that the database refuses (the entry was rejected elsewhere after the search) leaves the row awaiting the return.</summary>
+    <Fact>
+    Public Sub FRMLDPP1_ConfirmacaoRecusadaNaoMarcaOPagamentoComoPago()
+        Dim wLancamento = FCreditoMotorista(9117, 911701, LDP.ELdpSituacao.AguardandoRetorno, 50D)
+        ProgramaFixture.FEscalar("update TB_LDP set LdpBanco=341, LdpRemessa=7 where LdpLancamento=@p0", wLancamento)
+        Dim wFrm = FAbrir(Of FRMLDPP1)("TSMLDPP1")
+        Try
+            SPesquisarPrefixo(wFrm, 9117, LDP.ELdpSituacao.AguardandoRetorno)
+            ProgramaFixture.FEscalar("update TB_LDP set LdpSituacao=5 where LdpLancamento=@p0", wLancamento)
+            wFrm.DvwPagamentos.Rows(0).Selected = True
+            Dim lMsg = ProgramaFixture.FResponder(Sub() ProgramaFixture.SClicar(wFrm.ConfirmadoBtn))
+            Assert.True(CInt(wFrm.DvwPagamentos("situação", 0).Value) = LDP.ELdpSituacao.AguardandoRetorno, String.Join(" / ", lMsg))
+            Assert.Contains(lMsg, Function(m) m.Contains("1 desconsiderado"))
+        Finally
+            wFrm.Close()
+        End Try
+    End Sub
+
     <Fact>
     Public Sub FRMCRFC5_ListaCorridasFaturadasSemRD()
         ProgramaFixture.FEscalar("delete TB_CRF where CrfPrestador=9113")
