@@ -49,7 +49,7 @@ Public Class IBL
                     Me.VrCorrida = Fdecimal(Leitor("IblVrCorrida"))
                     Me.Url = FTexto(Leitor("IblUrl"), 0)
                     Me.DepositadoPor = FTexto(Leitor("IblDepositadoPor"), 0)
-                    Me.DepositadoEm = FTexto(Leitor("IblDepositadoEm"), 0)
+                    Me.DepositadoEm = If(IsDBNull(Leitor("IblDepositadoEm")), DateTime.MinValue, CDate(Leitor("IblDepositadoEm")))
                     Me.ComProblemas = FTexto(Leitor("IblComProblemas"), 0)
                     Me.Prestador = FInteiro(Leitor("IblPrestador"))
                     Me.TipoQru = FInteiro(Leitor("IblTipOQru"))
