@@ -67,7 +67,7 @@ Public Class FRMMTRI2
                         .AddWithValue("@TipoConta", cConta.NTipoConta)
                         .AddWithValue("@Conta", cConta.NConta)
                         .AddWithValue("@ContaDv", cConta.NContaDv)
-                        .AddWithValue("@PessoaTitular", cConta.NPessoaTitular)
+                        .AddWithValue("@PessoaTitular", If(cConta.NPessoaTitular = -1, CObj(DBNull.Value), cConta.NPessoaTitular))
                         .AddWithValue("@CpfCnpjTitular", cConta.NCpfCnpjTitular)
                         .AddWithValue("@NomeTitular", cConta.NNomeTitular)
                         .AddWithValue("@UsuarioAlt", wpLogin)
