@@ -83,7 +83,7 @@ Partial Public Class MDIPrincipal
             If wTsmName.StartsWith("TSMWEML1") Then wNewForm = New FRMWEML1
             If wTsmName.StartsWith("TSMWENC1") Then wNewForm = New FRMWENC1
 
-            ' Errors raised while showing the form are swallowed so the auto-run query below is
+            ' Errors raised while showing the form are shown, and the auto-run query below is
             ' still attempted. Errors from the constructors above are outside this block and reach
             ' the caller.
             Try
@@ -110,7 +110,7 @@ Partial Public Class MDIPrincipal
                 RemoveHandler wNewForm.FormClosing, wAdiarFechamento
                 If wFecharAposShow Then wNewForm.Close()
             Catch ex As Exception
-
+                If Not wNewForm.IsDisposed Then FMsg(ex.Message, MessageBoxIcon.Error)
             End Try
 
             Try
