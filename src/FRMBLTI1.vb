@@ -329,7 +329,7 @@ Public Class FRMBLTI1
             ' copy /b sends the bytes to lpt2 unchanged, so printer control codes in the template
             ' reach the printer. Shell does not wait, and the next print overwrites both files.
             File.WriteAllText(wImpressora, $"@echo off{vbNewLine}copy /b ""{wArquivoImpressao}"" lpt2{vbNewLine}exit{vbNewLine}")
-            Shell(wImpressora, AppWinStyle.NormalNoFocus, False, -1)
+            Shell("""" & wImpressora & """", AppWinStyle.NormalNoFocus, False, -1)
         Catch ex As Exception
             FErro(ex, Me, "")
         End Try

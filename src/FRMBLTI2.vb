@@ -334,7 +334,7 @@ Public Class FRMBLTI2
             IO.File.WriteAllText(wArquivo, FSemAcentos(wTextoImpr, 0, False))
             IO.File.WriteAllText(wPasta, $"@echo off{vbCrLf}copy /b ""{wArquivo}"" lpt2{vbCrLf}exit{vbCrLf}")
             ' Wait is False, so the form does not wait for the copy to finish.
-            Shell(wPasta, AppWinStyle.NormalNoFocus, False, -1)
+            Shell("""" & wPasta & """", AppWinStyle.NormalNoFocus, False, -1)
 
         Catch ex As Exception
             FErro(ex, Me, "")

@@ -283,7 +283,7 @@ Partial Public Class FRMCLDI1
       arquivo.Dispose()
       If erro <> "" Then FMsg(String.Format("Contratos com erro no e-mail:{0}{0}{1}", vbCrLf, erro), MessageBoxIcon.Exclamation)
       ' Wait is False, so the form carries on while the batch runs.
-      Shell(txtbat, AppWinStyle.MinimizedFocus, False, -1)
+      Shell("""" & txtbat & """", AppWinStyle.MinimizedFocus, False, -1)
       ' The grid still holds the export rows, so it is hidden rather than shown as a contract
       ' list.
       DvwContratos.Visible = False

@@ -244,7 +244,7 @@ NaoPassou:
                         wSwBat.Flush()
                         wSwBat.Close()
                         ' Shell does not wait for the batch to finish.
-                        Shell(wArquivoBat, AppWinStyle.MinimizedNoFocus)
+                        Shell("""" & wArquivoBat & """", AppWinStyle.MinimizedNoFocus)
                     End If
                 End If
             End If

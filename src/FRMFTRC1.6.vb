@@ -619,7 +619,7 @@ Partial Public Class FRMFTRC1
                     SwNf.Write($"    </body>{vbCrLf}</html>{vbCrLf}") : SwNf.Flush() : SwNf.Close()
                     If wQtEspelhos > 0 Then
                         'Abrindo o espelho das NFs
-                        Shell(ArquivoNfBat, AppWinStyle.MinimizedNoFocus)
+                        Shell("""" & ArquivoNfBat & """", AppWinStyle.MinimizedNoFocus)
                     End If
                 End If
                 ' A PDF is made only for a single invoice, using the last invoice's file and

@@ -89,7 +89,7 @@ Public Class FRMFTRR1
             IO.File.WriteAllText(ArquivoBat, String.Format("@echo off{0}copy /b ""{1}"" lpt2{0}exit{0}", vbNewLine, ArquivoTxt))
 
             'executa programa gravado
-            Shell(ArquivoBat, AppWinStyle.NormalNoFocus, False, -1)
+            Shell("""" & ArquivoBat & """", AppWinStyle.NormalNoFocus, False, -1)
 
             'pronto para próxima fatura
             ContratoTxt.SelectAll()

@@ -564,7 +564,7 @@ Public Class FRMPFJI2
                 Dim wWebScript = String.Format("@echo off{0}cmd.exe /c start chrome.exe ""{1}""{2}", L, wHtmlArquivoNome, L)
                 File.WriteAllText(wCmd, wWebScript)
                 FMsg("Arquivo IMPRESSAO.HTML gerado com sucesso", MessageBoxIcon.Exclamation)
-                Shell(wCmd, AppWinStyle.Hide, False)
+                Shell("""" & wCmd & """", AppWinStyle.Hide, False)
             End If
         Catch ex As Exception
             FErro(ex, Me, "")

@@ -313,7 +313,7 @@ Partial Module Funções
         Escritor.Write(ConteudoHtml.ToString)
         Escritor.Close()
         ' Returns without waiting for the browser.
-        Shell(ArquivoBat, AppWinStyle.Hide, False)
+        Shell("""" & ArquivoBat & """", AppWinStyle.Hide, False)
     End Sub
 
     Public Sub FExibirHtml(ByRef ConteudoHtml As Object)

@@ -888,10 +888,10 @@ Module JalviRenFuncoes
             If wURL <> "" Then
                 Dim ArqHtml As String = $"{wpPastaDocumentos}\ExibirUrl.html"
                 File.WriteAllText(ArqHtml, Html)
-                Dim Bat As String = $"@cho off{L}start {ArqHtml}{L}exit{L}"
+                Dim Bat As String = $"@cho off{L}start """" ""{ArqHtml}""{L}exit{L}"
                 Dim ArqBat As String = $"{wpPastaDocumentos}\ExibirUrl.bat"
                 File.WriteAllText(ArqBat, Bat)
-                Shell(ArqBat, AppWinStyle.MinimizedNoFocus)
+                Shell("""" & ArqBat & """", AppWinStyle.MinimizedNoFocus)
             End If
         Catch ex As Exception
             FErro(ex, Frm, "FExibirUrl")
@@ -1106,7 +1106,7 @@ Module JalviRenFuncoes
     Sub FExecutarBat(ArquivoBat As String, ConteudoBat As String, Optional AppWinStyle As AppWinStyle = AppWinStyle.MinimizedFocus, Optional Wait As Boolean = False, Optional wPasta As String = "")
         Dim Arquivo As String = If(wPasta = "" And Not Path.IsPathRooted(ArquivoBat), wpPastaDocumentos & "\", wPasta) & ArquivoBat
         File.WriteAllText(Arquivo, ConteudoBat)
-        Shell(Arquivo, AppWinStyle, Wait)
+        Shell("""" & Arquivo & """", AppWinStyle, Wait)
     End Sub
 
     Sub FEnabledControl(ByRef wPanel As Panel, Optional wEnabled As Boolean = True)
