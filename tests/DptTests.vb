@@ -156,6 +156,30 @@ Public Class DptTests
         End Try
     End Sub
 
+    ''' <summary>Grouped by depositor, a double-click lists only the RDs of the searched period, as the summary row counts them.</summary>
+    <Fact>
+    Public Sub FRMDPTC1_DepositanteListaSoOsRdsDoPeriodo()
+        Dim wRd = 0
+        For Each wData In {#2005-04-11#, #2005-05-11#}
+            Dim w = FInteiro(FEscalar("insert TB_DPT (DptTpDepositante, DptDtDeposito, DptMatricula, DptPrefixo, DptSituacao, DptQtBoletosInf, DptVrBoletosInf, DptQtBoletos, DptVrBoletos, DptQtWappaInf, DptVrWappaInf, DptQtWappa, DptVrWappa, DptLancado)" &
+                                      " values (1, @p0, 7005, 705, 1, 1, 10.00, 1, 10.00, 0, 0, 0, 0, 1) select scope_identity()", wData))
+            If wRd = 0 Then wRd = w
+        Next
+        Dim wFrm = FAbrir(Of FRMDPTC1)("TSMDPTC1")
+        Try
+            ProgramaFixture.FResponder(Sub()
+                ProgramaFixture.SClicar(wFrm.DtDepositoDeLbl) : ProgramaFixture.SClicar(wFrm.DtDepositoAteLbl)
+                wFrm.DtDepositoDePkr.Value = #2005-04-01# : wFrm.DtDepositoAtePkr.Value = #2005-04-30#
+                wFrm.SituacaoCbx.SelectedIndex = 2 : wFrm.TpDepositanteCbx.SelectedIndex = 1 : wFrm.AgruparCbx.SelectedIndex = 1
+                ProgramaFixture.SClicar(wFrm.PesquisarBtn)
+                SCelula(wFrm.DvwResumo, wFrm.DvwResumo.Rows.Cast(Of DataGridViewRow).First(Function(r) FInteiro(r.Cells("matrícula").Value) = 7005).Index, True)
+            End Sub)
+            Assert.Equal($"{wRd}", String.Join(" ", wFrm.DvwDepositos.Rows.Cast(Of DataGridViewRow).Where(Function(r) Not r.IsNewRow).Select(Function(r) r.Cells("depósito").Value)))
+        Finally
+            wFrm.Close()
+        End Try
+    End Sub
+
     <Fact>
     Public Sub FRMDPTC1_AvisaCreditosPendentesERecusaPeriodoInvertido()
         FEscalar("insert TB_LDP (LdpData, LdpValor, LdpHistorico, LdpSituacao, LdpPrefixo) values (sysdatetime(), 12.34, 201, 1, 703)")
@@ -266,6 +290,44 @@ Public Class DptTests
             End Sub)
             Assert.Equal(95.5D, Fdecimal(FEscalar("select IblVrCorrida from TB_IBL where IblId=@p0", wRd + 9000000)))
             Assert.Equal($"{wRd + 9000000}|Valor da imagem gravado", $"{wFrm.IdImagemTxt.Text}|{wFrm.StatusTxt.Text}")
+        Finally
+            wFrm.Close()
+        End Try
+    End Sub
+
+    ''' <summary>A conveniada typed by its name: the only client found becomes the RD's depositor.</summary>
+    <Fact>
+    Public Sub FRMDPTI1_ConveniadaPeloNomeViraODepositante()
+        FEscalar("insert TB_CLD (CldContrato, CldEmpresa, CldNome, CldCidade, CldEstado, CldConveniada, CldSituacao) values (97079, 1, 'Conveniada Pelo Nome', 'Santos', 'SP', 1, 1)")
+        Dim wFrm = FAbrirRd(0)
+        Try
+            Dim lMsg = ProgramaFixture.FResponder(Sub()
+                wFrm.TpDepositanteCbx.SelectedIndex = 2
+                wFrm.DepositanteTxt.Text = "Conveniada Pelo Nome"
+                GetType(Control).GetMethod("OnLostFocus", BF).Invoke(wFrm.DepositanteTxt, {EventArgs.Empty})
+            End Sub)
+            Assert.True($"97079|97079|{Color.LightGreen}" = $"{wFrm.DepositanteTxt.Text}|{wFrm.DptMatriculaTxt.Text}|{wFrm.DptNomeTxt.BackColor}", String.Join(" / ", lMsg))
+        Finally
+            wFrm.Close()
+        End Try
+    End Sub
+
+    ''' <summary>With the option to block contracts that have a DmcPrestador 0 row, showing such a contract's invoicing row refuses its invoice.</summary>
+    <Fact>
+    Public Sub FRMDPTI1_ContratoSemPrestadorNaoFatura()
+        FEscalar("insert TB_CLD (CldContrato, CldEmpresa, CldNome, CldSituacao) values (97078, 1, 'Cliente Sem Prestador', 1)")
+        FEscalar("insert TB_DMC (DmcPrestador, DmcContrato, DmcInicio, DmcTxCorridaCli) values (0, 97078, '2000-01-01', 0)")
+        FEscalar("insert TB_CRF (CrfPrestador, CrfTipoQru, CrfQru, CrfContrato, CrfSituacao, CrfFormaPagto, CrfVrCorrida, CrfDeposito, CrfDtHrDeposito, CrfData)" &
+                 " values (1, 1, 878001, 97078, 3, 2, 50.00, 1, sysdatetime(), convert(date, sysdatetime()))")
+        Dim wFrm = FAbrirRd(0)
+        Try
+            GetType(FRMDPTI1).GetField("BloquearGeracaoDeFaturasParaContratosSemPrestador", BF).SetValue(wFrm, True)
+            Dim lMsg = ProgramaFixture.FResponder(Sub()
+                GetType(FRMDPTI1).GetMethod("TotalizarPor", BF).Invoke(wFrm, {False})
+                SCelula(wFrm.DvwResumo, wFrm.DvwResumo.Rows.Cast(Of DataGridViewRow).First(Function(r) FInteiro(r.Cells("contrato").Value) = 97078).Index)
+            End Sub)
+            Assert.Contains(lMsg, Function(m) m.Contains("Este contrato não pode ser faturado"))
+            Assert.False(wFrm.GerarFaturaBtn.Enabled)
         Finally
             wFrm.Close()
         End Try
