@@ -333,6 +333,30 @@ Public Class DptTests
         End Try
     End Sub
 
+    ''' <summary>A ride typed in a unit's RD with the prefix of the unit linked to it (MtrBarraMatricula) is saved by GravarCrf (what Gravar does after its licence check).</summary>
+    <Fact>
+    Public Sub FRMDPTI1_CorridaComPrefixoDaUnidadeVinculadaGrava()
+        FEscalar("insert TB_CLD (CldContrato, CldEmpresa, CldNome, CldSituacao) values (97080, 1, 'Cliente Vinculada', 1)")
+        Dim wMatricula = FInteiro(FEscalar("insert TB_MTR (MtrNome, MtrPrefixo, MtrSituacao) values ('Unidade Titular', 7081, 1) select scope_identity()"))
+        FEscalar("insert TB_MTR (MtrNome, MtrPrefixo, MtrSituacao, MtrBarraMatricula) values ('Unidade Vinculada', 7082, 1, @p0)", wMatricula)
+        Dim wRd = FInteiro(FEscalar("insert TB_DPT (DptTpDepositante, DptDtDeposito, DptMatricula, DptPrefixo, DptSituacao, DptEmpresa, DptPcBoletos) values (1, convert(date, sysdatetime()), @p0, 7081, 1, 1, 10.00) select scope_identity()", wMatricula))
+        Dim wFrm = FAbrirRd(0)
+        Try
+            Dim lMsg = ProgramaFixture.FResponder(Sub()
+                wFrm.DepositoTxt.Text = wRd.ToString
+                ProgramaFixture.SClicar(wFrm.DepositoPesquisarBtn) : ProgramaFixture.SClicar(wFrm.NovoBoletoBtn)
+                For Each wCampo In {(wFrm.CrfQruTxt, "708001"), (wFrm.CrfContratoTxt, "97080"), (wFrm.CrfVrCorridaTxt, "25"), (wFrm.CrfPrefixoTxt, "7082"), (wFrm.CrfDataTxt, $"{Today:dd/MM/yyyy}")}
+                    wCampo.Item1.Text = wCampo.Item2
+                    GetType(Control).GetMethod("OnLostFocus", BF).Invoke(wCampo.Item1, {EventArgs.Empty})
+                Next
+                GetType(FRMDPTI1).GetMethod("GravarCrf", BF).Invoke(wFrm, Nothing)
+            End Sub)
+            Assert.True($"7082|{wRd}" = FTexto(FEscalar("select concat(CrfPrefixo, '|', CrfDeposito) from TB_CRF where CrfPrestador=1 and CrfTipoQru=1 and CrfQru=708001"), 0), String.Join(" / ", lMsg))
+        Finally
+            wFrm.Close()
+        End Try
+    End Sub
+
     <Fact>
     Public Sub FRMDPTI2_ConfereVouchersSalvaERetoma()
         Dim wArquivo = IO.Path.Combine(wpPastaDocumentos, "Conferencia.97075.txt")
