@@ -357,6 +357,31 @@ Public Class DptTests
         End Try
     End Sub
 
+    ''' <summary>In an RD with images, a ride typed with a value other than its image's, confirmed, changes the image's value (GravarCrf, after Gravar's licence check).</summary>
+    <Fact>
+    Public Sub FRMDPTI1_CorridaComOutroValorAlteraOValorDaImagem()
+        FEscalar("insert TB_CLD (CldContrato, CldEmpresa, CldNome, CldSituacao) values (97083, 1, 'Cliente Imagem', 1)")
+        Dim wMatricula = FInteiro(FEscalar("insert TB_MTR (MtrNome, MtrPrefixo, MtrSituacao) values ('Unidade Imagem', 7083, 1) select scope_identity()"))
+        Dim wRd = FInteiro(FEscalar("insert TB_DPT (DptTpDepositante, DptDtDeposito, DptMatricula, DptPrefixo, DptSituacao, DptEmpresa, DptPcBoletos, DptComImagens) values (1, convert(date, sysdatetime()), @p0, 7083, 1, 1, 10.00, 1) select scope_identity()", wMatricula))
+        FEscalar("insert TB_IBL (IblId, IblDeposito, IblVrCorrida) values (@p0 + 9100000, @p0, 20.00)", wRd)
+        Dim wFrm = FAbrirRd(0)
+        Try
+            Dim lMsg = ProgramaFixture.FResponder(Sub()
+                wFrm.DepositoTxt.Text = wRd.ToString
+                ProgramaFixture.SClicar(wFrm.DepositoPesquisarBtn) : ProgramaFixture.SClicar(wFrm.NovoBoletoBtn)
+                For Each wCampo In {(wFrm.CrfQruTxt, "708301"), (wFrm.CrfContratoTxt, "97083"), (wFrm.CrfVrCorridaTxt, "25"), (wFrm.CrfPrefixoTxt, "7083"), (wFrm.CrfDataTxt, $"{Today:dd/MM/yyyy}")}
+                    wCampo.Item1.Text = wCampo.Item2
+                    GetType(Control).GetMethod("OnLostFocus", BF).Invoke(wCampo.Item1, {EventArgs.Empty})
+                Next
+                wFrm.IdImagemTxt.Text = (wRd + 9100000).ToString : wFrm.ValorImagemTxt.Text = "20,00"
+                GetType(FRMDPTI1).GetMethod("GravarCrf", BF).Invoke(wFrm, Nothing)
+            End Sub, wBotao:=DialogResult.Yes)
+            Assert.True(25D = Fdecimal(FEscalar("select IblVrCorrida from TB_IBL where IblId=@p0", wRd + 9100000)), String.Join(" / ", lMsg))
+        Finally
+            wFrm.Close()
+        End Try
+    End Sub
+
     <Fact>
     Public Sub FRMDPTI2_ConfereVouchersSalvaERetoma()
         Dim wArquivo = IO.Path.Combine(wpPastaDocumentos, "Conferencia.97075.txt")
