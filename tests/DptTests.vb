@@ -103,6 +103,20 @@ Public Class DptTests
         wFrm.Close()
     End Sub
 
+    ''' <summary>FRMDPTI3's undo of a payment release whose image upload failed (its SQL as GravarBtn formats it): it releases the ride of prestador 2 and its image again, and an invoiced ride keeps its situation.</summary>
+    <Fact>
+    Public Sub FRMDPTI3_UploadFalhoDesfazALiberacaoDaCorrida()
+        For Each a In {({879001, 3}), ({879002, 5})}
+            FEscalar("insert TB_CRF (CrfPrestador, CrfTipoQru, CrfQru, CrfContrato, CrfSituacao, CrfVrCorrida, CrfDeposito, CrfId, CrfUsuarioDep, CrfDtHrDeposito) values (2, 1, @p0, 97084, @p1, 30.00, -2, @p0 + 9200000, 'Demo', sysdatetime())", a(0), a(1))
+            FEscalar("insert TB_IBL (IblId, IblPrestador, IblTipoQru, IblQru, IblVrCorrida) values (@p0 + 9200000, 2, 1, @p0, 30.00)", a(0))
+            Using wFrm As New FRMDPTI3
+                Dim aSql = CType(GetType(FRMDPTI3).GetField("aCrfUploadLiberacaoPagamentoFalhou", BF).GetValue(wFrm), String())
+                Assert.Equal("", FTexto(FSqlExecuteScalar(String.Format(aSql(0), vbNewLine, FSqlNumeric(2, ",", True), FSqlNumeric(1, ",", True), FSqlNumeric(a(0), ",", True), FSqlNumeric(a(0) + 9200000, ",", True))), 0))
+            End Using
+        Next
+        Assert.Equal("|2|0 |5|0", String.Join(" ", {879001, 879002}.Select(Function(q) FTexto(FEscalar("select concat(CrfDeposito, '|', CrfSituacao, '|', (select count(1) from TB_IBL where IblPrestador=2 and IblQru=@p0)) from TB_CRF where CrfPrestador=2 and CrfTipoQru=1 and CrfQru=@p0", q), 0))))
+    End Sub
+
     ''' <summary>Today's e-boleto rides (forma 8, situação 2) of a contract; QRU q is worth (q mod 100)*10.</summary>
     Private Shared Sub SCorridasEletronicas(wContrato As Integer, wMatricula As Integer, ParamArray aQrus As Integer())
         FEscalar("if not exists (select 1 from TB_CLD where CldContrato=@p0) insert TB_CLD (CldContrato, CldEmpresa, CldNome, CldSituacao) values (@p0, 1, 'Cliente ' + ltrim(str(@p0)), 1)", wContrato)
