@@ -21,10 +21,12 @@ Partial Public Class FRMLDPI1
             If (wObs = "" And wSituacao = LDP.ELdpSituacao.AguardandoRetorno) Then
                 wStatus = RejeitarConfirmarPagamentos(wCell.RowIndex, "R")
                 If wStatus = cINTERROMPER Then Exit Sub
-                DvwPagamentos("obs", wCell.RowIndex).Value = "rejeitado"
-                DvwPagamentos("situação", wCell.RowIndex).Value = LDP.ELdpSituacao.RejeitadoLiberar
-                DvwPagamentos("rejeição", wCell.RowIndex).Value = "RJ"
-                ' On success the text turns red. If a message came back, the grid is still updated
+                If wStatus = "" Then
+                    DvwPagamentos("obs", wCell.RowIndex).Value = "rejeitado"
+                    DvwPagamentos("situação", wCell.RowIndex).Value = LDP.ELdpSituacao.RejeitadoLiberar
+                    DvwPagamentos("rejeição", wCell.RowIndex).Value = "RJ"
+                End If
+                ' On success the text turns red. If a message came back, the grid is left as it was
                 ' but the row shows black on yellow, or no background if DvwCellYellow is Nothing.
                 FDvwRowColor(DvwPagamentos, wCell.RowIndex, If(wStatus = "", Color.Red, Color.Black), If(wStatus = "", SystemColors.Window, If(DvwCellYellow?.BackColor, Color.Empty)))
                 DvwPagamentos.ClearSelection()
@@ -51,12 +53,14 @@ Partial Public Class FRMLDPI1
                 ' confirmed.
                 If (wObs = "" And wSituacao = LDP.ELdpSituacao.AguardandoRetorno) Then
                     wStatus = RejeitarConfirmarPagamentos(wRow.Index, "C")
-                    If wStatus = cINTERROMPER Then Exit Sub
-                    DvwPagamentos("obs", wRow.Index).Value = "pago"
-                    DvwPagamentos("situação", wRow.Index).Value = LDP.ELdpSituacao.Pago
-                    DvwPagamentos("rejeição", wRow.Index).Value = ""
+                    If wStatus = cINTERROMPER Then Exit For
+                    If wStatus = "" Then
+                        DvwPagamentos("obs", wRow.Index).Value = "pago"
+                        DvwPagamentos("situação", wRow.Index).Value = LDP.ELdpSituacao.Pago
+                        DvwPagamentos("rejeição", wRow.Index).Value = ""
+                    End If
                     FDvwRowColor(DvwPagamentos, wRow.Index, If(wStatus = "", Color.Blue, Color.Black), If(wStatus = "", SystemColors.Window, If(DvwCellYellow?.BackColor, Color.Empty)))
-                    wConfirmados += 1
+                    If wStatus = "" Then wConfirmados += 1 Else wDesconsiderados += 1
                 Else
                     wDesconsiderados += 1
                 End If
