@@ -186,7 +186,7 @@ Partial Public Class FRMLDPI1
             PesquisarBtn.Enabled = False
             SituacaoCbx.Enabled = False
 
-            If DvwResumo.RowCount > 0 Then
+            If wTpPsquisa = 0 And DvwResumo.RowCount > 0 Then
                 If ExibirTodosChk.Checked Or SituacaoCbx.SelectedIndex = LDP.ELdpSituacao.GerandoRemessa Then ExibirPagamentos(Nothing)
 
                 If SituacaoCbx.SelectedIndex = LDP.ELdpSituacao.RejeitadoLiberar Then
@@ -318,7 +318,7 @@ Partial Public Class FRMLDPI1
                 ' observation checks bind only to PodeGerarRemessa.
                 PagarGerarRemessaBtn.Enabled = Master Or PodeGerarRemessa And Not MDIPrincipal.AmbienteTeste And wObs = ""
                 LiberarBtn.Enabled = PodeLiberarIndicacaoDePagamento
-            ElseIf {LDP.ELdpSituacao.Pendente, LDP.ELdpSituacao.RejeitadoLiberar, LDP.ELdpSituacao.Pago}.Contains(SituacaoCbx.SelectedIndex) Then
+            ElseIf {LDP.ELdpSituacao.Pendente, LDP.ELdpSituacao.RejeitadoLiberar, LDP.ELdpSituacao.Pago}.Contains(wSituacao) Then
                 LiberarBtn.Enabled = PodeLiberarIndicacaoDePagamento
             End If
 
