@@ -71,6 +71,7 @@ Partial Public Class FRMLDPI1
         wConta = FTexto(DvwPagamentos("conta/dv", iRowIndex).Value, 0)
         wCelular = FTexto(DvwPagamentos("celular", iRowIndex).Value, 0)
         wNasc = If(IsDBNull(DvwPagamentos("nascimento", iRowIndex).Value), Nothing, FData(DvwPagamentos("nascimento", iRowIndex).Value, False))
+        DvwPagamentos("obs", iRowIndex).Value = ""
         ' Blocks only when both the debit account and the payee bank are 237 and the option is on.
         ' Any such row aborts the whole run at the check after the loop.
         If cCFJ.Banco = 237 And wBco = 237 And BradescoObrigarDvAgencia And Not wAgc.Contains("-") Then
@@ -156,7 +157,7 @@ Partial Public Class FRMLDPI1
         If wStatus = "" Then
           DvwPagamentos("situação", iRowIndex).Value = LDP.ELdpSituacao.Pago
           DvwPagamentos("cta.pagto", iRowIndex).Value = cCFJ.ContaId
-          DvwPagamentos("pago em", iRowIndex).Value = CType(PagoEmTxt.Text, Date)
+          DvwPagamentos("pago em", iRowIndex).Value = If(BaixarSemRemessaChk.Checked, CType(PagoEmTxt.Text, Date), Now)
           DvwPagamentos("pago por", iRowIndex).Value = wpLogin
         End If
       Next
