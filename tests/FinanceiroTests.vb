@@ -190,6 +190,26 @@ Public Class FinanceiroTests
         End Try
     End Sub
 
+    ''' <summary>A confirmation that the database refuses (the entry was rejected elsewhere after the search) leaves the row awaiting the return.</summary>
+    <Fact>
+    Public Sub FRMLDPI1_ConfirmacaoRecusadaNaoMarcaOPagamentoComoPago()
+        Dim wLancamento = FLancamento(91103, LDP.ELdpSituacao.AguardandoRetorno, 60D)
+        ProgramaFixture.FEscalar("update TB_LDP set LdpCtaConta=91103, LdpRemessa=6 where LdpLancamento=@p0", wLancamento)
+        Dim wFrm = FAbrir(Of FRMLDPI1)("TSMLDPI1")
+        Try
+            wFrm.SituacaoCbx.SelectedIndex = LDP.ELdpSituacao.AguardandoRetorno
+            wFrm.CadastroTxt.Text = "91103"
+            ProgramaFixture.FResponder(Sub() ProgramaFixture.SClicar(wFrm.PesquisarBtn))
+            ProgramaFixture.FEscalar("update TB_LDP set LdpSituacao=5 where LdpLancamento=@p0", wLancamento)
+            wFrm.DvwPagamentos.Rows(0).Selected = True
+            Dim lMsg = ProgramaFixture.FResponder(Sub() ProgramaFixture.SClicar(wFrm.ConfirmadoBtn))
+            Assert.True(CInt(wFrm.DvwPagamentos("situação", 0).Value) = LDP.ELdpSituacao.AguardandoRetorno, String.Join(" / ", lMsg))
+            Assert.Contains(lMsg, Function(m) m.Contains("1 desconsiderado"))
+        Finally
+            wFrm.Close()
+        End Try
+    End Sub
+
     <Fact>
     Public Sub FRMDBTB2_BaixaTituloCreditadoEmConta()
         Dim wVencimento = Today.AddDays(-1)
