@@ -210,6 +210,30 @@ Public Class FinanceiroTests
         End Try
     End Sub
 
+    ''' <summary>Releasing an entry awaiting its remittance that has no deposit changes nothing, and the row says so instead of "ok".</summary>
+    <Fact>
+    Public Sub FRMLDPI1_LiberarAGerarRemessaSemDepositoNaoDaOk()
+        Dim wLancamento = FLancamento(91104, LDP.ELdpSituacao.GerarRemessa, 45D)
+        ProgramaFixture.FEscalar("update TB_LDP set LdpDeposito=NULL, LdpTipoPix=1, LdpCtaConta=91104 where LdpLancamento=@p0", wLancamento)
+        ProgramaFixture.FEscalar("delete TB_CFJ where CfjContaId=91104")
+        ProgramaFixture.FEscalar("insert TB_CFJ (CfjContaId, CfjCadastro, CfjBanco, CfjAgencia, CfjConta, CfjContaDv, CfjTipoConta, CfjSituacao) values (91104, 91104, 341, 1234, 91104, '1', 1, 1)")
+        Dim wFrm = FAbrir(Of FRMLDPI1)("TSMLDPI1")
+        Try
+            wFrm.SituacaoCbx.SelectedIndex = LDP.ELdpSituacao.GerarRemessa
+            wFrm.ContaCbx.SelectedIndex = wFrm.ContaCbx.Items.Cast(Of Object).ToList.FindIndex(Function(c) c.ToString = "91104")
+            wFrm.CadastroTxt.Text = "91104"
+            Dim lMsg = ProgramaFixture.FResponder(Sub() ProgramaFixture.SClicar(wFrm.PesquisarBtn))
+            Assert.True(wFrm.DvwPagamentos.RowCount = 1, String.Join(" / ", lMsg))
+            wFrm.DvwPagamentos.Rows(0).Selected = True
+            lMsg.AddRange(ProgramaFixture.FResponder(Sub() ProgramaFixture.SClicar(wFrm.LiberarBtn)))
+            Assert.NotEqual("ok", wFrm.DvwPagamentos("obs", 0).Value)
+            Assert.True(CInt(wFrm.DvwPagamentos("situação", 0).Value) = LDP.ELdpSituacao.GerarRemessa, String.Join(" / ", lMsg))
+        Finally
+            wFrm.Close()
+            ProgramaFixture.FEscalar("delete TB_CFJ where CfjContaId=91104")
+        End Try
+    End Sub
+
     <Fact>
     Public Sub FRMDBTB2_BaixaTituloCreditadoEmConta()
         Dim wVencimento = Today.AddDays(-1)
