@@ -287,12 +287,12 @@ Public Class FRMBLTI2
             Dim wArquivo As String = $"{wpPastaDocumentos}\Arquivo.txt"
             Dim aBltModfImpr As String() = FTexto(FOcrSelect("Voucher motorista padrão EPSON"), 0).Split("|")
             Dim wEmpresa As String
-            Dim wDvwcelll = Dvw.CurrentCell
+            Dim wDvwCell = Dvw.CurrentCell
             Dim wSelecionadoOk = True
             If aBltModfImpr(0) = "" Then FMsg("Não encontrada a configuração do modelo do voucher", MessageBoxIcon.Exclamation) : Exit Sub
-            If wDvwcelll Is Nothing Then wSelecionadoOk = False
+            If wDvwCell Is Nothing Then wSelecionadoOk = False
             ' The row must exist and be the only one selected.
-            If wSelecionadoOk Then If wDvwcelll.RowIndex < 0 Then wSelecionadoOk = False
+            If wSelecionadoOk Then If wDvwCell.RowIndex < 0 Then wSelecionadoOk = False
             If wSelecionadoOk Then If Dvw.SelectedRows.Count > 1 Then wSelecionadoOk = False
             If Not wSelecionadoOk Then FSemErrosAlertas("Selecione a seqüencia a ser impressa", "") : Exit Sub
 

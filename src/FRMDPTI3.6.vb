@@ -134,14 +134,14 @@ Partial Public Class FRMDPTI3
             "  rollback tran{0}" &
             "  select 'Não foi possível gerar o depósito'{0}" &
             "end catch", "--"}
-        Dim aRqgs As New List(Of String)
+        Dim aPrestadorTipoQru As New List(Of String)
         Dim aQrus As New List(Of String)
-        Dim wRqgs As Integer
+        Dim wPrestador As Integer
         Dim wTpQru As Byte
-        Dim wRqgsQrus As String
-        Dim wPosRqgsQrus As Integer
+        Dim wPrestadorTipoQru As String
+        Dim wPosPrestadorTipoQru As Integer
         Dim wQru As Integer
-        Dim wQtRqgs As Integer
+        Dim wQtQrus As Integer
         Dim wWhereQrus As String = ""
         Dim aErros As String = ""
         Dim aAlertas As String = ""
@@ -164,37 +164,37 @@ Partial Public Class FRMDPTI3
             ' with the lists "(500, 501" and "(7".
             For C As Integer = 0 To DvwDepositos.Rows.Count - 1
                 If FTexto(DvwDepositos("pagar", C).Value).ToUpper = "PAGAR" Then
-                    wRqgs = FInteiro(DvwDepositos("prest", C).Value)
+                    wPrestador = FInteiro(DvwDepositos("prest", C).Value)
                     wTpQru = FInteiro(DvwDepositos("tipo qru", C).Value)
-                    wRqgsQrus = $"{wRqgs}|{wTpQru}"
-                    wPosRqgsQrus = aRqgs.IndexOf(wRqgsQrus)
-                    If wPosRqgsQrus < 0 Then
-                        aRqgs.Add(wRqgsQrus)
+                    wPrestadorTipoQru = $"{wPrestador}|{wTpQru}"
+                    wPosPrestadorTipoQru = aPrestadorTipoQru.IndexOf(wPrestadorTipoQru)
+                    If wPosPrestadorTipoQru < 0 Then
+                        aPrestadorTipoQru.Add(wPrestadorTipoQru)
                         aQrus.Add("")
-                        wPosRqgsQrus = aRqgs.IndexOf(wRqgsQrus)
+                        wPosPrestadorTipoQru = aPrestadorTipoQru.IndexOf(wPrestadorTipoQru)
                     End If
                     ' This counts every marked row, not the groups. It is sent as @QuantQru and
                     ' must equal the count of rides the filter finds.
-                    wQtRqgs += 1
+                    wQtQrus += 1
                     wQru = FInteiro(DvwDepositos("qru", C).Value)
-                    aQrus(wPosRqgsQrus) += If(aQrus(wPosRqgsQrus) = "", "(", ", ") & wQru.ToString
+                    aQrus(wPosPrestadorTipoQru) += If(aQrus(wPosPrestadorTipoQru) = "", "(", ", ") & wQru.ToString
                 End If
             Next
             ' The first group opens an outer parenthesis, and each later group first closes the
             ' previous one and adds "or". The example above becomes ((CrfPrestador=10 and
             ' CrfTipoQru=1 and CrfQru in (500, 501)) or (CrfPrestador=20 and CrfTipoQru=2 and
             ' CrfQru in (7))).
-            For wPosRqgsQrus = 0 To aRqgs.Count - 1
-                wRqgs = aRqgs(wPosRqgsQrus).Split("|")(0)
-                wTpQru = aRqgs(wPosRqgsQrus).Split("|")(1)
-                wWhereQrus &= If(wWhereQrus = "", $"{Space(12)}(", $") or{vbCrLf}{Space(10)}") & $"(CrfPrestador={wRqgs} and CrfTipoQru={wTpQru} and CrfQru in {aQrus(wPosRqgsQrus)})"
+            For wPosPrestadorTipoQru = 0 To aPrestadorTipoQru.Count - 1
+                wPrestador = aPrestadorTipoQru(wPosPrestadorTipoQru).Split("|")(0)
+                wTpQru = aPrestadorTipoQru(wPosPrestadorTipoQru).Split("|")(1)
+                wWhereQrus &= If(wWhereQrus = "", $"{Space(12)}(", $") or{vbCrLf}{Space(10)}") & $"(CrfPrestador={wPrestador} and CrfTipoQru={wTpQru} and CrfQru in {aQrus(wPosPrestadorTipoQru)})"
             Next
             ' This closes the last group and the outer parenthesis that was opened by the first
             ' group.
             wWhereQrus &= "))"
             ' The order of the arguments must match the placeholders {1} to {19} in the batch. The
             ' same filter text fills both uses of {19}.
-            aSql(1) = String.Format(aSql(0), vbCrLf, FSqlNumeric(D.TpDepositante), FSqlNumeric(D.Cod), FSqlNumeric(D.Perfil), FSqlNumeric(D.Aliquota), FSqlNumeric(wQtRqgs), FSqlNumeric(P.VrBruto), FSqlNumeric(P.VrTaxa), FSqlNumeric(P.VrDesconto), FSqlNumeric(P.VrAcrescimo), FSqlNumeric(P.VrIrrf), FSqlNumeric(P.VrLiquido), FSqlNumeric(P.VrCreditoConta), FSqlNumeric(P.VrDinheiro), FSqlNumeric(P.VrCheque), FSqlNumeric(P.VrMensalidade), FSqlNumeric(P.VrBoleto), FSqlData(PagamentoPkr.Value.Date), JalviRenFuncoes.FSqlStr(wpLogin), wWhereQrus)
+            aSql(1) = String.Format(aSql(0), vbCrLf, FSqlNumeric(D.TpDepositante), FSqlNumeric(D.Cod), FSqlNumeric(D.Perfil), FSqlNumeric(D.Aliquota), FSqlNumeric(wQtQrus), FSqlNumeric(P.VrBruto), FSqlNumeric(P.VrTaxa), FSqlNumeric(P.VrDesconto), FSqlNumeric(P.VrAcrescimo), FSqlNumeric(P.VrIrrf), FSqlNumeric(P.VrLiquido), FSqlNumeric(P.VrCreditoConta), FSqlNumeric(P.VrDinheiro), FSqlNumeric(P.VrCheque), FSqlNumeric(P.VrMensalidade), FSqlNumeric(P.VrBoleto), FSqlData(PagamentoPkr.Value.Date), JalviRenFuncoes.FSqlStr(wpLogin), wWhereQrus)
             ' The batch returns an empty status when the deposit is recorded. Otherwise it returns
             ' the mismatch or failure message.
             wStatus = FTexto(JalviRenFuncoes.FSqlExecuteScalar(aSql(1)))

@@ -249,8 +249,8 @@ Partial Public Class FRMLDPP1
                     aLdpSelect(1) = aLdpSelect(1).Replace("/*TOP*/", String.Format("top {0}", wQtPagamentosConsulta))
                     Try
                         wOk = FDvwFill(Me, DvwPagamentos, aLdpSelect)
-                    Catch Ex_Select_top_quant_sakdjasdlçasdkj As Exception
-                        FErro(Ex_Select_top_quant_sakdjasdlçasdkj, Me, "")
+                    Catch exSelectTop As Exception
+                        FErro(exSelectTop, Me, "")
                         Exit Sub
                     End Try
                 Else
