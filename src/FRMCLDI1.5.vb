@@ -27,7 +27,7 @@ Partial Public Class FRMCLDI1
                 ElseIf aCldCampos(iCampo) = "CldCpfCnpj" Then
                     wValor = Val(FSoAlgarismos(wCampo.Text))
                 Else
-                    wValor = Fdecimal(CObj(wCampo.Text))
+                    wValor = Fdecimal(wCampo.Text)
                 End If
                 wPropriedade.SetValue(CldAtual, Convert.ChangeType(wValor, wPropriedade.PropertyType))
             Next

@@ -44,7 +44,7 @@ Public Class FRMCRFC2
             End If
             ' The filters are kept, so a later double-click lists the rides of this search.
             wEmpresa = EmpresaCbx.SelectedIndex
-            wContrato = CInt(FInteiro(ContratoTxt.Text))
+            wContrato = FInteiro(ContratoTxt.Text)
             wDe = DePkr.Value.Date
             wAte = AtePkr.Value.Date
             FDvwClear(DvwCorridas)

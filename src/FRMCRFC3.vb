@@ -26,7 +26,7 @@ Public Class FRMCRFC3
     Private Sub PesquisarBtn_Click(sender As Object, e As EventArgs) Handles PesquisarBtn.Click
         Try
             TotalTxt.Text = ""
-            Dim wContrato As Integer = CInt(FInteiro(ContratoTxt.Text))
+            Dim wContrato As Integer = FInteiro(ContratoTxt.Text)
             If AtePkr.Value.Date < DePkr.Value.Date Then
                 FSemErrosAlertas("Data final anterior à data inicial", "")
             ElseIf wContrato = 0 OrElse New CLD(wContrato).StatusLeitura <> 1 Then

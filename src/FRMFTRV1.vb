@@ -70,7 +70,7 @@ Public Class FRMFTRV1
 
     Private Sub GravarBtn_Click(sender As Object, e As EventArgs) Handles GravarBtn.Click
         Try
-            Dim wHistorico As Integer = CInt(FInteiro(HistoricoTxt.Text))
+            Dim wHistorico As Integer = FInteiro(HistoricoTxt.Text)
             If cFTR.StatusLeitura <> 1 Then
                 FSemErrosAlertas("Pesquise a fatura antes de gravar", "")
             ElseIf cFTR.VrPagamento <> 0 Then

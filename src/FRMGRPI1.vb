@@ -54,7 +54,7 @@ Public Class FRMGRPI1
 
     Private Sub GravarBtn_Click(sender As Object, e As EventArgs) Handles GravarBtn.Click
         Try
-            Dim wGrupoId As Integer = CInt(FInteiro(GrupoIdTxt.Text))
+            Dim wGrupoId As Integer = FInteiro(GrupoIdTxt.Text)
             If wGrupoId <= 0 Then
                 FSemErrosAlertas("Id incorreto", "")
             ElseIf FTrim(NomeTxt.Text) = "" Then

@@ -60,7 +60,7 @@ Public Class FRMHTRI1
 
     Private Sub GravarBtn_Click(sender As Object, e As EventArgs) Handles GravarBtn.Click
         Try
-            Dim wHistorico As Integer = CInt(FInteiro(HistoricoTxt.Text))
+            Dim wHistorico As Integer = FInteiro(HistoricoTxt.Text)
             If wHistorico <= 0 Then
                 FSemErrosAlertas("Histórico incorreto", "")
             ElseIf FTrim(NomeTxt.Text) = "" Then

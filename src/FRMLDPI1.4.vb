@@ -91,8 +91,8 @@ Partial Public Class FRMLDPI1
             End If
             wRet = wDvw.Rows.Count = 1
         End If
-        JalviRenFuncoes.FTxtTextoCor(wCodigoTxt, CType(wCodigoTxt.Text, String), If(wNomeTxt.Text = "", Color.Yellow, SystemColors.Window), True)
-        JalviRenFuncoes.FTxtTextoCor(wNomeTxt, CType(wNomeTxt.Text, String), If(wNomeTxt.Text = "", Color.Yellow, SystemColors.Window), True)
+        JalviRenFuncoes.FTxtTextoCor(wCodigoTxt, wCodigoTxt.Text, If(wNomeTxt.Text = "", Color.Yellow, SystemColors.Window), True)
+        JalviRenFuncoes.FTxtTextoCor(wNomeTxt, wNomeTxt.Text, If(wNomeTxt.Text = "", Color.Yellow, SystemColors.Window), True)
         If wDvw.Visible Then OcultarImagem()
         FRealizarPesquisa = wRet
     End Function
