@@ -73,8 +73,7 @@ Partial Module Funções
     End Function
 
     Public Function FOcrInsert(wChave As String, wOcorrencia As String)
-        Dim FOcr = FOcrInsert("DIVERSOS", wChave, wpLogin, wOcorrencia)
-        Return FOcr
+        Return FOcrInsert("DIVERSOS", wChave, wpLogin, wOcorrencia)
     End Function
 
     Public Function FOcrInsert(wTabela As String, wChave As String, wUsuario As String, wOcorrencia As String) As String

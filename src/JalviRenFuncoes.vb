@@ -1490,8 +1490,7 @@ Module JalviRenFuncoes
     Function FDestinatariosLink(wEmails As String, Ordenar As Boolean, UmEmCadaLinha As Boolean) As String
         Dim lDestinatarios As List(Of String) = FDestinatariosLink(wEmails)
         If Ordenar Then lDestinatarios.Sort()
-        Dim Retorno As String = FDestinatariosLink(lDestinatarios, Ordenar, UmEmCadaLinha)
-        Return Retorno
+        Return FDestinatariosLink(lDestinatarios, Ordenar, UmEmCadaLinha)
     End Function
 
 #End Region

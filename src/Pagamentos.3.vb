@@ -114,8 +114,7 @@ Partial Public Class Pagamentos
                 ' Remessa field.
                 Dim wExpressaoSql As String = $"begin try{vbCrLf}    begin tran{vbCrLf}        declare @Conta int={FSqlNumeric(wConta, ",", True)},{vbCrLf}                @Data date=SysDateTime(),{vbCrLf}                @Tabela varchar(64)='DIVERSOS',{vbCrLf}                @Chave varchar(256),{vbCrLf}                @DataHora datetime=SysDateTime(),{vbCrLf}                @Usuario varchar(50)='JalviRen',{vbCrLf}                @Ocorrencia varchar(max),{vbCrLf}                @DataRemessa varchar(max),{vbCrLf}                @Remessa int=1{vbCrLf}{vbCrLf}        set @Chave='BRADESCO/PAGFOR/REMESSA/'+ltrim(str(@Conta)){vbCrLf}        select @DataRemessa=OcrOcorrencia from TB_OCR where OcrTabela=@Tabela and OcrChave=@Chave{vbCrLf}        if @DataRemessa is not null and @Data=convert(date, substring(@DataRemessa,1,10)) set @Remessa=convert(int, substring(@DataRemessa,12,5))+1{vbCrLf}        set @Ocorrencia=convert(varchar(10), @Data)+'|'+ltrim(str(@Remessa)){vbCrLf}{vbCrLf}        if @DataRemessa is null{vbCrLf}            insert TB_OCR values (@Tabela, @Chave, @DataHora, @usuario, @Ocorrencia){vbCrLf}        else{vbCrLf}            update TB_OCR set OcrOcorrencia=@Ocorrencia, OcrDataHora=@DataHora where OcrTabela=@Tabela and OcrChave=@Chave{vbCrLf}{vbCrLf}        select @Remessa[remessa]{vbCrLf}        commit tran{vbCrLf}end try{vbCrLf}begin catch{vbCrLf}    rollback tran{vbCrLf}    select -1[remessa]{vbCrLf}end catch{vbCrLf}"
                 ' Callers must treat -1 as failure and never as a sequence number.
-                Dim wRemessaMax As Integer = CInt(FInteiro(FSqlExecuteScalar(wExpressaoSql)))
-                Return wRemessaMax
+                Return FInteiro(FSqlExecuteScalar(wExpressaoSql))
             End Function
         End Class
         ''' <summary>

@@ -225,7 +225,6 @@ Partial Public Class Pagamentos
             ' 17 + 3 × 6 = 35 characters of header and counters, so P036a240 (205) brings the line
             ' to 240.
             Dim Registro As String = FValorZ(ta.Banco, 3, 0) & FValorZ(ta.Lote, 4, 0) & FValorZ(ta.TipoRegistro, 1, 0) & FPadRight(ta.P009a017, 9, " ") & FValorZ(ta.QtLotes, 6, 0) & FValorZ(ta.QtRegistros, 6, 0) & FValorZ(ta.QtContas, 6, 0) & FPadRight(ta.P036a240, 205, " ")
-            Registro = Registro
             Return Registro
         End Function
     End Class

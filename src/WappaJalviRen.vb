@@ -198,8 +198,7 @@ Public Class WappaJalviRen
                                                    JalviRenFuncoes.FSqlStr(cPagamento.Recebimento, True, ","),
                                                    JalviRenFuncoes.FSqlStr(cPagamento.Estorno, True, ","),
                                                    FSqlData(cPagamento.Data, ","))
-            Dim wStatus As String = JalviRenFuncoes.FSqlExecuteScalar(wQuery, JalviRenSql.Connection)
-            Return wStatus
+            Return JalviRenFuncoes.FSqlExecuteScalar(wQuery, JalviRenSql.Connection)
         End Function
     End Class
 
@@ -267,8 +266,7 @@ Public Class WappaJalviRen
         Using wComando As New SqlCommand(wQuery, JalviRenSql.Connection)
             ' Either branch of the batch selects a single Status column, which becomes the return
             ' value.
-            Dim wStatus As String = wComando.ExecuteScalar
-            Return wStatus
+            Return wComando.ExecuteScalar
         End Using
     End Function
     ''' <summary>
@@ -286,8 +284,7 @@ Public Class WappaJalviRen
                                                FSqlNumeric(cReembolso.Recebido, ",", True),
                                                FSqlNumeric(cReembolso.Situacao, ",", True))
         Using wComando As New SqlCommand(wQuery, JalviRenSql.Connection)
-            Dim wStatus As String = wComando.ExecuteScalar
-            Return wStatus
+            Return wComando.ExecuteScalar
         End Using
     End Function
 
@@ -324,8 +321,7 @@ Public Class WappaJalviRen
     Public Shared Function FWappaBuscaEmpresa(wNome As String, wUsuario As String) As Integer
         ' A company is found only when name and user both match.
         Dim wQuery As String = $"select WeprEmpresa from TB_WEPR where WeprNome={JalviRenFuncoes.FSqlStr(wNome, True, "")} and WeprUsuario={JalviRenFuncoes.FSqlStr(wUsuario, True, "")}"
-        Dim wEmpresa As Integer = FInteiro(JalviRenFuncoes.FSqlExecuteScalar(wQuery, JalviRenSql.Connection))
-        Return wEmpresa
+        Return FInteiro(JalviRenFuncoes.FSqlExecuteScalar(wQuery, JalviRenSql.Connection))
     End Function
 
     Public Class PagamentoSolicitacao
