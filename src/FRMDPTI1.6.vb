@@ -18,8 +18,6 @@ Partial Public Class FRMDPTI1
 
 #Region "DEPOSITOS E BOLETOS"
     Private Sub FExibirOcultarOpcionais(ByRef cCLD As CLD)
-        Dim swrk1 As String = cCLD.Extra1Titulo
-        Dim swrk2 As String = cCLD.Extra2Titulo
 
         ' A Voucher or Matricula setting of 3 hides the field and keeps it out of the tab order.
         CrfVoucherTxt.Visible = (cCLD.Voucher <> 3)
