@@ -529,7 +529,7 @@ Public Class FRMDBTC1
                         wHistorico = FInteiro(Dr("DdbHistorico"))
                         ' History 421 lines are kept only when AtualizarPara is on or before that
                         ' adjusted date. The default AtualizarPara always keeps them.
-                        If (wHistorico = 421) = False Or BLT.AtualizarPara <= wDiaUtil Then
+                        If (wHistorico = HTR.EHtr.Isencao) = False Or BLT.AtualizarPara <= wDiaUtil Then
                             aDDB.Add(New DDB)
                             With aDDB(aDDB.Count - 1)
                                 .Historico = FInteiro(Dr("DdbHistorico"))

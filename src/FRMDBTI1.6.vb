@@ -279,7 +279,7 @@ Partial Public Class FRMDBTI1
                         cDDB.Dias = 0
                         cDDB.Valor = wproporcional
                     End If
-                    cDDB.DescPagtoEmDia = cDDB.Historico = 421
+                    cDDB.DescPagtoEmDia = cDDB.Historico = HTR.EHtr.Isencao
                     cDDB.Incluir()
                     wVrTotal += cDDB.Valor
                 End If

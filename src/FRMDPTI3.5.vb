@@ -57,7 +57,7 @@ Partial Public Class FRMDPTI3
 
             If Not NovoContratoValido() Then wErros &= $"Alteração de contrato não permitida{vbNewLine}"
 
-            If cCRF.StatusLeitura = EStatusLeitura.Lido And cMTR.StatusLeitura = EStatusLeitura.NaoEncontrado And cCRF.RtDestino = 0 And Not cCRF.TpDepositante = 2 Then
+            If cCRF.StatusLeitura = EStatusLeitura.Lido And cMTR.StatusLeitura = EStatusLeitura.NaoEncontrado And cCRF.RtDestino = 0 And Not cCRF.TpDepositante = ECrfTpDepositante.Conveniada Then
                 wErros &= $"Prefixo inexistente{vbNewLine}"
             End If
 

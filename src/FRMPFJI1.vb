@@ -115,12 +115,12 @@ Public Class FRMPFJI1
             If FTrim(NomeTxt.Text).Length < 3 Then wErro &= $"Nome incorreto{vbCrLf}"
             If Val(GrupoCbx.SelectedItem) = 0 Then wErro &= $"Selecione um grupo{vbCrLf}"
             If wPessoa = 0 Then wErro &= $"Selecione pessoa física ou jurídica{vbCrLf}"
-            If wCpfCnpj <> 0 And ((wPessoa = 1 And Not FCpfValido(wCpfCnpj.ToString)) Or (wPessoa = 2 And Not FCnpjValido(wCpfCnpj.ToString))) Then wErro &= $"CPF/CNPJ incorreto{vbCrLf}"
+            If wCpfCnpj <> 0 And ((wPessoa = EPessoa.Fisica And Not FCpfValido(wCpfCnpj.ToString)) Or (wPessoa = EPessoa.Juridica And Not FCnpjValido(wCpfCnpj.ToString))) Then wErro &= $"CPF/CNPJ incorreto{vbCrLf}"
             If Not FEmailValido(FTrim(EmailTxt.Text)) Then wErro &= $"E-mail incorreto{vbCrLf}"
             ' The rules of the type, when the screen has one and TB_TFJ holds it.
             If cTFJ.StatusLeitura = 1 Then
                 If cTFJ.CpfCnpj = TFJ.ECpfCnpj.Obrigatorio And wCpfCnpj = 0 Then wErro &= $"CPF/CNPJ obrigatório{vbCrLf}"
-                If (wPessoa = 1 And Not cTFJ.Fisica) Or (wPessoa = 2 And Not cTFJ.Juridica) Then wErro &= $"Pessoa não permitida para {cTFJ.Nome}{vbCrLf}"
+                If (wPessoa = EPessoa.Fisica And Not cTFJ.Fisica) Or (wPessoa = EPessoa.Juridica And Not cTFJ.Juridica) Then wErro &= $"Pessoa não permitida para {cTFJ.Nome}{vbCrLf}"
                 If cTFJ.TipoCodigo <> TFJ.ETipoCodigo.Automatico And FTrim(CodigoTxt.Text) = "" Then wErro &= $"Código não informado{vbCrLf}"
                 If cTFJ.TipoCodigo = TFJ.ETipoCodigo.Numerico And FTrim(CodigoTxt.Text) <> FSoAlgarismos(CodigoTxt.Text) Then wErro &= $"Código deve ser numérico{vbCrLf}"
             End If
