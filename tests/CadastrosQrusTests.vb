@@ -1,7 +1,7 @@
 Imports System.Data.SqlClient
 
 ''' <summary>
-''' Menus Cadastros (T01) e QRUs (T04), issue 6: cada tela aberta como o menu a abre, cada tarefa pelos
+''' Menus Cadastros (T01) e QRUs (T04): cada tela aberta como o menu a abre, cada tarefa pelos
 ''' seus botões, sobre dados criados aqui e sobre os bancos dos outros sistemas no substituto do SQL Server.
 ''' </summary>
 <Collection("Programa")>

@@ -2,7 +2,7 @@ Imports System.Reflection
 Imports SolnoLor.Tests.ProgramaFixture
 Imports SolnoLor.Tests.CadastrosQrus2Tests
 
-''' <summary>Issue 18, points 1-5: ride typing in FRMDPTI1, commissions, QRUs per RD and third-party prefix in FRMCRFC1, FRMPFJI2's print, FRMPFJI1's refused code.</summary>
+''' <summary>Ride typing in FRMDPTI1, commissions, QRUs per RD and third-party prefix in FRMCRFC1, FRMPFJI2's print, FRMPFJI1's refused code.</summary>
 <Collection("Programa")>
 Public Class CadastrosUsoTests
     Const NI = BindingFlags.NonPublic Or BindingFlags.Instance

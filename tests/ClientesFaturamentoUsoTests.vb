@@ -1,4 +1,4 @@
-''' <summary>Issue 18, pontos 6 a 10: contratos, títulos, faturas e históricos pelo menu (contratos e faturas 8618x, históricos 8611 e 8612).</summary>
+''' <summary>Contratos, títulos, faturas e históricos pelo menu (contratos e faturas 8618x, históricos 8611 e 8612).</summary>
 <Collection("Programa")>
 Public Class ClientesFaturamentoUsoTests
 

@@ -2,7 +2,7 @@ Imports SolnoLor.Tests.ProgramaFixture
 Imports SolnoLor.Tests.CadastrosQrus2Tests
 
 ''' <summary>
-''' Issue 17: the company's bank account that db/ ships (drivers' debits and slips), and the EvraVex portal import
+''' The company's bank account that db/ ships (drivers' debits and slips), and the EvraVex portal import
 ''' that FRMDPTI3 starts in FRMCRFI2.
 ''' </summary>
 <Collection("Programa")>

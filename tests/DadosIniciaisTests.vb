@@ -3,7 +3,7 @@ Imports SolnoLor.Tests.ProgramaFixture
 Imports SolnoLor.Tests.CadastrosQrus2Tests
 
 ''' <summary>
-''' Issue 17: each job on the settings, layouts and hosted files that db/ and the hosting ship (no
+''' Each job on the settings, layouts and hosted files that db/ and the hosting ship (no
 ''' setting of the job written here), opened as its menu item opens it. The other systems' connections
 ''' point at this run's stand-in, whose port differs from the shipped one.
 ''' </summary>

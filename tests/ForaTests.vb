@@ -1,5 +1,5 @@
 ''' <summary>
-''' O que o programa entrega fora dele (issue 5): PDF, impressora lpt2, e-mail, FTP e as imagens dos
+''' O que o programa entrega fora dele: PDF, impressora lpt2, e-mail, FTP e as imagens dos
 ''' hosts fixos, cada um pelo código do programa, conferido no que chegou aos substitutos
 ''' ($SOLNOLOR_OUT: mail/new e printer/lpt2.prn; $SOLNOLOR_HOST: a pasta da hospedagem).
 ''' </summary>

@@ -1,7 +1,7 @@
 Imports System.IO
 
 ''' <summary>
-''' Jobs that failed here only because Mono's Windows Forms differs from Windows (issues 16 and 24), each
+''' Jobs that failed here only because Mono's Windows Forms differs from Windows, each
 ''' through the screen's own code as the menu opens it (contracts, QRUs, accounts 916xxx).
 ''' </summary>
 <Collection("Programa")>
@@ -117,7 +117,7 @@ Public Class MonoTests
         End Try
     End Sub
 
-    ' ---- 6. Header cells raise CellClick/CellDoubleClick, as on Windows (issue 24) ----
+    ' ---- 6. Header cells raise CellClick/CellDoubleClick, as on Windows ----
 
     ''' <summary>The left button pressed and released at wX, wY of the grid as X hands it to Mono, twice for a double click.</summary>
     Friend Shared Sub SClicarDvw(wDvw As DataGridView, wX As Integer, wY As Integer)

@@ -1,4 +1,4 @@
-''' <summary>Motoristas, Repasse and RDs found by use (issue 19, points 4 to 7), their screens opened as the menu opens them.</summary>
+''' <summary>Motoristas, Repasse and RDs found by use, their screens opened as the menu opens them.</summary>
 <Collection("Programa")>
 Public Class MotoristasUsoTests
     Private Const NI = Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance
