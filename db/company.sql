@@ -2,7 +2,7 @@
 -- Plain T-SQL for SQL Server, batches separated by GO; run inside the database it is meant for.
 -- Tables with the columns the program reads and writes (all nullable but keys), the dbo.f...
 -- functions and the procedures it calls, and the settings rows it reads to start.
--- No licence or version row is written here (see PROJECT.md, "Licence and expiry checks").
+-- No licence or version row is written here.
 
 -- Formatted CPF/CNPJ: person 1 gives ###.###.###-##, 2 gives ##.###.###/####-##, any other the
 -- plain number; no number gives ''. Same as JalviRen.dbo.fCpfCnnpj, here for TB_CLD's computed columns.
