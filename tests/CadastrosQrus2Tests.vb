@@ -14,11 +14,11 @@ Public Class CadastrosQrus2Tests
         Return aChaves.Zip(aValores, Function(c, v) ProgramaFixture.Configurar(c, v)).ToArray
     End Function
 
-    Private Shared Function N(wSql As String, ParamArray aPar As Object()) As Long
+    Private Shared Function FEscalarInteiro(wSql As String, ParamArray aPar As Object()) As Long
         Return FInteiro(FEscalar(wSql, aPar))
     End Function
 
-    Friend Shared Function J(lMsg As List(Of String)) As String
+    Friend Shared Function FJuntar(lMsg As List(Of String)) As String
         Return String.Join(" / ", lMsg)
     End Function
 
@@ -41,7 +41,7 @@ Public Class CadastrosQrus2Tests
     <Fact>
     Public Sub FRMPFJI2_SegundaLinhaDaPesquisaGravaOProprioCadastro()
         STipos()
-        Dim wCadastro = N("select isnull(max(PfjCadastro),0)+1 from TB_PFJ")
+        Dim wCadastro = FEscalarInteiro("select isnull(max(PfjCadastro),0)+1 from TB_PFJ")
         For iAux = 0 To 1
             FEscalar("insert TB_PFJ (PfjCadastro, PfjGrupo, PfjCodigo, PfjPessoa, PfjCpfCnpj, PfjNome, PfjSituacao) values (@p0, 1, @p0, 1, @p1, @p2, 1)", wCadastro + iAux, CLng(FCpf(730000000 + wSufixo + iAux)), $"Linha {wSufixo} {"AB"(iAux)}")
         Next
@@ -78,8 +78,8 @@ Public Class CadastrosQrus2Tests
             Assert.Contains(lMsg, Function(m) m.Contains("DV conta incorreto"))
             SConta(JalviRenFunctions.FBradescoDv(wConta))
             lMsg = FResponder(Sub() ProgramaFixture.SClicar(wFrm.GravarBtn))
-            Dim wId = N("select CfjContaId from TB_CFJ join TB_PFJ on PfjCadastro=CfjCadastro where PfjCpfCnpj=@p0 and CfjBanco=237 and CfjAgencia=1234 and CfjConta=@p1 and CfjTipoConta=1 and CfjSituacao=1", CLng(wCpf), wConta)
-            Assert.True(wId > 0, J(lMsg))
+            Dim wId = FEscalarInteiro("select CfjContaId from TB_CFJ join TB_PFJ on PfjCadastro=CfjCadastro where PfjCpfCnpj=@p0 and CfjBanco=237 and CfjAgencia=1234 and CfjConta=@p1 and CfjTipoConta=1 and CfjSituacao=1", CLng(wCpf), wConta)
+            Assert.True(wId > 0, FJuntar(lMsg))
             wFrm.CadastroTxt.Text = FCpf(711000000 + wSufixo)
             FResponder(Sub() ProgramaFixture.SClicar(wFrm.PesquisarBtn))
             wFrm.NomeTxt.Text = $"Outro Favorecido {wSufixo}"
@@ -89,12 +89,12 @@ Public Class CadastrosQrus2Tests
             ProgramaFixture.SClicar(wFrm.SairBtn)
             wFrm.CadastroTxt.Text = wCpf
             lMsg = FResponder(Sub() ProgramaFixture.SClicar(wFrm.PesquisarBtn))
-            Assert.True(wFrm.SituacaoContaBtn.Text = "INATIVAR conta", J(lMsg))
+            Assert.True(wFrm.SituacaoContaBtn.Text = "INATIVAR conta", FJuntar(lMsg))
             lMsg = FResponder(Sub() ProgramaFixture.SClicar(wFrm.SituacaoContaBtn))
-            Assert.True(N("select CfjSituacao from TB_CFJ where CfjContaId=@p0", wId) = 2, J(lMsg))
+            Assert.True(FEscalarInteiro("select CfjSituacao from TB_CFJ where CfjContaId=@p0", wId) = 2, FJuntar(lMsg))
             Assert.Equal("ATIVAR conta", wFrm.SituacaoContaBtn.Text)
             lMsg = FResponder(Sub() ProgramaFixture.SClicar(wFrm.ExcluirContaBtn))
-            Assert.True(N("select count(1) from TB_CFJ where CfjContaId=@p0", wId) = 0, J(lMsg))
+            Assert.True(FEscalarInteiro("select count(1) from TB_CFJ where CfjContaId=@p0", wId) = 0, FJuntar(lMsg))
         Finally
             wFrm.Close()
         End Try
@@ -111,13 +111,13 @@ Public Class CadastrosQrus2Tests
             wFrm.PessoaCbx.SelectedIndex = 1
             wFrm.CpfCnpjTxt.Text = FCpf(720000000 + wSufixo)
             Dim lMsg = FResponder(Sub() ProgramaFixture.SClicar(wFrm.GravarBtn))
-            Dim wCadastro = N("select PfjCadastro from TB_PFJ where PfjNome=@p0 and PfjGrupo=5 and PfjPessoa=1", wNome)
-            Assert.True(wCadastro > 0, J(lMsg))
+            Dim wCadastro = FEscalarInteiro("select PfjCadastro from TB_PFJ where PfjNome=@p0 and PfjGrupo=5 and PfjPessoa=1", wNome)
+            Assert.True(wCadastro > 0, FJuntar(lMsg))
             Dim wCodigo = FTexto(FEscalar("select RfjCodigo from TB_RFJ where RfjCadastro=@p0 and RfjTipo=5 and RfjSituacao=1", wCadastro), 0)
-            Assert.True(wCodigo <> "" AndAlso wCodigo = wFrm.CodigoTxt.Text, J(lMsg))
+            Assert.True(wCodigo <> "" AndAlso wCodigo = wFrm.CodigoTxt.Text, FJuntar(lMsg))
             wFrm.SituacaoCbx.SelectedIndex = RFJ.ESituacao.Inativo
             lMsg = FResponder(Sub() ProgramaFixture.SClicar(wFrm.GravarBtn))
-            Assert.True(N("select RfjSituacao from TB_RFJ where RfjCadastro=@p0 and RfjTipo=5 and RfjCodigo=@p1", wCadastro, wCodigo) = RFJ.ESituacao.Inativo, J(lMsg))
+            Assert.True(FEscalarInteiro("select RfjSituacao from TB_RFJ where RfjCadastro=@p0 and RfjTipo=5 and RfjCodigo=@p1", wCadastro, wCodigo) = RFJ.ESituacao.Inativo, FJuntar(lMsg))
             Dim wCpf = wFrm.CpfCnpjTxt.Text
             ProgramaFixture.SClicar(wFrm.NovoBtn)
             wFrm.NomeTxt.Text = "Funcionario Repetido" : wFrm.PessoaCbx.SelectedIndex = 1 : wFrm.CpfCnpjTxt.Text = wCpf
@@ -146,21 +146,21 @@ Public Class CadastrosQrus2Tests
             wFrm.DataDePkr.Value = Today.AddDays(-3) : wFrm.DataAtePkr.Value = Today.AddDays(-3)
             Dim lMsg = FResponder(Sub() ProgramaFixture.SClicar(wFrm.PesquisarBtn))
             Dim wLinha = wFrm.DvwResumo.Rows.Cast(Of DataGridViewRow).FirstOrDefault(Function(r) FInteiro(r.Cells("Contrato").Value) = wContrato)
-            Assert.True(wLinha IsNot Nothing, J(lMsg))
+            Assert.True(wLinha IsNot Nothing, FJuntar(lMsg))
             lMsg = FResponder(Sub() SEvento(wFrm.DvwResumo, "OnCellDoubleClick", New DataGridViewCellEventArgs(0, wLinha.Index)))
             Dim wQruLinha = wFrm.DvwQrus.Rows.Cast(Of DataGridViewRow).FirstOrDefault(Function(r) FInteiro(r.Cells("qru").Value) = wQru)
-            Assert.True(wQruLinha IsNot Nothing, J(lMsg))
+            Assert.True(wQruLinha IsNot Nothing, FJuntar(lMsg))
             Dim wColuna = wFrm.DvwQrus.Columns("qru").Index
             lMsg = FResponder(Sub() SEvento(wFrm.DvwQrus, "OnCellDoubleClick", New DataGridViewCellEventArgs(wColuna, wQruLinha.Index)))
             wFrm.AtualizarMatriculaChk.Checked = False
             wFrm.NovoVrCorridaTxt.Text = "27,50"
             wFrm.NovaOrigemTxt.Text = "Rua Nova"
             lMsg = FResponder(Sub() ProgramaFixture.SClicar(wFrm.GravarBtn))
-            Assert.True(N("select count(1) from TB_CRF where CrfQru=@p0 and CrfVrCorrida=27.5 and CrfOrigem='Rua Nova'", wQru) = 1, J(lMsg))
+            Assert.True(FEscalarInteiro("select count(1) from TB_CRF where CrfQru=@p0 and CrfVrCorrida=27.5 and CrfOrigem='Rua Nova'", wQru) = 1, FJuntar(lMsg))
             wFrm.DvwQrus.ClearSelection()
             wFrm.DvwQrus.Rows.Cast(Of DataGridViewRow).First(Function(r) FInteiro(r.Cells("qru").Value) = wQru + 1).Selected = True
             lMsg = FResponder(Sub() ProgramaFixture.SClicar(wFrm.ReativarCorridaBtn))
-            Assert.True(N("select count(1) from TB_CRF where CrfQru=@p0 and CrfSituacao=3 and CrfFormaPagto=8 and CrfBoleto=@p0", wQru + 1) = 1, J(lMsg))
+            Assert.True(FEscalarInteiro("select count(1) from TB_CRF where CrfQru=@p0 and CrfSituacao=3 and CrfFormaPagto=8 and CrfBoleto=@p0", wQru + 1) = 1, FJuntar(lMsg))
         Finally
             wFrm.Close()
             ProgramaFixture.Configurar("FRMCRFC1-Reativar corridas como eletrônico depositado", wAntes)
@@ -180,9 +180,9 @@ Public Class CadastrosQrus2Tests
         Try
             Dim lMsg = FResponder(Sub() wFrm = CType(FAbrir("TSMCRFI8"), FRMCRFI8))
             lMsg = FResponder(Sub() ProgramaFixture.SClicar(wFrm.ArquivoCsvBtn), wArquivo:=wArquivo)
-            Assert.True(wFrm.DvwCorridas.RowCount = 1 AndAlso wFrm.ProcessarBtn.Enabled, wFrm.ErrosTxt.Text & J(lMsg))
+            Assert.True(wFrm.DvwCorridas.RowCount = 1 AndAlso wFrm.ProcessarBtn.Enabled, wFrm.ErrosTxt.Text & FJuntar(lMsg))
             lMsg = FResponder(Sub() ProgramaFixture.SClicar(wFrm.ProcessarBtn))
-            Assert.True(N("select count(1) from TB_CRF where CrfPrestador=1 and CrfTipoQru=8 and CrfQru=@p0 and CrfContrato=96061 and CrfFormaPagto=8 and CrfVrCorrida=31.5", wId) = 1, J(lMsg))
+            Assert.True(FEscalarInteiro("select count(1) from TB_CRF where CrfPrestador=1 and CrfTipoQru=8 and CrfQru=@p0 and CrfContrato=96061 and CrfFormaPagto=8 and CrfVrCorrida=31.5", wId) = 1, FJuntar(lMsg))
         Finally
             wFrm?.Close()
             IO.File.Delete(wArquivo)
@@ -204,9 +204,9 @@ Public Class CadastrosQrus2Tests
         Try
             Dim lMsg = FResponder(Sub() wFrm = CType(FAbrir("TSMCRFI7"), FRMCRFI7))
             lMsg = FResponder(Sub() ProgramaFixture.SClicar(wFrm.ExtratosBtn), wArquivo:=wArquivo)
-            Assert.True(wFrm.DvwCorridas.RowCount = 1 AndAlso wFrm.ProcessarBtn.Enabled, wFrm.ErrosTxt.Text & J(lMsg))
+            Assert.True(wFrm.DvwCorridas.RowCount = 1 AndAlso wFrm.ProcessarBtn.Enabled, wFrm.ErrosTxt.Text & FJuntar(lMsg))
             lMsg = FResponder(Sub() ProgramaFixture.SClicar(wFrm.ProcessarBtn))
-            Assert.True(N("select count(1) from TB_CRF where CrfPrestador=1 and CrfTipoQru=7 and CrfQru=@p0 and CrfContrato=5555 and CrfVrCorrida=45.9 and CrfCc=@p1", wQru, $"{wData:dd/MM/yyyy}") = 1, J(lMsg))
+            Assert.True(FEscalarInteiro("select count(1) from TB_CRF where CrfPrestador=1 and CrfTipoQru=7 and CrfQru=@p0 and CrfContrato=5555 and CrfVrCorrida=45.9 and CrfCc=@p1", wQru, $"{wData:dd/MM/yyyy}") = 1, FJuntar(lMsg))
             Assert.False(IO.File.Exists(wArquivo))
         Finally
             wFrm?.Close()
@@ -230,7 +230,7 @@ Public Class CadastrosQrus2Tests
         Try
             Dim lMsg = FResponder(Sub() wFrm = CType(FAbrir("TSMCRFI7"), FRMCRFI7))
             lMsg = FResponder(Sub() ProgramaFixture.SClicar(wFrm.ExtratosBtn), wArquivo:=wArquivo)
-            Assert.True(wFrm.DvwCorridas.RowCount = 1 AndAlso wFrm.ProcessarBtn.Enabled, wFrm.ErrosTxt.Text & J(lMsg))
+            Assert.True(wFrm.DvwCorridas.RowCount = 1 AndAlso wFrm.ProcessarBtn.Enabled, wFrm.ErrosTxt.Text & FJuntar(lMsg))
         Finally
             wFrm?.Close()
             IO.Directory.Delete(wPasta, True)
@@ -246,10 +246,10 @@ Public Class CadastrosQrus2Tests
         Dim wFrm = CType(FAbrir("TSMCRFI5"), FRMCRFI5)
         Try
             Dim lMsg = FResponder(Sub() ProgramaFixture.SClicar(wFrm.TaxistasBtn))
-            Assert.True(N("select count(1) from TB_MTR where MtrIdPrefixo=501 and MtrPrefixo=101 and MtrCpfCnpj=12345678909 and MtrPlaca='FKT2B45'") = 1, J(lMsg))
+            Assert.True(FEscalarInteiro("select count(1) from TB_MTR where MtrIdPrefixo=501 and MtrPrefixo=101 and MtrCpfCnpj=12345678909 and MtrPlaca='FKT2B45'") = 1, FJuntar(lMsg))
             lMsg = FResponder(Sub() ProgramaFixture.SClicar(wFrm.EmpresasBtn))
-            Assert.True(N("select count(1) from TB_CLD where CldContrato=7001 and CldIdContrato=901 and CldNome='Alfa Engenharia Ltda' and CldCpfCnpj=44555666000181") = 1, J(lMsg))
-            Assert.False(wFrm.IsDisposed, J(lMsg))
+            Assert.True(FEscalarInteiro("select count(1) from TB_CLD where CldContrato=7001 and CldIdContrato=901 and CldNome='Alfa Engenharia Ltda' and CldCpfCnpj=44555666000181") = 1, FJuntar(lMsg))
+            Assert.False(wFrm.IsDisposed, FJuntar(lMsg))
             Assert.Equal("96.061.000/0001-70", wFrm.DvwDiversos.Rows.Cast(Of DataGridViewRow).Single(Function(r) FInteiro(r.Cells("contrato").Value) = 96061).Cells("cnpj").Value)
         Finally
             wFrm.Close()
@@ -263,7 +263,7 @@ Public Class CadastrosQrus2Tests
         Dim wFrm = CType(FAbrir("TSMCRFI5"), FRMCRFI5)
         Try
             Dim lMsg = FResponder(Sub() ProgramaFixture.SClicar(wFrm.TaxistasBtn))
-            Assert.True(J(lMsg).Contains("ID 501 prefixo 101 com mesmo PREFIXO que ID 599 prefixo 101"), J(lMsg))
+            Assert.True(FJuntar(lMsg).Contains("ID 501 prefixo 101 com mesmo PREFIXO que ID 599 prefixo 101"), FJuntar(lMsg))
         Finally
             wFrm.Close()
             FEscalar("delete TB_MTR where MtrIdPrefixo=599")

@@ -47,11 +47,11 @@ Public Class ClientesTests
 
     ''' <summary>Contrato wContrato com a fatura de mesmo número (empresa 1) vencida há 10 dias: em aberto (situação 1) ou paga há 3 dias por baixa manual (2).</summary>
     Private Shared Sub SDados(wContrato As Integer, wSituacao As Integer, Optional wEmail As String = "cli@teste.example")
-        Dim P = Function(v As Object) If(wSituacao = 2, v, DBNull.Value)
+        Dim FSePaga = Function(v As Object) If(wSituacao = 2, v, DBNull.Value)
         FSql("delete TB_CLD where CldContrato=@p0; delete TB_FTR where FtrEmpresa=1 and FtrFatura=@p0; delete TB_DBT where DbtEmpresa=1 and DbtTipo=1 and DbtDocumento=@p0", wContrato)
         FSql("insert TB_CLD (CldContrato, CldEmpresa, CldNome, CldEndereco, CldNumero, CldBairro, CldCidade, CldEstado, CldCep, CldPessoa, CldCpfCnpj, CldSituacao, CldConveniada, CldTelefone, CldEmail, CldContato, CldDiaDeCorte, CldPcMulta, CldPcMora, CldAdesao, CldDtHrAlt) values (@p0, 1, 'Cliente ' + ltrim(str(@p0)), 'Rua A', 10, 'Centro', 'Sao Paulo', 'SP', '01001-000', 2, 11222333000181, 1, 0, '(11)3333-4444', @p1, 'Contato', 25, 2, 1, '2024-01-01', '2024-01-01')", wContrato, wEmail)
-        FSql("insert TB_FTR (FtrEmpresa, FtrFatura, FtrContrato, FtrFaturamento, FtrVencimento, FtrVrLiquido, FtrVrBruto, FtrPagamento, FtrVrPagamento) values (1, @p0, @p0, @p1, @p2, 150, 150, @p3, @p4)", wContrato, Today.AddDays(-40), Today.AddDays(-10), P(Today.AddDays(-3)), P(150D))
-        FSql("insert TB_DBT (DbtEmpresa, DbtTipo, DbtDocumento, DbtVencimento, DbtVrDebito, DbtSituacao, DbtPagamento, DbtCredito, DbtVrPagamento, DbtFormaPagamento, DbtCtaConta, DbtDtHrPgt) values (1, 1, @p0, @p1, 150, @p2, @p3, @p3, @p4, @p5, @p6, @p7)", wContrato, Today.AddDays(-10), wSituacao, P(Today.AddDays(-3)), P(150D), P(3), P(101), P(Now.AddDays(-3)))
+        FSql("insert TB_FTR (FtrEmpresa, FtrFatura, FtrContrato, FtrFaturamento, FtrVencimento, FtrVrLiquido, FtrVrBruto, FtrPagamento, FtrVrPagamento) values (1, @p0, @p0, @p1, @p2, 150, 150, @p3, @p4)", wContrato, Today.AddDays(-40), Today.AddDays(-10), FSePaga(Today.AddDays(-3)), FSePaga(150D))
+        FSql("insert TB_DBT (DbtEmpresa, DbtTipo, DbtDocumento, DbtVencimento, DbtVrDebito, DbtSituacao, DbtPagamento, DbtCredito, DbtVrPagamento, DbtFormaPagamento, DbtCtaConta, DbtDtHrPgt) values (1, 1, @p0, @p1, 150, @p2, @p3, @p3, @p4, @p5, @p6, @p7)", wContrato, Today.AddDays(-10), wSituacao, FSePaga(Today.AddDays(-3)), FSePaga(150D), FSePaga(3), FSePaga(101), FSePaga(Now.AddDays(-3)))
     End Sub
 
     ''' <summary>Abre FRMCLDI1 pelo menu e pesquisa wTexto (contrato, CPF/CNPJ ou nome).</summary>

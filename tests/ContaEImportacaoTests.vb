@@ -23,13 +23,13 @@ Public Class ContaEImportacaoTests
         Dim wDbti1 As FRMDBTI1 = Nothing, wDbtc1 As FRMDBTC1 = Nothing
         Try
             Dim lMsg = FResponder(Sub() wDbti1 = CType(FAbrir("TSMDBTI1"), FRMDBTI1))
-            Assert.True(Not wDbti1.IsDisposed AndAlso wDbti1.ContaCbx.Items.Contains("Mensalidades motoristas"), J(lMsg))
+            Assert.True(Not wDbti1.IsDisposed AndAlso wDbti1.ContaCbx.Items.Contains("Mensalidades motoristas"), FJuntar(lMsg))
             IO.File.Delete(wArquivo)
             lMsg.AddRange(FResponder(Sub()
                                          wDbtc1 = CType(FAbrir("TSMDBTC1"), FRMDBTC1)
                                          wDbtc1.PrefixosTxt.Text = "9215" : SClicar(wDbtc1.PesquisarBtn) : SClicar(wDbtc1.ImprimirBtn)
                                      End Sub))
-            Assert.True(IO.File.Exists(wArquivo) AndAlso IO.File.ReadAllText(wArquivo).Contains("1500 / 10010-0"), J(lMsg))
+            Assert.True(IO.File.Exists(wArquivo) AndAlso IO.File.ReadAllText(wArquivo).Contains("1500 / 10010-0"), FJuntar(lMsg))
             Assert.Contains("<b>341-7</b>", IO.File.ReadAllText(wArquivo))
         Finally
             If wDbti1 IsNot Nothing Then SFechar(wDbti1)
@@ -54,7 +54,7 @@ Public Class ContaEImportacaoTests
             FDvwCreate(wFrm.DvwCorridas, GetType(FRMDPTI3).GetField("aDvwCorridas", NI).GetValue(wFrm), True, "UpLoad de imagens")
             GetType(FRMDPTI3).GetMethod("PreencherDvwCorridas", NI).Invoke(wFrm, {New String() {""}})
             lMsg.AddRange(DadosIniciaisTests.FResponderEmOrdem(Sub() GetType(FRMDPTI3).GetMethod("Pesquisar", NI).Invoke(wFrm, Nothing), $"CNV {wQru} P"))
-            Assert.True(FInteiro(wFrm.DvwCorridas("tipo qru", 0).Value) = 76 AndAlso FInteiro(wFrm.DvwCorridas("qru", 0).Value) = wQru AndAlso wFrm.CrfVrCorridaTxt.Text.StartsWith("61"), J(lMsg))
+            Assert.True(FInteiro(wFrm.DvwCorridas("tipo qru", 0).Value) = 76 AndAlso FInteiro(wFrm.DvwCorridas("qru", 0).Value) = wQru AndAlso wFrm.CrfVrCorridaTxt.Text.StartsWith("61"), FJuntar(lMsg))
         Finally
             If wFrm IsNot Nothing Then SFechar(wFrm)
             Configurar("EvraVex/Conexão portal", wPortal)

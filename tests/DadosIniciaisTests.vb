@@ -30,7 +30,7 @@ Public Class DadosIniciaisTests
             SClicar(wFrm.NovoBtn)
             wFrm.NomeTxt.Text = wNome : wFrm.PessoaCbx.SelectedIndex = 1 : wFrm.EmailTxt.Text = "funcionario@cooperativa.example"
             Dim lMsg = FResponder(Sub() SClicar(wFrm.GravarBtn))
-            Assert.True(FInteiro(FEscalar("select count(1) from TB_PFJ join TB_RFJ on RfjCadastro=PfjCadastro and RfjTipo=5 where PfjNome=@p0 and PfjGrupo=5", wNome)) = 1, J(lMsg))
+            Assert.True(FInteiro(FEscalar("select count(1) from TB_PFJ join TB_RFJ on RfjCadastro=PfjCadastro and RfjTipo=5 where PfjNome=@p0 and PfjGrupo=5", wNome)) = 1, FJuntar(lMsg))
         Finally
             SFechar(wFrm)
         End Try
@@ -46,13 +46,13 @@ Public Class DadosIniciaisTests
             Assert.Equal("3-Favorecidos", wFrm.GrupoCbx.SelectedItem)
             wFrm.NomeTxt.Text = $"Favorecido Dados {wSufixo}" : wFrm.TelefoneTxt.Text = "(11) 3333-4444"
             lMsg.AddRange(FResponder(Sub() SClicar(wFrm.GravarBtn)))
-            Assert.True(FInteiro(FEscalar("select count(1) from TB_PFJ where PfjCpfCnpj=@p0 and PfjGrupo=3", CLng(wCpf))) = 1, J(lMsg))
+            Assert.True(FInteiro(FEscalar("select count(1) from TB_PFJ where PfjCpfCnpj=@p0 and PfjGrupo=3", CLng(wCpf))) = 1, FJuntar(lMsg))
             ' Its entries in company 1 are summed under the company's own name (register 1), not a person's.
             Dim wCadastro = FInteiro(FEscalar("select PfjCadastro from TB_PFJ where PfjCpfCnpj=@p0", CLng(wCpf)))
             FEscalar("insert TB_LDP (LdpData, LdpValor, LdpHistorico, LdpCadastro, LdpEmpresa, LdpSituacao) values (@p0, 10, 1001, @p1, 1, 1)", Today, wCadastro)
             wFrm.CadastroTxt.Text = wCadastro.ToString
             lMsg.AddRange(FResponder(Sub() wFrm.ValoresChk.Checked = True))
-            Assert.True("Cooperativa de Táxi Demonstração" = FTexto(wFrm.DvwResumo("nome", 0).Value, 0), J(lMsg))
+            Assert.True("Cooperativa de Táxi Demonstração" = FTexto(wFrm.DvwResumo("nome", 0).Value, 0), FJuntar(lMsg))
         Finally
             SFechar(wFrm)
         End Try
@@ -68,7 +68,7 @@ Public Class DadosIniciaisTests
         Try
             Dim lMsg = FResponder(Sub() wFrm = CType(FAbrir("TSMCRFI2"), FRMCRFI2))
             lMsg.AddRange(FResponder(Sub() SClicar(wFrm.ImportarAgoraBtn)))
-            Assert.True(FInteiro(FEscalar("select count(1) from TB_CRF where CrfPrestador=1 and CrfTipoQru=1 and CrfQru=@p0 and CrfFormaPagto=2 and CrfVrCorrida=44", wQru)) = 1, J(lMsg))
+            Assert.True(FInteiro(FEscalar("select count(1) from TB_CRF where CrfPrestador=1 and CrfTipoQru=1 and CrfQru=@p0 and CrfFormaPagto=2 and CrfVrCorrida=44", wQru)) = 1, FJuntar(lMsg))
             Assert.EndsWith("|1", FOcrSelect("EVRAVEX/IMPORTAÇÃO"))
         Finally
             If wFrm IsNot Nothing Then SFechar(wFrm)
@@ -109,7 +109,7 @@ Public Class DadosIniciaisTests
         Try
             Dim lMsg = FResponder(Sub() wFrm = CType(FAbrir("TSMCRFI2"), FRMCRFI2))
             lMsg.AddRange(FResponderEmOrdem(Sub() wFrm.PesquisarNoPortalChk.Checked = True, $"CDD {wQru}"))
-            Assert.True(FInteiro(FEscalar("select count(1) from TB_CRF where CrfPrestador=1 and CrfTipoQru=75 and CrfQru=@p0 and CrfPrefixoQru='CDD.77' and CrfFormaPagto=8", wQru)) = 1, J(lMsg))
+            Assert.True(FInteiro(FEscalar("select count(1) from TB_CRF where CrfPrestador=1 and CrfTipoQru=75 and CrfQru=@p0 and CrfPrefixoQru='CDD.77' and CrfFormaPagto=8", wQru)) = 1, FJuntar(lMsg))
         Finally
             If wFrm IsNot Nothing Then SFechar(wFrm)
             FEscalar("delete TB_CLD where CldContrato=9175")
@@ -129,7 +129,7 @@ Public Class DadosIniciaisTests
             Dim lMsg = FResponder(Sub() wFrm = CType(FAbrir("TSMCRFI2"), FRMCRFI2))
             wFrm.QrusTxt.Text = wQru.ToString
             lMsg.AddRange(FResponderEmOrdem(Sub() wFrm.PesquisarNoPortalChk.Checked = True, "CDT"))
-            Assert.True(FInteiro(FEscalar("select count(1) from TB_CRF where CrfPrestador=1 and CrfTipoQru=75 and CrfQru=@p0 and CrfPrefixoQru='CDT.79'", wQru)) = 1, J(lMsg))
+            Assert.True(FInteiro(FEscalar("select count(1) from TB_CRF where CrfPrestador=1 and CrfTipoQru=75 and CrfQru=@p0 and CrfPrefixoQru='CDT.79'", wQru)) = 1, FJuntar(lMsg))
         Finally
             If wFrm IsNot Nothing Then SFechar(wFrm)
             FEscalar("delete TB_CLD where CldContrato=9176")
@@ -149,9 +149,9 @@ Public Class DadosIniciaisTests
         Try
             Dim lMsg = FResponder(Sub() wFrm = CType(FAbrir("TSMCRFI7"), FRMCRFI7))
             lMsg.AddRange(FResponder(Sub() SClicar(wFrm.ExtratosBtn), wArquivo:=wArquivo))
-            Assert.True(wFrm.ProcessarBtn.Enabled, wFrm.ErrosTxt.Text & J(lMsg))
+            Assert.True(wFrm.ProcessarBtn.Enabled, wFrm.ErrosTxt.Text & FJuntar(lMsg))
             lMsg.AddRange(FResponder(Sub() SClicar(wFrm.ProcessarBtn)))
-            Assert.True(FInteiro(FEscalar("select count(1) from TB_CRF where CrfPrestador=1 and CrfTipoQru=7 and CrfQru=@p0 and CrfContrato=5555 and CrfVrCorrida=31.7 and CrfPerfil=1", wQru)) = 1, J(lMsg))
+            Assert.True(FInteiro(FEscalar("select count(1) from TB_CRF where CrfPrestador=1 and CrfTipoQru=7 and CrfQru=@p0 and CrfContrato=5555 and CrfVrCorrida=31.7 and CrfPerfil=1", wQru)) = 1, FJuntar(lMsg))
         Finally
             If wFrm IsNot Nothing Then SFechar(wFrm)
             IO.Directory.Delete(IO.Path.GetDirectoryName(wArquivo), True)
@@ -168,10 +168,10 @@ Public Class DadosIniciaisTests
         Try
             Dim lMsg = FResponder(Sub() wFrm = CType(FAbrir("TSMCRFI8"), FRMCRFI8))
             lMsg.AddRange(FResponder(Sub() SClicar(wFrm.ArquivoCsvBtn), wArquivo:=wArquivo))
-            Assert.True(wFrm.ProcessarBtn.Enabled, wFrm.ErrosTxt.Text & J(lMsg))
+            Assert.True(wFrm.ProcessarBtn.Enabled, wFrm.ErrosTxt.Text & FJuntar(lMsg))
             lMsg.AddRange(FResponder(Sub() SClicar(wFrm.ProcessarBtn)))
             Assert.DoesNotContain(lMsg, Function(m) m.Contains("Contrato inexistente"))
-            Assert.True(FInteiro(FEscalar("select count(1) from TB_CRF where CrfPrestador=1 and CrfTipoQru=8 and CrfQru=@p0 and CrfContrato=96061 and CrfVrCorrida=27.4 and CrfPerfil=1", wId)) = 1, J(lMsg))
+            Assert.True(FInteiro(FEscalar("select count(1) from TB_CRF where CrfPrestador=1 and CrfTipoQru=8 and CrfQru=@p0 and CrfContrato=96061 and CrfVrCorrida=27.4 and CrfPerfil=1", wId)) = 1, FJuntar(lMsg))
         Finally
             If wFrm IsNot Nothing Then SFechar(wFrm)
             IO.File.Delete(wArquivo)
@@ -199,7 +199,7 @@ Public Class DadosIniciaisTests
             Assert.True(FEsperar(Function()
                                      wMensagem = IO.Directory.GetFiles(IO.Path.Combine(wSaida, "mail", "new")).Select(Function(f) IO.File.ReadAllText(f)).FirstOrDefault(Function(t) t.Contains(wEmail))
                                      Return wMensagem IsNot Nothing
-                                 End Function), J(lMsg))
+                                 End Function), FJuntar(lMsg))
             Dim wCorpo = Text.Encoding.UTF8.GetString(Convert.FromBase64String(wMensagem.Split({vbLf & vbLf}, 2, StringSplitOptions.None)(1).Replace(vbLf, "")))
             Assert.Contains($"<td class='d'>{wQru:#,##0}</td><td class='d'>9174</td>", wCorpo)
         Finally
@@ -261,9 +261,9 @@ Public Class DadosIniciaisTests
                                       SDigitar(wDarf.VencimentoTxt, Today.AddDays(10).ToString("dd/MM/yyyy")) : SDigitar(wDarf.VrPrincipalTxt, "150")
                                   End Sub)
             Assert.True({wFrm.PesquisarBtn, wFrm.NovoBtn, wFrm.DarfBtn, wFrm.GpsBtn}.All(Function(b) b.Enabled))
-            Assert.True(wDarf.BackgroundImage IsNot Nothing AndAlso wDarf.DarfPbx.Image Is wDarf.BackgroundImage, J(lMsg))
+            Assert.True(wDarf.BackgroundImage IsNot Nothing AndAlso wDarf.DarfPbx.Image Is wDarf.BackgroundImage, FJuntar(lMsg))
             Assert.Equal("Darf Irrf Cooperados|917901|150,00", $"{wDarf.HtrNomeTxt.Text}|{wDarf.ContaIdTxt.Text}|{wDarf.VrTotalTxt.Text}")
-            Assert.True(wDarf.StatusTxt.Text.StartsWith("Titular: Contribuinte 917901"), wDarf.StatusTxt.Text & " " & J(lMsg))
+            Assert.True(wDarf.StatusTxt.Text.StartsWith("Titular: Contribuinte 917901"), wDarf.StatusTxt.Text & " " & FJuntar(lMsg))
             Dim wGuia = FGravarGuia(FRMLDPI3.wInsertLdpGtr, wDarf, 917901, 1001, wDarf.ApuracaoPkr.Value.Date, Nothing)
             Assert.True(FInteiro(FEscalar("select count(1) from TB_GTR join TB_LDP on LdpLancamento=GtrLancamento where GtrGuiaId=@p0 and GtrCodigoReceita=3280 and GtrCpfCnpj=@p1 and GtrVrTotal=150 and GtrApuracao is not null and LdpHistorico=1001 and LdpCtaConta=917901 and LdpSituacao=3 and LdpTipoPix=6",
                                           wGuia, CLng(wCpf))) = 1, $"guia {wGuia}")
@@ -286,9 +286,9 @@ Public Class DadosIniciaisTests
                                       SDigitar(wGps.CpfCnpjTxt, wCpf) : SDigitar(wGps.CodigoReceitaTxt, "2100") : SDigitar(wGps.ContaIdTxt, wGps.ContaIdTxt.Text)
                                       SDigitar(wGps.VencimentoTxt, Today.AddDays(10).ToString("dd/MM/yyyy")) : SDigitar(wGps.VrPrincipalTxt, "80")
                                   End Sub)
-            Assert.True(wGps.BackgroundImage IsNot Nothing AndAlso wGps.GpsPbx.Image Is wGps.BackgroundImage, J(lMsg))
+            Assert.True(wGps.BackgroundImage IsNot Nothing AndAlso wGps.GpsPbx.Image Is wGps.BackgroundImage, FJuntar(lMsg))
             Assert.Equal("Gps Inss|917902|80,00", $"{wGps.HtrNomeTxt.Text}|{wGps.ContaIdTxt.Text}|{wGps.VrTotalTxt.Text}")
-            Assert.True(wGps.StatusTxt.Text.StartsWith("Titular: Contribuinte 917902"), wGps.StatusTxt.Text & " " & J(lMsg))
+            Assert.True(wGps.StatusTxt.Text.StartsWith("Titular: Contribuinte 917902"), wGps.StatusTxt.Text & " " & FJuntar(lMsg))
             Dim wGuia = FGravarGuia(FRMLDPI2.wInsertLdpGtr, wGps, 917902, 1002, Nothing, wGps.CompetenciaPkr.Value.Date)
             Assert.True(FInteiro(FEscalar("select count(1) from TB_GTR join TB_LDP on LdpLancamento=GtrLancamento where GtrGuiaId=@p0 and GtrCodigoReceita=2100 and GtrCpfCnpj=@p1 and GtrVrTotal=80 and GtrCompetencia is not null and LdpHistorico=1002 and LdpCtaConta=917902 and LdpSituacao=3 and LdpTipoPix=8",
                                           wGuia, CLng(wCpf))) = 1, $"guia {wGuia}")
@@ -309,7 +309,7 @@ Public Class DadosIniciaisTests
         Dim wNome = "20260305.101112.237.9177.000000091770.1.001.rem"
         Try
             Dim lMsg = FinanceiroRetornoTests.FResponder(Sub() MDIPrincipal.AbrirForm(SolnoLor.My.MyProject.Forms.MDIPrincipal, "TSMLDPP2"), $"{wPasta}\remessa.txt", $"{wPasta}\{wNome}")
-            Assert.True(IO.File.Exists(IO.Path.Combine(wPasta, "Outros", wNome)), J(lMsg))
+            Assert.True(IO.File.Exists(IO.Path.Combine(wPasta, "Outros", wNome)), FJuntar(lMsg))
         Finally
             FEscalar("delete TB_CTA where CtaConta=9177")
         End Try
@@ -335,9 +335,9 @@ Public Class DadosIniciaisTests
         Dim wFrm As FRMDBTB1 = Nothing
         Try
             Dim lMsg = FinanceiroRetornoTests.FResponder(Sub() wFrm = CType(FAbrir("TSMDBTB1"), FRMDBTB1), $"{wPasta}\{IO.Path.GetFileName(wArquivo)}")
-            Assert.True(wFrm.ProcessarBtn.Enabled, J(lMsg) & " / " & wFrm.BaixasTxt.Text)
+            Assert.True(wFrm.ProcessarBtn.Enabled, FJuntar(lMsg) & " / " & wFrm.BaixasTxt.Text)
             lMsg.AddRange(FinanceiroRetornoTests.FResponder(Sub() wFrm.ProcessarBtn.PerformClick()))
-            Assert.True(FInteiro(FEscalar("select count(1) from TB_DBT where DbtTipo=1 and DbtDocumento=917801 and DbtRegistrado=1 and DbtOcorrencia=2 and DbtSituacao=1")) = 1, J(lMsg))
+            Assert.True(FInteiro(FEscalar("select count(1) from TB_DBT where DbtTipo=1 and DbtDocumento=917801 and DbtRegistrado=1 and DbtOcorrencia=2 and DbtSituacao=1")) = 1, FJuntar(lMsg))
         Finally
             If wFrm IsNot Nothing AndAlso Not wFrm.IsDisposed Then FinanceiroRetornoTests.FResponder(Sub() wFrm.Close())
             FEscalar("delete TB_CTA where CtaConta=9178")
@@ -353,7 +353,7 @@ Public Class DadosIniciaisTests
             Dim wLinha = wFrm.DvwMensalidade.Rows.Cast(Of DataGridViewRow).First(Function(r) FTexto(r.Cells("tp unid").Value, 0) = "6-Acessível 2º motorista")
             Assert.Equal("1-Normal", wLinha.Cells("tabela").Value)
             lMsg.AddRange(FResponder(Sub() SEvento(wFrm.DvwMensalidade, "OnCellDoubleClick", New DataGridViewCellEventArgs(wFrm.DvwMensalidade.Columns("mensal").Index, wLinha.Index)), "175"))
-            Assert.True(175D = Fdecimal(FEscalar("select PrmValor from TB_PRM where PrmEmpresa=1 and PrmTabela=1 and PrmTipoUnidade=6 and PrmHistorico=101")), J(lMsg))
+            Assert.True(175D = Fdecimal(FEscalar("select PrmValor from TB_PRM where PrmEmpresa=1 and PrmTabela=1 and PrmTipoUnidade=6 and PrmHistorico=101")), FJuntar(lMsg))
         Finally
             If wFrm IsNot Nothing Then SFechar(wFrm)
             FEscalar("delete TB_PRM where PrmEmpresa=1 and PrmTabela=1 and PrmTipoUnidade=6")

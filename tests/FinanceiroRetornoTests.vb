@@ -176,15 +176,15 @@ Public Class FinanceiroRetornoTests
         Dim wPasta = FPasta("ldpp2-ae"), wNome = "20260304.102030.341.9141.000000091410.2.001.ret"
         File.WriteAllText(Path.Combine(wPasta, wNome), "")
         Dim wFrm As New FRMLDPP2
-        Dim S = Sub(wCampo As String, wValor As Object) GetType(FRMLDPP2).GetField(wCampo, Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).SetValue(wFrm, wValor)
+        Dim SDefinirCampo = Sub(wCampo As String, wValor As Object) GetType(FRMLDPP2).GetField(wCampo, Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).SetValue(wFrm, wValor)
         Dim lOcorrencias = FOcrSelect("Pagamentos/Retorno/Ocorrências/Banco 341").Split(","c).ToList
-        S("aRejeicoesPrevistas", FOcrSelect("Pagamentos/Retorno/Ocorrências/Rejeições previstas").Split(","c))
-        S("lOcorrencias", lOcorrencias)
-        S("lLancamentos", lOcorrencias.Select(Function(o, i) If(o = "AE" And i > 0, CStr(wLancamento), "")).ToList)
-        S("lSegmentoPagamento", New List(Of Pagamentos.Febraban.SegmentoPagamento) From {
+        SDefinirCampo("aRejeicoesPrevistas", FOcrSelect("Pagamentos/Retorno/Ocorrências/Rejeições previstas").Split(","c))
+        SDefinirCampo("lOcorrencias", lOcorrencias)
+        SDefinirCampo("lLancamentos", lOcorrencias.Select(Function(o, i) If(o = "AE" And i > 0, CStr(wLancamento), "")).ToList)
+        SDefinirCampo("lSegmentoPagamento", New List(Of Pagamentos.Febraban.SegmentoPagamento) From {
           New Pagamentos.Febraban.SegmentoPagamento($"RD 914201 LC {wLancamento}") With {.Pagamento = Today, .Efetivacao = Today, .VrPagamento = 123.45D, .VrEfetivacao = 123.45D, .Ocorrencias = "AE"}})
-        S("wQtRd", 1) : S("wHeaderArquivo", New Pagamentos.Febraban.HeaderArquivo With {.TipoArquivo = 2})
-        S("wPastaRetorno", wPasta) : S("wArquivoRetorno", $"{wPasta}\{wNome}") : S("wArquivoProcessado", $"{wPasta}\Processados\{wNome}")
+        SDefinirCampo("wQtRd", 1) : SDefinirCampo("wHeaderArquivo", New Pagamentos.Febraban.HeaderArquivo With {.TipoArquivo = 2})
+        SDefinirCampo("wPastaRetorno", wPasta) : SDefinirCampo("wArquivoRetorno", $"{wPasta}\{wNome}") : SDefinirCampo("wArquivoProcessado", $"{wPasta}\Processados\{wNome}")
         Try
             Dim lMsg = ProgramaFixture.FResponder(Sub() GetType(FRMLDPP2).GetMethod("VerificarPagamentos", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(wFrm, Nothing), wBotao:=DialogResult.Yes)
             Assert.True("5|AE" = FTexto(ProgramaFixture.FEscalar("select ltrim(str(LdpSituacao))+'|'+isnull(LdpMotivoRejeicao, '') from TB_LDP where LdpLancamento=@p0", wLancamento), 0), String.Join(" / ", lMsg))
@@ -201,15 +201,15 @@ Public Class FinanceiroRetornoTests
         Dim wPasta = FPasta("ldpp2-ss"), wNome = "20260304.102030.341.9141.000000091410.2.001.ret"
         File.WriteAllText(Path.Combine(wPasta, wNome), "")
         Dim wFrm As New FRMLDPP2
-        Dim S = Sub(wCampo As String, wValor As Object) GetType(FRMLDPP2).GetField(wCampo, Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).SetValue(wFrm, wValor)
+        Dim SDefinirCampo = Sub(wCampo As String, wValor As Object) GetType(FRMLDPP2).GetField(wCampo, Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).SetValue(wFrm, wValor)
         Dim lOcorrencias = FOcrSelect("Pagamentos/Retorno/Ocorrências/Banco 341").Split(","c).ToList
-        S("aRejeicoesPrevistas", FOcrSelect("Pagamentos/Retorno/Ocorrências/Rejeições previstas").Split(","c))
-        S("lOcorrencias", lOcorrencias)
-        S("lLancamentos", lOcorrencias.Select(Function(o, i) If(o = "SS" And i > 0, CStr(wLancamento), "")).ToList)
-        S("lSegmentoPagamento", New List(Of Pagamentos.Febraban.SegmentoPagamento) From {
+        SDefinirCampo("aRejeicoesPrevistas", FOcrSelect("Pagamentos/Retorno/Ocorrências/Rejeições previstas").Split(","c))
+        SDefinirCampo("lOcorrencias", lOcorrencias)
+        SDefinirCampo("lLancamentos", lOcorrencias.Select(Function(o, i) If(o = "SS" And i > 0, CStr(wLancamento), "")).ToList)
+        SDefinirCampo("lSegmentoPagamento", New List(Of Pagamentos.Febraban.SegmentoPagamento) From {
           New Pagamentos.Febraban.SegmentoPagamento($"RD 914202 LC {wLancamento}") With {.Pagamento = Today, .Efetivacao = Today, .VrPagamento = 123.45D, .VrEfetivacao = 123.45D, .Ocorrencias = "SS"}})
-        S("wQtRd", 1) : S("wHeaderArquivo", New Pagamentos.Febraban.HeaderArquivo With {.TipoArquivo = 2})
-        S("wPastaRetorno", wPasta) : S("wArquivoRetorno", $"{wPasta}\{wNome}") : S("wArquivoProcessado", $"{wPasta}\Processados\{wNome}")
+        SDefinirCampo("wQtRd", 1) : SDefinirCampo("wHeaderArquivo", New Pagamentos.Febraban.HeaderArquivo With {.TipoArquivo = 2})
+        SDefinirCampo("wPastaRetorno", wPasta) : SDefinirCampo("wArquivoRetorno", $"{wPasta}\{wNome}") : SDefinirCampo("wArquivoProcessado", $"{wPasta}\Processados\{wNome}")
         Try
             Dim lMsg = ProgramaFixture.FResponder(Sub() GetType(FRMLDPP2).GetMethod("VerificarPagamentos", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(wFrm, Nothing), wBotao:=DialogResult.Yes)
             Assert.True("5|SS" = FTexto(ProgramaFixture.FEscalar("select ltrim(str(LdpSituacao))+'|'+isnull(LdpMotivoRejeicao, '') from TB_LDP where LdpLancamento=@p0", wLancamento), 0), String.Join(" / ", lMsg))
