@@ -112,10 +112,10 @@ Public Class Engine
             If File.Exists(tmp) Then File.Delete(tmp)
             Dim e As New Engine(name, tmp)
             Try
-                e.Run($"CREATE TABLE {Translator.Q(name)}.__objects(object_id INTEGER PRIMARY KEY, name VARCHAR COLLATE TSQL, type VARCHAR)")
-                e.Run($"CREATE TABLE {Translator.Q(name)}.__columns(object_id INT, name VARCHAR COLLATE TSQL, column_id INT, type VARCHAR)")
-                e.Run($"CREATE TABLE {Translator.Q(name)}.__routines(name VARCHAR COLLATE TSQL PRIMARY KEY, body VARCHAR)")
-                e.Run($"CREATE TABLE {Translator.Q(name)}.__computed(tbl VARCHAR COLLATE TSQL, col VARCHAR, expr VARCHAR)")
+                e.Run($"CREATE TABLE {Translator.QuoteName(name)}.__objects(object_id INTEGER PRIMARY KEY, name VARCHAR COLLATE TSQL, type VARCHAR)")
+                e.Run($"CREATE TABLE {Translator.QuoteName(name)}.__columns(object_id INT, name VARCHAR COLLATE TSQL, column_id INT, type VARCHAR)")
+                e.Run($"CREATE TABLE {Translator.QuoteName(name)}.__routines(name VARCHAR COLLATE TSQL PRIMARY KEY, body VARCHAR)")
+                e.Run($"CREATE TABLE {Translator.QuoteName(name)}.__computed(tbl VARCHAR COLLATE TSQL, col VARCHAR, expr VARCHAR)")
                 Dim wScript = ScriptFor(name)
                 If wScript IsNot Nothing AndAlso File.Exists(wScript) Then
                     Console.Error.WriteLine($"creating database {name} from {wScript}")
@@ -155,13 +155,13 @@ Public Class Engine
         Else
             EnsureDb(name) : f = DbFile(name)
         End If
-        Run($"ATTACH DATABASE {Translator.Lit(f)} AS {Translator.Q(name)}")
+        Run($"ATTACH DATABASE {Translator.Lit(f)} AS {Translator.QuoteName(name)}")
         Attached(name) = name
-        Run($"PRAGMA {Translator.Q(name)}.journal_mode=WAL")
+        Run($"PRAGMA {Translator.QuoteName(name)}.journal_mode=WAL")
         Run($"PRAGMA busy_timeout=10000")
         ColTypes = Nothing
         Try
-            For Each r In Query($"SELECT name, body FROM {Translator.Q(name)}.__routines")
+            For Each r In Query($"SELECT name, body FROM {Translator.QuoteName(name)}.__routines")
                 LoadRoutine(name, CStr(r(1)))
             Next
         Catch ex As SqlError
@@ -396,7 +396,7 @@ Public Class Engine
                 Dim wDb = CtxDb
                 Dim wText = String.Concat(Enumerable.Range(s.FirstTokenIndex, s.LastTokenIndex - s.FirstTokenIndex + 1).Select(Function(i) s.ScriptTokenStream(i).Text))
                 Dim r = LoadRoutine(wDb, wText)
-                Run($"INSERT OR REPLACE INTO {Translator.Q(Attach(wDb))}.__routines(name, body) VALUES ({Translator.Lit(r.Name)}, {Translator.Lit(wText)})")
+                Run($"INSERT OR REPLACE INTO {Translator.QuoteName(Attach(wDb))}.__routines(name, body) VALUES ({Translator.Lit(r.Name)}, {Translator.Lit(wText)})")
             Case TypeOf s Is UseStatement
                 Dim n = DirectCast(s, UseStatement).DatabaseName.Value
                 CurDb = Attach(n) : Frame.Db = CurDb
@@ -533,7 +533,7 @@ Public Class Engine
             ColTypes = New Dictionary(Of String, String)(CI)
             For Each wDb In {CtxDb, CurDb, "JalviRen"}.Concat(Attached.Keys).Distinct(CI).ToList()
                 If Not Attached.ContainsKey(wDb) Then Continue For
-                For Each t In Query($"SELECT name FROM {Translator.Q(wDb)}.sqlite_master WHERE type='table' AND name NOT LIKE '\_\_%' ESCAPE '\'")
+                For Each t In Query($"SELECT name FROM {Translator.QuoteName(wDb)}.sqlite_master WHERE type='table' AND name NOT LIKE '\_\_%' ESCAPE '\'")
                     For Each c In TableColumns(wDb, CStr(t(0)))
                         If Not ColTypes.ContainsKey(c.Name) Then ColTypes(c.Name) = c.Type
                     Next
@@ -547,8 +547,8 @@ Public Class Engine
 
     Public Function TableColumns(db As String, table As String) As List(Of (Name As String, Type As String, Identity As Boolean, Computed As String))
         Dim l As New List(Of (String, String, Boolean, String))
-        Dim wComp = Query($"SELECT col, expr FROM {Translator.Q(db)}.__computed WHERE tbl={Translator.Lit(table)}")
-        For Each r In Query($"PRAGMA {Translator.Q(db)}.table_info({Translator.Q(table)})")
+        Dim wComp = Query($"SELECT col, expr FROM {Translator.QuoteName(db)}.__computed WHERE tbl={Translator.Lit(table)}")
+        For Each r In Query($"PRAGMA {Translator.QuoteName(db)}.table_info({Translator.QuoteName(table)})")
             Dim n = CStr(r(1)), d = CStr(If(r(2), ""))
             Dim cp = wComp.FirstOrDefault(Function(x) CI.Equals(CStr(x(0)), n))
             l.Add((n, If(d = "INTEGER", "int", DeclToType(d)), d = "INTEGER" AndAlso CLng(r(5)) > 0, If(cp Is Nothing, Nothing, CStr(cp(1)))))
@@ -565,11 +565,11 @@ Public Class Engine
         For Each cd In s.Definition.ColumnDefinitions
             Dim n = cd.ColumnIdentifier.Value
             Dim t = If(cd.DataType Is Nothing, "varchar(max)", Translator.TypeText(cd.DataType))
-            Dim sb As New Text.StringBuilder(Translator.Q(n) & " ")
+            Dim sb As New Text.StringBuilder(Translator.QuoteName(n) & " ")
             If cd.ComputedColumnExpression IsNot Nothing Then
                 t = If(tr.TypeOfExpr(cd.ComputedColumnExpression), "varchar(max)")
                 Dim wExpr = String.Concat(Enumerable.Range(cd.ComputedColumnExpression.FirstTokenIndex, cd.ComputedColumnExpression.LastTokenIndex - cd.ComputedColumnExpression.FirstTokenIndex + 1).Select(Function(i) cd.ComputedColumnExpression.ScriptTokenStream(i).Text))
-                Run($"INSERT INTO {Translator.Q(wDb)}.__computed VALUES ({Translator.Lit(wName)}, {Translator.Lit(n)}, {Translator.Lit(wExpr)})")
+                Run($"INSERT INTO {Translator.QuoteName(wDb)}.__computed VALUES ({Translator.Lit(wName)}, {Translator.Lit(n)}, {Translator.Lit(wExpr)})")
             End If
             If cd.IdentityOptions IsNot Nothing Then
                 wIdentity = n : sb.Append("INTEGER PRIMARY KEY AUTOINCREMENT")
@@ -592,24 +592,24 @@ Public Class Engine
             If u Is Nothing Then Continue For
             If c.ConstraintIdentifier IsNot Nothing Then lNames.Add((c.ConstraintIdentifier.Value, If(u.IsPrimaryKey, "PK", "UQ")))
             Dim cols = u.Columns.Select(Function(x) x.Column.MultiPartIdentifier.Identifiers.Last().Value).ToList()
-            If u.IsPrimaryKey Then lPk.AddRange(cols) Else lCons.Add("UNIQUE (" & String.Join(", ", cols.Select(Function(x) Translator.Q(x))) & ")")
+            If u.IsPrimaryKey Then lPk.AddRange(cols) Else lCons.Add("UNIQUE (" & String.Join(", ", cols.Select(Function(x) Translator.QuoteName(x))) & ")")
         Next
         If lPk.Count > 0 Then
             If wIdentity Is Nothing Then
-                lCons.Add("PRIMARY KEY (" & String.Join(", ", lPk.Select(Function(x) Translator.Q(x))) & ")")
+                lCons.Add("PRIMARY KEY (" & String.Join(", ", lPk.Select(Function(x) Translator.QuoteName(x))) & ")")
             ElseIf lPk.Count > 1 OrElse Not CI.Equals(lPk(0), wIdentity) Then
-                lCons.Add("UNIQUE (" & String.Join(", ", lPk.Select(Function(x) Translator.Q(x))) & ")")
+                lCons.Add("UNIQUE (" & String.Join(", ", lPk.Select(Function(x) Translator.QuoteName(x))) & ")")
             End If
         End If
-        Run($"CREATE TABLE {Translator.Q(wDb)}.{Translator.Q(wName)} ({String.Join(", ", lCols.Concat(lCons))})")
-        Run($"INSERT INTO {Translator.Q(wDb)}.__objects(name, type) VALUES ({Translator.Lit(wName)}, 'U')")
+        Run($"CREATE TABLE {Translator.QuoteName(wDb)}.{Translator.QuoteName(wName)} ({String.Join(", ", lCols.Concat(lCons))})")
+        Run($"INSERT INTO {Translator.QuoteName(wDb)}.__objects(name, type) VALUES ({Translator.Lit(wName)}, 'U')")
         Dim wId = CLng(Query("SELECT last_insert_rowid()")(0)(0))
         For Each nm In lNames
-            Run($"INSERT INTO {Translator.Q(wDb)}.__objects(name, type) VALUES ({Translator.Lit(nm.Item1)}, {Translator.Lit(nm.Item2)})")
+            Run($"INSERT INTO {Translator.QuoteName(wDb)}.__objects(name, type) VALUES ({Translator.Lit(nm.Item1)}, {Translator.Lit(nm.Item2)})")
         Next
         Dim k = 1
         For Each cd In s.Definition.ColumnDefinitions
-            Run($"INSERT INTO {Translator.Q(wDb)}.__columns VALUES ({wId}, {Translator.Lit(cd.ColumnIdentifier.Value)}, {k}, NULL)")
+            Run($"INSERT INTO {Translator.QuoteName(wDb)}.__columns VALUES ({wId}, {Translator.Lit(cd.ColumnIdentifier.Value)}, {k}, NULL)")
             k += 1
         Next
         ColTypes = Nothing
@@ -634,8 +634,8 @@ Public Class Engine
         Dim wComp = cols.Where(Function(c) c.Computed IsNot Nothing).ToList()
         If wComp.Count > 0 AndAlso n > 0 Then
             Dim tr As New Translator(Me)
-            Dim sets = wComp.Select(Function(c) Translator.Q(c.Name) & " = " & tr.Expr(ParseExpr(c.Computed)))
-            Run($"UPDATE {Translator.Q(db)}.{Translator.Q(table)} SET {String.Join(", ", sets)}", tr.Vars)
+            Dim sets = wComp.Select(Function(c) Translator.QuoteName(c.Name) & " = " & tr.Expr(ParseExpr(c.Computed)))
+            Run($"UPDATE {Translator.QuoteName(db)}.{Translator.QuoteName(table)} SET {String.Join(", ", sets)}", tr.Vars)
         End If
     End Sub
 
@@ -657,18 +657,18 @@ Public Class Engine
         End If
         Dim colType = Function(cn As String) cols.FirstOrDefault(Function(c) CI.Equals(c.Name, cn)).Type
         Dim sql As String
-        Dim wTarget = Translator.Q(wDb) & "." & Translator.Q(wTable)
+        Dim wTarget = Translator.QuoteName(wDb) & "." & Translator.QuoteName(wTable)
         If TypeOf s.InsertSource Is ValuesInsertSource Then
             Dim rows = DirectCast(s.InsertSource, ValuesInsertSource).RowValues
             Dim nv = rows(0).ColumnValues.Count
             If nv < lCols.Count Then lCols = lCols.Take(nv).ToList()
-            sql = "INSERT INTO " & wTarget & " (" & String.Join(", ", lCols.Select(Function(c) Translator.Q(c))) & ") VALUES " &
+            sql = "INSERT INTO " & wTarget & " (" & String.Join(", ", lCols.Select(Function(c) Translator.QuoteName(c))) & ") VALUES " &
                 String.Join(", ", rows.Select(Function(r) "(" & String.Join(", ", r.ColumnValues.Select(Function(v, i) WrapFor(colType(lCols(i)), tr.Expr(v)))) & ")"))
         ElseIf TypeOf s.InsertSource Is SelectInsertSource Then
             Dim q = DirectCast(s.InsertSource, SelectInsertSource).Select
             Dim fs = Translator.FirstSpec(q)
             If fs IsNot Nothing AndAlso Not fs.SelectElements.Any(Function(el) TypeOf el Is SelectStarExpression) AndAlso fs.SelectElements.Count < lCols.Count Then lCols = lCols.Take(fs.SelectElements.Count).ToList()
-            sql = "INSERT INTO " & wTarget & " (" & String.Join(", ", lCols.Select(Function(c) Translator.Q(c))) & ") " & tr.Query(q)
+            sql = "INSERT INTO " & wTarget & " (" & String.Join(", ", lCols.Select(Function(c) Translator.QuoteName(c))) & ") " & tr.Query(q)
         Else
             Throw New SqlError("INSERT ... EXEC is not supported by the stand-in")
         End If
@@ -706,7 +706,7 @@ Public Class Engine
             real = target
             fromSql = tr.TableName(target.SchemaObject) & ", " & fromSql
         End If
-        Return Translator.Q(If(real.Alias?.Value, real.SchemaObject.BaseIdentifier.Value)) & ".rowid"
+        Return Translator.QuoteName(If(real.Alias?.Value, real.SchemaObject.BaseIdentifier.Value)) & ".rowid"
     End Function
 
     Private Sub ExecUpdate(s As UpdateSpecification)
@@ -723,7 +723,7 @@ Public Class Engine
             Dim c = a.Column.MultiPartIdentifier.Identifiers.Last().Value
             Dim t = cols.FirstOrDefault(Function(x) CI.Equals(x.Name, c)).Type
             Dim v = tr.Expr(a.NewValue)
-            Dim colRef = Translator.Q(c)
+            Dim colRef = Translator.QuoteName(c)
             Select Case a.AssignmentKind
                 Case AssignmentKind.AddEquals : v = If(IsStringType(t), "(" & colRef & " || " & v & ")", "(" & colRef & " + " & v & ")")
                 Case AssignmentKind.SubtractEquals : v = "(" & colRef & " - " & v & ")"
@@ -732,9 +732,9 @@ Public Class Engine
             End Select
             v = WrapFor(t, v)
             If fromSql IsNot Nothing Then v = $"(SELECT {v} FROM {fromSql} WHERE {If(wWhere, "1")} AND {wRowid} = __u.rowid)"
-            lSets.Add(Translator.Q(c) & " = " & v)
+            lSets.Add(Translator.QuoteName(c) & " = " & v)
         Next
-        Dim sql = $"UPDATE {Translator.Q(wDb)}.{Translator.Q(wTable)} AS __u SET {String.Join(", ", lSets)}"
+        Dim sql = $"UPDATE {Translator.QuoteName(wDb)}.{Translator.QuoteName(wTable)} AS __u SET {String.Join(", ", lSets)}"
         If fromSql IsNot Nothing Then
             sql &= $" WHERE __u.rowid IN (SELECT {wRowid} FROM {fromSql}{If(wWhere Is Nothing, "", " WHERE " & wWhere)})"
         ElseIf wWhere IsNot Nothing Then
@@ -749,7 +749,7 @@ Public Class Engine
         If s.FromClause IsNot Nothing Then wRowid = FromTarget(tgt, s.FromClause, real, fromSql, tr)
         Dim wDb = Attach(If(real.SchemaObject.DatabaseIdentifier?.Value, CtxDb)), wTable = real.SchemaObject.BaseIdentifier.Value
         Dim wWhere = If(s.WhereClause Is Nothing, Nothing, tr.Pred(s.WhereClause.SearchCondition))
-        Dim sql = $"DELETE FROM {Translator.Q(wDb)}.{Translator.Q(wTable)}"
+        Dim sql = $"DELETE FROM {Translator.QuoteName(wDb)}.{Translator.QuoteName(wTable)}"
         If fromSql IsNot Nothing Then
             sql &= $" WHERE rowid IN (SELECT {wRowid} FROM {fromSql}{If(wWhere Is Nothing, "", " WHERE " & wWhere)})"
         ElseIf wWhere IsNot Nothing Then

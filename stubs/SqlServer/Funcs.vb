@@ -308,11 +308,11 @@ Public Module Funcs
         Return r.IsMatch(s)
     End Function
 
-    Private Function S(v As Object) As String
+    Private Function AsText(v As Object) As String
         Return ToText(v, -1, Nothing)
     End Function
 
-    Private Function A(args() As Object, i As Integer) As Object
+    Private Function Arg(args() As Object, i As Integer) As Object
         If i >= args.Length OrElse IsNull(args(i)) Then Return Nothing
         Return args(i)
     End Function
@@ -329,18 +329,18 @@ Public Module Funcs
                                                           Return ToSqlite(fn(args))
                                                       End Function, False)
                 End Sub
-        F("tconv", Function(x) Coerce(A(x, 1), CStr(x(0)), e.DateFormat, If(A(x, 2) Is Nothing, -1, CInt(x(2))), If(x.Length > 3, CStr(A(x, 3)), Nothing)))
+        F("tconv", Function(x) Coerce(Arg(x, 1), CStr(x(0)), e.DateFormat, If(Arg(x, 2) Is Nothing, -1, CInt(x(2))), If(x.Length > 3, CStr(Arg(x, 3)), Nothing)))
         F("tplus", Function(x)
                        If x(0) Is Nothing OrElse x(1) Is Nothing Then Return Nothing
                        If TypeOf x(0) Is String AndAlso TypeOf x(1) Is String Then Return CStr(x(0)) & CStr(x(1))
                        If TypeOf x(0) Is Long AndAlso TypeOf x(1) Is Long Then Return CLng(x(0)) + CLng(x(1))
-                       If TypeOf x(0) Is Byte() OrElse TypeOf x(1) Is Byte() Then Return S(x(0)) & S(x(1))
+                       If TypeOf x(0) Is Byte() OrElse TypeOf x(1) Is Byte() Then Return AsText(x(0)) & AsText(x(1))
                        Return ToDouble(x(0)) + ToDouble(x(1))
                    End Function)
         F("tnow", Function(x) Date.Now.ToString(FmtDateTime, Inv))
         F("tutcnow", Function(x) Date.UtcNow.ToString(FmtDateTime, Inv))
         F("tdateadd", Function(x)
-                          If A(x, 1) Is Nothing OrElse A(x, 2) Is Nothing Then Return Nothing
+                          If Arg(x, 1) Is Nothing OrElse Arg(x, 2) Is Nothing Then Return Nothing
                           Dim d = ToDate(x(2), e.DateFormat), n = CLng(Math.Truncate(ToDouble(x(1))))
                           Select Case NormPart(x(0))
                               Case "y" : d = d.AddYears(CInt(n))
@@ -355,74 +355,74 @@ Public Module Funcs
                           End Select
                           Return DateKeepKind(x(2), d)
                       End Function)
-        F("tdatediff", Function(x) If(A(x, 1) Is Nothing OrElse A(x, 2) Is Nothing, Nothing, CObj(DateDiff(NormPart(x(0)), ToDate(x(1), e.DateFormat), ToDate(x(2), e.DateFormat)))))
-        F("tdatepart", Function(x) If(A(x, 1) Is Nothing, Nothing, CObj(DatePart(NormPart(x(0)), ToDate(x(1), e.DateFormat)))))
+        F("tdatediff", Function(x) If(Arg(x, 1) Is Nothing OrElse Arg(x, 2) Is Nothing, Nothing, CObj(DateDiff(NormPart(x(0)), ToDate(x(1), e.DateFormat), ToDate(x(2), e.DateFormat)))))
+        F("tdatepart", Function(x) If(Arg(x, 1) Is Nothing, Nothing, CObj(DatePart(NormPart(x(0)), ToDate(x(1), e.DateFormat)))))
         F("tdatename", Function(x)
-                           If A(x, 1) Is Nothing Then Return Nothing
+                           If Arg(x, 1) Is Nothing Then Return Nothing
                            Dim d = ToDate(x(1), e.DateFormat), p = NormPart(x(0))
                            If p = "m" Then Return d.ToString("MMMM", Inv)
                            If p = "dw" Then Return d.ToString("dddd", Inv)
                            Return DatePart(p, d).ToString()
                        End Function)
-        F("tyear", Function(x) If(A(x, 0) Is Nothing, Nothing, CObj(CLng(ToDate(x(0), e.DateFormat).Year))))
-        F("tmonth", Function(x) If(A(x, 0) Is Nothing, Nothing, CObj(CLng(ToDate(x(0), e.DateFormat).Month))))
-        F("tday", Function(x) If(A(x, 0) Is Nothing, Nothing, CObj(CLng(ToDate(x(0), e.DateFormat).Day))))
+        F("tyear", Function(x) If(Arg(x, 0) Is Nothing, Nothing, CObj(CLng(ToDate(x(0), e.DateFormat).Year))))
+        F("tmonth", Function(x) If(Arg(x, 0) Is Nothing, Nothing, CObj(CLng(ToDate(x(0), e.DateFormat).Month))))
+        F("tday", Function(x) If(Arg(x, 0) Is Nothing, Nothing, CObj(CLng(ToDate(x(0), e.DateFormat).Day))))
         F("teomonth", Function(x)
-                          If A(x, 0) Is Nothing Then Return Nothing
-                          Dim d = ToDate(x(0), e.DateFormat).Date.AddMonths(If(A(x, 1) Is Nothing, 0, CInt(x(1))))
+                          If Arg(x, 0) Is Nothing Then Return Nothing
+                          Dim d = ToDate(x(0), e.DateFormat).Date.AddMonths(If(Arg(x, 1) Is Nothing, 0, CInt(x(1))))
                           Return New Date(d.Year, d.Month, Date.DaysInMonth(d.Year, d.Month)).ToString(FmtDate, Inv)
                       End Function)
-        F("tdatefromparts", Function(x) If(A(x, 0) Is Nothing, Nothing, New Date(CInt(x(0)), CInt(x(1)), CInt(x(2))).ToString(FmtDate, Inv)))
-        F("tlen", Function(x) If(A(x, 0) Is Nothing, Nothing, CObj(CLng(S(x(0)).TrimEnd(" "c).Length))))
+        F("tdatefromparts", Function(x) If(Arg(x, 0) Is Nothing, Nothing, New Date(CInt(x(0)), CInt(x(1)), CInt(x(2))).ToString(FmtDate, Inv)))
+        F("tlen", Function(x) If(Arg(x, 0) Is Nothing, Nothing, CObj(CLng(AsText(x(0)).TrimEnd(" "c).Length))))
         F("tcharindex", Function(x)
-                            If A(x, 0) Is Nothing OrElse A(x, 1) Is Nothing Then Return Nothing
-                            Dim st = If(A(x, 2) Is Nothing, 0, Math.Max(0, CInt(x(2)) - 1)), h = S(x(1))
+                            If Arg(x, 0) Is Nothing OrElse Arg(x, 1) Is Nothing Then Return Nothing
+                            Dim st = If(Arg(x, 2) Is Nothing, 0, Math.Max(0, CInt(x(2)) - 1)), h = AsText(x(1))
                             If st > h.Length Then Return 0L
-                            Return CLng(h.IndexOf(S(x(0)), st, StringComparison.InvariantCultureIgnoreCase) + 1)
+                            Return CLng(h.IndexOf(AsText(x(0)), st, StringComparison.InvariantCultureIgnoreCase) + 1)
                         End Function)
         F("tpatindex", Function(x)
-                           If A(x, 0) Is Nothing OrElse A(x, 1) Is Nothing Then Return Nothing
-                           Dim h = S(x(1))
+                           If Arg(x, 0) Is Nothing OrElse Arg(x, 1) Is Nothing Then Return Nothing
+                           Dim h = AsText(x(1))
                            For i = 0 To h.Length
                                For j = i To h.Length
-                                   If LikeMatch(S(x(0)), h.Substring(i, j - i) & If(S(x(0)).EndsWith("%"), "", h.Substring(j)), "") Then Return CLng(i + 1)
+                                   If LikeMatch(AsText(x(0)), h.Substring(i, j - i) & If(AsText(x(0)).EndsWith("%"), "", h.Substring(j)), "") Then Return CLng(i + 1)
                                Next
-                               If Not S(x(0)).StartsWith("%") Then Exit For
+                               If Not AsText(x(0)).StartsWith("%") Then Exit For
                            Next
                            Return 0L
                        End Function)
-        F("treplicate", Function(x) If(A(x, 0) Is Nothing OrElse A(x, 1) Is Nothing, Nothing, String.Concat(Enumerable.Repeat(S(x(0)), Math.Max(0, CInt(ToDouble(x(1))))))))
-        F("tspace", Function(x) If(A(x, 0) Is Nothing, Nothing, New String(" "c, Math.Max(0, CInt(ToDouble(x(0)))))))
-        F("treverse", Function(x) If(A(x, 0) Is Nothing, Nothing, StrReverse(S(x(0)))))
-        F("tupper", Function(x) If(A(x, 0) Is Nothing, Nothing, S(x(0)).ToUpperInvariant()))
-        F("tlower", Function(x) If(A(x, 0) Is Nothing, Nothing, S(x(0)).ToLowerInvariant()))
+        F("treplicate", Function(x) If(Arg(x, 0) Is Nothing OrElse Arg(x, 1) Is Nothing, Nothing, String.Concat(Enumerable.Repeat(AsText(x(0)), Math.Max(0, CInt(ToDouble(x(1))))))))
+        F("tspace", Function(x) If(Arg(x, 0) Is Nothing, Nothing, New String(" "c, Math.Max(0, CInt(ToDouble(x(0)))))))
+        F("treverse", Function(x) If(Arg(x, 0) Is Nothing, Nothing, StrReverse(AsText(x(0)))))
+        F("tupper", Function(x) If(Arg(x, 0) Is Nothing, Nothing, AsText(x(0)).ToUpperInvariant()))
+        F("tlower", Function(x) If(Arg(x, 0) Is Nothing, Nothing, AsText(x(0)).ToLowerInvariant()))
         F("tright", Function(x)
-                        If A(x, 0) Is Nothing OrElse A(x, 1) Is Nothing Then Return Nothing
-                        Dim s0 = S(x(0)), n = Math.Max(0, CInt(ToDouble(x(1))))
+                        If Arg(x, 0) Is Nothing OrElse Arg(x, 1) Is Nothing Then Return Nothing
+                        Dim s0 = AsText(x(0)), n = Math.Max(0, CInt(ToDouble(x(1))))
                         Return If(n >= s0.Length, s0, s0.Substring(s0.Length - n))
                     End Function)
         F("tleft", Function(x)
-                       If A(x, 0) Is Nothing OrElse A(x, 1) Is Nothing Then Return Nothing
-                       Dim s0 = S(x(0)), n = Math.Max(0, CInt(ToDouble(x(1))))
+                       If Arg(x, 0) Is Nothing OrElse Arg(x, 1) Is Nothing Then Return Nothing
+                       Dim s0 = AsText(x(0)), n = Math.Max(0, CInt(ToDouble(x(1))))
                        Return If(n >= s0.Length, s0, s0.Substring(0, n))
                    End Function)
         F("tsubstring", Function(x)
-                            If A(x, 0) Is Nothing OrElse A(x, 1) Is Nothing OrElse A(x, 2) Is Nothing Then Return Nothing
-                            Dim s0 = S(x(0)), st = CLng(ToDouble(x(1))), n = CLng(ToDouble(x(2)))
+                            If Arg(x, 0) Is Nothing OrElse Arg(x, 1) Is Nothing OrElse Arg(x, 2) Is Nothing Then Return Nothing
+                            Dim s0 = AsText(x(0)), st = CLng(ToDouble(x(1))), n = CLng(ToDouble(x(2)))
                             Dim a0 = Math.Max(1, st), b0 = Math.Min(s0.Length + 1, st + n)
                             Return If(b0 <= a0, "", s0.Substring(CInt(a0 - 1), CInt(b0 - a0)))
                         End Function)
-        F("treplace", Function(x) If(A(x, 0) Is Nothing OrElse A(x, 1) Is Nothing OrElse A(x, 2) Is Nothing, Nothing,
-                          If(S(x(1)) = "", S(x(0)), S(x(0)).Replace(S(x(1)), S(x(2)), StringComparison.InvariantCultureIgnoreCase))))
+        F("treplace", Function(x) If(Arg(x, 0) Is Nothing OrElse Arg(x, 1) Is Nothing OrElse Arg(x, 2) Is Nothing, Nothing,
+                          If(AsText(x(1)) = "", AsText(x(0)), AsText(x(0)).Replace(AsText(x(1)), AsText(x(2)), StringComparison.InvariantCultureIgnoreCase))))
         F("tstuff", Function(x)
-                        If A(x, 0) Is Nothing OrElse A(x, 1) Is Nothing OrElse A(x, 2) Is Nothing Then Return Nothing
-                        Dim s0 = S(x(0)), st = CInt(ToDouble(x(1))) - 1, n = CInt(ToDouble(x(2)))
+                        If Arg(x, 0) Is Nothing OrElse Arg(x, 1) Is Nothing OrElse Arg(x, 2) Is Nothing Then Return Nothing
+                        Dim s0 = AsText(x(0)), st = CInt(ToDouble(x(1))) - 1, n = CInt(ToDouble(x(2)))
                         If st < 0 OrElse st > s0.Length Then Return Nothing
-                        Return s0.Substring(0, st) & If(S(A(x, 3)), "") & s0.Substring(Math.Min(s0.Length, st + n))
+                        Return s0.Substring(0, st) & If(AsText(Arg(x, 3)), "") & s0.Substring(Math.Min(s0.Length, st + n))
                     End Function)
         F("tstr", Function(x)
-                      If A(x, 0) Is Nothing Then Return Nothing
-                      Dim n = If(A(x, 1) Is Nothing, 10, CInt(x(1))), dec = If(A(x, 2) Is Nothing, 0, CInt(x(2)))
+                      If Arg(x, 0) Is Nothing Then Return Nothing
+                      Dim n = If(Arg(x, 1) Is Nothing, 10, CInt(x(1))), dec = If(Arg(x, 2) Is Nothing, 0, CInt(x(2)))
                       Dim r = RoundAway(ToDouble(x(0)), Math.Min(dec, 16)).ToString("F" & dec, Inv)
                       If r.Length > n AndAlso dec > 0 Then
                           Dim intLen = r.IndexOf("."c)
@@ -432,36 +432,36 @@ Public Module Funcs
                       Return r.PadLeft(n)
                   End Function)
         F("tround", Function(x)
-                        If A(x, 0) Is Nothing Then Return Nothing
-                        Dim n = If(A(x, 1) Is Nothing, 0, CInt(x(1))), d = ToDouble(x(0)), p = Math.Pow(10, n)
-                        If A(x, 2) IsNot Nothing AndAlso CLng(x(2)) <> 0 Then d = Math.Truncate(d * p) / p Else d = RoundAway(d, n)
+                        If Arg(x, 0) Is Nothing Then Return Nothing
+                        Dim n = If(Arg(x, 1) Is Nothing, 0, CInt(x(1))), d = ToDouble(x(0)), p = Math.Pow(10, n)
+                        If Arg(x, 2) IsNot Nothing AndAlso CLng(x(2)) <> 0 Then d = Math.Truncate(d * p) / p Else d = RoundAway(d, n)
                         If TypeOf x(0) Is Long Then Return CLng(d)
                         Return d
                     End Function)
-        F("tfloor", Function(x) If(A(x, 0) Is Nothing, Nothing, If(TypeOf x(0) Is Long, x(0), CObj(Math.Floor(ToDouble(x(0)))))))
-        F("tceiling", Function(x) If(A(x, 0) Is Nothing, Nothing, If(TypeOf x(0) Is Long, x(0), CObj(Math.Ceiling(ToDouble(x(0)))))))
+        F("tfloor", Function(x) If(Arg(x, 0) Is Nothing, Nothing, If(TypeOf x(0) Is Long, x(0), CObj(Math.Floor(ToDouble(x(0)))))))
+        F("tceiling", Function(x) If(Arg(x, 0) Is Nothing, Nothing, If(TypeOf x(0) Is Long, x(0), CObj(Math.Ceiling(ToDouble(x(0)))))))
         F("tpower", Function(x)
-                        If A(x, 0) Is Nothing OrElse A(x, 1) Is Nothing Then Return Nothing
+                        If Arg(x, 0) Is Nothing OrElse Arg(x, 1) Is Nothing Then Return Nothing
                         Dim r = Math.Pow(ToDouble(x(0)), ToDouble(x(1)))
                         Return If(TypeOf x(0) Is Long, CObj(CLng(r)), r)
                     End Function)
-        F("tsqrt", Function(x) If(A(x, 0) Is Nothing, Nothing, CObj(Math.Sqrt(ToDouble(x(0))))))
-        F("tsign", Function(x) If(A(x, 0) Is Nothing, Nothing, CObj(CLng(Math.Sign(ToDouble(x(0)))))))
+        F("tsqrt", Function(x) If(Arg(x, 0) Is Nothing, Nothing, CObj(Math.Sqrt(ToDouble(x(0))))))
+        F("tsign", Function(x) If(Arg(x, 0) Is Nothing, Nothing, CObj(CLng(Math.Sign(ToDouble(x(0)))))))
         F("tnewid", Function(x) Guid.NewGuid().ToString().ToUpperInvariant())
-        F("tconcat", Function(x) String.Concat(x.Select(Function(v) If(v Is Nothing, "", S(v)))))
+        F("tconcat", Function(x) String.Concat(x.Select(Function(v) If(v Is Nothing, "", AsText(v)))))
         F("tisnumeric", Function(x)
                             Dim d As Double
-                            Return If(A(x, 0) IsNot Nothing AndAlso Double.TryParse(S(x(0)), NumberStyles.Float, Inv, d), 1L, 0L)
+                            Return If(Arg(x, 0) IsNot Nothing AndAlso Double.TryParse(AsText(x(0)), NumberStyles.Float, Inv, d), 1L, 0L)
                         End Function)
-        F("tisdate", Function(x) If(A(x, 0) IsNot Nothing AndAlso ParseDate(S(x(0)), e.DateFormat) IsNot Nothing, 1L, 0L))
-        F("tascii", Function(x) If(A(x, 0) Is Nothing OrElse S(x(0)) = "", Nothing, CObj(CLng(AscW(S(x(0))(0))))))
-        F("tchar", Function(x) If(A(x, 0) Is Nothing, Nothing, CStr(ChrW(CInt(x(0))))))
+        F("tisdate", Function(x) If(Arg(x, 0) IsNot Nothing AndAlso ParseDate(AsText(x(0)), e.DateFormat) IsNot Nothing, 1L, 0L))
+        F("tascii", Function(x) If(Arg(x, 0) Is Nothing OrElse AsText(x(0)) = "", Nothing, CObj(CLng(AscW(AsText(x(0))(0))))))
+        F("tchar", Function(x) If(Arg(x, 0) Is Nothing, Nothing, CStr(ChrW(CInt(x(0))))))
         F("tformat", Function(x)
-                         If A(x, 0) Is Nothing Then Return Nothing
-                         Dim fc = New CultureInfo(If(S(A(x, 2)), "en-US"))
-                         If TypeOf x(0) Is String Then Return ToDate(x(0), e.DateFormat).ToString(S(x(1)), fc)
-                         Return ToDouble(x(0)).ToString(S(x(1)), fc)
+                         If Arg(x, 0) Is Nothing Then Return Nothing
+                         Dim fc = New CultureInfo(If(AsText(Arg(x, 2)), "en-US"))
+                         If TypeOf x(0) Is String Then Return ToDate(x(0), e.DateFormat).ToString(AsText(x(1)), fc)
+                         Return ToDouble(x(0)).ToString(AsText(x(1)), fc)
                      End Function)
-        F("like", Function(x) If(A(x, 0) Is Nothing OrElse A(x, 1) Is Nothing, Nothing, CObj(If(LikeMatch(S(x(0)), S(x(1)), If(S(A(x, 2)), "")), 1L, 0L))))
+        F("like", Function(x) If(Arg(x, 0) Is Nothing OrElse Arg(x, 1) Is Nothing, Nothing, CObj(If(LikeMatch(AsText(x(0)), AsText(x(1)), If(AsText(Arg(x, 2)), "")), 1L, 0L))))
     End Sub
 End Module

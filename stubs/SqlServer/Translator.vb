@@ -11,7 +11,7 @@ Public Class Translator
         E = eng
     End Sub
 
-    Public Shared Function Q(s As String) As String
+    Public Shared Function QuoteName(s As String) As String
         Return """" & s.Replace("""", """""") & """"
     End Function
 
@@ -57,7 +57,7 @@ Public Class Translator
     Private Function CompoundOrder(o As ExpressionWithSortOrder) As String
         Dim x = o.Expression, s As String
         If TypeOf x Is ColumnReferenceExpression Then
-            s = Q(DirectCast(x, ColumnReferenceExpression).MultiPartIdentifier.Identifiers.Last().Value)
+            s = QuoteName(DirectCast(x, ColumnReferenceExpression).MultiPartIdentifier.Identifiers.Last().Value)
         Else
             s = Expr(x)
         End If
@@ -143,13 +143,13 @@ Public Class Translator
         If TypeOf el Is SelectStarExpression Then
             Dim st = DirectCast(el, SelectStarExpression)
             If st.Qualifier Is Nothing Then Return "*"
-            Return Q(st.Qualifier.Identifiers.Last().Value) & ".*"
+            Return QuoteName(st.Qualifier.Identifiers.Last().Value) & ".*"
         ElseIf TypeOf el Is SelectSetVariable Then
             Return Expr(DirectCast(el, SelectSetVariable).Expression)
         End If
         Dim sc = DirectCast(el, SelectScalarExpression)
         Dim s = Expr(sc.Expression)
-        If sc.ColumnName IsNot Nothing Then s &= " AS " & Q(sc.ColumnName.Value)
+        If sc.ColumnName IsNot Nothing Then s &= " AS " & QuoteName(sc.ColumnName.Value)
         Return s
     End Function
 
@@ -160,7 +160,7 @@ Public Class Translator
     Public Function TableRef(t As TableReference) As String
         If TypeOf t Is NamedTableReference Then
             Dim n = DirectCast(t, NamedTableReference)
-            Return TableName(n.SchemaObject) & If(n.Alias IsNot Nothing, " AS " & Q(n.Alias.Value), "")
+            Return TableName(n.SchemaObject) & If(n.Alias IsNot Nothing, " AS " & QuoteName(n.Alias.Value), "")
         ElseIf TypeOf t Is QualifiedJoin Then
             Dim j = DirectCast(t, QualifiedJoin)
             Dim k = Select2(j.QualifiedJoinType)
@@ -171,7 +171,7 @@ Public Class Translator
             Return TableRef(j.FirstTableReference) & " CROSS JOIN " & TableRef(j.SecondTableReference)
         ElseIf TypeOf t Is QueryDerivedTable Then
             Dim d = DirectCast(t, QueryDerivedTable)
-            Return "(" & Query(d.QueryExpression) & ")" & If(d.Alias IsNot Nothing, " AS " & Q(d.Alias.Value), "")
+            Return "(" & Query(d.QueryExpression) & ")" & If(d.Alias IsNot Nothing, " AS " & QuoteName(d.Alias.Value), "")
         ElseIf TypeOf t Is JoinParenthesisTableReference Then
             Return "(" & TableRef(DirectCast(t, JoinParenthesisTableReference).Join) & ")"
         End If
@@ -192,7 +192,7 @@ Public Class Translator
         Dim wDb = If(o.DatabaseIdentifier?.Value, E.CtxDb)
         Dim wName = o.BaseIdentifier.Value
         If String.Equals(o.SchemaIdentifier?.Value, "sys", StringComparison.OrdinalIgnoreCase) Then wName = "__" & wName.ToLowerInvariant()
-        Return Q(E.Attach(wDb)) & "." & Q(wName)
+        Return QuoteName(E.Attach(wDb)) & "." & QuoteName(wName)
     End Function
 
     ' ---------- expressions ----------
@@ -202,8 +202,8 @@ Public Class Translator
                 Dim c = DirectCast(x, ColumnReferenceExpression)
                 If c.ColumnType = ColumnType.Wildcard Then Return "*"
                 Dim ids = c.MultiPartIdentifier.Identifiers
-                If ids.Count = 1 Then Return Q(ids(0).Value)
-                Return Q(ids(ids.Count - 2).Value) & "." & Q(ids.Last().Value)
+                If ids.Count = 1 Then Return QuoteName(ids(0).Value)
+                Return QuoteName(ids(ids.Count - 2).Value) & "." & QuoteName(ids.Last().Value)
             Case TypeOf x Is IntegerLiteral, TypeOf x Is NumericLiteral, TypeOf x Is RealLiteral
                 Return DirectCast(x, Literal).Value
             Case TypeOf x Is MoneyLiteral : Return DirectCast(x, Literal).Value.TrimStart("$"c)
@@ -320,7 +320,7 @@ Public Class Translator
             Case "error_procedure" : Return "NULL"
             Case "db_name" : Return Lit(E.CurDb)
             Case "suser_sname", "suser_name", "user_name", "host_name", "app_name" : Return "'sa'"
-            Case "object_id" : Return "(SELECT object_id FROM " & Q(E.Attach(E.CtxDb)) & ".""__objects"" WHERE name = tlastpart(" & args() & ") COLLATE TSQL)"
+            Case "object_id" : Return "(SELECT object_id FROM " & QuoteName(E.Attach(E.CtxDb)) & ".""__objects"" WHERE name = tlastpart(" & args() & ") COLLATE TSQL)"
             Case "char", "nchar" : Return "tchar(" & args() & ")"
             Case "unicode" : Return "tascii(" & args() & ")"
             Case "ceiling", "ceil" : Return "tceiling(" & args() & ")"
