@@ -71,8 +71,8 @@ Public Class DBT
     End Sub
 
     ''' <summary>
-    ''' Loads the installment of the given company, type and document. Callers must test
-    ''' StatusLeitura, because on a miss every property keeps its default value.
+    ''' Loads the installment of the given company, type, document and parcela (0: any). Callers
+    ''' must test StatusLeitura, because on a miss every property keeps its default value.
     ''' </summary>
     Public Sub New(wEmpresa As Integer, wTipo As Integer, wDocumento As Integer, Optional wParcela As Integer = 0)
         Dim wCommand As String

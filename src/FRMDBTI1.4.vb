@@ -258,8 +258,8 @@ Partial Public Class FRMDBTI1
             Pgb.Visible = True
 
             For x As Integer = 0 To DvwMotoristas.RowCount - 1
-                ' The bar counts only processed checked rows against the total row count, so it
-                ' can stop short of full.
+                ' The bar counts only checked rows updated without error against the total row
+                ' count, so it can stop short of full.
                 Pgb.Value = wQtTotal
                 If FBoolean(DvwMotoristas("_CheckBox", x).Value) Then
                     wMatricula = FInteiro(DvwMotoristas("matrícula", x).Value)
