@@ -64,8 +64,8 @@ Public Class FRMCRFT1
         DePkr.Visible = Not DePkr.Visible
     End Sub
     Private Sub DePkr_ValueChanged(sender As Object, e As EventArgs) Handles DePkr.ValueChanged
-        ' Runs on every change of DePkr, including the assignments made in Load, so the end date
-        ' set just before is replaced here.
+        ' Runs on every change of DePkr, including the assignments made in Load, so an end date
+        ' set before DePkr is replaced here.
         AtePkr.Value = DePkr.Value.AddDays(0 - DePkr.Value.Day).AddDays(F_Udm(DePkr.Value))
     End Sub
     Private Sub AteLbl_Click(sender As Object, e As EventArgs) Handles AteLbl.Click
@@ -101,7 +101,7 @@ Public Class FRMCRFT1
             ' leaving ContratoTxt, so the Leave handler may not have run.
             PesquisarContrato()
             ' An empty name means no contract was chosen or none was found. The per-contract list
-            ' is shown instead, and when it has more than one row the user picks a contract by
+            ' is shown instead, and when it lists more than one contract the user picks one by
             ' double-click.
             If NomeTxt.Text = "" Then 'Contrato = 0
                 wSelect = String.Format(wSelectContratos, vbCrLf, wDataDe, wDataAte)

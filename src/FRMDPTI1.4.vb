@@ -89,7 +89,7 @@ Partial Public Class FRMDPTI1
             If MotoristasDeTerceiros And cDPT.TpDepositante = 1 Then
                 wQrv = FTexto(FSqlExecuteScalar("select MtrPrefixoQru from TB_MTR where MtrMatricula=" & cDPT.Matricula), 0)
                 ' "*" means the driver has no QRU prefix, so the subject gets no prefix. Otherwise
-                ' it is padded to three digits, e.g. "7" becomes "Pref 007".
+                ' it is padded to three digits, e.g. "7" becomes "Pref 007 ".
                 wQrv = If(wQrv = "*", "", $"Pref {wQrv.PadLeft(3, "0"c)} ")
             Else
                 wQrv = $"{lEmpresaDados(cDPT.Empresa).NomeFantasia} {If(cDPT.TpDepositante = 1, "Pref", "CT")} {cDPT.PrefixoStr} "
