@@ -95,7 +95,7 @@ Public Class FRMBLTI1
                 BltSolicitanteTxt.Text = cCLD.Contato
                 BltObsTxt.Text = cCLD.ObsBoleto
                 ' The grid is sorted newest first, so row 0 holds the most recent requester and
-                ' obs. When present, they replace the contract defaults.
+                ' obs. When present and of this contract, they replace the contract defaults.
                 If Dvw.Rows.Count > 0 AndAlso FInteiro(Dvw.Item("núm.inicial", 0).Value) \ 1000000 = cCLD.Contrato Then BltSolicitanteTxt.Text = Dvw.Item("solicitante", 0).Value.ToString
                 If Dvw.Rows.Count > 0 AndAlso FInteiro(Dvw.Item("núm.inicial", 0).Value) \ 1000000 = cCLD.Contrato Then BltObsTxt.Text = Dvw.Item("obs", 0).Value.ToString
                 ' Any situation other than Normal is reported using the text after the first "-"
