@@ -259,7 +259,7 @@ Public Class CLD
                     CLD.DtHrAlt = FCamposDr(CldDr, aCldCamposSql(42))
                     CLD.UsuarioAlt = FCamposDr(CldDr, aCldCamposSql(43))
                     CLD.Grupo = FCamposDr(CldDr, aCldCamposSql(44))
-                    ' The column is a bit, but the property holds 1 for true and 2 for false.
+                    ' The column (tinyint) and the property hold 1 for true and 2 for false.
                     ' FUpdate and the insert use this 1/2 value.
                     CLD.Conveniada = If(FCamposDr(CldDr, aCldCamposSql(45)), 1, 2)
                     CLD.PcDescVcto = FCamposDr(CldDr, aCldCamposSql(46))
