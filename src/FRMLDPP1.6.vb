@@ -114,12 +114,12 @@ Partial Public Class FRMLDPP1
           End If
         End If
         ' Runs after the bank checks, so a row that is not released gets its situation text in
-        ' obs, replacing any check message. Only the obs values listed below are counted as
-        ' released or paid. Any other obs value is counted in neither total.
+        ' obs, replacing any check message. Rows with the obs values listed below are counted as
+        ' released; any row not released is counted apart, and stops the batch.
         If Not wSituacao = LDP.ELdpSituacao.Liberado_Pagto Then DvwPagamentos.Item("obs", iRowIndex).Value = LDP.aLdpSituacao(wSituacao)
         If {"", "s/conta", "s/celular", "s/nascimento"}.Contains(FTexto(DvwPagamentos.Item("obs", iRowIndex).Value, 0)) Then
           wQuantLiberados += 1 : wValorLiberados += wValor
-        ElseIf {"pago", "7-pago"}.Contains(FTexto(DvwPagamentos.Item("obs", iRowIndex).Value, 0)) Then
+        ElseIf Not wSituacao = LDP.ELdpSituacao.Liberado_Pagto Then
           wQuantOutros += 1 : wValorOutros += wValor
         End If
       Next
