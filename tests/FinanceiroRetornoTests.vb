@@ -168,54 +168,33 @@ Public Class FinanceiroRetornoTests
     ''' <summary>
     ''' A return holding an AE rejection, as VerificarArquivos holds it once read after its clock/version check (Itaú's
     ''' codes and the foreseen rejections that db/ ships, a segment A "RD n LC launch" with AE), then VerificarPagamentos:
-    ''' the launch awaiting the return goes back to 5 (rejected, to be released) and the file to Processados.
+    ''' the launch awaiting the return goes back to 5 (rejected, to be released) and the file to Processados. The same
+    ''' with SS (cancelled for lack of balance), which the grid check foresees for a launch awaiting the return.
     ''' </summary>
-    <Fact>
-    Public Sub FRMLDPP2_RetornoComRejeicaoAELiberaOLancamento()
-        Dim wLancamento = CInt(ProgramaFixture.FEscalar("insert TB_LDP (LdpDeposito, LdpData, LdpValor, LdpHistorico, LdpSituacao, LdpEmpresa, LdpPrefixo) values (914201, @p0, 123.45, 201, 4, 1, 742); select scope_identity()", Today))
-        Dim wPasta = FPasta("ldpp2-ae"), wNome = "20260304.102030.341.9141.000000091410.2.001.ret"
+    <Theory>
+    <InlineData("AE", 914201)>
+    <InlineData("SS", 914202)>
+    Public Sub FRMLDPP2_RetornoComRejeicaoLiberaOLancamento(wOcorrencia As String, wDeposito As Integer)
+        Dim wLancamento = CInt(ProgramaFixture.FEscalar("insert TB_LDP (LdpDeposito, LdpData, LdpValor, LdpHistorico, LdpSituacao, LdpEmpresa, LdpPrefixo) values (@p0, @p1, 123.45, 201, 4, 1, 742); select scope_identity()", wDeposito, Today))
+        Dim wPasta = FPasta("ldpp2-" & wOcorrencia.ToLower), wNome = "20260304.102030.341.9141.000000091410.2.001.ret"
         File.WriteAllText(Path.Combine(wPasta, wNome), "")
         Dim wFrm As New FRMLDPP2
         Dim SDefinirCampo = Sub(wCampo As String, wValor As Object) GetType(FRMLDPP2).GetField(wCampo, Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).SetValue(wFrm, wValor)
         Dim lOcorrencias = FOcrSelect("Pagamentos/Retorno/Ocorrências/Banco 341").Split(","c).ToList
         SDefinirCampo("aRejeicoesPrevistas", FOcrSelect("Pagamentos/Retorno/Ocorrências/Rejeições previstas").Split(","c))
         SDefinirCampo("lOcorrencias", lOcorrencias)
-        SDefinirCampo("lLancamentos", lOcorrencias.Select(Function(o, i) If(o = "AE" And i > 0, CStr(wLancamento), "")).ToList)
+        SDefinirCampo("lLancamentos", lOcorrencias.Select(Function(o, i) If(o = wOcorrencia And i > 0, CStr(wLancamento), "")).ToList)
         SDefinirCampo("lSegmentoPagamento", New List(Of Pagamentos.Febraban.SegmentoPagamento) From {
-          New Pagamentos.Febraban.SegmentoPagamento($"RD 914201 LC {wLancamento}") With {.Pagamento = Today, .Efetivacao = Today, .VrPagamento = 123.45D, .VrEfetivacao = 123.45D, .Ocorrencias = "AE"}})
+          New Pagamentos.Febraban.SegmentoPagamento($"RD {wDeposito} LC {wLancamento}") With {.Pagamento = Today, .Efetivacao = Today, .VrPagamento = 123.45D, .VrEfetivacao = 123.45D, .Ocorrencias = wOcorrencia}})
         SDefinirCampo("wQtRd", 1) : SDefinirCampo("wHeaderArquivo", New Pagamentos.Febraban.HeaderArquivo With {.TipoArquivo = 2})
         SDefinirCampo("wPastaRetorno", wPasta) : SDefinirCampo("wArquivoRetorno", $"{wPasta}\{wNome}") : SDefinirCampo("wArquivoProcessado", $"{wPasta}\Processados\{wNome}")
         Try
             Dim lMsg = ProgramaFixture.FResponder(Sub() GetType(FRMLDPP2).GetMethod("VerificarPagamentos", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(wFrm, Nothing), wBotao:=DialogResult.Yes)
-            Assert.True("5|AE" = FTexto(ProgramaFixture.FEscalar("select ltrim(str(LdpSituacao))+'|'+isnull(LdpMotivoRejeicao, '') from TB_LDP where LdpLancamento=@p0", wLancamento), 0), String.Join(" / ", lMsg))
+            Assert.True("5|" & wOcorrencia = FTexto(ProgramaFixture.FEscalar("select ltrim(str(LdpSituacao))+'|'+isnull(LdpMotivoRejeicao, '') from TB_LDP where LdpLancamento=@p0", wLancamento), 0), String.Join(" / ", lMsg))
             Assert.True(File.Exists(Path.Combine(wPasta, "Processados", wNome)))
         Finally
             wFrm.Dispose()
         End Try
     End Sub
 
-    ''' <summary>As the AE return above, with SS (cancelled for lack of balance), which the grid check foresees for a launch awaiting the return.</summary>
-    <Fact>
-    Public Sub FRMLDPP2_RetornoComCanceladoPorSaldoSSLiberaOLancamento()
-        Dim wLancamento = CInt(ProgramaFixture.FEscalar("insert TB_LDP (LdpDeposito, LdpData, LdpValor, LdpHistorico, LdpSituacao, LdpEmpresa, LdpPrefixo) values (914202, @p0, 123.45, 201, 4, 1, 742); select scope_identity()", Today))
-        Dim wPasta = FPasta("ldpp2-ss"), wNome = "20260304.102030.341.9141.000000091410.2.001.ret"
-        File.WriteAllText(Path.Combine(wPasta, wNome), "")
-        Dim wFrm As New FRMLDPP2
-        Dim SDefinirCampo = Sub(wCampo As String, wValor As Object) GetType(FRMLDPP2).GetField(wCampo, Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).SetValue(wFrm, wValor)
-        Dim lOcorrencias = FOcrSelect("Pagamentos/Retorno/Ocorrências/Banco 341").Split(","c).ToList
-        SDefinirCampo("aRejeicoesPrevistas", FOcrSelect("Pagamentos/Retorno/Ocorrências/Rejeições previstas").Split(","c))
-        SDefinirCampo("lOcorrencias", lOcorrencias)
-        SDefinirCampo("lLancamentos", lOcorrencias.Select(Function(o, i) If(o = "SS" And i > 0, CStr(wLancamento), "")).ToList)
-        SDefinirCampo("lSegmentoPagamento", New List(Of Pagamentos.Febraban.SegmentoPagamento) From {
-          New Pagamentos.Febraban.SegmentoPagamento($"RD 914202 LC {wLancamento}") With {.Pagamento = Today, .Efetivacao = Today, .VrPagamento = 123.45D, .VrEfetivacao = 123.45D, .Ocorrencias = "SS"}})
-        SDefinirCampo("wQtRd", 1) : SDefinirCampo("wHeaderArquivo", New Pagamentos.Febraban.HeaderArquivo With {.TipoArquivo = 2})
-        SDefinirCampo("wPastaRetorno", wPasta) : SDefinirCampo("wArquivoRetorno", $"{wPasta}\{wNome}") : SDefinirCampo("wArquivoProcessado", $"{wPasta}\Processados\{wNome}")
-        Try
-            Dim lMsg = ProgramaFixture.FResponder(Sub() GetType(FRMLDPP2).GetMethod("VerificarPagamentos", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(wFrm, Nothing), wBotao:=DialogResult.Yes)
-            Assert.True("5|SS" = FTexto(ProgramaFixture.FEscalar("select ltrim(str(LdpSituacao))+'|'+isnull(LdpMotivoRejeicao, '') from TB_LDP where LdpLancamento=@p0", wLancamento), 0), String.Join(" / ", lMsg))
-            Assert.True(File.Exists(Path.Combine(wPasta, "Processados", wNome)))
-        Finally
-            wFrm.Dispose()
-        End Try
-    End Sub
 End Class
