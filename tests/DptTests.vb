@@ -1,3 +1,4 @@
+Imports SolnoLor.Tests.ProgramaFixture
 ''' <summary>Menu RDs (T02): FRMDPTI1, FRMDPTC1, FRMCRFT1, FRMCRFL1, FRMDPTI3 and FRMDPTI2, as the menu (or FRMDPTI1) opens them.</summary>
 <Collection("Programa")>
 Public Class DptTests
@@ -7,10 +8,6 @@ Public Class DptTests
     Private Shared Sub SCelula(wDvw As DataGridView, iLinha As Integer, Optional wDuplo As Boolean = False)
         GetType(DataGridView).GetMethod(If(wDuplo, "OnCellDoubleClick", "OnCellClick"), BF).Invoke(wDvw, {New DataGridViewCellEventArgs(0, iLinha)})
     End Sub
-
-    Private Shared Function FEscalar(wSql As String, ParamArray aParametros As Object()) As Object
-        Return ProgramaFixture.FEscalar(wSql, aParametros)
-    End Function
 
     ''' <summary>
     ''' An RD of the unit of prefix 701 with vouchers of 100,00 (505) and the fee of 10,00 (105)

@@ -1,3 +1,4 @@
+Imports SolnoLor.Tests.ProgramaFixture
 ''' <summary>Menu Motoristas (T05), its screens opened as the menu opens them.</summary>
 <Collection("Programa")>
 Public Class MotoristasTests
@@ -26,9 +27,6 @@ Public Class MotoristasTests
 	Private Shared Function FSemArquivo(wArquivo As String) As String
 		IO.File.Delete(wArquivo)
 		Return wArquivo
-	End Function
-	Private Shared Function FEscalar(wSql As String, ParamArray aPar As Object()) As Object
-		Return ProgramaFixture.FEscalar(wSql, aPar)
 	End Function
 	Private Shared Sub SConferir(wCondicao As Boolean, Optional wMais As String = "")
 		Assert.True(wCondicao, wMais & String.Join(" / ", lUltimas))

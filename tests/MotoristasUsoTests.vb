@@ -1,11 +1,8 @@
+Imports SolnoLor.Tests.ProgramaFixture
 ''' <summary>Motoristas, Repasse and RDs found by use, their screens opened as the menu opens them.</summary>
 <Collection("Programa")>
 Public Class MotoristasUsoTests
     Private Const NI = Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance
-
-    Private Shared Function FEscalar(wSql As String, ParamArray aPar As Object()) As Object
-        Return ProgramaFixture.FEscalar(wSql, aPar)
-    End Function
 
     ''' <summary>An active driver of prefix wPrefixo (company 1, unit type 1, monthly table 1, profile 94), with no bank and no PIX type.</summary>
     Private Shared Function FNovoMotorista(wPrefixo As Integer) As Integer
