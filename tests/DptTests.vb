@@ -344,6 +344,16 @@ Public Class DptTests
         End Try
     End Sub
 
+    ''' <summary>RD wRd searched and a new ride typed in it: QRU, contract, value 25, prefix and today's date, each checked as it loses the focus.</summary>
+    Private Shared Sub SDigitarCorrida(wFrm As FRMDPTI1, wRd As Integer, wQru As String, wContrato As String, wPrefixo As String)
+        wFrm.DepositoTxt.Text = wRd.ToString
+        ProgramaFixture.SClicar(wFrm.DepositoPesquisarBtn) : ProgramaFixture.SClicar(wFrm.NovoBoletoBtn)
+        For Each wCampo In {(wFrm.CrfQruTxt, wQru), (wFrm.CrfContratoTxt, wContrato), (wFrm.CrfVrCorridaTxt, "25"), (wFrm.CrfPrefixoTxt, wPrefixo), (wFrm.CrfDataTxt, $"{Today:dd/MM/yyyy}")}
+            wCampo.Item1.Text = wCampo.Item2
+            GetType(Control).GetMethod("OnLostFocus", BF).Invoke(wCampo.Item1, {EventArgs.Empty})
+        Next
+    End Sub
+
     ''' <summary>A ride typed in a unit's RD with the prefix of the unit linked to it (MtrBarraMatricula) is saved by GravarCrf (what Gravar does after its licence check).</summary>
     <Fact>
     Public Sub FRMDPTI1_CorridaComPrefixoDaUnidadeVinculadaGrava()
@@ -354,12 +364,7 @@ Public Class DptTests
         Dim wFrm = FAbrirRd(0)
         Try
             Dim lMsg = ProgramaFixture.FResponder(Sub()
-                wFrm.DepositoTxt.Text = wRd.ToString
-                ProgramaFixture.SClicar(wFrm.DepositoPesquisarBtn) : ProgramaFixture.SClicar(wFrm.NovoBoletoBtn)
-                For Each wCampo In {(wFrm.CrfQruTxt, "708001"), (wFrm.CrfContratoTxt, "97080"), (wFrm.CrfVrCorridaTxt, "25"), (wFrm.CrfPrefixoTxt, "7082"), (wFrm.CrfDataTxt, $"{Today:dd/MM/yyyy}")}
-                    wCampo.Item1.Text = wCampo.Item2
-                    GetType(Control).GetMethod("OnLostFocus", BF).Invoke(wCampo.Item1, {EventArgs.Empty})
-                Next
+                SDigitarCorrida(wFrm, wRd, "708001", "97080", "7082")
                 GetType(FRMDPTI1).GetMethod("GravarCrf", BF).Invoke(wFrm, Nothing)
             End Sub)
             Assert.True($"7082|{wRd}" = FTexto(FEscalar("select concat(CrfPrefixo, '|', CrfDeposito) from TB_CRF where CrfPrestador=1 and CrfTipoQru=1 and CrfQru=708001"), 0), String.Join(" / ", lMsg))
@@ -378,12 +383,7 @@ Public Class DptTests
         Dim wFrm = FAbrirRd(0)
         Try
             Dim lMsg = ProgramaFixture.FResponder(Sub()
-                wFrm.DepositoTxt.Text = wRd.ToString
-                ProgramaFixture.SClicar(wFrm.DepositoPesquisarBtn) : ProgramaFixture.SClicar(wFrm.NovoBoletoBtn)
-                For Each wCampo In {(wFrm.CrfQruTxt, "708301"), (wFrm.CrfContratoTxt, "97083"), (wFrm.CrfVrCorridaTxt, "25"), (wFrm.CrfPrefixoTxt, "7083"), (wFrm.CrfDataTxt, $"{Today:dd/MM/yyyy}")}
-                    wCampo.Item1.Text = wCampo.Item2
-                    GetType(Control).GetMethod("OnLostFocus", BF).Invoke(wCampo.Item1, {EventArgs.Empty})
-                Next
+                SDigitarCorrida(wFrm, wRd, "708301", "97083", "7083")
                 wFrm.IdImagemTxt.Text = (wRd + 9100000).ToString : wFrm.ValorImagemTxt.Text = "20,00"
                 GetType(FRMDPTI1).GetMethod("GravarCrf", BF).Invoke(wFrm, Nothing)
             End Sub, wBotao:=DialogResult.Yes)
