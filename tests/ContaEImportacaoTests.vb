@@ -41,9 +41,7 @@ Public Class ContaEImportacaoTests
     <Fact>
     Public Sub FRMDPTI3_PesquisaNoPortalExibeACorrida()
         Dim wQru = 921600000 + wSufixo
-        FEscalar("insert Evravex.dbo.vwPortal (nrChamado, dsNomeFantasia, dsNomePassageiro, dsLogradouroOrigem, dsCidadeOrigem, dsLogradouroDestino, vlChamado, dtCadastro, dtChamado, hrInicio, hrFim, nrKm, nrContrato, dsSiglaMoto, dsStatus, cdFormaPagamento) values (@p0, 'Conveniada 9216', 'Passageiro 9216', 'Rua E', 'Campinas', 'Rua F', 61, @p1, @p1, '10:00:00', '10:30:00', 6, '1', '78', 'Finalizado', 8)",
-                 wQru, Today.AddDays(-1))
-        FEscalar("delete TB_CLD where CldContrato=9216 insert TB_CLD (CldContrato, CldEmpresa, CldNome, CldSituacao, CldDsTransbordo, CldIdTransbordo, CldNomeFantasiaTransbordo) values (9216, 1, 'Conveniada 9216', 1, 'CNV', 76, 'Conveniada 9216')")
+        DadosIniciaisTests.SCorridaNoPortal(wQru, "Conveniada 9216", "78", 61, 9216, "CNV", 76)
         Dim wPortal = Configurar("EvraVex/Conexão portal", $"{Servidor}|Evravex|sa|demo|vwPortal|1|")
         Dim wFrm As FRMDPTI3 = Nothing
         Try

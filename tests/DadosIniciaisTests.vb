@@ -98,12 +98,19 @@ Public Class DadosIniciaisTests
         Return lTextos
     End Function
 
+    ''' <summary>A finished ride of yesterday in the EvraVex portal (vwPortal), by wNome's car wSiglaMoto, and the partner contract
+    ''' wContrato (TB_CLD) whose transfer sigla wSigla imports it under QRU type wTipoQru.</summary>
+    Friend Shared Sub SCorridaNoPortal(wQru As Integer, wNome As String, wSiglaMoto As String, wValor As Decimal, wContrato As Integer, wSigla As String, wTipoQru As Integer)
+        FEscalar("insert Evravex.dbo.vwPortal (nrChamado, dsNomeFantasia, dsNomePassageiro, dsLogradouroOrigem, dsCidadeOrigem, dsLogradouroDestino, vlChamado, dtCadastro, dtChamado, hrInicio, hrFim, nrKm, nrContrato, dsSiglaMoto, dsStatus, cdFormaPagamento) values (@p0, @p2, 'Passageiro Portal', 'Rua C', 'Campinas', 'Rua D', @p4, @p1, @p1, '09:00:00', '09:40:00', 8, '1', @p3, 'Finalizado', 8)",
+                 wQru, Today.AddDays(-1), wNome, wSiglaMoto, wValor)
+        FEscalar("delete TB_CLD where CldContrato=@p0 insert TB_CLD (CldContrato, CldEmpresa, CldNome, CldSituacao, CldDsTransbordo, CldIdTransbordo, CldNomeFantasiaTransbordo) values (@p0, 1, @p1, 1, @p2, @p3, @p1)",
+                 wContrato, wNome, wSigla, wTipoQru)
+    End Sub
+
     <Fact>
     Public Sub FRMCRFI2_ImportaDoPortalDoEvraVex()
         Dim wQru = 917100000 + wSufixo
-        FEscalar("insert Evravex.dbo.vwPortal (nrChamado, dsNomeFantasia, dsNomePassageiro, dsLogradouroOrigem, dsCidadeOrigem, dsLogradouroDestino, vlChamado, dtCadastro, dtChamado, hrInicio, hrFim, nrKm, nrContrato, dsSiglaMoto, dsStatus, cdFormaPagamento) values (@p0, 'Conveniada Dados', 'Passageiro Portal', 'Rua C', 'Campinas', 'Rua D', 52, @p1, @p1, '09:00:00', '09:40:00', 8, '1', '77', 'Finalizado', 8)",
-                 wQru, Today.AddDays(-1))
-        FEscalar("delete TB_CLD where CldContrato=9175 insert TB_CLD (CldContrato, CldEmpresa, CldNome, CldSituacao, CldDsTransbordo, CldIdTransbordo, CldNomeFantasiaTransbordo) values (9175, 1, 'Conveniada Dados', 1, 'CDD', 75, 'Conveniada Dados')")
+        SCorridaNoPortal(wQru, "Conveniada Dados", "77", 52, 9175, "CDD", 75)
         Dim aAntes = FConexoesEvraVex()
         Dim wFrm As FRMCRFI2 = Nothing
         Try
@@ -120,9 +127,7 @@ Public Class DadosIniciaisTests
     <Fact>
     Public Sub FRMCRFI2_QruDigitadaImportaDoPortalPelaSigla()
         Dim wQru = 917600000 + wSufixo
-        FEscalar("insert Evravex.dbo.vwPortal (nrChamado, dsNomeFantasia, dsNomePassageiro, dsLogradouroOrigem, dsCidadeOrigem, dsLogradouroDestino, vlChamado, dtCadastro, dtChamado, hrInicio, hrFim, nrKm, nrContrato, dsSiglaMoto, dsStatus, cdFormaPagamento) values (@p0, 'Conveniada Sigla', 'Passageiro Sigla', 'Rua C', 'Campinas', 'Rua D', 53, @p1, @p1, '09:00:00', '09:40:00', 8, '1', '79', 'Finalizado', 8)",
-                 wQru, Today.AddDays(-1))
-        FEscalar("delete TB_CLD where CldContrato=9176 insert TB_CLD (CldContrato, CldEmpresa, CldNome, CldSituacao, CldDsTransbordo, CldIdTransbordo, CldNomeFantasiaTransbordo) values (9176, 1, 'Conveniada Sigla', 1, 'CDT', 75, 'Conveniada Sigla')")
+        SCorridaNoPortal(wQru, "Conveniada Sigla", "79", 53, 9176, "CDT", 75)
         Dim aAntes = FConexoesEvraVex()
         Dim wFrm As FRMCRFI2 = Nothing
         Try
