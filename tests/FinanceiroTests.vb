@@ -234,16 +234,21 @@ Public Class FinanceiroTests
         End Try
     End Sub
 
-    <Fact>
-    Public Sub FRMDBTB2_BaixaTituloCreditadoEmConta()
+    ''' <summary>Invoice wFatura of company 1 (2 % fine, 1 %/month interest) and its open title of 100,00, due on the last working day.</summary>
+    Private Shared Sub STituloVencido(wFatura As Integer)
         Dim wVencimento = Today.AddDays(-1)
         While Not FDiaUtil(wVencimento, aFeriadosFixos) : wVencimento = wVencimento.AddDays(-1) : End While
-        ProgramaFixture.FEscalar("delete TB_DBT where DbtEmpresa=1 and DbtTipo=1 and DbtDocumento=911401")
-        ProgramaFixture.FEscalar("delete TB_FTR where FtrEmpresa=1 and FtrFatura=911401")
+        ProgramaFixture.FEscalar("delete TB_DBT where DbtEmpresa=1 and DbtTipo=1 and DbtDocumento=@p0", wFatura)
+        ProgramaFixture.FEscalar("delete TB_FTR where FtrEmpresa=1 and FtrFatura=@p0", wFatura)
+        ProgramaFixture.FEscalar("insert TB_FTR (FtrEmpresa, FtrFatura, FtrFaturamento, FtrPcMulta, FtrPcMora) values (1, @p0, @p1, 2, 1)", wFatura, wVencimento.AddDays(-10))
+        ProgramaFixture.FEscalar("insert TB_DBT (DbtEmpresa, DbtTipo, DbtDocumento, DbtVencimento, DbtVrDebito, DbtSituacao) values (1, 1, @p0, @p1, 100, 1)", wFatura, wVencimento)
+    End Sub
+
+    <Fact>
+    Public Sub FRMDBTB2_BaixaTituloCreditadoEmConta()
+        STituloVencido(911401)
         ProgramaFixture.FEscalar("delete TB_CTA where CtaConta=9114")
         ProgramaFixture.FEscalar("insert TB_CTA (CtaConta, CtaEmpresa, CtaBcoCodigo, CtaNome) values (9114, 1, 237, 'Cobrança 9114')")
-        ProgramaFixture.FEscalar("insert TB_FTR (FtrEmpresa, FtrFatura, FtrFaturamento, FtrPcMulta, FtrPcMora) values (1, 911401, @p0, 2, 1)", wVencimento.AddDays(-10))
-        ProgramaFixture.FEscalar("insert TB_DBT (DbtEmpresa, DbtTipo, DbtDocumento, DbtVencimento, DbtVrDebito, DbtSituacao) values (1, 1, 911401, @p0, 100, 1)", wVencimento)
         Dim wFrm = FAbrir(Of FRMDBTB2)("TSMDBTB2")
         Try
             wFrm.EmpresaCbx.SelectedIndex = 1
@@ -265,14 +270,9 @@ Public Class FinanceiroTests
     ''' <summary>Só as contas da empresa escolhida; um título pago a menor guarda a diferença na observação.</summary>
     <Fact>
     Public Sub FRMDBTB2_BaixaAMenorNaContaDaEmpresaGuardaADiferenca()
-        Dim wVencimento = Today.AddDays(-1)
-        While Not FDiaUtil(wVencimento, aFeriadosFixos) : wVencimento = wVencimento.AddDays(-1) : End While
-        ProgramaFixture.FEscalar("delete TB_DBT where DbtEmpresa=1 and DbtTipo=1 and DbtDocumento=911402")
-        ProgramaFixture.FEscalar("delete TB_FTR where FtrEmpresa=1 and FtrFatura=911402")
+        STituloVencido(911402)
         ProgramaFixture.FEscalar("delete TB_CTA where CtaConta in (9117, 9118)")
         ProgramaFixture.FEscalar("insert TB_CTA (CtaConta, CtaEmpresa, CtaBcoCodigo, CtaNome) values (9117, 1, 237, 'Cobrança 9117'), (9118, 2, 237, 'Outra empresa 9118')")
-        ProgramaFixture.FEscalar("insert TB_FTR (FtrEmpresa, FtrFatura, FtrFaturamento, FtrPcMulta, FtrPcMora) values (1, 911402, @p0, 2, 1)", wVencimento.AddDays(-10))
-        ProgramaFixture.FEscalar("insert TB_DBT (DbtEmpresa, DbtTipo, DbtDocumento, DbtParcela, DbtVencimento, DbtVrDebito, DbtSituacao) values (1, 1, 911402, 1, @p0, 100, 1)", wVencimento)
         Dim wFrm = FAbrir(Of FRMDBTB2)("TSMDBTB2")
         Try
             wFrm.EmpresaCbx.SelectedIndex = 1
