@@ -400,16 +400,23 @@ Public Class FaturamentoTests
         End Try
     End Sub
 
-    <Fact>
-    Public Sub FRMFTRC2_ConsultaAsFaturasDoPeriodo()
-        SCriar(94815)
+    ''' <summary>FRMFTRC2 opened by its menu item with its short and over payment histories set; lMsg gets what the opening said.</summary>
+    Private Shared Function FAbrirFRMFTRC2(ByRef lMsg As List(Of String)) As FRMFTRC2
         SHistorico(9481, "rec.menor") : SHistorico(9482, "rec.maior")
         For Each aOcr In {({"FRMFTRC2-Histórico faturas recebidas a menor", "9481"}), ({"FRMFTRC2-Histórico faturas recebidas a maior (multa/juros)", "9482"})}
             FSql("delete TB_OCR where OcrTabela='DIVERSOS' and OcrChave=@p0", aOcr(0))
             FOcrInsert(aOcr(0), aOcr(1))
         Next
         Dim wFrm As FRMFTRC2 = Nothing
-        Dim lMsg = ProgramaFixture.FResponder(Sub() wFrm = CType(ProgramaFixture.FAbrir("TSMFTRC2"), FRMFTRC2), wBotao:=DialogResult.Yes)
+        lMsg = ProgramaFixture.FResponder(Sub() wFrm = CType(ProgramaFixture.FAbrir("TSMFTRC2"), FRMFTRC2), wBotao:=DialogResult.Yes)
+        Return wFrm
+    End Function
+
+    <Fact>
+    Public Sub FRMFTRC2_ConsultaAsFaturasDoPeriodo()
+        SCriar(94815)
+        Dim lMsg As List(Of String) = Nothing
+        Dim wFrm = FAbrirFRMFTRC2(lMsg)
         Try
             Assert.True(lMsg.Count = 0, String.Join(" / ", lMsg))
             wFrm.EmpresaCbx.SelectedIndex = 1
@@ -427,13 +434,7 @@ Public Class FaturamentoTests
     <Fact>
     Public Sub FRMFTRC2_EmAbertoPesquisaPeloVencimento()
         SCriar(94819)
-        SHistorico(9481, "rec.menor") : SHistorico(9482, "rec.maior")
-        For Each aOcr In {({"FRMFTRC2-Histórico faturas recebidas a menor", "9481"}), ({"FRMFTRC2-Histórico faturas recebidas a maior (multa/juros)", "9482"})}
-            FSql("delete TB_OCR where OcrTabela='DIVERSOS' and OcrChave=@p0", aOcr(0))
-            FOcrInsert(aOcr(0), aOcr(1))
-        Next
-        Dim wFrm As FRMFTRC2 = Nothing
-        ProgramaFixture.FResponder(Sub() wFrm = CType(ProgramaFixture.FAbrir("TSMFTRC2"), FRMFTRC2), wBotao:=DialogResult.Yes)
+        Dim wFrm = FAbrirFRMFTRC2(Nothing)
         Try
             wFrm.EmpresaCbx.SelectedIndex = 1
             wFrm.DbtSituacaoCbx.SelectedIndex = 1
