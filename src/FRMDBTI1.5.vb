@@ -249,10 +249,6 @@ Partial Public Class FRMDBTI1
             Next
         Catch xErr As Exception
             FErro(xErr, Me, "")
-            FFrmDefault(Me, False)
-            Pgb.Visible = False
-            StatusTxt.Visible = True
-            DvwMotoristas.Visible = True
             Exit Sub
         End Try
 

@@ -316,9 +316,6 @@ Partial Public Class FRMDBTI1
             End Try
         Catch ex As Exception
             FErro(ex, Me, "")
-            Pgb.Visible = False
-            StatusTxt.Visible = True
-            DvwMotoristas.Visible = True
             Exit Try
         End Try
         FFrmDefault(Me, False)
