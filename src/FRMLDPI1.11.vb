@@ -170,8 +170,7 @@ select @Remessa[remessa]"
             ' A non-positive number means no remittance was reserved. The sub then ends without
             ' writing a file.
             If wRemessa <= 0 Then
-                Me.Enabled = True
-                Cursor = Cursors.Default
+                FFrmDefault(Me, False)
                 FMsg("Não foi possível gerar a remessa", MessageBoxIcon.Exclamation)
                 Exit Sub
             End If
