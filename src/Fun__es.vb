@@ -677,7 +677,7 @@ Partial Module Funções
         ' unchanged.
         If Val(wPessoa) = 1 Or Val(wPessoa) = 2 Then
             ' An alphanumeric CNPJ keeps its letters and leading zeros; only the separators are removed.
-            If Val(wPessoa) = 2 AndAlso wCpfCnpj.Replace(".", "").Replace("/", "").Replace("-", "") Like "*[A-Z]*" Then
+            If Val(wPessoa) = 2 AndAlso wCpfCnpj Like "*[A-Z]*" Then
                 Dim wCnpj As String = wCpfCnpj.Replace(".", "").Replace("/", "").Replace("-", "").PadLeft(14, "0")
                 Return If(ComTitulo, "CNPJ: ", "") & wCnpj.Substring(0, 2) & "." & wCnpj.Substring(2, 3) & "." & wCnpj.Substring(5, 3) & "/" & wCnpj.Substring(8, 4) & "-" & wCnpj.Substring(12)
             End If
