@@ -189,6 +189,10 @@ Public Class CadastrosQrus2Tests
             FConfigurar(aChaves, aAntes)
         End Try
     End Sub
+    ''' <summary>The settings FRMCRFI7 reads on opening and the values its extract tests give them.</summary>
+    Private Shared ReadOnly aChavesWappa As String() = {"FRMCRFI7-Datas e perfis Wappa", "FRMCRFI7-Data inicial", "FRMCRFI7-tipo de QRU", "FRMCRFI7-contrato atual", "FRMCRFI7-contrato anterior", "FRMCRFI7-importar corridas a partir de dd/mm/aaaa"}
+    Private Shared ReadOnly aValoresWappa As String() = {"01/01/2020|1", "01/01/2020", "7", "5555", "55", "01/01/2020"}
+
     <Fact>
     Public Sub FRMCRFI7_ExtratoWappaLidoEProcessadoGravaCorrida()
         Dim wQru = 851000000 + wSufixo
@@ -198,8 +202,7 @@ Public Class CadastrosQrus2Tests
         Dim wData = Today.AddDays(-2)
         IO.File.WriteAllLines(wArquivo, {"DATA DA VENDA|Nº OP|Nº SOLICITACAO|NOME|VALOR(R$)|EMPRESA|TÁXI|ORIGEM:|DESTINO:|KM PERCORRIDO:|OBSERVAÇÃO:|RECEBIMENTO:|ESTORNO",
                 $"{wData:dd/MM/yyyy} 09:15|{wQru}|777|JOAO DA SILVA|45,90|ACME|99123|Rua A, 10|Rua B, 20|12||Recebido em {wData:dd/MM/yyyy} - Empresa pagadora: ACME|N"})
-        Dim aChaves = {"FRMCRFI7-Datas e perfis Wappa", "FRMCRFI7-Data inicial", "FRMCRFI7-tipo de QRU", "FRMCRFI7-contrato atual", "FRMCRFI7-contrato anterior", "FRMCRFI7-importar corridas a partir de dd/mm/aaaa"}
-        Dim aAntes = FConfigurar(aChaves, {"01/01/2020|1", "01/01/2020", "7", "5555", "55", "01/01/2020"})
+        Dim aAntes = FConfigurar(aChavesWappa, aValoresWappa)
         Dim wFrm As FRMCRFI7
         Try
             Dim lMsg = FResponder(Sub() wFrm = CType(FAbrir("TSMCRFI7"), FRMCRFI7))
@@ -211,7 +214,7 @@ Public Class CadastrosQrus2Tests
         Finally
             wFrm?.Close()
             IO.Directory.Delete(wPasta, True)
-            FConfigurar(aChaves, aAntes)
+            FConfigurar(aChavesWappa, aAntes)
         End Try
     End Sub
 
@@ -224,8 +227,7 @@ Public Class CadastrosQrus2Tests
         IO.File.WriteAllLines(wArquivo, {"DATA DA VENDA|Nº OP|Nº SOLICITACAO|NOME|VALOR(R$)|EMPRESA|TÁXI|ORIGEM:|DESTINO:|KM PERCORRIDO:|OBSERVAÇÃO:|RECEBIMENTO:|ESTORNO",
                 $"{wData:dd/MM/yyyy} 09:15|{852000000 + wSufixo}|777|JOAO DA SILVA|45,90|ACME|99123|Rua A, 10|Rua B, 20|12",
                 $"|Recebido em {wData:dd/MM/yyyy} - Empresa pagadora: ACME|N"})
-        Dim aChaves = {"FRMCRFI7-Datas e perfis Wappa", "FRMCRFI7-Data inicial", "FRMCRFI7-tipo de QRU", "FRMCRFI7-contrato atual", "FRMCRFI7-contrato anterior", "FRMCRFI7-importar corridas a partir de dd/mm/aaaa"}
-        Dim aAntes = FConfigurar(aChaves, {"01/01/2020|1", "01/01/2020", "7", "5555", "55", "01/01/2020"})
+        Dim aAntes = FConfigurar(aChavesWappa, aValoresWappa)
         Dim wFrm As FRMCRFI7
         Try
             Dim lMsg = FResponder(Sub() wFrm = CType(FAbrir("TSMCRFI7"), FRMCRFI7))
@@ -234,7 +236,7 @@ Public Class CadastrosQrus2Tests
         Finally
             wFrm?.Close()
             IO.Directory.Delete(wPasta, True)
-            FConfigurar(aChaves, aAntes)
+            FConfigurar(aChavesWappa, aAntes)
         End Try
     End Sub
 
