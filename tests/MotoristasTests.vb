@@ -170,6 +170,15 @@ Public Class MotoristasTests
 	End Sub
 
 	<Fact>
+	Public Sub DDB_ExcluiSemTocarORecebivelDeOutroTipo()
+		FNovoBoleto(9053, 9105301)
+		FEscalar("insert TB_DBT (DbtEmpresa, DbtTipo, DbtDocumento, DbtConta, DbtSituacao, DbtVencimento, DbtVrDebito) values (1, 1, 9105301, 91, 1, '2030-01-02', 25.00)")
+		Assert.Equal("ok", DDB.Excluir(9105301, 9341, 25D))
+		Assert.Equal(25D, Fdecimal(FEscalar("select DbtVrDebito from TB_DBT where DbtTipo=1 and DbtDocumento=9105301")))
+		Assert.Equal(100D, Fdecimal(FEscalar("select DbtVrDebito from TB_DBT where DbtTipo=2 and DbtDocumento=9105301")))
+	End Sub
+
+	<Fact>
 	Public Sub FRMMTRI3_AlteraOVencimentoDoBoleto()
 		FNovoBoleto(9061, 9106101)
 		Dim wFrm = FAbrirMotorista(9061)
