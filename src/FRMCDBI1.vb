@@ -487,9 +487,9 @@ Public Class FRMCDBI1
                 ' When only one driver is listed, it is selected automatically.
                 If DvwMtr.Visible And DvwMtr.Rows.Count = 1 Then FDvwSelectAll(DvwMtr)
                 If DvwMtr.SelectedRows.Count = 0 Then FMsg("Selecione ao menos um motorista", MessageBoxIcon.Exclamation) : Exit Try
-                ' Iterates every row of DvwMtr. The selection only decides at 997 whether the save
-                ' goes ahead.
+                ' Iterates every row of DvwMtr and inserts only for the selected drivers.
                 For RowIndex As Integer = 0 To DvwMtr.Rows.Count - 1
+                    If Not DvwMtr.Rows(RowIndex).Selected Then Continue For
                     wMatricula = FInteiro(DvwMtr("matrícula", RowIndex).Value)
                     wInsert = String.Format(InsertCdb,                                                  ' String
                            vbCrLf,                                                                      ' vbCrLf

@@ -142,6 +142,19 @@ Public Class MotoristasTests
 		End Sub)
 	End Sub
 
+	<Fact>
+	Public Sub FRMCDBI1_LancaSoParaOsMotoristasSelecionados()
+		Dim wMatricula = FNovoMotorista(9042), wOutra = FNovoMotorista(9043)
+		NaTela(Of FRMCDBI1)("TSMCDBI1", Sub(wFrm)
+			FResponder(Sub()
+					wFrm.PrefixoTxt.Text = "9042,9043" : wFrm.PrefixoTxt.Focus() : wFrm.PesquisarBtn.PerformClick() : wFrm.DvwMtr.ClearSelection() : wFrm.DvwMtr.Rows(0).Selected = True
+					wFrm.HistoricoTxt.Text = "9341" : wFrm.ValorTxt.Text = "25,00" : wFrm.DescricaoTxt.Text = "Seguro teste"
+					wFrm.GravarLancamentosBtn.PerformClick()
+				End Sub)
+			SConferir(1 = FInteiro(FEscalar("select count(1) from TB_CDB where CdbHistorico=9341 and CdbMatricula in (@p0, @p1)", wMatricula, wOutra)), wFrm.StatusTxt.Text)
+		End Sub)
+	End Sub
+
 	''' <summary>A driver with the open slip wNumero due in 10 days: 101 of 100,00, 9341 of 25,00.</summary>
 	Private Shared Function FNovoBoleto(wPrefixo As Integer, wNumero As Integer) As Integer
 		Dim wMatricula = FNovoMotorista(wPrefixo)
