@@ -407,9 +407,9 @@ Prosseguir:
                     ' second candidate.
                     Dim wDoc As Long() = If(Val(FSoAlgarismos(wTransacao.Documento)) = 0, {CLng(Val(wTransacao.NossoNumeroB))}, {CLng(Val(wTransacao.NossoNumeroB)), CLng(Val(FSoAlgarismos(wTransacao.Documento)))})
                     For j = 0 To wDoc.Count - 1
-                        ' The second candidate is used only when it is between 1 and 999999. When
-                        ' it is used, its lookup result replaces the first one, found or not.
-                        wNossoNumero = wDoc(j) : If j = 1 And (wNossoNumero = 0 Or wNossoNumero > 999999) Then Exit For
+                        ' The second candidate is used only when the first was not found and it is
+                        ' between 1 and 999999. When it is used, its lookup result replaces the first.
+                        wNossoNumero = wDoc(j) : If j = 1 And (wNossoNumero = 0 Or wNossoNumero > 999999 Or wTipo <> 0) Then Exit For
                         DvwTitulos.Item("NossoNumeroB", iTitulos).Value = wNossoNumero.ToString.PadLeft(3, "0") & If(wTransacao.NossoNumeroDv <> "", "-" & wTransacao.NossoNumeroDv, "") 'Cedente/registro/NossoNumeroDv
                         Dim Dt1 As String = FSqlDtHr(Today.Date.AddDays(-180), False, "")
                         Dim Dt2 As String = FSqlDtHr(Today.Date.AddDays(180), False, "")

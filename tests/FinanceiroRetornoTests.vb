@@ -61,13 +61,16 @@ Public Class FinanceiroRetornoTests
         Return If(IsDBNull(If(wAntes, DBNull.Value)), Nothing, CStr(wAntes))
     End Function
 
-    <Fact>
-    Public Sub FRMDBTB1_RetornoItauLiquidaOTituloComMultaEMoraAvancaONumeroDoRetornoEEnviaOQrCodePendente()
+    ''' <summary>Also with a document number that names no title, which must not undo the title found by the nosso número.</summary>
+    <Theory>
+    <InlineData("")>
+    <InlineData("0000913199")>
+    Public Sub FRMDBTB1_RetornoItauLiquidaOTituloComMultaEMoraAvancaONumeroDoRetornoEEnviaOQrCodePendente(wDocumento As String)
         Dim wVencimento = Today.AddDays(-10)
         While Not FDiaUtil(wVencimento, aFeriadosFixos) : wVencimento = wVencimento.AddDays(-1) : End While
         ' Paid 7 days late: 100,00 + 2 % multa + 7 x 0,03 mora (1 % a month) = 102,21.
         Dim wPagamento = wVencimento.AddDays(7)
-        ProgramaFixture.FEscalar("delete TB_DBT where DbtTipo=1 and DbtDocumento=913101")
+        ProgramaFixture.FEscalar("delete TB_DBT where DbtTipo=1 and DbtDocumento in (913101, 913199)")
         ProgramaFixture.FEscalar("delete TB_FTR where FtrEmpresa=1 and FtrFatura=913101")
         ProgramaFixture.FEscalar("delete TB_CLD where CldContrato=9131")
         ProgramaFixture.FEscalar("delete TB_CTA where CtaConta=9131")
@@ -84,7 +87,7 @@ Public Class FinanceiroRetornoTests
         Dim wData = wPagamento.ToString("ddMMyy")
         File.WriteAllLines(wArquivo, {
             FRegistro(1, 1, "02RETORNO01COBRANCA", 27, "91310091310", 38, "5", 47, "COOPERATIVA TESTE", 77, "341BANCO ITAU S.A.", 95, wData, 101, "01600BPI00008", 114, wData),
-            FRegistro(2, 1, "102", 4, "11222333000181", 18, "91310091310", 29, "5", 63, "00913101", 83, "10900913101", 94, "0", 108, "I06", 111, wData,
+            FRegistro(2, 1, "102", 4, "11222333000181", 18, "91310091310", 29, "5", 63, "00913101", 83, "10900913101", 94, "0", 108, "I06", 111, wData, 117, wDocumento,
                       127, "00913101", 147, wVencimento.ToString("ddMMyy"), 153, "0000000010000", 166, "341", 169, "91315", 174, "01", 176, New String("0"c, 13 + 26 + 13 * 3),
                       254, "0000000010221", 267, New String("0"c, 26), 296, wData, 302, New String("0"c, 4 + 13 + 6), 325, "CLIENTE 9131"),
             FRegistro(3, 1, "9201341")})
