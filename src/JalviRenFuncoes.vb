@@ -135,7 +135,7 @@ Module JalviRenFuncoes
     End Function
     Function FSqlIntegerList(wSqlCommand As String, ByRef wSqlConnection As SqlClient.SqlConnection, wCampo As String) As String
         FSqlIntegerList = ""
-        Using Cmm As New SqlClient.SqlCommand(wSqlCommand, JalviRenSql.Connection)
+        Using Cmm As New SqlClient.SqlCommand(wSqlCommand, wSqlConnection)
             Using Rdr As SqlClient.SqlDataReader = Cmm.ExecuteReader()
                 Do While Rdr.Read()
                     FSqlIntegerList += If(FSqlIntegerList = "", "", ",") & Rdr(wCampo).ToString()

@@ -13,6 +13,16 @@ Public Class InicioTests
     End Sub
 
     <Fact>
+    Public Sub FSqlIntegerListLeNaConexaoRecebida()
+        ' As linhas BANCOS de TB_OCR estão só no banco JalviRen, não no da empresa (JalviRenSql).
+        Dim cSql As New SqlServerDb($"{ProgramaFixture.Servidor}·JalviRen·sa·demo···")
+        Assert.True(cSql.Open(False))
+        Assert.Equal(FTexto(FSqlExecuteScalar("select count(1) from JalviRen.dbo.TB_OCR where OcrChave like 'BANCOS|%'"), 0),
+                     FSqlIntegerList("select count(1) as N from TB_OCR where OcrChave like 'BANCOS|%'", cSql.Connection, "N"))
+        cSql.Connection.Close()
+    End Sub
+
+    <Fact>
     Public Sub FOcrSelectLeAOcorrenciaMaisRecente()
         ProgramaFixture.FEscalar("insert TB_OCR (OcrTabela, OcrChave, OcrDataHora, OcrOcorrencia) values ('DIVERSOS', 'TesteInicio', '2020-01-01', 'antiga'), ('DIVERSOS', 'TesteInicio', '2021-01-01', 'nova')")
         Assert.Equal("nova", FOcrSelect("TesteInicio"))
