@@ -387,7 +387,7 @@ Module JalviRenFunctions
 		Return wDv Mod 11 Mod 10
 	End Function
 
-	Public Function FCitibankDv(wConta As Integer) As String
+	Public Function FCitibankDv(wConta As Long) As String
 		Dim wNumero As String = wConta.ToString.PadLeft(10, "0")
 		Dim wN As Integer = Val(wNumero(0)) * 11 _
 												+ Val(wNumero(1)) * 10 _

@@ -25,18 +25,20 @@ Public Class RegrasDocumentosTests
 
     ' BB: módulo 11 pesos 9..2 (agência 1234 → 3, conta 210169 → 6); Bradesco: pesos 2..7 da direita
     ' (1234 → 3, 12345 → 5); Itaú: módulo 10 de agência+conta (0057/12345 → 7); Santander: agência +
-    ' "00" + conta, pesos 9731 00 9713197 3, unidades dos produtos (0001/13000123 → 7); os demais
-    ' bancos só pedem um dígito.
+    ' "00" + conta, pesos 9731 00 9713197 3, unidades dos produtos (0001/13000123 → 7); Citibank: módulo
+    ' 11 pesos 11..2 da conta em dez dígitos (2147483648, acima do Integer → 8); os demais bancos só
+    ' pedem um dígito.
     <Theory>
     <InlineData(1, 1234, "3", 210169L, "6", "")>
     <InlineData(1, 1234, "3", 210169L, "5", "DV conta incorreto{0}")>
     <InlineData(237, 1234, "3", 12345L, "5", "")>
     <InlineData(341, 57, "", 12345L, "7", "")>
     <InlineData(33, 1, "", 13000123L, "7", "")>
+    <InlineData(745, 1, "", 2147483648L, "8", "")>
     <InlineData(260, 1, "", 1234567L, "", "Informar conta-dv{0}")>
     Public Sub ContaBancaria_DigitoPorBanco(banco As Integer, agencia As Integer, dvAgencia As String, conta As Long,
                                             dvConta As String, esperado As String)
-        For Each b As String In {"1", "33", "237", "260", "341"}
+        For Each b As String In {"1", "33", "237", "260", "341", "745"}
             GarantirBanco(b, "", "")
         Next
         Assert.Equal(esperado, JalviRenFunctions.FContaValida(banco, agencia, dvAgencia, conta, dvConta,
