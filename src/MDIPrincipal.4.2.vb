@@ -42,7 +42,7 @@ Partial Public Class MDIPrincipal
                 End
             End If
             'LocaWeb
-            LocaWebSettings = FOlaMundoLoad("http://www.jalviren.example/olamundo")
+            LocaWebSettings = FOlaMundoLoad("https://www.jalviren.example/olamundo")
             If LocaWebSettings = "" Then
                 FMsg("Não foi possível acessar o servidor na WEB", MessageBoxIcon.Exclamation)
                 LocaWebSettings = InputBox("Settings:", "JalviRen")

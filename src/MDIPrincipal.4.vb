@@ -49,7 +49,7 @@ Partial Public Class MDIPrincipal
                 End
             End If
 
-            LocaWebSettings = FOlaMundoLoad("http://www.produto.example/olamundo")
+            LocaWebSettings = FOlaMundoLoad("https://www.produto.example/olamundo")
             If LocaWebSettings = "" Then
                 FMsg("Não foi possível acessar o servidor na WEB", MessageBoxIcon.Warning)
                 LocaWebSettings = InputBox("Settings:", "JalviRen")

@@ -1,5 +1,5 @@
 ' Stand-in for the fixed web hosts the program reads files from (www.imagens.example,
-' www.vendor-site.example, www.guias-fiscais.example, the settings and update URLs): a plain
+' www.vendor-site.example, www.guias-fiscais.example, the update URLs): a plain
 ' HTTP proxy on 127.0.0.1 that the program reaches through http_proxy. Each GET for
 ' http://<host>/<path> is answered with the file <hosting folder>/<host>/<path>, else 404.
 ' Usage: mono HttpHost.exe <hosting folder> [port, default 8089]
