@@ -181,8 +181,8 @@ Partial Public Class MDIPrincipal
             JalviRenSql = New SqlServerDb(LocaWebSettings)
             If wRecent Then
                 JalviRenSql.Server1 = "JALVIREN01"
-                JalviRenSql.UserId = "sa"
-                JalviRenSql.Password = "<PASSWORD>"
+                JalviRenSql.UserId = System.Configuration.ConfigurationManager.AppSettings("AcessoLocalUserId")
+                JalviRenSql.Password = System.Configuration.ConfigurationManager.AppSettings("AcessoLocalPassword")
             End If
             If My.Computer.Name.ToLower = "servidor01" Then JalviRenSql.Server1 = "servidor01\jalviren"
             JalviRenSql.Open(True, True, True, True)

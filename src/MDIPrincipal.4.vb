@@ -167,8 +167,8 @@ Partial Public Class MDIPrincipal
             JalviRenSql = New SqlServerDb(LocaWebSettings)
             If wAcessoR Then
                 JalviRenSql.Server1 = "JALVIREN01"
-                JalviRenSql.UserId = "sa"
-                JalviRenSql.Password = "<password>"
+                JalviRenSql.UserId = System.Configuration.ConfigurationManager.AppSettings("AcessoLocalUserId")
+                JalviRenSql.Password = System.Configuration.ConfigurationManager.AppSettings("AcessoLocalPassword")
             End If
             If My.Computer.Name.ToLower = "pcserver01" Then
                 JalviRenSql.Server1 = "pcserver01\jalviren"
