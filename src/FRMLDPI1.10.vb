@@ -7,13 +7,14 @@ Partial Public Class FRMLDPI1
     Private Sub RejeitadoBtn_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles RejeitadoBtn.Click
         Dim wCell As DataGridViewCell = DvwPagamentos.CurrentCell
         Try
-            ' A rejection needs exactly one selected row, with the current cell on it.
+            ' A rejection needs exactly one selected row, and that row is the one rejected.
             If Not DvwPagamentos.Visible Or wCell Is Nothing Then Exit Sub
             If DvwPagamentos.SelectedRows.Count = 0 Then
                 FMsg("Indique o pagamento que foi rejeitado", MessageBoxIcon.Exclamation) : Exit Sub
             ElseIf DvwPagamentos.SelectedRows.Count > 1 Then
                 FMsg("Indique uma rejeição de cada vez", MessageBoxIcon.Exclamation) : Exit Sub
             End If
+            wCell = DvwPagamentos.SelectedRows(0).Cells(wCell.ColumnIndex)
             Dim wObs As String = FTexto(DvwPagamentos("obs", wCell.RowIndex).Value, 0)
             Dim wSituacao As Integer = FInteiro(DvwPagamentos("situação", wCell.RowIndex).Value)
             ' Only rows still awaiting return and not yet marked in obs can be rejected. Marked

@@ -109,6 +109,7 @@ Partial Public Class FRMLDPP1
       ElseIf DvwPagamentos.SelectedRows.Count > 1 Then
         FMsg("Indique uma rejeição de cada vez", MessageBoxIcon.Exclamation) : Exit Sub
       End If
+      wDvwCell = DvwPagamentos.SelectedRows(0).Cells(wDvwCell.ColumnIndex)
 
       Dim wObs = FTexto(DvwPagamentos.Item("obs", wDvwCell.RowIndex).Value, 0)
       Dim wSituacao = CInt(FInteiro(DvwPagamentos.Item("situação", wDvwCell.RowIndex).Value))

@@ -130,6 +130,33 @@ Public Class FinanceiroTests
         End Try
     End Sub
 
+    ''' <summary>With the current cell on one row and only the other row selected, the selected row is the one rejected.</summary>
+    <Fact>
+    Public Sub FRMLDPP1_RejeitaALinhaSelecionadaNaoADaCelulaAtual()
+        Dim wAtual = FCreditoMotorista(9118, 911801, LDP.ELdpSituacao.AguardandoRetorno, 50D)
+        Dim wSelecionado = CInt(ProgramaFixture.FEscalar("insert TB_LDP (LdpData, LdpValor, LdpHistorico, LdpMatricula, LdpPrefixo, LdpEmpresa, LdpSituacao, LdpDeposito) select LdpData, 60, 201, LdpMatricula, 9118, 1, 4, 911801 from TB_LDP where LdpLancamento=@p0; select scope_identity()", wAtual))
+        ProgramaFixture.FEscalar("update TB_LDP set LdpBanco=341, LdpRemessa=9 where LdpDeposito=911801")
+        Dim wFrm = FAbrir(Of FRMLDPP1)("TSMLDPP1")
+        Try
+            wFrm.EmpresaCbx.SelectedIndex = 1
+            wFrm.SituacaoCbx.SelectedIndex = LDP.ELdpSituacao.AguardandoRetorno
+            wFrm.PrefixoTxt.Enabled = True
+            wFrm.PrefixoTxt.Text = "9118"
+            ProgramaFixture.FResponder(Sub() ProgramaFixture.SClicar(wFrm.PesquisarBtn))
+            Dim iSelecionado = wFrm.DvwPagamentos.Rows.Cast(Of DataGridViewRow).Single(Function(r) CInt(r.Cells("lançamento").Value) = wSelecionado).Index
+            Dim lMsg = ProgramaFixture.FResponder(Sub()
+                                          wFrm.DvwPagamentos.CurrentCell = wFrm.DvwPagamentos("obs", 1 - iSelecionado)
+                                          wFrm.DvwPagamentos.ClearSelection()
+                                          wFrm.DvwPagamentos.Rows(iSelecionado).Selected = True
+                                          ProgramaFixture.SClicar(wFrm.RejeitadoBtn)
+                                      End Sub)
+            Assert.True(5 = CInt(ProgramaFixture.FEscalar("select LdpSituacao from TB_LDP where LdpLancamento=@p0", wSelecionado)), String.Join(" / ", lMsg))
+            Assert.Equal(4, CInt(ProgramaFixture.FEscalar("select LdpSituacao from TB_LDP where LdpLancamento=@p0", wAtual)))
+        Finally
+            wFrm.Close()
+        End Try
+    End Sub
+
     <Fact>
     Public Sub FRMCRFC5_ListaCorridasFaturadasSemRD()
         ProgramaFixture.FEscalar("delete TB_CRF where CrfPrestador=9113")
@@ -185,6 +212,31 @@ Public Class FinanceiroTests
             Assert.Equal("rejeitado", wFrm.DvwPagamentos("obs", 0).Value)
             Assert.Equal("RJ", ProgramaFixture.FEscalar("select LdpMotivoRejeicao from TB_LDP where LdpLancamento=@p0 and LdpSituacao=5", wLancamento))
             Assert.Equal(1, CInt(ProgramaFixture.FEscalar("select count(1) from TB_OCR where OcrTabela='TB_LDP' and OcrChave=@p0", $"1,201,{wLancamento}")))
+        Finally
+            wFrm.Close()
+        End Try
+    End Sub
+
+    ''' <summary>With the current cell on one row and only the other row selected, the selected row is the one rejected.</summary>
+    <Fact>
+    Public Sub FRMLDPI1_RejeitaALinhaSelecionadaNaoADaCelulaAtual()
+        Dim wAtual = FLancamento(91105, LDP.ELdpSituacao.AguardandoRetorno, 70D)
+        Dim wSelecionado = CInt(ProgramaFixture.FEscalar("insert TB_LDP (LdpData, LdpValor, LdpHistorico, LdpCadastro, LdpEmpresa, LdpSituacao, LdpTipoPix, LdpChavePix, LdpDeposito) values (@p0, 80, 201, 91105, 1, 4, 23, '11144477735', 1); select scope_identity()", Today))
+        ProgramaFixture.FEscalar("update TB_LDP set LdpCtaConta=91105, LdpRemessa=8 where LdpCadastro=91105")
+        Dim wFrm = FAbrir(Of FRMLDPI1)("TSMLDPI1")
+        Try
+            wFrm.SituacaoCbx.SelectedIndex = LDP.ELdpSituacao.AguardandoRetorno
+            wFrm.CadastroTxt.Text = "91105"
+            ProgramaFixture.FResponder(Sub() ProgramaFixture.SClicar(wFrm.PesquisarBtn))
+            Dim iSelecionado = wFrm.DvwPagamentos.Rows.Cast(Of DataGridViewRow).Single(Function(r) CInt(r.Cells("lançamento").Value) = wSelecionado).Index
+            Dim lMsg = ProgramaFixture.FResponder(Sub()
+                                          wFrm.DvwPagamentos.CurrentCell = wFrm.DvwPagamentos("obs", 1 - iSelecionado)
+                                          wFrm.DvwPagamentos.ClearSelection()
+                                          wFrm.DvwPagamentos.Rows(iSelecionado).Selected = True
+                                          ProgramaFixture.SClicar(wFrm.RejeitadoBtn)
+                                      End Sub)
+            Assert.True(5 = CInt(ProgramaFixture.FEscalar("select LdpSituacao from TB_LDP where LdpLancamento=@p0", wSelecionado)), String.Join(" / ", lMsg))
+            Assert.Equal(4, CInt(ProgramaFixture.FEscalar("select LdpSituacao from TB_LDP where LdpLancamento=@p0", wAtual)))
         Finally
             wFrm.Close()
         End Try
