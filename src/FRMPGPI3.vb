@@ -232,6 +232,7 @@ Public Class FRMPGPI3
             ' form cleared with nothing enabled.
             wEmpresa = Val(EmpresaCbx.SelectedItem)
             wCodigoEmpresa = 0
+            wUltimoMotoristaExportado = 0
             CodigoEmpresaTxt.Text = ""
             IdFolhaTxt.Text = ""
             NomeTxt.Text = ""

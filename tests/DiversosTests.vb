@@ -103,6 +103,29 @@ Public Class DiversosTests
         End Try
     End Sub
 
+    ''' <summary>Company 1 has exported its drivers up to ID folha 5 and company 2 none: after switching to company 2, its export starts from the first ID.</summary>
+    <Fact>
+    Public Sub FRMPGPI3_EmpresaSemUltimoExportadoExportaDesdeOPrimeiroId()
+        Dim wMatricula = FInteiro(ProgramaFixture.FEscalar("insert TB_MTR (MtrNome, MtrPrefixo, MtrCpfCnpj, MtrInss) values ('Motorista Empresa 2', 715, 11122233396, 7654321) select scope_identity()"))
+        ProgramaFixture.FEscalar("insert TB_OCR (OcrTabela, OcrChave, OcrDataHora, OcrUsuario, OcrOcorrencia) values ('TB_MTR', @p0, sysdatetime(), 'Demo', '3')", $"IdFolha Matricula {wMatricula} Empresa 2")
+        Dim aAntes = {ProgramaFixture.Configurar("FRMPGPI3-último motorista exportado empresa 1", "5"), ProgramaFixture.Configurar("FRMPGPI3-Código da empresa 2 para exportação", "78")}
+        Dim aEmpresa0 = aEmpresa
+        aEmpresa = aEmpresa.Append("2-Outra").ToArray
+        Dim wFrm = FAbrir(Of FRMPGPI3)("TSMPGPI3")
+        Try
+            FMensagens(Sub() wFrm.EmpresaCbx.SelectedIndex = 1)
+            ProgramaFixture.SClicar(wFrm.SairBtn) : wFrm.EmpresaCbx.SelectedIndex = 2
+            Dim lMsg = ProgramaFixture.FResponder(Sub() ProgramaFixture.SClicar(wFrm.ExportarMotoristasBtn), "", DialogResult.Yes)
+            Assert.True("3" = FOcrSelect("FRMPGPI3-último motorista exportado empresa 2"), String.Join(" / ", lMsg))
+        Finally
+            ProgramaFixture.SFechar(wFrm)
+            aEmpresa = aEmpresa0
+            ProgramaFixture.Configurar("FRMPGPI3-último motorista exportado empresa 1", aAntes(0))
+            ProgramaFixture.Configurar("FRMPGPI3-Código da empresa 2 para exportação", aAntes(1))
+            ProgramaFixture.Configurar("FRMPGPI3-último motorista exportado empresa 2", "")
+        End Try
+    End Sub
+
     <Fact>
     Public Sub FRMPGPI2_AbreComOTitulo()
         Dim wFrm = FAbrir(Of FRMPGPI2)("TSMPGPI2")
