@@ -477,9 +477,10 @@ Public Class FRMPGPI1
                     'Verficar erros
                     '1 - Existem corridas com prefixos inexistentes
                     aQrusSemUnidade(1) = String.Format(aQrusSemUnidade(0), vbCrLf, FSqlData(nRecebimentoDe, ","), FSqlData(nRecebimentoAte, ","))
-                    ' If rows come back, the TB_OCR record has already been inserted above, but no
-                    ' invoice has been stamped yet.
+                    ' If rows come back, no invoice has been stamped yet, so the TB_OCR record
+                    ' inserted above is deleted again and the repasse can be made once they are mended.
                     If FDvwFill(Me, DvwErros, aQrusSemUnidade) Then
+                        Using wCmd As New SqlCommand("delete TB_OCR where OcrTabela='DIVERSOS' and OcrChave=@Chave", JalviRenSql.Connection) : wCmd.Parameters.AddWithValue("@Chave", wChave) : wCmd.ExecuteNonQuery() : End Using
                         FMsg("Existem corridas com prefixos inexistentes", MessageBoxIcon.Exclamation)
                         Exit Sub
                     End If

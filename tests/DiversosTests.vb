@@ -70,6 +70,34 @@ Public Class DiversosTests
         End Try
     End Sub
 
+    ''' <summary>A new repasse refused for a ride without a unit leaves no repasse behind: once the ride has its unit, the same repasse is made.</summary>
+    <Fact>
+    Public Sub FRMPGPI1_RepasseRecusadoPorCorridaSemUnidadePodeSerRefeito()
+        Dim wMatricula = FInteiro(ProgramaFixture.FEscalar("insert TB_MTR (MtrNome, MtrPrefixo, MtrCpfCnpj, MtrInss) values ('Motorista Sem Unidade', 716, 11122233396, 1234567) select scope_identity()"))
+        Dim wRd = FInteiro(ProgramaFixture.FEscalar("insert TB_DPT (DptTpDepositante, DptDtDeposito, DptMatricula, DptPrefixo, DptSituacao, DptEmpresa) values (1, '2001-04-01', @p0, 716, 2, 1) select scope_identity()", wMatricula))
+        ProgramaFixture.FEscalar("insert TB_FTR (FtrEmpresa, FtrFatura, FtrContrato, FtrQtBoletos, FtrVrCorridas) values (1, 912002, 1, 1, 90.00)")
+        ProgramaFixture.FEscalar("insert TB_DBT (DbtEmpresa, DbtTipo, DbtDocumento, DbtSituacao, DbtPagamento, DbtVrDebito) values (1, 1, 912002, 2, '2001-04-15', 90.00)")
+        ProgramaFixture.FEscalar("insert TB_CRF (CrfPrestador, CrfTipoQru, CrfQru, CrfDeposito, CrfSituacao, CrfFatura, CrfVrCorrida, CrfPrefixo, CrfContrato, CrfData, CrfInicio) values (1, 1, 912002, @p0, 5, 912002, 90.00, 716, 1, '2001-03-20', '08:30')", wRd)
+        Dim wFrm = FAbrir(Of FRMPGPI1)("TSMPGPI1")
+        Dim SGerar As Action = Sub()
+                                   wFrm.DvwFaturas.SelectionMode = DataGridViewSelectionMode.FullRowSelect : wFrm.DvwResumo.SelectionMode = DataGridViewSelectionMode.FullRowSelect
+                                   wFrm.NovoRepasseChk.Checked = True
+                                   wFrm.RepassePkr.Value = #5/10/2001#
+                                   wFrm.QtFaturasTxt.Text = "1" : wFrm.VrFaturasTxt.Text = "90,00"
+                                   wFrm.PesquisarBtn.PerformClick()
+                               End Sub
+        Try
+            Dim lMsg = FMensagens(SGerar)
+            Assert.True(lMsg.Any(Function(m) m.Contains("corridas com prefixos inexistentes")), String.Join(" / ", lMsg))
+            ProgramaFixture.FEscalar("update TB_CRF set CrfUnidade=@p0 where CrfFatura=912002", wMatricula)
+            lMsg = FMensagens(SGerar)
+            Assert.True(2001051 = FInteiro(ProgramaFixture.FEscalar("select FtrRepasse from TB_FTR where FtrFatura=912002")), String.Join(" / ", lMsg))
+        Finally
+            ProgramaFixture.SFechar(wFrm)
+            ProgramaFixture.FEscalar("delete TB_OCR where OcrTabela='DIVERSOS' and OcrChave='FRMPGPI1-repasse 2001-05-10'")
+        End Try
+    End Sub
+
     ' ---- T07 Repasse / Fechamento (FRMPGPI3) ----
 
     <Fact>
