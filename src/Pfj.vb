@@ -310,7 +310,7 @@ Public Class PFJ
             "                                  PfjInss=@Inss, PfjTitulo=@Titulo, PfjNome=@Nome, PfjNomeFantasia=@NomeFantasia, PfjEndereco=@Endereco, PfjNumero=@Numero, PfjComplemento=@Complemento,{0}" +
             "                                  PfjBairro=@Bairro, PfjCidade=@Cidade, PfjEstado=@Estado, PfjCep=@Cep, PfjPais=@Pais, PfjDdi=@Ddi, PfjDdd=@Ddd, PfjCelular=@Celular, PfjWhatsApp=@WhatsApp,{0}" +
             "                                  PfjSkype=@Skype, PfjTelefone=@Telefone, PfjEmail=@Email, PfjContato=@Contato, PfjAtividade=@Atividade, PfjNascimento=@Nascimento, PfjEstadoCivil=@EstadoCivil,{0}" +
-            "                                  PfjSituacao=@Situacao, PfjAlteradoPor=@AlteradoPor, PfjAlteradoEm=@AlteradoEm where PfjCadastro=@Cadastro{0}{0}" +
+            "                                  PfjInicio=@Inicio, PfjTermino=@Termino, PfjTipoPix=@TipoPix, PfjChavePix=@ChavePix, PfjSituacao=@Situacao, PfjObs=@Obs, PfjAlteradoPor=@AlteradoPor, PfjAlteradoEm=@AlteradoEm where PfjCadastro=@Cadastro{0}{0}" +
             "                insert TB_OCR (OcrTabela, OcrChave, OcrDataHora, OcrUsuario, OcrOcorrencia) values (@OcrTabela, @OcrChave, @AlteradoEm, @AlteradoPor, @OcrOcorrencia){0}{0}" +
             "                select ''[status]{0}" +
             "            end{0}" +

@@ -69,6 +69,16 @@ Public Class CadastrosQrusTests
     End Sub
 
     <Fact>
+    Public Sub PFJ_FUpdateGravaInicioTerminoPixEObs()
+        Dim wCadastro = 900000 + CInt(wSufixo) Mod 90000
+        ProgramaFixture.FEscalar("insert TB_PFJ (PfjCadastro, PfjGrupo, PfjPessoa, PfjNome, PfjAlteradoEm) values (@p0, 4, 1, 'Pessoa Alterada', '2024-01-02 03:04:05')", wCadastro)
+        Dim cLido As New PFJ(wCadastro)
+        Dim cPFJ As New PFJ(wCadastro) With {.Inicio = #2024-02-01#, .Termino = #2024-12-31#, .TipoPix = 2, .ChavePix = "pix@cooperativa.example", .Obs = "nota", .AlteradoPor = "Demo"}
+        Assert.Equal("", PFJ.FUpdate(cPFJ, cLido))
+        Assert.Equal("2024-02-01|2024-12-31|2|pix@cooperativa.example|nota", ProgramaFixture.FEscalar("select convert(varchar(10), PfjInicio, 120)+'|'+convert(varchar(10), PfjTermino, 120)+'|'+convert(varchar(3), PfjTipoPix)+'|'+PfjChavePix+'|'+PfjObs from TB_PFJ where PfjCadastro=@p0", wCadastro))
+    End Sub
+
+    <Fact>
     Public Sub FRMPFJI2_CpfNaoEncontradoAbreNovoEGravaNoGrupoPadrao()
         STipos()
         Dim wAntes = ProgramaFixture.Configurar("FRMLDPI1-Grupo padrão pagamento favorecidos", "4")
