@@ -119,7 +119,8 @@ Partial Public Class FRMDPTI3
             ' wBitMap keeps the rotated or cropped image, so it can still be saved after the
             ' picture box is reloaded.
             wBitMap = BoletoPbx.Image
-            BoletoPbx.Load("http://www.imagens.example/logo.png")
+            ' Reloading the box releases the local file; a logo host that fails does not stop the save.
+            Try : BoletoPbx.Load("http://www.imagens.example/logo.png") : Catch : End Try
             wBitMap.Save(wArquivoLocal)
             ' Shows the image again from the saved file.
             ExibirImagem("arquivo", iRowIndexImagemExibida)

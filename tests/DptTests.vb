@@ -100,6 +100,27 @@ Public Class DptTests
         wFrm.Close()
     End Sub
 
+    ''' <summary>FRMDPTI3's Girar turns the local slip image shown and writes it back to its file.</summary>
+    <Fact>
+    Public Sub FRMDPTI3_GirarGravaAImagemNoArquivo()
+        Dim wArquivo = IO.Path.Combine(wpPastaDocumentos, "boleto-girar.png")
+        Using wBmp As New Bitmap(40, 20) : wBmp.Save(wArquivo, Imaging.ImageFormat.Png) : End Using
+        Dim wFrm = FAbrir(Of FRMDPTI3)("TSMDPTI3")
+        Try
+            FDvwCreate(wFrm.DvwCorridas, GetType(FRMDPTI3).GetField("aDvwCorridas", BF).GetValue(wFrm), True, "UpLoad de imagens")
+            GetType(FRMDPTI3).GetMethod("PreencherDvwCorridas", BF).Invoke(wFrm, {New String() {wArquivo}})
+            Dim lMsg = FResponder(Sub()
+                                      GetType(FRMDPTI3).GetMethod("ExibirImagem", BF).Invoke(wFrm, {"arquivo", 0})
+                                      SClicar(wFrm.GirarBtn)
+                                  End Sub)
+            Using wImg = Image.FromStream(New IO.MemoryStream(IO.File.ReadAllBytes(wArquivo)))
+                Assert.True(wImg.Width = 20 AndAlso wImg.Height = 40, String.Join(" / ", lMsg))
+            End Using
+        Finally
+            SFechar(wFrm)
+        End Try
+    End Sub
+
     ''' <summary>FRMDPTI3's undo of a payment release whose image upload failed (its SQL as GravarBtn formats it): it releases the ride of prestador 2 and its image again, and an invoiced ride keeps its situation.</summary>
     <Fact>
     Public Sub FRMDPTI3_UploadFalhoDesfazALiberacaoDaCorrida()
