@@ -35,7 +35,7 @@ Partial Public Class FRMFTRC1
             Dim YCodigoBarraClass$ = If(UtilizarFonteCiaItft, "class='CodigoBarra' ", "")
 
             'Variáveis zeradas para todos, quando já há uma fatura gravada na tabela FTR
-            wQtBoletosBancarios = 0 : wContaRegistro = 0 : wPcMoraDiferenciada = 0 : cCtaRegistro = New CTA
+            wQtBoletosBancarios = 0 : wContaRegistro = 0 : wPcMoraDiferenciada = 0 : cCtaRegistro = New CTA : cCTA = New CTA
 
             'Tratamento de data de pagamento, caso preenchida, típica para cobrança Bradesco/BEC
             RemoveHandler DvwBoletos.CurrentCellChanged, AddressOf DvwBoletos_CurrentCellChanged
@@ -306,13 +306,13 @@ Partial Public Class FRMFTRC1
                                             wPcMoraDiferenciada = Fdecimal(FOcrSelect($"Cobrança conta {cCtaRegistro.Conta} / mora diferenciada")) / 100 / 30
                                             'Recalculo da Mora (a mora pode ser diferenciada por conta)
                                             wFtrPcMora = Fdecimal(DvwFaturas.Item("% mora", iFatura).Value) / 30 / 100
-                                            ' The account's differentiated rate replaces the
-                                            ' invoice rate only when both are positive, so an
-                                            ' invoice with zero mora keeps zero. Example: grid 3%
-                                            ' (0.001/day) with an account setting of 6% uses
-                                            ' 0.002/day.
-                                            If wFtrPcMora > 0 And wPcMoraDiferenciada > 0 Then wFtrPcMora = wPcMoraDiferenciada
                                         End If
+                                        ' The account's differentiated rate replaces the
+                                        ' invoice rate only when both are positive, so an
+                                        ' invoice with zero mora keeps zero. Example: grid 3%
+                                        ' (0.001/day) with an account setting of 6% uses
+                                        ' 0.002/day.
+                                        If wFtrPcMora > 0 And wPcMoraDiferenciada > 0 Then wFtrPcMora = wPcMoraDiferenciada
 
                                         FMontarBoleto(I, BoletosHtml)
                                         BoletosHtml.Append(FimDoHtml)

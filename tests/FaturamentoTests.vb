@@ -278,6 +278,37 @@ Public Class FaturamentoTests
         End Try
     End Sub
 
+    ''' <summary>Two registered invoices of a contract on the same account with a differentiated mora (6% on account 10, 3% on the invoices): every slip, printed once or again, charges 6%.</summary>
+    <Fact>
+    Public Sub FRMFTRC1_BoletosNaMesmaContaUsamAMoraDiferenciada()
+        SCriar(94823)
+        FSql("delete TB_FTR where FtrFatura=94824 delete TB_DBT where DbtDocumento=94824")
+        FSql("insert TB_FTR (FtrEmpresa, FtrFatura, FtrContrato, FtrQtBoletos, FtrVrLiquido, FtrSituacao, FtrFaturamento, FtrVencimento, FtrDtHrAlt) select 1, 94824, 94823, 0, 80, 1, FtrFaturamento, FtrVencimento, FtrDtHrAlt from TB_FTR where FtrFatura=94823")
+        FSql("insert TB_DBT (DbtEmpresa, DbtTipo, DbtDocumento, DbtSituacao, DbtVrDebito, DbtVencimento, DbtDtHrAlt) select 1, 1, 94824, 1, 80, DbtVencimento, DbtDtHrAlt from TB_DBT where DbtDocumento=94823")
+        FSql("update TB_FTR set FtrPcMora=3 where FtrContrato=94823 update TB_DBT set DbtRegistrado=1, DbtConta=10 where DbtDocumento in (94823, 94824)")
+        Dim wAntes = ProgramaFixture.Configurar("Cobrança conta 10 / mora diferenciada", "6")
+        Dim wFrm = FPesquisarFatura(94823)
+        Try
+            wFrm.PesquisarPorCbx.SelectedIndex = 0 : wFrm.ContratoFaturaTxt.Text = "94823"
+            Dim lPesq = ProgramaFixture.FResponder(Sub() ProgramaFixture.SClicar(wFrm.PesquisarBtn), wBotao:=DialogResult.Yes)
+            Assert.True(wFrm.DvwFaturas.RowCount = 2, String.Join(" / ", lPesq))
+            For iVez = 1 To 2
+                wFrm.DvwFaturas.Rows(0).Selected = True : wFrm.DvwFaturas.Rows(1).Selected = True
+                Dim lMsg = ProgramaFixture.FResponder(Sub() ProgramaFixture.SClicar(wFrm.ImprimirGerarPdfBtn), wBotao:=DialogResult.No)
+                For Each wFatura In {94823, 94824}
+                    Dim wUrl = FTexto(FFtr("FtrUrlBoleto", wFatura), 0)
+                    Assert.True(wUrl <> "", String.Join(" / ", lMsg))
+                    Dim wBoleto = IO.File.ReadAllText(IO.Path.Combine(Environment.GetEnvironmentVariable("SOLNOLOR_HOST"), wUrl))
+                    Assert.True(wBoleto.Contains("mora di&aacute;ria de R$ 0,16"), $"{iVez}ª impressão, fatura {wFatura}: {wBoleto.Substring(Math.Max(0, wBoleto.IndexOf("mora di")), 40)}")
+                    FSql("update TB_FTR set FtrUrlBoleto=null where FtrFatura=@p0", wFatura)
+                Next
+            Next
+        Finally
+            wFrm.Close()
+            ProgramaFixture.Configurar("Cobrança conta 10 / mora diferenciada", wAntes)
+        End Try
+    End Sub
+
     Private Shared Sub SHistorico(wHistorico As Integer, wTitulo As String)
         FSql("delete TB_HTR where HtrHistorico=@p0", wHistorico)
         FSql("insert TB_HTR (HtrHistorico, HtrNome, HtrTitulo, HtrTipo, HtrSituacao) values (@p0, @p1, @p1, 'C', 1)", wHistorico, wTitulo)
