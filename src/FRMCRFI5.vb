@@ -127,7 +127,7 @@ Public Class FRMCRFI5
             ElseIf DataAtePkr.Visible Then
                 wWhere = String.Format("where CrfData<={0}", Funções.FSqlData(DataAtePkr.Value, ""))
             Else
-                wWhere = ""
+                wWhere = "where 1=1"
             End If
             ' The count is run first. When it is zero, the three summary grids are not refilled
             ' and keep their previous rows.

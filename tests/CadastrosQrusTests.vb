@@ -176,6 +176,22 @@ Public Class CadastrosQrusTests
     End Sub
 
     <Fact>
+    Public Sub FRMCRFI5_SemPeriodoResumePrefixosEContratos()
+        ProgramaFixture.FEscalar("delete TB_CRF where CrfPrestador=1 and CrfTipoQru=9 and CrfQru=915051001 insert TB_CRF (CrfPrestador, CrfTipoQru, CrfQru, CrfContrato, CrfData, CrfVrCorrida, CrfSituacao, CrfPrefixo) values (1, 9, 915051001, 915051, '1998-02-10', 25.00, 2, 751)")
+        Dim wFrm As FRMCRFI5 = CType(ProgramaFixture.FAbrir("TSMCRFI5"), FRMCRFI5)
+        Try
+            Dim lMsg = ProgramaFixture.FResponder(Sub()
+                                                      ProgramaFixture.SClicar(wFrm.DataDeLbl) : ProgramaFixture.SClicar(wFrm.DataAteLbl)
+                                                      ProgramaFixture.SClicar(wFrm.PesquisarQrusBtn)
+                                                  End Sub)
+            Assert.False(wFrm.IsDisposed, String.Join(" / ", lMsg))
+            Assert.Contains(wFrm.DvwContratos.Rows.Cast(Of DataGridViewRow), Function(r) FInteiro(r.Cells("contrato").Value) = 915051)
+        Finally
+            ProgramaFixture.SFechar(wFrm)
+        End Try
+    End Sub
+
+    <Fact>
     Public Sub FRMCRFI7_PendentesListaCorridasWappaComPrevisao()
         Dim wQru = 850000000 + CInt(wSufixo)
         ProgramaFixture.FEscalar("insert TB_CRF (CrfPrestador, CrfTipoQru, CrfQru, CrfData, CrfVrCorrida, CrfContrato, CrfSituacao, CrfCc, CrfPrefixo) values (1, 7, @p0, @p1, 41, 5555, 3, @p2, 101)", wQru, Today, $"{Today:dd/MM/yyyy} (previsão)")
