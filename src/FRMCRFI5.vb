@@ -300,6 +300,7 @@ Public Class FRMCRFI5
         Dim wMessage As String
         Dim wMessages As New System.Text.StringBuilder
         Dim wCont As Integer
+        Dim wFalha As Date = Date.MaxValue
         Try
             wPrimeiraAtualizacao = Funções.FOcrSelect("DIVERSOS", "Taxi Machine importado até", Publico.JalviRenSql.Connection, False, "")
             ' If the stored checkpoint is missing or unparsable, PrimeiraAtualizacao becomes
@@ -340,11 +341,12 @@ Public Class FRMCRFI5
                         wMessage = TaxiMachine.AtualizarCorrida(1, Publico.lEmpresaDados(1).TipoQru, Corrida)
                         If wMessage <> "" Then
                             wMessages.Append(If(wMessages.Length = 0, "", ", ") & Corrida.Os)
+                            If Corrida.UltimaAtualizacaoOs < wFalha Then wFalha = Corrida.UltimaAtualizacaoOs
                         End If
                         'VERIFICA SE A CORRIDA/OS NÃO É A MAIOR ATUALMENTE IMPORTADA
                         If Corrida.UltimaAtualizacaoOs > UltimaAtualizacao Then
-                            ' This runs whether or not AtualizarCorrida reported a failure, so an
-                            ' OS listed as failed still moves the checkpoint forward.
+                            ' This runs for an OS listed as failed too; the checkpoint is brought
+                            ' back before the oldest failed OS once all rows are read.
                             UltimaAtualizacao = Corrida.UltimaAtualizacaoOs
                         End If
                     Else
@@ -353,6 +355,9 @@ Public Class FRMCRFI5
                 Next Row
             Next Table
             'GRAVA A DATA DA ÚLTIMA ATUALIZAÇÃO IMPORTADA
+            ' The service sends the rides updated after the checkpoint, so one second before the
+            ' oldest OS that failed to save has it requested again on the next import.
+            If UltimaAtualizacao >= wFalha Then UltimaAtualizacao = wFalha.AddSeconds(-1)
             Funções.FOcrUpdate("DIVERSOS", "Taxi Machine importado até", Publico.wpLogin, UltimaAtualizacao.ToString, Publico.JalviRenSql.Connection)
             If wMessages.Length = 0 Then
                 JalviRenFuncoes.FTxtTextoCor(StatusTxt, "Importação concluída com sucesso", Color.LightGreen, True)

@@ -176,6 +176,23 @@ Public Class CadastrosQrusTests
     End Sub
 
     <Fact>
+    Public Sub FRMCRFI5_CorridasNaoGravadasSaoPedidasDeNovo()
+        Dim wAntes = ProgramaFixture.Configurar("Taxi Machine importado até", "01/03/2024 00:00:00")
+        Dim wTipoQru = lEmpresaDados(1).TipoQru
+        Dim wFrm As FRMCRFI5 = CType(ProgramaFixture.FAbrir("TSMCRFI5"), FRMCRFI5)
+        Try
+            ' A company with no QRU type: no ride can be written.
+            lEmpresaDados(1).TipoQru = 0
+            Dim lMsg = ProgramaFixture.FResponder(Sub() ProgramaFixture.SClicar(wFrm.QrusBtn))
+            Assert.True(CDate(FOcrSelect("Taxi Machine importado até")) < #3/4/2024 9:40:00 AM#, $"{FOcrSelect("Taxi Machine importado até")} {String.Join(" / ", lMsg)}")
+        Finally
+            lEmpresaDados(1).TipoQru = wTipoQru
+            wFrm.Close()
+            ProgramaFixture.Configurar("Taxi Machine importado até", wAntes)
+        End Try
+    End Sub
+
+    <Fact>
     Public Sub FRMCRFI5_SemPeriodoResumePrefixosEContratos()
         ProgramaFixture.FEscalar("delete TB_CRF where CrfPrestador=1 and CrfTipoQru=9 and CrfQru=915051001 insert TB_CRF (CrfPrestador, CrfTipoQru, CrfQru, CrfContrato, CrfData, CrfVrCorrida, CrfSituacao, CrfPrefixo) values (1, 9, 915051001, 915051, '1998-02-10', 25.00, 2, 751)")
         Dim wFrm As FRMCRFI5 = CType(ProgramaFixture.FAbrir("TSMCRFI5"), FRMCRFI5)
