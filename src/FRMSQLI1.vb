@@ -134,9 +134,13 @@ Public Class FRMSQLI1
             aDadosSalvos(4) = ScriptOfd.FileName
 
             Dim wComando, wLinhaStr As String
-            wLinhaDe = 169
-            wLinhaAte = 673
+            wLinhaDe = FInteiro(LinhaDeTxt.Text)
+            wLinhaAte = FInteiro(LinhaAteTxt.Text)
             sr = New IO.StreamReader(ScriptOfd.FileName)
+            ' Lines before the start line are read only to move the reader forward.
+            For i = 1 To wLinhaDe - 1
+                sr.ReadLine()
+            Next i
             Do
 
                 wComando = ""

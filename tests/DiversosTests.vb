@@ -304,6 +304,31 @@ Public Class DiversosTests
         End Try
     End Sub
 
+    ' ---- Importa tabelas a partir de scripts (FRMSQLI1, opened by no menu) ----
+
+    <Fact>
+    Public Sub FRMSQLI1_ProcessaOScriptAPartirDaLinhaInformada()
+        Dim wScript = Path.Combine(wpPastaDocumentos, "sqli1-script.sql")
+        File.WriteAllLines(wScript, {1, 2, 3}.Select(Function(i) $"insert TB_OCR (OcrTabela, OcrChave, OcrDataHora) values ('DIVERSOS', 'FRMSQLI1 linha {i}', getdate())"))
+        ProgramaFixture.FEscalar("delete TB_OCR where OcrChave like 'FRMSQLI1 linha %'")
+        ' A child of the main window before Show, as AbrirForm opens screens: its Load making it one during Show breaks Mono's MDI.
+        Dim wFrm As New FRMSQLI1 With {.MdiParent = SolnoLor.My.MyProject.Forms.MDIPrincipal}
+        Try
+            Dim lMsg = ProgramaFixture.FResponder(Sub()
+                                                      wFrm.Show()
+                                                      wFrm.LinhaDeTxt.Text = "2"
+                                                      ProgramaFixture.SClicar(wFrm.ScriptBtn)
+                                                  End Sub, wArquivo:=wScript)
+            wFrm.ServidorTxt.Text = ProgramaFixture.Servidor : wFrm.DataBaseTxt.Text = ProgramaFixture.Banco : wFrm.UsuarioTxt.Text = "sa" : wFrm.SenhaTxt.Text = "demo"
+            lMsg.AddRange(ProgramaFixture.FResponder(Sub() ProgramaFixture.SClicar(wFrm.ProcessarBtn)))
+            Assert.True(FInteiro(ProgramaFixture.FEscalar("select count(1) from TB_OCR where OcrChave in ('FRMSQLI1 linha 2', 'FRMSQLI1 linha 3')")) = 2, $"{wFrm.StatusTxt.Text} {String.Join(" / ", lMsg)}")
+            Assert.Equal(0L, FInteiro(ProgramaFixture.FEscalar("select count(1) from TB_OCR where OcrChave='FRMSQLI1 linha 1'")))
+        Finally
+            ProgramaFixture.SFechar(wFrm)
+            ProgramaFixture.FEscalar("delete TB_OCR where OcrChave like 'FRMSQLI1 linha %'")
+        End Try
+    End Sub
+
     ' ---- T07/T09/T10 Enviar/receber documentos (FRMDMRM1), through the FTP stand-in ----
 
     <Fact>
