@@ -130,6 +130,19 @@ Public Class FinanceiroTests
         End Try
     End Sub
 
+    ''' <summary>Puts the current cell on wAtual's row, selects only wSelecionado's row and rejects: wSelecionado becomes 5, wAtual stays 4.</summary>
+    Private Shared Sub SRejeitarOSelecionado(wDvw As DataGridView, wRejeitadoBtn As Button, wSelecionado As Integer, wAtual As Integer)
+        Dim iSelecionado = wDvw.Rows.Cast(Of DataGridViewRow).Single(Function(r) CInt(r.Cells("lançamento").Value) = wSelecionado).Index
+        Dim lMsg = ProgramaFixture.FResponder(Sub()
+                                                  wDvw.CurrentCell = wDvw("obs", 1 - iSelecionado)
+                                                  wDvw.ClearSelection()
+                                                  wDvw.Rows(iSelecionado).Selected = True
+                                                  ProgramaFixture.SClicar(wRejeitadoBtn)
+                                              End Sub)
+        Assert.True(5 = CInt(ProgramaFixture.FEscalar("select LdpSituacao from TB_LDP where LdpLancamento=@p0", wSelecionado)), String.Join(" / ", lMsg))
+        Assert.Equal(4, CInt(ProgramaFixture.FEscalar("select LdpSituacao from TB_LDP where LdpLancamento=@p0", wAtual)))
+    End Sub
+
     ''' <summary>With the current cell on one row and only the other row selected, the selected row is the one rejected.</summary>
     <Fact>
     Public Sub FRMLDPP1_RejeitaALinhaSelecionadaNaoADaCelulaAtual()
@@ -143,15 +156,7 @@ Public Class FinanceiroTests
             wFrm.PrefixoTxt.Enabled = True
             wFrm.PrefixoTxt.Text = "9118"
             ProgramaFixture.FResponder(Sub() ProgramaFixture.SClicar(wFrm.PesquisarBtn))
-            Dim iSelecionado = wFrm.DvwPagamentos.Rows.Cast(Of DataGridViewRow).Single(Function(r) CInt(r.Cells("lançamento").Value) = wSelecionado).Index
-            Dim lMsg = ProgramaFixture.FResponder(Sub()
-                                          wFrm.DvwPagamentos.CurrentCell = wFrm.DvwPagamentos("obs", 1 - iSelecionado)
-                                          wFrm.DvwPagamentos.ClearSelection()
-                                          wFrm.DvwPagamentos.Rows(iSelecionado).Selected = True
-                                          ProgramaFixture.SClicar(wFrm.RejeitadoBtn)
-                                      End Sub)
-            Assert.True(5 = CInt(ProgramaFixture.FEscalar("select LdpSituacao from TB_LDP where LdpLancamento=@p0", wSelecionado)), String.Join(" / ", lMsg))
-            Assert.Equal(4, CInt(ProgramaFixture.FEscalar("select LdpSituacao from TB_LDP where LdpLancamento=@p0", wAtual)))
+            SRejeitarOSelecionado(wFrm.DvwPagamentos, wFrm.RejeitadoBtn, wSelecionado, wAtual)
         Finally
             wFrm.Close()
         End Try
@@ -228,15 +233,7 @@ Public Class FinanceiroTests
             wFrm.SituacaoCbx.SelectedIndex = LDP.ELdpSituacao.AguardandoRetorno
             wFrm.CadastroTxt.Text = "91105"
             ProgramaFixture.FResponder(Sub() ProgramaFixture.SClicar(wFrm.PesquisarBtn))
-            Dim iSelecionado = wFrm.DvwPagamentos.Rows.Cast(Of DataGridViewRow).Single(Function(r) CInt(r.Cells("lançamento").Value) = wSelecionado).Index
-            Dim lMsg = ProgramaFixture.FResponder(Sub()
-                                          wFrm.DvwPagamentos.CurrentCell = wFrm.DvwPagamentos("obs", 1 - iSelecionado)
-                                          wFrm.DvwPagamentos.ClearSelection()
-                                          wFrm.DvwPagamentos.Rows(iSelecionado).Selected = True
-                                          ProgramaFixture.SClicar(wFrm.RejeitadoBtn)
-                                      End Sub)
-            Assert.True(5 = CInt(ProgramaFixture.FEscalar("select LdpSituacao from TB_LDP where LdpLancamento=@p0", wSelecionado)), String.Join(" / ", lMsg))
-            Assert.Equal(4, CInt(ProgramaFixture.FEscalar("select LdpSituacao from TB_LDP where LdpLancamento=@p0", wAtual)))
+            SRejeitarOSelecionado(wFrm.DvwPagamentos, wFrm.RejeitadoBtn, wSelecionado, wAtual)
         Finally
             wFrm.Close()
         End Try
