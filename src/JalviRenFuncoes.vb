@@ -1616,10 +1616,6 @@ Module JalviRenFuncoes
                     End Using
                 End Using
             End Using
-
-            'ok bad paper size
-            HtmlConverter.ConvertToPdf(New FileInfo(wArquivoHtml), New FileInfo(wArquivoPdf), New ConverterProperties())
-            FGerarPdf = True
         Catch ex As Exception
             FMsg($"Não foi possível gerar o PDF:{L}{L}ERRO: {Err.Description}")
         End Try
