@@ -1631,7 +1631,7 @@ Module JalviRenFuncoes
             Using destination = New PdfWriter(wArquivoPdf) ' destination
                 Using pdfDoc As PdfDocument = New PdfDocument(destination)
                     pdfDoc.SetDefaultPageSize(Size)
-                    HtmlConverter.ConvertToPdf(wStringHtml.ToString(), destination)
+                    HtmlConverter.ConvertToPdf(wStringHtml.ToString(), pdfDoc, New ConverterProperties())
                     FGerarPdf = True
                 End Using
             End Using

@@ -37,6 +37,15 @@ Public Class ForaTests
     End Sub
 
     <Fact>
+    Public Sub FGerarPdfDoTextoGravaOPdfNoTamanhoPedido()
+        Dim wPdf = FArquivo("fora-texto.pdf")
+        Dim wOk As Boolean
+        Dim lMsg = ProgramaFixture.FResponder(Sub() wOk = FGerarPdf(New Text.StringBuilder("<html><body><p>Fatura texto</p></body></html>"), wPdf, "R", 630, 891))
+        Assert.True(wOk, String.Join(" / ", lMsg))
+        Assert.Contains("/MediaBox [0 0 630.000000 891.000000]", Text.Encoding.GetEncoding(28591).GetString(IO.File.ReadAllBytes(wPdf)))
+    End Sub
+
+    <Fact>
     Public Sub FaturaAvulsaImpressaChegaAoArquivoDaImpressora()
         ProgramaFixture.FEscalar("delete TB_CLD where CldContrato=94711")
         ProgramaFixture.FEscalar("insert TB_CLD (CldContrato, CldEmpresa, CldNome, CldEndereco, CldNumero, CldBairro, CldCidade, CldEstado, CldPessoa, CldCpfCnpj, CldRgInscr, CldSituacao) values (94711, 1, 'Transportes Fora Impressao', 'Rua B', 10, 'Centro', 'Sao Paulo', 'SP', 2, 11222333000181, 'ISENTO', 1)")
