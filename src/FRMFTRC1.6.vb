@@ -111,7 +111,7 @@ Partial Public Class FRMFTRC1
             End If
             '
             wQtFaturasHtml = 0
-            wQtProtocolosHtml = 0
+            wQtProtocolosHtml = 0 : ProtocolosHtml = Nothing
             wQtBoletosHtml = 0
             PrimeiraFatura = True
             PrimeiraQuebraDePagina = True
@@ -167,11 +167,11 @@ Partial Public Class FRMFTRC1
                     ResumoHtmlTitulo = $"r{cFTR.Fatura}_{cFTR.Contrato}"
                     ResumosArquivoHtml = $"{wpPastaDocumentos}\Faturas\{ResumoHtmlTitulo}.html"
 
-                    ' The protocol file and its builder are created only on the first pass, and
-                    ' every invoice is appended to the same builder. Example: a single invoice
-                    ' 1234 on contract 56 gives FT_1234_CT_56_protocolo.html; several invoices
-                    ' give Protocolos.html.
-                    If I = 0 Then
+                    ' The protocol file and its builder are created only for the first invoice of
+                    ' the run that is not cancelled, and every invoice is appended to the same
+                    ' builder. Example: a single invoice 1234 on contract 56 gives
+                    ' FT_1234_CT_56_protocolo.html; several invoices give Protocolos.html.
+                    If ProtocolosHtml Is Nothing Then
                         ProtocolosArquivoHtml = $"{wpPastaDocumentos}\Faturas\{If(lFaturas.Count = 1, $"FT_{cFTR.Fatura}_CT_{cFTR.Contrato}_protocolo", "Protocolos")}.html"
                         ProtocolosHtml = New StringBuilder(FOcrSelect("HTML", "RPTFTRC1PH", JalviRenSql.Connection, False, "").Replace("{0}", vbCrLf))
                     End If
@@ -637,8 +637,9 @@ Partial Public Class FRMFTRC1
             ' line, then "123, 456".
             If wQtBoletosNaoRegistrados > 0 Then FMsg(String.Format("Boleto{1} não registrado{1} desconsiderado{1}: {2} / Fatura{1}:{0}{0}{3}", If(wQtBoletosNaoRegistrados = 1, " ", vbCrLf), If(wQtBoletosNaoRegistrados = 1, "", "s"), wQtBoletosNaoRegistrados, wBoletosNaoRegistrados), MessageBoxIcon.Warning)
 
-            ' The protocol file is written only once, after every invoice has been appended.
-            If ProtocolosChk.Checked Then
+            ' The protocol file is written only once, after every invoice has been appended, and
+            ' only when at least one protocol was made.
+            If ProtocolosChk.Checked And wQtProtocolosHtml > 0 Then
                 'Fechamento do Html do protocolo
                 ProtocolosHtml.Append(FimDoHtml)
                 'Gravação do Html

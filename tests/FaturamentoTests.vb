@@ -309,6 +309,34 @@ Public Class FaturamentoTests
         End Try
     End Sub
 
+    ''' <summary>Protocols of two invoices of a contract whose first (lower number) was cancelled after the search: the cancelled one is warned about and the protocols file holds the other's protocol.</summary>
+    <Fact>
+    Public Sub FRMFTRC1_ProtocolosComAPrimeiraFaturaCancelada()
+        SCriar(94825)
+        FSql("delete TB_FTR where FtrFatura=94826 delete TB_DBT where DbtDocumento=94826")
+        FSql("insert TB_FTR (FtrEmpresa, FtrFatura, FtrContrato, FtrQtBoletos, FtrVrLiquido, FtrSituacao, FtrFaturamento, FtrVencimento, FtrDtHrAlt) select 1, 94826, 94825, 0, 80, 1, FtrFaturamento, FtrVencimento, FtrDtHrAlt from TB_FTR where FtrFatura=94825")
+        FSql("insert TB_DBT (DbtEmpresa, DbtTipo, DbtDocumento, DbtSituacao, DbtVrDebito, DbtVencimento, DbtDtHrAlt) select 1, 1, 94826, 1, 80, DbtVencimento, DbtDtHrAlt from TB_DBT where DbtDocumento=94825")
+        Dim wProtocolos = IO.Path.Combine(wpPastaDocumentos, "Faturas", "Protocolos.html")
+        If IO.File.Exists(wProtocolos) Then IO.File.Delete(wProtocolos)
+        Dim wFrm = FPesquisarFatura(94825)
+        Try
+            wFrm.PesquisarPorCbx.SelectedIndex = 0 : wFrm.ContratoFaturaTxt.Text = "94825"
+            Dim lPesq = ProgramaFixture.FResponder(Sub() ProgramaFixture.SClicar(wFrm.PesquisarBtn), wBotao:=DialogResult.Yes)
+            Assert.True(wFrm.DvwFaturas.RowCount = 2, String.Join(" / ", lPesq))
+            FSql("delete TB_FTR where FtrFatura=94825")
+            wFrm.FaturasChk.Checked = False : wFrm.BoletosBancariosChk.Checked = False : wFrm.ProtocolosChk.Checked = True
+            wFrm.DvwFaturas.Rows(0).Selected = True : wFrm.DvwFaturas.Rows(1).Selected = True
+            Dim lMsg = ProgramaFixture.FResponder(Sub() ProgramaFixture.SClicar(wFrm.ImprimirGerarPdfBtn), wBotao:=DialogResult.No)
+            Assert.Contains(lMsg, Function(m) m.Contains("A fatura (1) 94825 foi cancelada"))
+            Assert.True(IO.File.Exists(wProtocolos), String.Join(" / ", lMsg))
+            Dim wHtml = IO.File.ReadAllText(wProtocolos)
+            Assert.Contains("PROTOCOLO DE FATURA 94.826", wHtml)
+            Assert.DoesNotContain("PROTOCOLO DE FATURA 94.825", wHtml)
+        Finally
+            wFrm.Close()
+        End Try
+    End Sub
+
     Private Shared Sub SHistorico(wHistorico As Integer, wTitulo As String)
         FSql("delete TB_HTR where HtrHistorico=@p0", wHistorico)
         FSql("insert TB_HTR (HtrHistorico, HtrNome, HtrTitulo, HtrTipo, HtrSituacao) values (@p0, @p1, @p1, 'C', 1)", wHistorico, wTitulo)
