@@ -154,7 +154,7 @@ Public Class PFJ
                 "                @CpfCnpj           bigint         = {7}{0}" +
                 "                @RgInscr           varchar(25)    = {8}{0}" +
                 "                @Ccm               varchar(25)    = {9}{0}" +
-                "                @Cei               bigint         = {10}{0}" +
+                "                @Cei               varchar(25)    = {10}{0}" +
                 "                @Inss              bigint         = {11}{0}" +
                 "                @Titulo            varchar(15)    = {12}{0}" +
                 "                @Nome              varchar(100)   = {13}{0}" +

@@ -78,6 +78,17 @@ Public Class CadastrosQrusTests
         Assert.Equal("2024-02-01|2024-12-31|2|pix@cooperativa.example|nota", ProgramaFixture.FEscalar("select convert(varchar(10), PfjInicio, 120)+'|'+convert(varchar(10), PfjTermino, 120)+'|'+convert(varchar(3), PfjTipoPix)+'|'+PfjChavePix+'|'+PfjObs from TB_PFJ where PfjCadastro=@p0", wCadastro))
     End Sub
 
+    ''' <summary>O CEI é texto (varchar(25)): gravado com a pontuação com que foi digitado.</summary>
+    <Fact>
+    Public Sub PFJ_FUpdateGravaCeiComPontuacao()
+        Dim wCadastro = 800000 + CInt(wSufixo) Mod 90000
+        ProgramaFixture.FEscalar("insert TB_PFJ (PfjCadastro, PfjGrupo, PfjPessoa, PfjNome, PfjAlteradoEm) values (@p0, 4, 2, 'Empresa Com CEI', '2024-01-02 03:04:05')", wCadastro)
+        Dim cLido As New PFJ(wCadastro)
+        Dim cPFJ As New PFJ(wCadastro) With {.Cei = "12.345.67890/12", .AlteradoPor = "Demo"}
+        Assert.Equal("", PFJ.FUpdate(cPFJ, cLido))
+        Assert.Equal("12.345.67890/12", ProgramaFixture.FEscalar("select PfjCei from TB_PFJ where PfjCadastro=@p0", wCadastro))
+    End Sub
+
     <Fact>
     Public Sub FRMPFJI2_CpfNaoEncontradoAbreNovoEGravaNoGrupoPadrao()
         STipos()
