@@ -577,7 +577,7 @@ Module JalviRenFuncoes
                 wComboBox.Tag = wComboBox.Name.Replace("Cbx", "") & ",N,0"
             End If
             Dim Tags() As String = $"{wComboBox.Tag.ToString().Split("|")(0)},,,".Split(",")
-            If wComboBox.SelectedIndex = 0 And Tags(1).ToUpper() = "O" Then
+            If wComboBox.SelectedIndex = 0 And (Tags(1).ToUpper() = "O" Or Tags(1).ToUpper() = "A") Then
                 If Tags(1).ToUpper() = "A" Then
                     wComboBox.Tag = wComboBox.Tag.ToString().Split("|")(0) & "|ALERTA"
                 Else

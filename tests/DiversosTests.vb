@@ -404,5 +404,19 @@ Public Class DiversosTests
             wCampo.SetValue(cMdi, wAntes)
         End Try
     End Sub
+
+    ' ---- The screens' combo box check (JalviRenFuncoes.FCbxCorretos) ----
+
+    <Fact>
+    Public Sub FCbxCorretos_CaixaDeAlertaNoPrimeiroItemPerguntaSeProssegue()
+        ' Tag "Nome,A": left at its first item, the box is an alert (the user may go on), not an error.
+        Dim wCbx As New ComboBox With {.Name = "TipoPixCbx", .Tag = "Tipo PIX,A"}
+        wCbx.Items.AddRange({"", "Aleatória"})
+        wCbx.SelectedIndex = 0
+        Dim wOk As Boolean = True
+        Dim lMsg = ProgramaFixture.FResponder(Sub() wOk = FCbxCorretos({wCbx}, True), wBotao:=DialogResult.No)
+        Assert.Contains(lMsg, Function(m) m.Contains("ALERTA") AndAlso m.Contains("Tipo PIX não selecionado") AndAlso m.Contains("Prossegue?"))
+        Assert.False(wOk)
+    End Sub
 End Class
 
