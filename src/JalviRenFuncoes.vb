@@ -1211,7 +1211,9 @@ Module JalviRenFuncoes
                     Dim Bytes() As Byte = Reader.ReadBytes(65535)
                     If Bytes.Length = 0 Then Exit Do
                     Writer.Write(Bytes)
+                    If Bytes.Length < 65535 Then Exit Do
                 Catch ex As Exception
+                    FFtpDownloadFile &= wRetHeader & $"{vbNewLine}{vbNewLine}ERRO: {Err.Description}"
                     Exit Do
                 End Try
             Loop
