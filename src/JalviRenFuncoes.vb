@@ -1540,9 +1540,9 @@ Module JalviRenFuncoes
 
         Try
             Dim Requestx As System.Net.WebRequest = System.Net.WebRequest.Create(wUrl)
-            Dim Responsex As System.Net.WebResponse = Requestx.GetResponse()
-            Dim Readerx As New System.IO.StreamReader(Responsex.GetResponseStream, New System.Text.UTF8Encoding)
-            Return Readerx.ReadToEnd()
+            Using Responsex As System.Net.WebResponse = Requestx.GetResponse(), Readerx As New System.IO.StreamReader(Responsex.GetResponseStream, New System.Text.UTF8Encoding)
+                Return Readerx.ReadToEnd()
+            End Using
         Catch ex As Exception
             Return ""
         End Try
@@ -1555,9 +1555,9 @@ Module JalviRenFuncoes
         Try
             Dim requestx As System.Net.WebRequest = System.Net.WebRequest.Create(wUrl)
             requestx.Method = "GET"
-            Dim Responsex As System.Net.WebResponse = requestx.GetResponse()
-            Dim Readerx As New System.IO.StreamReader(Responsex.GetResponseStream)
-            retorno.Append(Readerx.ReadToEnd())
+            Using Responsex As System.Net.WebResponse = requestx.GetResponse(), Readerx As New System.IO.StreamReader(Responsex.GetResponseStream)
+                retorno.Append(Readerx.ReadToEnd())
+            End Using
 
             Return retorno
         Catch ex As Exception
@@ -1580,9 +1580,9 @@ Module JalviRenFuncoes
         Try
             Dim requestx As System.Net.WebRequest = System.Net.WebRequest.Create(wUrl)
             requestx.Method = "POST"
-            Dim Responsex As System.Net.WebResponse = requestx.GetResponse()
-            Dim Readerx As New System.IO.StreamReader(Responsex.GetResponseStream)
-            retorno.Append(Readerx.ReadToEnd())
+            Using Responsex As System.Net.WebResponse = requestx.GetResponse(), Readerx As New System.IO.StreamReader(Responsex.GetResponseStream)
+                retorno.Append(Readerx.ReadToEnd())
+            End Using
 
             Return retorno
         Catch ex As Exception
