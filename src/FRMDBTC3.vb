@@ -342,6 +342,8 @@ Public Class FRMDBTC3
                 wEmpresa = FInteiro(DvwTitulos("emp", wDvwTitulosRow.Index).Value)
                 wFatura = FInteiro(DvwTitulos("fatura", wDvwTitulosRow.Index).Value)
                 wNaoCobrar = FBoolean(DvwTitulos("n/cobrar", wDvwTitulosRow.Index).Value)
+                ' Without the right the box only shows the current row's flag, so each title keeps its own.
+                Dim wNaoCobrarNovo As Boolean = If(PodeIndicarParaNaoCobrarTitulos, NaoCobrarChk.Checked, wNaoCobrar)
                 wVencimento = FData(DvwTitulos("vencto", wDvwTitulosRow.Index).Value, False)
                 wVrDebito = FDecimal(DvwTitulos("vr.débito", wDvwTitulosRow.Index).Value)
                 wPrevPagto = FData(DvwTitulos("prev.pagto", wDvwTitulosRow.Index).Value, False)
@@ -349,9 +351,9 @@ Public Class FRMDBTC3
                 ' adds no change line.
                 wPagamento = If(PagamentoTxt.Text = "", wPrevPagto, FData(PagamentoTxt.Text, False))
                 wOcorrencia = If(OcorrenciaTxt.Text = "", "", OcorrenciaTxt.Text + "{0}")
-                If wNaoCobrar = False And NaoCobrarChk.Checked Then
+                If wNaoCobrar = False And wNaoCobrarNovo Then
                     wOcorrencia += "Título marcado como NÃO COBRAR{0}"
-                ElseIf wNaoCobrar And NaoCobrarChk.Checked = False Then
+                ElseIf wNaoCobrar And wNaoCobrarNovo = False Then
                     wOcorrencia += "Título marcado como COBRAR{0}"
                 End If
                 If PrejuizoChk.Checked Then
@@ -362,7 +364,7 @@ Public Class FRMDBTC3
                 End If
                 wUpdate = String.Format(wUpdateDbt, vbCrLf,
                     FSqlNumeric(wEmpresa, ",", True), FSqlNumeric(If(wTipo = "C", 1, 2), ",", True), FSqlNumeric(wFatura, ",", True), FSqlData(wVencimento, ","),
-                    FSqlNumeric(wVrDebito, ",", True), FSqlData(wPagamento, ","), FSqlBoolean(NaoCobrarChk.Checked, ","), FSqlBoolean(PrejuizoChk.Checked, ","), FSqlStr(wOcorrencia, False, ","), FSqlStr(wpLogin, True, ","))
+                    FSqlNumeric(wVrDebito, ",", True), FSqlData(wPagamento, ","), FSqlBoolean(wNaoCobrarNovo, ","), FSqlBoolean(PrejuizoChk.Checked, ","), FSqlStr(wOcorrencia, False, ","), FSqlStr(wpLogin, True, ","))
                 ' Each title is committed on its own, so a failure does not stop the loop or undo
                 ' titles already saved. Returned document numbers are joined with ", ", for
                 ' example "1203, 1207".

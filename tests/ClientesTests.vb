@@ -337,6 +337,34 @@ Public Class ClientesTests
     End Sub
 
     <Fact>
+    Public Sub Inadimplentes_SemDireitoANaoCobrarCadaTituloGuardaOSeuIndicador()
+        SDados(88302, 1)
+        ' A title not to collect, shown first, and one to collect, which is the current row.
+        FSql("update TB_DBT set DbtNaoCobrar=1 where DbtEmpresa=1 and DbtTipo=1 and DbtDocumento=88302")
+        FSql("delete TB_FTR where FtrEmpresa=1 and FtrFatura=88398; delete TB_DBT where DbtEmpresa=1 and DbtTipo=1 and DbtDocumento=88398")
+        FSql("insert TB_FTR (FtrEmpresa, FtrFatura, FtrContrato, FtrFaturamento, FtrVrLiquido) values (1, 88398, 88302, @p0, 50); insert TB_DBT (DbtEmpresa, DbtTipo, DbtDocumento, DbtVencimento, DbtVrDebito, DbtSituacao) values (1, 1, 88398, @p1, 50, 1)", Today, Today.AddDays(-5))
+        ' A login with no permissions opens the screen.
+        Dim wLogin = wpLogin : wpLogin = "SemDireito"
+        Dim wFrm As FRMDBTC3 = Nothing
+        FResponder(Sub() wFrm = CType(ProgramaFixture.FAbrir("TSMDBTC3_B"), FRMDBTC3))
+        Try
+            wFrm.CobrarCbx.SelectedIndex = 0
+            FResponder(Sub() ProgramaFixture.SClicar(wFrm.PesquisarBtn), "88302")
+            wFrm.DvwDevedores.CurrentCell = wFrm.DvwDevedores("nome", 0)
+            wFrm.DvwTitulos.CurrentCell = wFrm.DvwTitulos("fatura", 1) : wFrm.DvwTitulos.Rows(0).Selected = True : wFrm.DvwTitulos.Rows(1).Selected = True
+            ProgramaFixture.SClicar(wFrm.ContatoPnl)
+            Assert.False(wFrm.NaoCobrarChk.Enabled)
+            wFrm.OcorrenciaTxt.Text = "Sem contato"
+            FResponder(Sub() ProgramaFixture.SClicar(wFrm.GravarBtn))
+            Assert.Equal("True|", $"{FSql("select DbtNaoCobrar from TB_DBT where DbtEmpresa=1 and DbtTipo=1 and DbtDocumento=88302")}|{FSql("select DbtNaoCobrar from TB_DBT where DbtEmpresa=1 and DbtTipo=1 and DbtDocumento=88398")}")
+            Assert.DoesNotContain("COBRAR", FOcr("TB_DBT", "1|1|88302"))
+        Finally
+            ProgramaFixture.SFechar(wFrm)
+            wpLogin = wLogin
+        End Try
+    End Sub
+
+    <Fact>
     Public Sub Vouchers_NovaSequenciaImpressaComProtocoloEEnvelope()
         SDados(88401, 1)
         FSql("delete TB_BLT where BltContrato=88401")
