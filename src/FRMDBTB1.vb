@@ -334,6 +334,7 @@ ArquivoInvalido:
                     DvwResumo.Item("DataCredito", iResumo).Value = Funções.FData(wHeader.DataCredito)
                     DvwResumo.Item("NomeEmpresa", iResumo).Value = wHeader.NomeEmpresa
                     DvwResumo.Item("CtaConta", iResumo).Value = cCTA.Conta
+                    DvwResumo.Rows(iResumo).Tag = cCTA.RetornoCobranca                                    'Número guardado na conta, para a atualização
                     ' The expected return number is the last one stored for the account plus 1.
                     If wHeader.NumeroRetorno = cCTA.RetornoCobranca + 1 Then DvwResumo.Item("Obs", iResumo).Value = "" Else DvwResumo.Item("Obs", iResumo).Value = $"Retorno esperado: {cCTA.RetornoCobranca + 1}" : DvwResumo.Item("Obs", iResumo).Style = DvwCellYellow
                     DvwResumo.Refresh()
@@ -794,9 +795,9 @@ ProximoRegistro:
                 RetornoCobranca = FInteiro(DvwResumo.Item("NumeroRetorno", i).Value)
                 CtaConta = FInteiro(DvwResumo.Item("CtaConta", i).Value)
                 ' Runs whatever the row results were. The update applies only while the stored
-                ' number is still the one read at load, taken from cCTA of the last header, so a
+                ' number is still the one read at load, kept in the row of its own header, so a
                 ' second run does not move it again.
-                wUpdate = $"update TB_CTA set CtaRetornoCobranca={RetornoCobranca} where CtaTipo=1 and CtaConta={CtaConta} and CtaRetornoCobranca={cCTA.RetornoCobranca}"
+                wUpdate = $"update TB_CTA set CtaRetornoCobranca={RetornoCobranca} where CtaTipo=1 and CtaConta={CtaConta} and CtaRetornoCobranca={DvwResumo.Rows(i).Tag}"
                 JalviRenFuncoes.FSqlExecuteScalar(wUpdate)
             Next
             FFrmDefault(Me, False)
