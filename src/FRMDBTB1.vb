@@ -271,8 +271,8 @@ ArquivoInvalido:
                         If wUrlQrCode <> "" Then
                             wQtTitulosComQrCode += 1
                             ' The PIX prefix, title part and suffix are read per account at the
-                            ' header. ProcessarBtn builds the full PIX text from them, so a file
-                            ' with QR data is blocked without them.
+                            ' header. ProcessarBtn builds the full PIX text from the title's account
+                            ' settings, so a file with QR data is blocked without them.
                             If wPixBanco = "" Or wPixTitulo = "" Or wPixEmpresa = "" Then
                                 Erros &= $"{wNumeroSequencialStr}: Dados conta sem informações do PIX x retorno com PIX{vbCrLf}"
                                 Processar = False
@@ -758,8 +758,10 @@ ProximoRegistro:
                 wObs = FTexto(DvwTitulos.Item("Obs", j).Value, 0)                           'Observações
                 wUrlQrCode = FTexto(DvwTitulos.Item("UrlQrCode", j).Value, 0)               'URL do QR Code
                 If wUrlQrCode <> "" Then
-                    ' The full PIX text is the bank prefix, the URL from the file and the company
-                    ' suffix, followed by its CRC16 as four hex digits.
+                    ' The full PIX text is the bank prefix of the title's account, the URL from the
+                    ' file and the company suffix of that account, followed by its CRC16 as four hex digits.
+                    wPixBanco = Funções.FTexto(Funções.FOcrSelect($"Cobrança conta {wConta} / pix banco"), 0)
+                    wPixEmpresa = Funções.FTexto(Funções.FOcrSelect($"Cobrança conta {wConta} / pix empresa"), 0)
                     wUrlQrCode = $"{wPixBanco}{wUrlQrCode}{wPixEmpresa}"
                     sUrlQrCode = Funções.CRC16(wUrlQrCode)
                     UInt64.TryParse(sUrlQrCode, lUrlQrCode)

@@ -140,6 +140,49 @@ Public Class FinanceiroRetornoTests
         End Try
     End Sub
 
+    ''' <summary>A title's PIX text takes the prefix and suffix of its own account, not those of the file's last header.</summary>
+    <Fact>
+    Public Sub FRMDBTB1_RetornoComDuasContasMontaOPixDoTituloComOsDadosDaSuaConta()
+        Dim wVencimento = Today.AddDays(10)
+        ProgramaFixture.FEscalar("delete TB_CTA where CtaConta in (9136, 9137)")
+        ProgramaFixture.FEscalar("delete TB_DBT where DbtTipo=1 and DbtDocumento=913601")
+        ProgramaFixture.FEscalar("delete TB_FTR where FtrEmpresa=1 and FtrFatura=913601")
+        ProgramaFixture.FEscalar("delete TB_CLD where CldContrato=9136")
+        ProgramaFixture.FEscalar("delete TB_DFJ where DfjTipo=1 and DfjDocumento=913601")
+        ProgramaFixture.FEscalar("insert TB_CTA (CtaConta, CtaEmpresa, CtaBcoCodigo, CtaAgencia, CtaBcoConta, CtaBcoContaDC, CtaNome, CtaTipo, CtaRetornoCobranca) values (9136, 1, 341, 9136, 91360, '5', 'Cobrança 9136', 1, 7)")
+        ProgramaFixture.FEscalar("insert TB_CTA (CtaConta, CtaEmpresa, CtaBcoCodigo, CtaAgencia, CtaBcoConta, CtaBcoContaDC, CtaNome, CtaTipo, CtaRetornoCobranca) values (9137, 1, 341, 9137, 91370, '5', 'Cobrança 9137', 1, 3)")
+        ProgramaFixture.FEscalar("insert TB_CLD (CldContrato, CldEmpresa, CldNome, CldNomeFantasia) values (9136, 1, 'Cliente 9136 Ltda', 'Cliente 9136')")
+        ProgramaFixture.FEscalar("insert TB_FTR (FtrEmpresa, FtrFatura, FtrFaturamento, FtrContrato, FtrVrLiquido) values (1, 913601, @p0, 9136, 100)", Today)
+        ProgramaFixture.FEscalar("insert TB_DBT (DbtEmpresa, DbtTipo, DbtDocumento, DbtVencimento, DbtVrDebito, DbtSituacao) values (1, 1, 913601, @p0, 100, 1)", wVencimento)
+        Dim lChaves = From c In {9136, 9137} From p In {"banco", "título", "empresa"} Select c, p, wChave = $"Cobrança conta {c} / pix {p}"
+        For Each wPix In lChaves : FConfigurar("", wPix.wChave, $"{wPix.p}{wPix.c}.") : Next
+        Dim wPasta = FPasta("dbtb1-pix")
+        Dim wArquivo = Path.Combine(wPasta, $"341.9136.0091360.000008.{Today:yyyy.MM.dd}│341.9137.0091370.000004.{Today:yyyy.MM.dd}.ret")
+        Dim wData = Today.ToString("ddMMyy")
+        ' The first account's title comes with occurrence 02 (entry confirmed) and a QR code.
+        File.WriteAllLines(wArquivo, {
+            FRegistro(1, 1, "02RETORNO01COBRANCA", 27, "91360091360", 38, "5", 47, "COOPERATIVA TESTE", 77, "341BANCO ITAU S.A.", 95, wData, 101, "01600BPI00008", 114, wData),
+            FRegistro(2, 1, "102", 4, "11222333000181", 18, "91360091360", 29, "5", 63, "00913601", 83, "10900913601", 94, "0", 108, "I02", 111, wData,
+                      127, "00913601", 147, wVencimento.ToString("ddMMyy"), 153, "0000000010000", 166, "341", 169, "91365", 174, "01", 176, New String("0"c, 13 + 26 + 13 * 6),
+                      302, New String("0"c, 4 + 13 + 6), 325, "CLIENTE 9136"),
+            FRegistro(3, 1, "51000", 141, "pix.example/913601", 218, "TX913601"),
+            FRegistro(4, 1, "9201341"),
+            FRegistro(1, 1, "02RETORNO01COBRANCA", 27, "91370091370", 38, "5", 47, "COOPERATIVA TESTE", 77, "341BANCO ITAU S.A.", 95, wData, 101, "01600BPI00004", 114, wData),
+            FRegistro(2, 1, "9201341")})
+        Dim wFrm As FRMDBTB1 = Nothing
+        Try
+            Dim lMsg = FResponder(Sub() wFrm = CType(ProgramaFixture.FAbrir("TSMDBTB1"), FRMDBTB1), $"{wPasta}\{Path.GetFileName(wArquivo)}")
+            Assert.True(wFrm.ProcessarBtn.Enabled, String.Join(" / ", lMsg) & " / " & wFrm.BaixasTxt.Text)
+            lMsg = FResponder(Sub() wFrm.ProcessarBtn.PerformClick())
+            Assert.True(lMsg.Any(Function(m) m.Contains("processadas com sucesso")), String.Join(" / ", lMsg))
+            Assert.StartsWith("banco9136.pix.example/913601empresa9136.", FTexto(ProgramaFixture.FEscalar("select DfjUrlQrCode from TB_DFJ where DfjTipo=1 and DfjDocumento=913601"), 0))
+        Finally
+            If wFrm IsNot Nothing AndAlso Not wFrm.IsDisposed Then FResponder(Sub() wFrm.Close())
+            For Each wPix In lChaves : FConfigurar("", wPix.wChave, Nothing) : Next
+            ProgramaFixture.FEscalar("delete TB_CTA where CtaConta in (9136, 9137)")
+        End Try
+    End Sub
+
     ''' <summary>A 240-column FEBRABAN record from its fields in order, each padded to its width (numbers with zeros).</summary>
     Friend Shared Function FFebraban(ParamArray aCampos As Object()) As String
         Dim wRegistro = ""
