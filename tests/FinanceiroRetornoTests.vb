@@ -113,36 +113,9 @@ Public Class FinanceiroRetornoTests
         End Try
     End Sub
 
+    ''' <summary>A file with headers for two accounts: each account's return number advances, and a title's PIX text takes the prefix and suffix of its own account, not those of the file's last header.</summary>
     <Fact>
-    Public Sub FRMDBTB1_RetornoComDuasContasAvancaONumeroDoRetornoDeCada()
-        ProgramaFixture.FEscalar("delete TB_CTA where CtaConta in (9134, 9135)")
-        ProgramaFixture.FEscalar("insert TB_CTA (CtaConta, CtaEmpresa, CtaBcoCodigo, CtaAgencia, CtaBcoConta, CtaBcoContaDC, CtaNome, CtaTipo, CtaRetornoCobranca) values (9134, 1, 341, 9134, 91340, '5', 'Cobrança 9134', 1, 7)")
-        ProgramaFixture.FEscalar("insert TB_CTA (CtaConta, CtaEmpresa, CtaBcoCodigo, CtaAgencia, CtaBcoConta, CtaBcoContaDC, CtaNome, CtaTipo, CtaRetornoCobranca) values (9135, 1, 341, 9135, 91350, '5', 'Cobrança 9135', 1, 3)")
-        Dim wPasta = FPasta("dbtb1-contas")
-        ' Named as the screen renames a checked return with two headers.
-        Dim wArquivo = Path.Combine(wPasta, $"341.9134.0091340.000008.{Today:yyyy.MM.dd}│341.9135.0091350.000004.{Today:yyyy.MM.dd}.ret")
-        Dim wData = Today.ToString("ddMMyy")
-        File.WriteAllLines(wArquivo, {
-            FRegistro(1, 1, "02RETORNO01COBRANCA", 27, "91340091340", 38, "5", 47, "COOPERATIVA TESTE", 77, "341BANCO ITAU S.A.", 95, wData, 101, "01600BPI00008", 114, wData),
-            FRegistro(2, 1, "9201341"),
-            FRegistro(1, 1, "02RETORNO01COBRANCA", 27, "91350091350", 38, "5", 47, "COOPERATIVA TESTE", 77, "341BANCO ITAU S.A.", 95, wData, 101, "01600BPI00004", 114, wData),
-            FRegistro(2, 1, "9201341")})
-        Dim wFrm As FRMDBTB1 = Nothing
-        Try
-            Dim lMsg = FResponder(Sub() wFrm = CType(ProgramaFixture.FAbrir("TSMDBTB1"), FRMDBTB1), $"{wPasta}\{Path.GetFileName(wArquivo)}")
-            Assert.True(wFrm.ProcessarBtn.Enabled, String.Join(" / ", lMsg) & " / " & wFrm.BaixasTxt.Text)
-            lMsg = FResponder(Sub() wFrm.ProcessarBtn.PerformClick())
-            Assert.True(lMsg.Any(Function(m) m.Contains("processadas com sucesso")), String.Join(" / ", lMsg))
-            Assert.Equal("8|4", CStr(ProgramaFixture.FEscalar("select ltrim(str(a.CtaRetornoCobranca))+'|'+ltrim(str(b.CtaRetornoCobranca)) from TB_CTA a, TB_CTA b where a.CtaConta=9134 and b.CtaConta=9135")))
-        Finally
-            If wFrm IsNot Nothing AndAlso Not wFrm.IsDisposed Then FResponder(Sub() wFrm.Close())
-            ProgramaFixture.FEscalar("delete TB_CTA where CtaConta in (9134, 9135)")
-        End Try
-    End Sub
-
-    ''' <summary>A title's PIX text takes the prefix and suffix of its own account, not those of the file's last header.</summary>
-    <Fact>
-    Public Sub FRMDBTB1_RetornoComDuasContasMontaOPixDoTituloComOsDadosDaSuaConta()
+    Public Sub FRMDBTB1_RetornoComDuasContasAvancaONumeroEMontaOPixDeCadaConta()
         Dim wVencimento = Today.AddDays(10)
         ProgramaFixture.FEscalar("delete TB_CTA where CtaConta in (9136, 9137)")
         ProgramaFixture.FEscalar("delete TB_DBT where DbtTipo=1 and DbtDocumento=913601")
@@ -176,6 +149,7 @@ Public Class FinanceiroRetornoTests
             lMsg = FResponder(Sub() wFrm.ProcessarBtn.PerformClick())
             Assert.True(lMsg.Any(Function(m) m.Contains("processadas com sucesso")), String.Join(" / ", lMsg))
             Assert.StartsWith("banco9136.pix.example/913601empresa9136.", FTexto(ProgramaFixture.FEscalar("select DfjUrlQrCode from TB_DFJ where DfjTipo=1 and DfjDocumento=913601"), 0))
+            Assert.Equal("8|4", CStr(ProgramaFixture.FEscalar("select ltrim(str(a.CtaRetornoCobranca))+'|'+ltrim(str(b.CtaRetornoCobranca)) from TB_CTA a, TB_CTA b where a.CtaConta=9136 and b.CtaConta=9137")))
         Finally
             If wFrm IsNot Nothing AndAlso Not wFrm.IsDisposed Then FResponder(Sub() wFrm.Close())
             For Each wPix In lChaves : FConfigurar("", wPix.wChave, Nothing) : Next
