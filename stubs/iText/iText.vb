@@ -81,19 +81,9 @@ Namespace iText.Html2pdf
             wDocumento.Writer.Gravar(FConverter(wTexto, wDocumento.Size.FOpcoes() & " --encoding UTF-8"))
         End Sub
 
-        ''' <summary>HTML file to PDF file, on A4.</summary>
-        Public Shared Sub ConvertToPdf(wHtml As FileInfo, wPdf As FileInfo, wPropriedades As ConverterProperties)
-            File.WriteAllBytes(wPdf.FullName, FConverter(File.ReadAllText(wHtml.FullName, Text.Encoding.UTF8), Kernel.Geom.PageSize.A4.FOpcoes() & " --encoding UTF-8"))
-        End Sub
-
         ''' <summary>HTML text into the document, on its default page size.</summary>
         Public Shared Sub ConvertToPdf(wHtml As String, wDocumento As Kernel.Pdf.PdfDocument, wPropriedades As ConverterProperties)
             wDocumento.Writer.Gravar(FConverter(wHtml, wDocumento.Size.FOpcoes() & " --encoding UTF-8"))
-        End Sub
-
-        ''' <summary>HTML text to the writer's file, on A4.</summary>
-        Public Shared Sub ConvertToPdf(wHtml As String, wWriter As Kernel.Pdf.PdfWriter)
-            wWriter.Gravar(FConverter(wHtml, Kernel.Geom.PageSize.A4.FOpcoes() & " --encoding UTF-8"))
         End Sub
 
     End Class
