@@ -11,7 +11,7 @@ Public Class DiversosTests
         Dim lTextos As New List(Of String)
         Dim wTimer As New Timer With {.Interval = 100}
         AddHandler wTimer.Tick, Sub()
-            For Each wForm In Application.OpenForms.Cast(Of Form).Where(Function(f) f.Modal).ToList
+            For Each wForm In Application.OpenForms.Cast(Of Form).Where(Function(f) f.Modal AndAlso ProgramaFixture.FDialogoDeArquivoPronto(f)).ToList
                 If wCampoTexto IsNot Nothing AndAlso wCampoTexto.DeclaringType.IsInstanceOfType(wForm) Then
                     If Not lTextos.Contains(CStr(wCampoTexto.GetValue(wForm))) Then lTextos.Add(CStr(wCampoTexto.GetValue(wForm)))
                 ElseIf wArquivo IsNot Nothing Then ' Mono's file dialog: the file name is its editable ComboBox

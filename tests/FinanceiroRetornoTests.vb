@@ -10,7 +10,7 @@ Public Class FinanceiroRetornoTests
         Dim iArquivo = 0
         Dim wTimer As New Timer With {.Interval = 150}
         AddHandler wTimer.Tick, Sub()
-                                    For Each wForm In Application.OpenForms.Cast(Of Form).ToList.Where(Function(f) f.Modal)
+                                    For Each wForm In Application.OpenForms.Cast(Of Form).ToList.Where(Function(f) f.Modal AndAlso ProgramaFixture.FDialogoDeArquivoPronto(f))
                                         Dim wCampo = wForm.GetType.GetField("msgbox_text", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)
                                         lTextos.Add(String.Join(" ", wForm.Controls.Cast(Of Control).Select(Function(c) c.Text).Prepend(wCampo?.GetValue(wForm))))
                                         If TypeOf wForm Is ThreadExceptionDialog Then wForm.DialogResult = DialogResult.Ignore : Continue For

@@ -91,6 +91,7 @@ Public Class ProgramaFixture
         AddHandler wTimer.Tick, Sub()
                                     For Each wForm In Application.OpenForms.Cast(Of Form).ToList
                                         If wForm.Modal Then
+                                            If Not FDialogoDeArquivoPronto(wForm) Then Continue For
                                             ' A MessageBox do Mono desenha o texto, que fica no campo msgbox_text.
                                             Dim wCampo = wForm.GetType.GetField("msgbox_text", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)
                                             lTextos.Add(String.Join(" ", wForm.Controls.Cast(Of Control).Select(Function(c) c.Text).Prepend(wCampo?.GetValue(wForm))))
@@ -114,6 +115,16 @@ Public Class ProgramaFixture
         End Try
         Return lTextos
     End Function
+
+    ''' <summary>Falso no primeiro segundo de um diálogo de arquivo do Mono: ele faz as miniaturas das imagens da pasta numa thread que espera a thread da tela segurando o bloqueio que o fechamento do diálogo pede, e respondido logo o diálogo pode travar.</summary>
+    Public Shared Function FDialogoDeArquivoPronto(wForm As Form) As Boolean
+        If Not wForm.GetType.FullName.EndsWith("CommonDialog+DialogForm") Then Return True
+        If Not dDialogosAbertos.ContainsKey(wForm) Then dDialogosAbertos(wForm) = Now
+        If Now - dDialogosAbertos(wForm) < TimeSpan.FromSeconds(1) Then Return False
+        dDialogosAbertos.Remove(wForm)
+        Return True
+    End Function
+    Private Shared ReadOnly dDialogosAbertos As New Dictionary(Of Form, Date)
 
     ''' <summary>O botão wBotao da mensagem: pelo seu DialogResult, ou pelo texto, que no Mono é o nome do resultado ("Yes", "No", "Cancel"...) e o botão não tem DialogResult.</summary>
     Public Shared Function FBotao(wForm As Form, wBotao As DialogResult) As Button
